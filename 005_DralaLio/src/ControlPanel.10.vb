@@ -1,0 +1,490 @@
+Imports System.Data.OleDb
+Imports System.Windows.Forms
+Imports dbAutoTrack.PDFWriter
+Imports Excel = Microsoft.Office.Interop.Excel
+Partial Public Class ControlPanel
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Wizard pages by step_: 0 tag list, 1 start and end rows, 2 query and preview, 3 output
+    ''' choices. Steps 0 and 1 check their page before switching.
+    ''' </summary>
+    Private Sub ButtonNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonNext.Click
+        Select Case step_
+            Case 0
+                ' A False result keeps the wizard on the first page.
+                If Get_SQL_Column() = False Then Exit Sub
+
+                Me.ButtonBack.Enabled = True
+                Me.GroupBox9.Visible = False
+                Me.GroupBox11.Visible = True
+                If Me.ReportTemplate.SelectedIndex > -1 Then
+                    ' The saved list ends with Chr(2), so the last split element is empty and the
+                    ' loop stops one short of it. For example, "A" Chr(2) "B" Chr(2) splits into
+                    ' A, B and an empty string.
+                    Dim tag_names() As String = Split(Me.last_tag_list, Chr(2))
+
+
+                    ' The first row is deselected so it stays selected only if the saved list
+                    ' names it.
+                    If Me.Report_Taglist.RowCount > 0 Then Me.Report_Taglist.Rows.Item(0).Selected = False
+                    For x = 0 To tag_names.Length - 2
+                        For i = 0 To Me.Report_Taglist.RowCount - 1
+                            If tag_names(x) = Me.Report_Taglist.Rows(i).Cells(0).Value Then
+                                Me.Report_Taglist.Rows(i).Selected = True
+                            End If
+                        Next
+                    Next
+                End If
+                step_ = 1
+
+
+            Case 1
+                ' Blank or "NotSet" means no bound. Any other text must match one of the combo's
+                ' items.
+                If Me.Report_StartTag.Text <> "NotSet" And Me.Report_StartTag.Text <> "" Then
+                    If Me.Report_StartTag.Items.IndexOf(Me.Report_StartTag.Text) = -1 Then
+                        Me.Report_StartTag.Focus()
+                        MsgBox("Invalid Tag Name: " & Me.Report_StartTag.Text & " from Starting Row!")
+                        Exit Sub
+                    End If
+                End If
+                If Me.Report_comp_start.Text <> "NotSet" And Me.Report_comp_start.Text <> "" Then
+                    If Me.Report_comp_start.Items.IndexOf(Me.Report_comp_start.Text) = -1 Then
+                        Me.Report_comp_start.Focus()
+                        MsgBox("Invalid Tag Name: " & Me.Report_comp_start.Text & " from Starting Row!")
+                        Exit Sub
+                    End If
+                End If
+
+                If Me.Report_EndTag.Text <> "NotSet" And Me.Report_EndTag.Text <> "" Then
+                    If Me.Report_EndTag.Items.IndexOf(Me.Report_EndTag.Text) = -1 Then
+                        Me.Report_EndTag.Focus()
+                        MsgBox("Invalid Tag Name: " & Me.Report_EndTag.Text & " from Ending Row!")
+                        Exit Sub
+                    End If
+                End If
+                If Me.Report_compEnd.Text <> "NotSet" And Me.Report_compEnd.Text <> "" Then
+                    If Me.Report_compEnd.Items.IndexOf(Me.Report_compEnd.Text) = -1 Then
+                        Me.Report_compEnd.Focus()
+                        MsgBox("Invalid Tag Name: " & Me.Report_compEnd.Text & " from Ending Row!")
+                        Exit Sub
+                    End If
+                End If
+                Dim q As String = ReportQueryBuilder()
+                ' An existing query that differs from the rebuilt one is replaced only when the
+                ' user agrees, so answering No keeps manual edits.
+                If Me.Report_Query.Text <> "" Then
+                    If Me.Report_Query.Text <> q Then
+                        If MsgBox("This is different than previously created query. Do you want to change it?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                            Me.Report_Query.Text = q
+                        End If
+                    End If
+                Else
+                    Me.Report_Query.Text = q
+                End If
+
+                step_ = 2
+                Me.ButtonNext.Enabled = False
+                Me.GroupBox11.Visible = False
+                Me.GroupBox14.Visible = True
+                Me.Report_Query2.Text = ""
+                Me.Button19.Enabled = False
+                ' Old preview rows and columns are cleared because the x-axis list in step 3 is
+                ' built from these columns.
+                Me.Report_Result.Rows.Clear()
+                Me.Report_Result.Columns.Clear()
+
+
+
+            Case 2
+                step_ = 3
+                Me.GroupBox14.Visible = False
+                Me.ButtonNext.Enabled = False
+                Me.GroupBox15.Visible = True
+                Me.ButtonSave.Enabled = True
+                Me.ButtonSaveAs.Enabled = True
+
+
+                ' Remembered so the x-axis choice can survive the list being rebuilt from the new
+                ' result columns.
+                Dim eskiilksegenin = Me.ChartXaxisTag_.Text
+
+                Me.ChartXaxisTag_.Items.Clear()
+                For i = 0 To Me.Report_Result.ColumnCount - 1
+                    Me.ChartXaxisTag_.Items.Add(Me.Report_Result.Columns(i).HeaderText)
+                Next
+                Try
+                    Me.ChartXaxisTag_.SelectedItem = eskiilksegenin
+                Catch ex As Exception
+                    Me.ChartXaxisTag_.SelectedIndex = -1
+                End Try
+
+                ' Without a chosen screen, every output option is unchecked and disabled.
+                If Me.ReportSelectScreen.SelectedIndex < 0 Then
+                    Me.ReportUseDatagrid.Checked = False
+                    Me.ReportUseChart.Checked = False
+                    Me.ReportUseDatagrid.Enabled = False
+                    Me.ReportUseChart.Enabled = False
+
+                    Me.UsePdf.Checked = False
+                    Me.UsePdf.Enabled = False
+                    Me.CheckBox8.Checked = False
+                    Me.CheckBox8.Enabled = False
+                End If
+
+        End Select
+    End Sub
+
+
+
+    ''' <summary>
+    ''' Maps the query type index to a builder: 0 standard, 1 column sum, 2 column difference and 3
+    ''' previous-row difference. After that come six blocks of seven: end, start, min, max, sum and
+    ''' average per period. For example, index 27 falls in 25 to 31, so MaxOfTime runs with offset
+    ''' 2, which gives an hourly maximum.
+    ''' </summary>
+    Function ReportQueryBuilder()
+        ' Any runtime error here or inside the called builder is skipped, and the function's
+        ' result then stays unassigned.
+        On Error Resume Next
+        If Me.ReportQueryTypeCombo.Text <> "" Then Me.ReportQueryTypeCombo.SelectedText = Me.ReportQueryTypeCombo.Text
+        ' When nothing is chosen, the standard query is used.
+        If Me.ReportQueryTypeCombo.SelectedIndex = -1 Then Me.ReportQueryTypeCombo.SelectedIndex = 0
+        Select Case Me.ReportQueryTypeCombo.SelectedIndex
+            Case 0
+                ReportQueryBuilder = StandartQuery()
+            Case 1
+                ReportQueryBuilder = TheSumOfColumnValues()
+            Case 2
+                ReportQueryBuilder = DifferenceOfColumnValues()
+            Case 3
+                ReportQueryBuilder = PreviousRowDifference()
+            Case Is < 11
+                ReportQueryBuilder = EndOfTime()
+            Case Is < 18
+                ReportQueryBuilder = StartOfTime()
+            Case Is < 25
+                ReportQueryBuilder = MinOfTime()
+            Case Is < 32
+                ReportQueryBuilder = MaxOfTime()
+            Case Is < 39
+                ReportQueryBuilder = SumOfTime()
+            Case Is < 46
+                ReportQueryBuilder = AvgOfTime()
+
+        End Select
+
+    End Function
+    Function AvgOfTime()
+        Dim time_type As String
+        ' Indexes 39 to 45 give offsets 0 to 6, mapped to second, minute, hour, day, week, month
+        ' and year.
+        Select Case Me.ReportQueryTypeCombo.SelectedIndex - 39
+            Case 0
+                time_type = "ss"
+            Case 1
+                time_type = "mi"
+            Case 2
+                time_type = "hh"
+            Case 3
+                time_type = "dd"
+            Case 4
+                time_type = "wk"
+            Case 5
+                time_type = "mm"
+            Case 6
+                time_type = "yy"
+        End Select
+        'Avg
+        Dim query As String = StandartQuery()
+        Dim q As String
+        ' Taking dateadd of a datediff from day 0 truncates DateTime to the start of its period;
+        ' with hh, 14:37:52 becomes 14:00:00. Day 0 is a Monday, so wk periods start on Mondays
+        ' whatever DATEFIRST is.
+        q = "SELECT dateadd(" & time_type & ", datediff(" & time_type & ", 0,[DateTime]),0) DateTime,"
+        query = q
+        Dim temp As String = ""
+        For i = 0 To Me.Report_Taglist.RowCount - 1
+            If Me.Report_Taglist.Rows(i).Selected Or Me.Report_Taglist.Rows(i).Cells(0).Selected Then
+                ' Tags for which GetValueTypeEnb returns True are left out of the average.
+                If GetValueTypeEnb(Me.Report_Taglist.Rows(i).Cells(2).Value) = False Then
+                    temp = temp & "Avg([" & Me.Report_Taglist.Rows(i).Cells(0).Value & "]) " & Me.Report_Taglist.Rows(i).Cells(0).Value & ","
+                End If
+            End If
+        Next
+        ' Drops the trailing comma left by the loop.
+        If temp <> "" Then temp = Mid(temp, 1, temp.Length - 1)
+        query = query & temp & " FROM " & Me.SelectTableCombo.Text & vbNewLine
+        If WhereSorgusu <> "" Then query = query & WhereSorgusu & vbNewLine
+        ' Grouping on the same datediff expression lets the SELECT show the truncated time. ORDER
+        ' BY then sorts by its DateTime alias.
+        query = query & "group by datediff(" & time_type & ", 0,[DateTime])"
+        query = query & vbNewLine + "ORDER BY DateTime ASC"
+        Return query
+
+    End Function
+    ''' <summary>
+    ''' Same layout as AvgOfTime with Sum, for indexes 32 to 38.
+    ''' </summary>
+    Function SumOfTime()
+        Dim time_type As String
+        Select Case Me.ReportQueryTypeCombo.SelectedIndex - 32
+            Case 0
+                time_type = "ss"
+            Case 1
+                time_type = "mi"
+            Case 2
+                time_type = "hh"
+            Case 3
+                time_type = "dd"
+            Case 4
+                time_type = "wk"
+            Case 5
+                time_type = "mm"
+            Case 6
+                time_type = "yy"
+        End Select
+        'Sum
+        Dim query As String = StandartQuery()
+        Dim q As String
+        q = "SELECT dateadd(" & time_type & ", datediff(" & time_type & ", 0,[DateTime]),0) DateTime,"
+        query = q
+        Dim temp As String = ""
+        For i = 0 To Me.Report_Taglist.RowCount - 1
+            If Me.Report_Taglist.Rows(i).Selected Or Me.Report_Taglist.Rows(i).Cells(0).Selected Then
+                If GetValueTypeEnb(Me.Report_Taglist.Rows(i).Cells(2).Value) = False Then
+                    temp = temp & "Sum([" & Me.Report_Taglist.Rows(i).Cells(0).Value & "]) " & Me.Report_Taglist.Rows(i).Cells(0).Value & ","
+                End If
+            End If
+        Next
+        If temp <> "" Then temp = Mid(temp, 1, temp.Length - 1)
+        query = query & temp & " FROM " & Me.SelectTableCombo.Text & vbNewLine
+        If WhereSorgusu <> "" Then query = query & WhereSorgusu & vbNewLine
+        query = query & "group by datediff(" & time_type & ", 0,[DateTime])"
+        query = query & vbNewLine + "ORDER BY DateTime ASC"
+        Return query
+
+    End Function
+    ''' <summary>
+    ''' Same layout as AvgOfTime with Max, for indexes 25 to 31.
+    ''' </summary>
+    Function MaxOfTime()
+        Dim time_type As String
+
+        Select Case Me.ReportQueryTypeCombo.SelectedIndex - 25
+            Case 0
+                time_type = "ss"
+            Case 1
+                time_type = "mi"
+            Case 2
+                time_type = "hh"
+            Case 3
+                time_type = "dd"
+            Case 4
+                time_type = "wk"
+            Case 5
+                time_type = "mm"
+            Case 6
+                time_type = "yy"
+        End Select
+        'Max
+        Dim query As String = StandartQuery()
+        Dim q As String
+        q = "SELECT dateadd(" & time_type & ", datediff(" & time_type & ", 0,[DateTime]),0) DateTime,"
+        query = q
+        Dim temp As String = ""
+        For i = 0 To Me.Report_Taglist.RowCount - 1
+            If Me.Report_Taglist.Rows(i).Selected Or Me.Report_Taglist.Rows(i).Cells(0).Selected Then
+                If GetValueTypeEnb(Me.Report_Taglist.Rows(i).Cells(2).Value) = False Then
+                    temp = temp & "Max([" & Me.Report_Taglist.Rows(i).Cells(0).Value & "]) " & Me.Report_Taglist.Rows(i).Cells(0).Value & ","
+                End If
+            End If
+        Next
+        If temp <> "" Then temp = Mid(temp, 1, temp.Length - 1)
+        query = query & temp & " FROM " & Me.SelectTableCombo.Text & vbNewLine
+        If WhereSorgusu <> "" Then query = query & WhereSorgusu & vbNewLine
+        query = query & "group by datediff(" & time_type & ", 0,[DateTime])"
+        query = query & vbNewLine + "ORDER BY DateTime ASC"
+        Return query
+    End Function
+    ''' <summary>
+    ''' Same layout as AvgOfTime with Min, for indexes 18 to 24.
+    ''' </summary>
+    Function MinOfTime()
+        Dim time_type As String
+        Select Case Me.ReportQueryTypeCombo.SelectedIndex - 18
+            Case 0
+                time_type = "ss"
+            Case 1
+                time_type = "mi"
+            Case 2
+                time_type = "hh"
+            Case 3
+                time_type = "dd"
+            Case 4
+                time_type = "wk"
+            Case 5
+                time_type = "mm"
+            Case 6
+                time_type = "yy"
+        End Select
+        'Min
+        Dim query As String = StandartQuery()
+        Dim q As String
+        q = "SELECT dateadd(" & time_type & ", datediff(" & time_type & ", 0,[DateTime]),0) DateTime,"
+        query = q
+        Dim temp As String = ""
+        For i = 0 To Me.Report_Taglist.RowCount - 1
+            If Me.Report_Taglist.Rows(i).Selected Or Me.Report_Taglist.Rows(i).Cells(0).Selected Then
+                If GetValueTypeEnb(Me.Report_Taglist.Rows(i).Cells(2).Value) = False Then
+                    temp = temp & "Min([" & Me.Report_Taglist.Rows(i).Cells(0).Value & "]) " & Me.Report_Taglist.Rows(i).Cells(0).Value & ","
+                End If
+            End If
+        Next
+        If temp <> "" Then temp = Mid(temp, 1, temp.Length - 1)
+        query = query & temp & " FROM " & Me.SelectTableCombo.Text & vbNewLine
+        If WhereSorgusu <> "" Then query = query & WhereSorgusu & vbNewLine
+        query = query & "group by datediff(" & time_type & ", 0,[DateTime])"
+        query = query & vbNewLine + "ORDER BY DateTime ASC"
+        Return query
+    End Function
+    ''' <summary>
+    ''' Used for indexes 11 to 17; each period yields its first logged row.
+    ''' </summary>
+    Function StartOfTime()
+        Dim time_type As String
+        Select Case Me.ReportQueryTypeCombo.SelectedIndex - 11
+            Case 0
+                time_type = "ss"
+            Case 1
+                time_type = "mi"
+            Case 2
+                time_type = "hh"
+            Case 3
+                time_type = "dd"
+            Case 4
+                time_type = "wk"
+            Case 5
+                time_type = "mm"
+            Case 6
+                time_type = "yy"
+        End Select
+        'Start
+        Dim query As String
+
+        query = StandartQuery()
+        ' Relies on the StandartQuery result ending with WhereSorgusu. That tail is cut off so the
+        ' filter can move into the subquery below.
+        query = Mid(query, 1, query.Length - WhereSorgusu.Length) & vbNewLine
+        ' The subquery finds each period's earliest DateTime and joins it back. Each period
+        ' returns one row, or several when rows share that timestamp.
+        query = query & "INNER JOIN (SELECT DateAdd(" & time_type & ", DateDiff(" & time_type & ", 0, [DateTime]), 0) As the_time,Min([DateTime]) As latest_record" & vbNewLine
+        ' No separator is added before WhereSorgusu, so it must begin with a space, as the text
+        ' built in PreviousRowDifference does.
+        query = query & "From " & Me.SelectTableCombo.Text & WhereSorgusu & vbNewLine
+        query = query & "GROUP BY DateAdd(" & time_type & ", DateDiff(" & time_type & ", 0, [DateTime]), 0)) As b ON [DateTime] = b.latest_record"
+        Return query
+    End Function
+    Function EndOfTime()
+        Dim time_type2 As String
+        ' Indexes 4 to 10 give offsets 0 to 6.
+        Select Case Me.ReportQueryTypeCombo.SelectedIndex - 4
+            Case 0
+                time_type2 = "ss"
+            Case 1
+                time_type2 = "mi"
+            Case 2
+                time_type2 = "hh"
+            Case 3
+                time_type2 = "dd"
+            Case 4
+                time_type2 = "wk"
+            Case 5
+                time_type2 = "mm"
+            Case 6
+                time_type2 = "yy"
+        End Select
+        Dim query As String = StandartQuery()
+
+        query = Mid(query, 1, query.Length - WhereSorgusu.Length) & vbNewLine
+        ' Same join as StartOfTime but with Max, so each period yields its last logged row.
+        query = query & "INNER JOIN (SELECT DateAdd(" & time_type2 & ", DateDiff(" & time_type2 & ", 0, [DateTime]), 0) As the_time,Max([DateTime]) As latest_record" & vbNewLine
+        query = query & "From " & Me.SelectTableCombo.Text & WhereSorgusu & vbNewLine
+        query = query & "GROUP BY DateAdd(" & time_type2 & ", DateDiff(" & time_type2 & ", 0, [DateTime]), 0)) As b ON [DateTime] = b.latest_record"
+        Return query
+    End Function
+    Function PreviousRowDifference()
+        ' Rows are numbered in LastValue order. Each row is therefore paired with the one before
+        ' it in that order, not by DateTime.
+        Dim query As String = "WITH CTE AS (SELECT rownum = ROW_NUMBER() OVER (ORDER BY LastValue),"
+
+        Dim q As String = ""
+
+
+        ' Only the selected tags go into the CTE, so the start and end tags used in the WHERE
+        ' below must be selected as well.
+        For i = 0 To Me.Report_Taglist.RowCount - 1
+            If Me.Report_Taglist.Rows(i).Selected Or Me.Report_Taglist.Rows(i).Cells(0).Selected Then
+                q = q & "[" & Me.Report_Taglist.Rows(i).Cells(0).Value & "],"
+            End If
+        Next
+        If q <> "" Then q = Mid(q, 1, q.Length - 1)
+        query = query & q & " FROM " & Me.SelectTableCombo.Text & ")" & vbNewLine
+
+        q = ""
+        query = query & "SELECT "
+        For i = 0 To Me.Report_Taglist.RowCount - 1
+            If Me.Report_Taglist.Rows(i).Selected Or Me.Report_Taglist.Rows(i).Cells(0).Selected Then
+                ' Tags for which GetValueTypeEnb is True pass through unchanged. All others become
+                ' the difference from the previous row.
+                If CBool(GetValueTypeEnb(Me.Report_Taglist.Rows(i).Cells(2).Value)) Then
+                    q = q & "CTE.[" & Me.Report_Taglist.Rows(i).Cells(0).Value & "],"
+                Else
+                    q = q & "CTE.[" & Me.Report_Taglist.Rows(i).Cells(0).Value & "] - PREV.[" & Me.Report_Taglist.Rows(i).Cells(0).Value & "] " & Me.Report_Taglist.Rows(i).Cells(0).Value & ","
+                End If
+
+            End If
+        Next
+        If q <> "" Then q = Mid(q, 1, q.Length - 1)
+        query = query & q & " FROM CTE" & vbNewLine
+        ' The left join keeps the first row, but its PREV columns are NULL, so its differences
+        ' come out NULL.
+        query = query & "LEFT JOIN CTE PREV ON PREV.rownum = CTE.rownum - 1" & vbNewLine
+
+
+        ' WhereSorgusu is shared with the other builders, so rebuilding it here changes the filter
+        ' they read later.
+        WhereSorgusu = ""
+        If Me.Report_StartTag.Text <> "" And Me.Report_StartTag.Text <> "NotSet" Then
+            If Me.Report_comp_start.Text = "" Or Me.Report_comp_start.Text = "NotSet" Then
+                MsgBox("Comparing Tag not selected for starting row!")
+                ' Returns without a query when a start tag has no comparing value.
+                Exit Function
+            End If
+            ' Single quotes are doubled so the bound stays one string literal.
+            WhereSorgusu = " WHERE CTE.[" & Me.Report_StartTag.Text & "] >= '" & Replace(Me.Report_comp_start.Text, "'", "''") + "'"
+
+        End If
+
+        If Me.Report_EndTag.Text <> "" And Me.Report_EndTag.Text <> "NotSet" Then
+            If Me.Report_compEnd.Text = "" Or Me.Report_compEnd.Text = "NotSet" Then
+                MsgBox("Comparing Tag not selected for ending row!")
+                Exit Function
+            End If
+
+            If WhereSorgusu = "" Then
+                WhereSorgusu = " WHERE CTE.[" & Me.Report_EndTag.Text & "] <= '" & Replace(Me.Report_compEnd.Text, "'", "''") & "'"
+            Else
+                WhereSorgusu = WhereSorgusu & " And CTE.[" & Me.Report_EndTag.Text & "] <= '" & Replace(Me.Report_compEnd.Text, "'", "''") & "'"
+            End If
+
+        End If
+        ' The filter runs after the differences are computed. The first kept row is still measured
+        ' against the row just before it in the whole table.
+        If WhereSorgusu <> "" Then query = query & WhereSorgusu & vbNewLine
+
+        Return query
+    End Function
+
+End Class

@@ -1,0 +1,533 @@
+Imports System.Text
+Imports System.Net.Sockets
+Imports System.Security.Permissions
+Imports System.IO
+Imports System.Runtime.InteropServices
+
+
+Partial Public Class ControlPanel
+    Inherits System.Windows.Forms.Form
+
+    Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
+        Try
+            If BarcodeReaderTempCombo.SelectedIndex = -1 Then
+                ToolStripButton2.PerformClick()
+                Exit Sub
+            End If
+
+            For i = 0 To BarcodeReaderGrid.RowCount - 1
+                If BarcodeReaderGrid.Rows(i).Cells(0).Value = BarcodeReaderTempCombo.SelectedItem Then
+                    BarcodeReaderGrid.Rows.Remove(BarcodeReaderGrid.Rows(i))
+                    Exit For
+                End If
+            Next
+            BarcodeReaderTempSave(BarcodeReaderTempCombo.SelectedItem)
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+    End Sub
+
+    Sub BarcodeReaderTempSave(ByVal Temp_Adi As String)
+        Try
+            If ComboBox22.Text = "" Then
+                MsgBox("Comport not select !")
+                Exit Sub
+            End If
+            If ComboBox21.Text = "" Then
+                MsgBox("Baudrate not select !")
+                Exit Sub
+            End If
+            If ComboBox20.Text = "" Then
+                MsgBox("Parity not select !")
+                Exit Sub
+            End If
+            If ComboBox19.Text = "" Then
+                MsgBox("Handshake not select !")
+                Exit Sub
+            End If
+            If ComboBox23.Text = "" Then
+                MsgBox("Text encoding not select !")
+                Exit Sub
+            End If
+
+            Dim index As Integer = Array.IndexOf(Tag_Creator.TagTableTagName, (BarcodeTag.Text))
+            If index = -1 Then
+                MsgBox("Read value tag not select !")
+                Exit Sub
+            End If
+
+            Dim templine As String
+            templine = ComboBox22.Text
+            templine = templine & ";" & ComboBox21.Text
+            templine = templine & ";" & ComboBox20.Text
+            templine = templine & ";" & ComboBox19.Text
+            templine = templine & ";" & NumericUpDown14.Value
+            templine = templine & ";" & NumericUpDown15.Value
+            templine = templine & ";" & ComboBox23.Text
+            templine = templine & ";" & NumericUpDown17.Value
+
+            templine = templine & ";" & CheckBox10.Checked 'data scan check
+            templine = templine & ";" & NumericUpDown18.Value 'data scan start
+            templine = templine & ";" & NumericUpDown16.Value 'data scan end
+
+            Me.BarcodeReaderGrid.Rows.Add(Temp_Adi, templine, BarcodeTag.Text)
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub CheckBox10_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox10.CheckedChanged
+        If CheckBox10.Checked Then
+            Label80.Enabled = True
+            Label81.Enabled = True
+            NumericUpDown18.Enabled = True
+            NumericUpDown16.Enabled = True
+            Exit Sub
+        End If
+        Label80.Enabled = False
+        Label81.Enabled = False
+        NumericUpDown18.Enabled = False
+        NumericUpDown16.Enabled = False
+    End Sub
+
+  
+    Friend Sub BarcodeReader_Runtime()
+
+        Dim GroupBox_gecici As New GroupBox
+        GroupBox_gecici.Name = "BarcodeGroupbox"
+        Me.GroupBox21.Controls.Add(GroupBox_gecici)
+
+        For i = 0 To BarcodeReaderGrid.RowCount - 1
+            If AnaSayfa.Professional = False Then
+                MsgBox("You have not professional license! You can not using Barcode reader.")
+                Exit For
+            End If
+            Dim gecici_new As New BCodeReader.BarCodeReader
+            gecici_new.Name = "BarcodeReader_Run_" & i
+            gecici_new.Template_Name = BarcodeReaderGrid.Rows(i).Cells(0).Value
+            gecici_new.Port_Set = BarcodeReaderGrid.Rows(i).Cells(1).Value
+            Dim index As Integer = Array.IndexOf(Tag_Creator.TagTableTagName, (BarcodeReaderGrid.Rows(i).Cells(2).Value))
+            If index > -1 Then
+                gecici_new.Tag_Index = index
+                AddHandler gecici_new.ReadBarcode_, AddressOf BarcodeReader_ReadValue_
+                GroupBox_gecici.Controls.Add(gecici_new)
+            End If
+            gecici_new.Visible = False
+            gecici_new.Start()
+        Next
+    End Sub
+    Private Sub BarcodeReader_ReadValue_(ByVal sender As Object, ByVal TagId As UInt32, ByVal Value As String)
+        RuntimeScreen.val_gir(CInt(TagId), Value, "")
+    End Sub
+
+    Friend Sub BarcodeReader_Close()
+        For Each ctrl As Control In GroupBox21.Controls
+            If ctrl.Name.StartsWith("BarcodeGroupbox") = True Then
+                ctrl.Dispose()
+                Exit For
+            End If
+        Next
+    End Sub
+
+    Private Sub ComboBox8_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ComboBox8.MouseClick
+        ComboBox8.DroppedDown = True
+    End Sub
+
+    Private Sub BarcodeTag_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles BarcodeTag.MouseClick
+        BarcodeTag.DroppedDown = True
+    End Sub
+
+    Private Sub Report_StartTag_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Report_StartTag.MouseClick
+        Report_StartTag.DroppedDown = True
+    End Sub
+
+    Private Sub Report_comp_start_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Report_comp_start.MouseClick
+        Report_comp_start.DroppedDown = True
+    End Sub
+
+    Private Sub Report_EndTag_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Report_EndTag.MouseClick
+        Report_EndTag.DroppedDown = True
+    End Sub
+
+    Private Sub Report_compEnd_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Report_compEnd.MouseClick
+        Report_compEnd.DroppedDown = True
+    End Sub
+
+    Private Sub ReportComBox_L1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ReportComBox_L1.MouseClick
+        ReportComBox_L1.DroppedDown = True
+    End Sub
+
+    Private Sub ReportComBox_L2_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ReportComBox_L2.MouseClick
+        ReportComBox_L2.DroppedDown = True
+    End Sub
+
+    Private Sub ReportComBox_L3_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ReportComBox_L3.MouseClick
+        ReportComBox_L3.DroppedDown = True
+    End Sub
+
+    Private Sub ReportComBox_L4_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ReportComBox_L4.MouseClick
+        ReportComBox_L4.DroppedDown = True
+    End Sub
+
+    Private Sub ReportComBox_L5_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ReportComBox_L5.MouseClick
+        ReportComBox_L5.DroppedDown = True
+    End Sub
+
+    Private Sub ReportComBox_R1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ReportComBox_R1.MouseClick
+        ReportComBox_R1.DroppedDown = True
+    End Sub
+
+    Private Sub ReportComBox_R2_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ReportComBox_R2.MouseClick
+        ReportComBox_R2.DroppedDown = True
+    End Sub
+
+    Private Sub ReportComBox_R3_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ReportComBox_R3.MouseClick
+        ReportComBox_R3.DroppedDown = True
+    End Sub
+
+    Private Sub ReportComBox_R4_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ReportComBox_R4.MouseClick
+        ReportComBox_R4.DroppedDown = True
+    End Sub
+
+    Private Sub ReportComBox_R5_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ReportComBox_R5.MouseClick
+        ReportComBox_R5.DroppedDown = True
+    End Sub
+
+
+    Private Sub Button29_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button29.Click
+        Dim script_acici As New ScriptWriter
+        Dim dosya_iismi As String = AnaSayfa.project_folder & "\SmsSenderScript.vbs"
+        If My.Computer.FileSystem.FileExists(dosya_iismi) = False Then
+            Dim defsmsaddres As String = Application.ExecutablePath
+            defsmsaddres = Mid(defsmsaddres, 1, defsmsaddres.Length - 9) & "SmsDefault.vbs"
+            System.IO.File.Copy(defsmsaddres, dosya_iismi)
+        End If
+        script_acici.StartTip = 1
+        script_acici.OpenFileDialog1.FileName = dosya_iismi
+        Button29.Enabled = False
+        script_acici.ShowDialog()
+        Button29.Enabled = True
+    End Sub
+
+    Friend Function Barcode2(ByVal str2 As String, ByVal str3 As String)
+        On Error GoTo Hata
+        Dim k As Integer
+        Dim tmp As Integer
+        Dim daha As String
+        Dim toplam As ULong
+        Dim str As String = ""
+        For k = 1 To str2.Length
+            tmp = Asc(Mid(str2, k, 1))
+            tmp = tmp << 3
+            tmp = tmp / 2
+            tmp = tmp * tmp * k
+            tmp = tmp - 1111
+            daha = tmp
+            toplam = toplam + daha
+        Next
+
+        If str3 = toplam Then
+            Return True
+        Else
+            MsgBox("Unknow error from Velranix")
+            Return False
+        End If
+Hata:
+        MsgBox("Unknow error from Velranix.")
+        Return False
+    End Function
+
+    Private Sub Button32_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button32.Click
+        SetDefaultSettings()
+    End Sub
+    Friend Sub SetDefaultSettings()
+        Try
+            Dim Ayarlar() As String = Split(AnaSayfa.GetMySettings("Ayarlar"), "¶")
+            Ayarlar(5) = TextBox6.Text
+            Ayarlar(6) = TextBox7.Text
+            Ayarlar(7) = TextBox8.Text
+            Dim temp_deger As String = ""
+            Dim i As Integer
+            For i = 0 To Ayarlar.Count - 2
+                temp_deger &= Ayarlar(i) & "¶"
+            Next
+            temp_deger &= Ayarlar(i)
+            AnaSayfa.MySettingsSave("Ayarlar", temp_deger)
+        Catch ex As Exception
+            TextBox6.Text = "(local)\DRALALIO"
+            TextBox8.Text = "sa"
+            TextBox7.Text = "<sa-password>"
+        End Try
+    End Sub
+
+    Friend Sub SQL_Conn_Param_get()
+        blok_enable = True
+        Try
+            Dim Ayarlar() As String = Split(AnaSayfa.GetMySettings("Ayarlar"), "¶")
+            If Ayarlar(5) = "" Then
+                TextBox6.Text = "(local)\DRALALIO"
+                TextBox8.Text = "sa"
+                TextBox7.Text = "<sa-password>"
+            Else
+                TextBox6.Text = Ayarlar(5)
+                TextBox7.Text = Ayarlar(6)
+                TextBox8.Text = Ayarlar(7)
+            End If
+        Catch ex As Exception
+            TextBox6.Text = "(local)\DRALALIO"
+            TextBox8.Text = "sa"
+            TextBox7.Text = "<sa-password>"
+        End Try
+        blok_enable = False
+    End Sub
+
+    Private Sub TextBox6_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox6.TextChanged
+        If blok_enable = False Then
+            Button32.Enabled = False
+        End If
+    End Sub
+
+    Private Sub TextBox8_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox8.TextChanged
+        If blok_enable = False Then
+            Button32.Enabled = False
+        End If
+    End Sub
+    Private Sub TextBox7_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox7.TextChanged
+        If blok_enable = False Then
+            Button32.Enabled = False
+        End If
+    End Sub
+
+    Private Sub Button33_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button33.Click
+        Dim lisansDialog As New OpenFileDialog
+        lisansDialog.Filter = "DralaLio license file(*.lic)|*.lic"
+        If lisansDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
+            Try
+                Dim tp As Reflection.Assembly = Reflection.Assembly.LoadFrom(lisansDialog.FileName)
+                Dim obj As Object
+                obj = tp.CreateInstance("Bombastik.Form1")
+                Dim snc As Object = obj.GetType().InvokeMember("Oldu", System.Reflection.BindingFlags.InvokeMethod, Nothing, obj, Nothing)
+                Dim f As System.Reflection.FieldInfo
+
+                For Each f In obj.GetType().GetFields()
+                    If f.Name = "Str2" Then
+                        TextBox4.Text = f.GetValue(obj)
+                        Exit Sub
+                    End If
+                Next
+
+            Catch ex As Exception
+                MessageBox.Show(ex.Message)
+            End Try
+
+        End If
+    End Sub
+
+    Private Sub EnbRedCheckBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EnbRedCheckBox.CheckedChanged
+        If EnbRedCheckBox.Checked = True Then
+            RedPartGrBox.Visible = True
+            RedComDtRdBt.Visible = True
+            RedSpDtRdBt.Visible = True
+            RedPartDbGrBox.Visible = True
+            VerifyResultGrBox.Visible = True
+            EnableRedundant()
+        Else
+            RedPartGrBox.Visible = False
+            RedComDtRdBt.Visible = False
+            RedSpDtRdBt.Visible = False
+            RedPartDbGrBox.Visible = False
+            VerifyResultGrBox.Visible = False
+            DisableRedundant()
+        End If
+    End Sub
+
+    Private Sub RedComDtRdBt_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RedComDtRdBt.CheckedChanged
+        If RedComDtRdBt.Checked = True Then
+            RedPartDbGrBox.Enabled = False
+        Else
+            RedPartDbGrBox.Enabled = True
+        End If
+    End Sub
+
+    Private Sub RedSpDtRdBt_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RedSpDtRdBt.CheckedChanged
+        If RedSpDtRdBt.Checked = True Then
+            RedPartDbGrBox.Enabled = True
+        Else
+            RedPartDbGrBox.Enabled = False
+        End If
+    End Sub
+
+    Private Sub RedSrvRestartBt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RedSrvRestartBt.Click
+        On Error Resume Next
+        Tag_Creator.RedArrayClear()
+        RedundantSession.tcpListener.Stop()
+        RedundantServer.Main()
+       
+    End Sub
+
+    Private Sub RedPartTryCon_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RedPartTryCon.Click
+        VerifyResultGrBox.Controls.Clear()
+        RedundantConnect(0)
+    End Sub
+
+    Friend Function GetAllValueFromRedundant()
+        CommFromRedundant = False
+        RedundantConnect(1)
+        Return CommFromRedundant
+    End Function
+
+    Friend Sub ProgFormYap(ByVal teks As String)
+        For Each Ctrl As Control In prog_form.Controls
+            If Ctrl.Name = "Label1" Then
+                Ctrl.Text = teks
+                Exit Sub
+            End If
+        Next
+        prog_form.Height = 100
+        prog_form.Width = 500
+        Dim gecici_Pro As New ProgressBar
+        gecici_Pro.Style = ProgressBarStyle.Marquee
+        gecici_Pro.MarqueeAnimationSpeed = 10
+        gecici_Pro.Dock = DockStyle.Fill
+
+        prog_form.FormBorderStyle = FormBorderStyle.None
+        prog_form.Controls.Add(gecici_Pro)
+
+        Dim gecici_Lbl As New Label
+        gecici_Lbl.Name = "Label1"
+        gecici_Lbl.Text = teks
+        gecici_Lbl.AutoSize = True
+        prog_form.Controls.Add(gecici_Lbl)
+        gecici_Lbl.BringToFront()
+        prog_form.StartPosition = FormStartPosition.CenterParent
+    End Sub
+    Function RedundantConnect(ByVal Tip As Integer)
+        '0 bağlantı testi için 
+        ' 1 full tag yazımı için
+        On Error Resume Next
+        VerifyResultGrBox.Controls.Clear()
+
+        Dim parametreler As New ArrayList
+        parametreler.Add(Tip)
+        parametreler.Add(RedPartIpTxtB.Text)
+        parametreler.Add(RedPartPortNm.Value)
+        parametreler.Add(RedPartTmOutNm.Value)
+        parametreler.Add(Tag_Creator.DataGridView1)
+        parametreler.Add(Tag_Creator.RedanduntIpSira)
+        parametreler.Add(Tag_Creator.ServerIpArray)
+        parametreler.Add(Tag_Creator.ServerIp2Array)
+
+        parametreler.Add(RedPartPokeTimeNm.Value)
+       
+        Dim oBackgroundWorker As New System.ComponentModel.BackgroundWorker
+        oBackgroundWorker.WorkerSupportsCancellation = True
+        AddHandler oBackgroundWorker.DoWork, AddressOf RedTcp_BackWorker_DoWork
+        AddHandler oBackgroundWorker.RunWorkerCompleted, AddressOf RedTcp_BackWorker_RunWorkerCompleted
+        oBackgroundWorker.RunWorkerAsync(parametreler)
+
+        ProgFormYap("Please wait while! Redundant partner configuration verify.")
+        If prog_form.ShowDialog = Windows.Forms.DialogResult.OK Then
+
+
+        End If
+    End Function
+
+    Private Sub RedTcp_BackWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+        On Error Resume Next
+        Cursor.Current = Cursors.Default
+        Dim srv_no As Integer = e.Result(0)
+        Tag_Creator.RedanduntIpSira = e.Result(e.Result.Count - 1)
+
+        If e.Result.Count > 2 Then
+            If srv_no = 0 Then
+                Dim datagrid1 As DataGridView = e.Result(1)
+                datagrid1.Dock = DockStyle.Fill
+                datagrid1.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
+                datagrid1.AutoResizeColumns()
+                prog_form.Visible = False
+                prog_form.Close()
+                VerifyResultGrBox.Controls.Add(datagrid1)
+            Else
+                AnaSayfa.RedConnFault = False
+                prog_form.Visible = False
+                prog_form.Close()
+
+                Dim tag_listesi As ArrayList = e.Result(2)
+                Dim tag_valueList As ArrayList = e.Result(1)
+                Dim indx As Integer 'yeni array hangi index no ya bağlı bunu buluyor. sonra onu datagride yazıyor.
+                For i As Integer = 0 To tag_listesi.Count - 1
+                    If tag_listesi(i) = Tag_Creator.DataGridView1.Rows(i).Cells(1).Value Then
+                        Tag_Creator.DataGridView1.Rows(i).Cells(3).Value = tag_valueList(i)
+                    Else
+                        indx = Array.IndexOf(Tag_Creator.TagTableTagName, tag_listesi(i))
+                        If indx > -1 Then
+                            Tag_Creator.DataGridView1.Rows(indx).Cells(3).Value = tag_valueList(i)
+                        End If
+                    End If
+
+                Next
+
+
+            End If
+        Else
+            AnaSayfa.RedConnFault = True
+            prog_form.Visible = False
+            prog_form.Close()
+            If srv_no > 0 Then 'burdakı 0 full read oldugu ve tag value olmadıgı anlamına gelır fakat port server odgru olduğu sürece 2 olmalı
+                CommFromRedundant = True
+            End If
+           
+        End If
+
+
+    End Sub
+ 
+    Friend Sub EnableRedundant()
+        On Error Resume Next
+        Red_Disableden = False
+
+        Tag_Creator.RedArrayClear()
+        RedundantServer.Main()
+        If Tag_Creator.Connected = True Then
+            RedAlTimer.Enabled = True
+        End If
+    End Sub
+
+    Friend Sub DisableRedundant()
+        On Error Resume Next
+        Red_Disableden = True
+        RedundantSession.tcpListener.Stop()
+        RedAlTimer.Enabled = False
+    End Sub
+
+    Private Sub RedPartDtSrvTryCon_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RedPartDtSrvTryCon.Click
+        Try
+            Dim cn As New System.Data.SqlClient.SqlConnection
+            Dim csb As New System.Data.SqlClient.SqlConnectionStringBuilder
+            csb.DataSource = RedPartDtSrvName.Text
+            csb.UserID = RedPartDtSrvUser.Text
+            csb.Password = RedPartDtSrvPass.Text
+            csb.ConnectTimeout = CInt(RedPartDtSrvTmOutNm.Value)
+            cn.ConnectionString = csb.ConnectionString
+            cn.Open()
+            cn.Close()
+            MsgBox("Connected")
+
+
+        Catch ex As Exception
+            MsgBox("Not Connect: " & ex.Message)
+        End Try
+    End Sub
+
+    Private Sub RedPartDtVerifyBt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RedPartDtVerifyBt.Click
+        'kopya lı verı tabanı verıfy et, keep copy sahsına keep copy_Verify
+        VerifyDatabase(0)
+    End Sub
+
+    Private Sub RedPartDtSyncBt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RedPartDtSyncBt.Click
+        'keep copy dan kopya verı tabanını oluştur farklı varsa farklı olanları sıl yenısını ekle
+        VerifyDatabase(1)
+    End Sub
+ 
+
+End Class

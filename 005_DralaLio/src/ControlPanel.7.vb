@@ -1,0 +1,225 @@
+Imports System.Drawing.Printing
+Imports System.Runtime.InteropServices
+
+Partial Public Class ControlPanel
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Only Enter applies the width. The text must be a whole number from 20 to 9999, and every
+    ''' control must still fit. A rejected value turns the box salmon and leaves the panel
+    ''' unchanged.
+    ''' </summary>
+    Private Sub ToolStripTextBox3_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ToolStripTextBox3.KeyDown
+        If e.KeyCode <> Keys.Enter Then Exit Sub
+        If IsNumeric(ToolStripTextBox3.Text) = 0 Then
+            ToolStripTextBox3.BackColor = Color.Salmon
+            Exit Sub
+        End If
+        ' IsNumeric accepts values such as "12.5" or "1,200", so any decimal or group separator is
+        ' rejected here.
+        For i As Integer = 1 To ToolStripTextBox3.Text.Length
+            If Mid(ToolStripTextBox3.Text, i, 1) = "." Or Mid(ToolStripTextBox3.Text, i, 1) = "," Then
+                ToolStripTextBox3.BackColor = Color.Salmon
+                Exit Sub
+            End If
+        Next
+        If Val(ToolStripTextBox3.Text) > 9999 Or Val(ToolStripTextBox3.Text) < 20 Then
+            ToolStripTextBox3.BackColor = Color.Salmon
+            Exit Sub
+        End If
+        ' The panel cannot shrink past any control's right edge plus 7 px. For example, a label at
+        ' X=100 with width 60 needs a width of at least 167.
+        For Each obj As Control In Panel2.Controls
+            If obj.Location.X + obj.Width + 7 > Val(ToolStripTextBox3.Text) Then
+                ToolStripTextBox3.BackColor = Color.Salmon
+                Exit Sub
+            End If
+        Next
+        ToolStripTextBox3.BackColor = Color.LightGreen
+        Panel2.Width = Val(ToolStripTextBox3.Text)
+    End Sub
+    Private Sub BackgroundImage_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BackgroundImage.Click
+        Try
+            If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
+                BackImgPath = pic_kopyala(OpenFileDialog1.FileName)
+                ' An empty path means the project has not been saved yet, so the current
+                ' background is kept.
+                If BackImgPath <> "" Then
+                    Panel2.BackgroundImage = Image.FromFile(BackImgPath)
+                End If
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.ToString(), ex.Message)
+        End Try
+    End Sub
+    ''' <summary>
+    ''' Copies the picture into a folder named after the project file and returns the new path, or
+    ''' "" when no project file is set. For example, C:\p\Screen.prj gives
+    ''' C:\p\Screen\Picture_1.Pic, or Picture_2.Pic if that name is taken.
+    ''' </summary>
+    Function pic_kopyala(ByVal path_giriş As String)
+        Dim res_yol As String = AnaSayfa.OpenFileDialog1.FileName
+        Dim i As Integer
+        If res_yol = "" Then
+            MsgBox("Picture not loading! First Project Saved!")
+            Return ""
+        End If
+        ' This drops the last 4 characters, so it assumes a dot plus a three-letter extension.
+        Dim ayyy As String = Mid(res_yol, 1, res_yol.Length - 4)
+        Dim path_Cıkıs As String = ayyy & "\Picture_"
+        i = 1
+        Do
+            res_yol = path_Cıkıs & i & ".Pic"
+            If My.Computer.FileSystem.FileExists(res_yol) = False Then
+                If path_giriş <> res_yol Then
+                    FileCopy(path_giriş, res_yol)
+                End If
+                Exit Do
+            End If
+            i += 1
+        Loop
+        Return res_yol
+    End Function
+    Private Sub PrintFilePathSec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintFilePathSec.Click
+        FolderBrowserDialog1.ShowDialog()
+    End Sub
+    Private Sub BackgroundClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BackgroundClear.Click
+        Try
+            Panel2.BackgroundImage = Nothing
+            BackImgPath = ""
+        Catch ex As Exception
+            MessageBox.Show(ex.ToString(), ex.Message)
+        End Try
+    End Sub
+    Private Sub ClearToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearToolStripMenuItem.Click
+        Try
+            If MsgBox("If You Want To All Object Delete Press yes", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                Panel2.Controls.Clear()
+                ' obje still refers to a removed label, and its name is replaced here.
+                obje.name = "Label_bos"
+                BackImgPath = ""
+                Panel2.BackgroundImage = Nothing
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.ToString(), ex.Message)
+        End Try
+    End Sub
+    Private Sub TagAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TagAdd.Click
+        Try
+            Dim www As New Label
+            Dim loc As Point
+            www.Name = obje_no_bul(0)
+            www.Text = "NotSet"
+            AddHandler www.MouseUp, AddressOf obje_MouseUp
+            AddHandler www.MouseDown, AddressOf obje_MouseDown
+            AddHandler www.MouseMove, AddressOf obje_MouseMove
+            ' These clamp the last click point so a new label starts inside the panel. The margin
+            ' is 5 px, and the label is taken as 47x20. With a panel width of 300, X=280 becomes
+            ' 253.
+            If tik_X < 5 Then tik_X = 5
+            If tik_Y < 5 Then tik_Y = 5
+            If tik_Y + 20 > Panel2.Height Then tik_Y = Panel2.Height - 20
+            If tik_X + 47 > Panel2.Width Then tik_X = Panel2.Width - 47
+            loc.X = tik_X
+            loc.Y = tik_Y
+            www.Location = loc
+            www.AutoSize = True
+            Panel2.Controls.Add(www)
+            www.BringToFront()
+            www.TabStop = False
+            ToolTip1.SetToolTip(www, www.Name)
+            obje = www
+            ciz(obje.Height + 5, obje.Width + 5, obje.Location.X - 3, obje.Location.Y - 3)
+            ToolStripStatusLabel5.Text = "Object Name: " & obje.name
+            ToolStripStatusLabel3.Text = "X: " & obje.Location.X
+            ToolStripStatusLabel4.Text = "Y: " & obje.Location.Y
+        Catch ex As Exception
+            MessageBox.Show(ex.ToString(), ex.Message)
+        End Try
+    End Sub
+    ''' <summary>
+    ''' Returns the first unused name, starting at 0: "Label_N" when tip is False, otherwise
+    ''' "Barcode_N". If Label_0 and Label_1 exist, it returns Label_2. The scan restarts after every
+    ''' clash.
+    ''' </summary>
+    Function obje_no_bul(ByVal tip As Boolean)
+        Dim sayac As Integer
+        Dim Hedef, tahmin_Ad As String
+        If tip = False Then
+            Hedef = "Label_"
+        Else
+            Hedef = "Barcode_"
+        End If
+        Do
+            tahmin_Ad = Hedef & sayac
+            For Each obj As Control In Panel2.Controls
+                If obj.Name = tahmin_Ad Then
+                    sayac += 1
+                    Continue Do
+                End If
+            Next
+            Exit Do
+        Loop
+        Return tahmin_Ad
+    End Function
+    Private Sub obje_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)
+        If Control.MouseButtons = System.Windows.Forms.MouseButtons.Left Then
+            ' The new position is the start location plus the screen-space mouse movement since
+            ' MouseDown. A start of (40,60) with a movement of (+10,-5) gives (50,55).
+            xy3 = xy2 + (Control.MousePosition - CType(xy, Size))
+            ' MouseDown stored işaret's location plus 3, so the clamp works on that shifted point
+            ' and the 3 is removed afterwards.
+            If sender.name = "işaret" Then
+                If xy3.X < 3 Then xy3.X = 3
+                If xy3.Y < 3 Then xy3.Y = 3
+                If (xy3.Y + işaret.Height - 2) > Panel2.Height Then xy3.Y = Panel2.Height - işaret.Height + 2
+                If (xy3.X + işaret.Width - 2) > Panel2.Width Then xy3.X = Panel2.Width - işaret.Width + 2
+                xy3.X = xy3.X - 3
+                xy3.Y = xy3.Y - 3
+                işaret.Location = xy3
+            Else
+                Try
+                    If işaret = Nothing Then Exit Sub
+                Catch ex As Exception
+                End Try
+                ' For other controls, işaret is moved with a 5 px offset, and the status bar adds
+                ' the 5 back.
+                Dim np As Point = xy3
+                If np.X < 5 Then np.X = 5
+                If np.Y < 5 Then np.Y = 5
+                If (np.Y + işaret.Height - 4) > Panel2.Height Then np.Y = Panel2.Height - işaret.Height + 4
+                If (np.X + işaret.Width - 4) > Panel2.Width Then np.X = Panel2.Width - işaret.Width + 4
+                np.X = np.X - 5
+                np.Y = np.Y - 5
+                işaret.Location = np
+            End If
+            ToolStripStatusLabel3.Text = "X: " & işaret.Location.X + 5
+            ToolStripStatusLabel4.Text = "Y: " & işaret.Location.Y + 5
+        End If
+    End Sub
+    Private Sub obje_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+        Fultekkk.Focus()
+        If Control.MouseButtons = System.Windows.Forms.MouseButtons.Left Then
+            Cursor.Current = Cursors.SizeAll
+            If sender.name = "işaret" Then
+                xy = Control.MousePosition
+                xy2 = işaret.Location
+                xy2.X = xy2.X + 3
+                xy2.Y = xy2.Y + 3
+            Else
+                xy = Control.MousePosition
+                xy2 = sender.Location
+                xy3 = sender.Location
+            End If
+        End If
+        ' The selected object and the status bar update on any mouse button, not only the left
+        ' one.
+        If sender.name <> "işaret" Then
+            obje = sender
+            ToolStripStatusLabel5.Text = "Object Name: " & obje.name
+            ToolStripStatusLabel3.Text = "X: " & obje.Location.X
+            ToolStripStatusLabel4.Text = "Y: " & obje.Location.Y
+            ciz(obje.Height + 5, obje.Width + 5, obje.Location.X - 3, obje.Location.Y - 3)
+        End If
+    End Sub
+End Class

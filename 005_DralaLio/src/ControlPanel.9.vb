@@ -1,0 +1,270 @@
+Imports System.IO
+Imports System.Runtime.Serialization.Formatters.Binary
+Partial Public Class ControlPanel
+    Inherits System.Windows.Forms.Form
+
+    Private Sub PropertiesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PropertiesToolStripMenuItem.Click
+        Try
+            '~~~~~~~Barkod Wizard Okuma Başlangıç ~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~
+            Dim dizinString As String = Mid(AnaSayfa.OpenFileDialog1.FileName, 1, AnaSayfa.OpenFileDialog1.FileName.Length - 4)
+            Dim bilgi() As String = Split(obje.Tag, Chr(2))
+            Dim dosya As String = dizinString & "\" & bilgi(0)
+
+            Dim fs As New FileStream(dosya, FileMode.Open)
+            Dim bFormatter As BinaryFormatter = New BinaryFormatter()
+            BarcodeWizard.BarcodeBuilderUI1.Barcode = CType(bFormatter.Deserialize(fs), Neodynamic.SDK.BarcodeProfessional)
+            fs.Close()
+
+            If bilgi(1) <> "NotSet" Then
+                dosya = ValueGetir(bilgi(1))
+                BarcodeWizard.BarcodeBuilderUI1.Barcode.Code = dosya
+            End If
+            If bilgi(2) <> "NotSet" Then
+                dosya = ValueGetir(bilgi(2))
+                BarcodeWizard.BarcodeBuilderUI1.Barcode.Text = dosya
+            End If
+            BarcodeWizard.TextBox1.Visible = False
+            BarcodeWizard.Label1.Visible = False
+
+            If BarcodeWizard.ShowDialog = DialogResult.OK Then
+                dosya = dizinString & "\" & bilgi(0)
+                Dim fss As New FileStream(dosya, FileMode.Create)
+                Dim b As BinaryFormatter = New BinaryFormatter()
+                b.Serialize(fss, BarcodeWizard.BarcodeBuilderUI1.Barcode)
+                fss.Close()
+                obje.Image = BarcodeWizard.BarcodeBuilderUI1.Barcode.Image
+                obje.Height = obje.Image.Height
+                obje.Width = obje.Image.Width
+                ciz(obje.Height + 5, obje.Width + 5, obje.Location.X - 3, obje.Location.Y - 3)
+
+                Dim sablon As String = bilgi(0)
+                For Each barcod In Panel2.Controls
+                    If Mid(barcod.Name, 1, 6) = "Barcod" Then
+                        bilgi = Split(barcod.Tag, Chr(2))
+                        If bilgi(0) = sablon Then
+                            If bilgi(1) <> "NotSet" Then
+                                dosya = ValueGetir(bilgi(1))
+                                BarcodeWizard.BarcodeBuilderUI1.Barcode.Code = dosya
+                            End If
+                            If bilgi(2) <> "NotSet" Then
+                                dosya = ValueGetir(bilgi(2))
+                                BarcodeWizard.BarcodeBuilderUI1.Barcode.Text = dosya
+                            End If
+                            barcod.Image = BarcodeWizard.BarcodeBuilderUI1.Barcode.Image
+                        End If
+                    End If
+                Next
+            End If
+
+            '~~~~~~~Barkod Wizard Okuma Bitiş    ~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~
+        Catch ex As Exception
+            MessageBox.Show(ex.ToString, ex.Message)
+        End Try
+
+    End Sub
+
+    Private Sub DeleteB_Template_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteB_Template.Click
+        Try
+            If SelectTemplate.SelectedItem = "Default" Then
+                MsgBox("Default barcode template delete not possible")
+                Exit Sub
+            End If
+
+            Dim sil As String = "Template cannot delete! Because using; "
+            For i = 0 To DataGridView5.RowCount - 1
+                If SelectTemplate.SelectedItem.ToString & ".Dat" = DataGridView5.Rows(i).Cells(2).Value Then
+                    sil = sil & DataGridView5.Rows(i).Cells(0).Value & "/" & DataGridView5.Rows(i).Cells(1).Value & ","
+                End If
+            Next
+            If sil = "Template cannot delete! Because using; " Then
+                Dim dizinString As String = Mid(AnaSayfa.OpenFileDialog1.FileName, 1, AnaSayfa.OpenFileDialog1.FileName.Length - 4)
+                Dim dosyaString As String = dizinString & "\" & SelectTemplate.SelectedItem.ToString & ".Dat"
+                Dim fil As System.IO.FileInfo
+
+                fil = New System.IO.FileInfo(dosyaString)
+                fil.Delete()
+
+                getirblok = True
+                SelectTemplate.Items.Remove(SelectTemplate.SelectedItem)
+                getirblok = False
+                SelectTemplate.SelectedItem = "Default"
+            Else
+                MsgBox(sil)
+            End If
+        Catch ex As Exception
+            MessageBox.Show(ex.ToString, ex.Message)
+        End Try
+
+    End Sub
+
+    Private Sub Template_DropDownOpened(ByVal sender As Object, ByVal e As System.EventArgs) Handles Template.DropDownOpened
+        Try
+            Dim bilgi() As String
+            CrossReferanceSec.Items.Clear()
+            If SelectTemplate.SelectedIndex = -1 Then Exit Sub
+            For k = 0 To DataGridView5.RowCount - 1
+                If SelectTemplate.SelectedItem.ToString & ".Dat" = DataGridView5.Rows(k).Cells(2).Value Then
+                    CrossReferanceSec.Items.Add(DataGridView5.Rows(k).Cells(0).Value & "/" & DataGridView5.Rows(k).Cells(1).Value)
+                End If
+            Next
+            For Each ctrl As Object In Panel2.Controls
+                If Mid(ctrl.Name, 1, 6) = "Barcod" Then
+                    bilgi = Split(ctrl.Tag, Chr(2))
+                    If bilgi(0) = SelectTemplate.SelectedItem.ToString & ".Dat" Then
+                        For i = 0 To CrossReferanceSec.Items.Count - 1
+                            If CrossReferanceSec.Items(i).ToString = TemplateCombo.SelectedItem & "/" & ctrl.name Then GoTo cik
+                        Next
+                        CrossReferanceSec.Items.Add(TemplateCombo.SelectedItem & "/" & ctrl.name)
+                    End If
+cik:            End If
+            Next
+        Catch ex As Exception
+            MessageBox.Show(ex.ToString, ex.Message)
+        End Try
+
+    End Sub
+
+    Private Sub ReportTemplate_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReportTemplate.SelectedIndexChanged
+        If reportgetirblok = True Then Exit Sub
+        reportgetirblok = True
+        clear_report()
+        If ReportTemplate.SelectedIndex < 0 Then
+            reportgetirblok = False
+            Exit Sub
+        End If
+        Try
+            ReportTmpcrossref()
+            If ReportCross.Items.Count > 0 Then
+                ReportCross.SelectedIndex = 0
+            End If
+            For i = 0 To ReportDatagrid.RowCount - 1
+                If ReportDatagrid.Rows(i).Cells(0).Value = ReportTemplate.SelectedItem Then
+
+                    Report_ServerName.Text = ReportDatagrid.Rows(i).Cells(1).Value
+                    Report_Accunt.Text = ReportDatagrid.Rows(i).Cells(2).Value
+                    Report_Password.Text = ReportDatagrid.Rows(i).Cells(3).Value
+                    Report_Databaselistesi.Text = ReportDatagrid.Rows(i).Cells(4).Value
+                    Report_StartTag.Text = ReportDatagrid.Rows(i).Cells(5).Value
+                    Report_comp_start.Text = ReportDatagrid.Rows(i).Cells(6).Value
+                    Report_EndTag.Text = ReportDatagrid.Rows(i).Cells(7).Value
+                    Report_compEnd.Text = ReportDatagrid.Rows(i).Cells(8).Value
+                    last_tag_list = ReportDatagrid.Rows(i).Cells(9).Value
+                    Report_Query.Text = ReportDatagrid.Rows(i).Cells(10).Value
+                    ReportSelectScreen.Text = ReportDatagrid.Rows(i).Cells(11).Value
+                    ScreenNesneListYap()
+                    ReportUseDatagrid.Checked = ReportDatagrid.Rows(i).Cells(12).Value
+                    ReportUseChart.Checked = ReportDatagrid.Rows(i).Cells(13).Value
+                    ReportSelectDatagrid.Text = ReportDatagrid.Rows(i).Cells(14).Value
+                    ReportSelectChart.Text = ReportDatagrid.Rows(i).Cells(15).Value
+                    ChartXaxisTag_.Items.Add(ReportDatagrid.Rows(i).Cells(16).Value)
+                    ChartXaxisTag_.Text = ReportDatagrid.Rows(i).Cells(16).Value
+                    If ReportSelectScreen.Text = "NotSet" Or ReportSelectScreen.Text = "" Then
+                        ReportUseDatagrid.Enabled = False
+                        ReportUseChart.Enabled = False
+                    Else
+                        ReportUseDatagrid.Enabled = True
+                        ReportUseChart.Enabled = True
+                    End If
+                    ButtonDel.Enabled = True
+                    UsePdf.Checked = ReportDatagrid.Rows(i).Cells(17).Value
+                    TextBox20.Text = ReportDatagrid.Rows(i).Cells(18).Value
+
+                    CheckBox6.Checked = ReportDatagrid.Rows(i).Cells(19).Value
+                    CheckBox9.Checked = ReportDatagrid.Rows(i).Cells(20).Value
+                    Dim buf() As String = Split(ReportDatagrid.Rows(i).Cells(21).Value, Chr(2))
+                    For j = 0 To buf.Length - 2
+                        DataGridView7.Rows.Add(buf(j))
+                    Next
+                    CheckBox8.Checked = ReportDatagrid.Rows(i).Cells(22).Value
+                    If ReportDatagrid.Rows(i).Cells(23).Value = True Then
+                        RadioButton5.Checked = True
+                    Else
+                        RadioButton6.Checked = True
+                    End If
+                    TextBox22.Text = ReportDatagrid.Rows(i).Cells(24).Value
+                    TextBox21.Text = ReportDatagrid.Rows(i).Cells(25).Value
+                    CheckBox7.Checked = ReportDatagrid.Rows(i).Cells(26).Value
+                    CheckBox11.Checked = ReportDatagrid.Rows(i).Cells(27).Value
+
+                    buf = Split(ReportDatagrid.Rows(i).Cells(28).Value, Chr(2))
+                    For j = 0 To buf.Length - 2
+                        DataGridView8.Rows.Add(buf(j))
+                    Next
+                    If ReportDatagrid.Rows(i).Cells(29).Value.ToString <> "" Then
+                        ReportCheckBox_topla.Checked = ReportDatagrid.Rows(i).Cells(29).Value
+                        ReportComBox_L1.Text = ReportDatagrid.Rows(i).Cells(30).Value
+                        ReportComBox_L2.Text = ReportDatagrid.Rows(i).Cells(31).Value
+                        ReportComBox_L3.Text = ReportDatagrid.Rows(i).Cells(32).Value
+                        ReportComBox_L4.Text = ReportDatagrid.Rows(i).Cells(33).Value
+                        ReportComBox_L5.Text = ReportDatagrid.Rows(i).Cells(34).Value
+                        ReportComBox_R1.Text = ReportDatagrid.Rows(i).Cells(35).Value
+                        ReportComBox_R2.Text = ReportDatagrid.Rows(i).Cells(36).Value
+                        ReportComBox_R3.Text = ReportDatagrid.Rows(i).Cells(37).Value
+                        ReportComBox_R4.Text = ReportDatagrid.Rows(i).Cells(38).Value
+                        ReportComBox_R5.Text = ReportDatagrid.Rows(i).Cells(39).Value
+                    End If
+                    If ReportDatagrid.Rows(i).Cells(40).Value.ToString <> "" Then
+                        SelectTableCombo.Text = ReportDatagrid.Rows(i).Cells(40).Value
+                    Else
+                        SelectTableCombo.Text = "Table1"
+                    End If
+                    If ReportDatagrid.Rows(i).Cells(41).Value.ToString <> "" Then
+                        ReportQueryTypeCombo.Text = ReportDatagrid.Rows(i).Cells(41).Value
+                    Else
+                        ReportQueryTypeCombo.Text = "Standart Query"
+                    End If
+
+                    Exit For
+                End If
+            Next
+
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+
+        reportgetirblok = False
+
+    End Sub
+
+    Private Sub ButtonSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSave.Click
+        If ReportTemplate.SelectedIndex = -1 Then
+            ButtonSaveAs.PerformClick()
+            Exit Sub
+        Else
+            If SaveKontrol() = False Then
+                Exit Sub
+            End If
+        End If
+
+        Dim sayac As Integer
+        For i = 0 To ReportDatagrid.RowCount - 1
+            If ReportDatagrid.Rows(i - sayac).Cells(0).Value = ReportTemplate.SelectedItem Then
+                ReportDatagrid.Rows.Remove(ReportDatagrid.Rows(i - sayac))
+                sayac = sayac + 1
+            End If
+        Next
+
+        ReportTempSave(ReportTemplate.SelectedItem)
+
+    End Sub
+
+    Private Sub ButtonSaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSaveAs.Click
+
+        If SaveKontrol() = False Then
+            Exit Sub
+        End If
+        reportgetirblok = True
+
+        Template_.Kime = "Rapor"
+        If Template_.ShowDialog = DialogResult.OK Then
+            ReportCross.Items.Clear()
+            ReportTemplate.Items.Add(Template_.TextBox1.Text)
+            ReportTemplate.SelectedItem = Template_.TextBox1.Text
+            ReportTempSave(Template_.TextBox1.Text)
+        End If
+
+        reportgetirblok = False
+
+    End Sub
+
+End Class

@@ -1,0 +1,3 @@
+Partial Class RuntimeScreen_Client
+    Inherits System.Windows.Forms.Form
+End Class

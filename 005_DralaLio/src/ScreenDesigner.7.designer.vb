@@ -1,0 +1,57 @@
+Partial Class ScreenDesigner
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TextExp_5 As System.Windows.Forms.RadioButton
+    Friend WithEvents TextExp_4 As System.Windows.Forms.RadioButton
+    Friend WithEvents TextExp_3 As System.Windows.Forms.RadioButton
+    Friend WithEvents TextExp_2 As System.Windows.Forms.RadioButton
+    Friend WithEvents TextExp_1 As System.Windows.Forms.RadioButton
+    Friend WithEvents TextExp_0 As System.Windows.Forms.RadioButton
+    Friend WithEvents TextCompareMethod As System.Windows.Forms.GroupBox
+    Friend WithEvents TextTag As System.Windows.Forms.RadioButton
+    Friend WithEvents TextConstant As System.Windows.Forms.RadioButton
+    Friend WithEvents TextGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents TextTriggerTagSet As System.Windows.Forms.Button
+    Friend WithEvents TextTriggerTag As System.Windows.Forms.TextBox
+    Friend WithEvents TextAlign As System.Windows.Forms.ComboBox
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents TextLength As System.Windows.Forms.NumericUpDown
+    Friend WithEvents TextMultiLine As System.Windows.Forms.CheckBox
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents TextToolTip As System.Windows.Forms.TextBox
+    Friend WithEvents TextTriggerTag2Set As System.Windows.Forms.Button
+    Friend WithEvents TextTriggerTag2 As System.Windows.Forms.TextBox
+    Friend WithEvents TextConstantText As System.Windows.Forms.TextBox
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents TextFont As System.Windows.Forms.TextBox
+    Friend WithEvents TipsGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents TextFontSet As System.Windows.Forms.Button
+    Friend WithEvents ForeGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents OnText As System.Windows.Forms.TextBox
+    Friend WithEvents OffText As System.Windows.Forms.TextBox
+    Friend WithEvents ForeCompareMethod As System.Windows.Forms.GroupBox
+    Friend WithEvents ForeTriggerTag2Set As System.Windows.Forms.Button
+    Friend WithEvents ForeTriggerTag2 As System.Windows.Forms.TextBox
+    Friend WithEvents ForeConstantText As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox12 As System.Windows.Forms.GroupBox
+    Friend WithEvents ForeExp_5 As System.Windows.Forms.RadioButton
+    Friend WithEvents ForeExp_4 As System.Windows.Forms.RadioButton
+    Friend WithEvents ForeExp_3 As System.Windows.Forms.RadioButton
+    Friend WithEvents ForeExp_2 As System.Windows.Forms.RadioButton
+    Friend WithEvents ForeExp_1 As System.Windows.Forms.RadioButton
+    Friend WithEvents ForeExp_0 As System.Windows.Forms.RadioButton
+    Friend WithEvents ForeTag As System.Windows.Forms.RadioButton
+    Friend WithEvents ForeConstant As System.Windows.Forms.RadioButton
+    Friend WithEvents ForeTriggerTagSet As System.Windows.Forms.Button
+    Friend WithEvents ForeTriggerTag As System.Windows.Forms.TextBox
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents ForeOnColor As System.Windows.Forms.TextBox
+    Friend WithEvents ForeOffColor As System.Windows.Forms.TextBox
+    Friend WithEvents ForeLineWidthCombo As System.Windows.Forms.ComboBox
+End Class

@@ -1,0 +1,57 @@
+Partial Class ScreenDesigner
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ForeOnColorSet As System.Windows.Forms.Button
+    Friend WithEvents ForeOffColorSet As System.Windows.Forms.Button
+    Friend WithEvents ForeLineStyleCombo As System.Windows.Forms.ComboBox
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents ForeTransSet As System.Windows.Forms.Button
+    Friend WithEvents BackGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents BackCompareMethod As System.Windows.Forms.GroupBox
+    Friend WithEvents BackTriggerTag2Set As System.Windows.Forms.Button
+    Friend WithEvents BackTriggerTag2 As System.Windows.Forms.TextBox
+    Friend WithEvents BackConstantText As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox13 As System.Windows.Forms.GroupBox
+    Friend WithEvents BackExp_5 As System.Windows.Forms.RadioButton
+    Friend WithEvents BackExp_4 As System.Windows.Forms.RadioButton
+    Friend WithEvents BackExp_3 As System.Windows.Forms.RadioButton
+    Friend WithEvents BackExp_2 As System.Windows.Forms.RadioButton
+    Friend WithEvents BackExp_1 As System.Windows.Forms.RadioButton
+    Friend WithEvents BackExp_0 As System.Windows.Forms.RadioButton
+    Friend WithEvents BackTag As System.Windows.Forms.RadioButton
+    Friend WithEvents BackConstant As System.Windows.Forms.RadioButton
+    Friend WithEvents BackTriggerTagSet As System.Windows.Forms.Button
+    Friend WithEvents BackTriggerTag As System.Windows.Forms.TextBox
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents BackOnColorSet As System.Windows.Forms.Button
+    Friend WithEvents BackOffColorSet As System.Windows.Forms.Button
+    Friend WithEvents BackDefaultSet As System.Windows.Forms.Button
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents BackOnColor As System.Windows.Forms.TextBox
+    Friend WithEvents BackOffColor As System.Windows.Forms.TextBox
+    Friend WithEvents BackTransSet As System.Windows.Forms.Button
+    Friend WithEvents BackOffImageSet As System.Windows.Forms.Button
+    Friend WithEvents BackOnImageSet As System.Windows.Forms.Button
+    Friend WithEvents BackImageStyle As System.Windows.Forms.ComboBox
+    Friend WithEvents BackOffImageClr As System.Windows.Forms.Button
+    Friend WithEvents BackOnImageClr As System.Windows.Forms.Button
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents ImageGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents ImageOffImage As System.Windows.Forms.PictureBox
+    Friend WithEvents ImageOffImageSet As System.Windows.Forms.Button
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents ImageCompareMethod As System.Windows.Forms.GroupBox
+    Friend WithEvents ImageTriggerTag2Set As System.Windows.Forms.Button
+    Friend WithEvents ImageTriggerTag2 As System.Windows.Forms.TextBox
+    Friend WithEvents ImageConstantText As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox14 As System.Windows.Forms.GroupBox
+    Friend WithEvents ImageExp_5 As System.Windows.Forms.RadioButton
+    Friend WithEvents ImageExp_4 As System.Windows.Forms.RadioButton
+    Friend WithEvents ImageExp_3 As System.Windows.Forms.RadioButton
+    Friend WithEvents ImageExp_2 As System.Windows.Forms.RadioButton
+    Friend WithEvents ImageExp_1 As System.Windows.Forms.RadioButton
+    Friend WithEvents ImageExp_0 As System.Windows.Forms.RadioButton
+    Friend WithEvents ImageTag As System.Windows.Forms.RadioButton
+End Class

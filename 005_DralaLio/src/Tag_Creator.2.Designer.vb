@@ -1,0 +1,56 @@
+Partial Class Tag_Creator
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents RowToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents InsertToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
+    Friend WithEvents SQLTagBuilding As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
+    Friend WithEvents TreeView1 As System.Windows.Forms.TreeView
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel3 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel4 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents CrossReferanceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UnusedTagToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UsedButCannotFoundTagToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripProgressBar1 As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents SQLInputTagAç As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SQLInpTagAd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SQLInpTagInsert As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents SplitContainer3 As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitContainer4 As System.Windows.Forms.SplitContainer
+    Friend WithEvents OPC_TO_WIN_Grid As System.Windows.Forms.DataGridView
+    Friend WithEvents AddBitInTag As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteTag As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
+    Friend WithEvents TreeView2 As System.Windows.Forms.TreeView
+    Friend WithEvents MpiMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents AddMpiNetwork As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteMpiNetwork As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TabPage5 As System.Windows.Forms.TabPage
+    Friend WithEvents SplitContainer6 As System.Windows.Forms.SplitContainer
+    Friend WithEvents TreeView3 As System.Windows.Forms.TreeView
+    Friend WithEvents ModbusMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents AddModbusNet As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteModbusNet As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Cycle As System.Windows.Forms.Timer
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents TreeView4 As System.Windows.Forms.TreeView
+    Friend WithEvents PpiMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents AddPpiNetwork As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeletePpiNetwork As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SynchronousTagToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TcpTimer As System.Windows.Forms.Timer
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+End Class

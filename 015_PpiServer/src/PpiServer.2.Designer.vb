@@ -1,0 +1,53 @@
+Partial Class PpiServer
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents ProgressBar1 As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents BadCount As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents DataGridView2 As System.Windows.Forms.DataGridView
+    Friend WithEvents GoodCount As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Bad As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents TagCount As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Good As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents QueryBytCount As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents DeleteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents TreeView1 As System.Windows.Forms.TreeView
+    Friend WithEvents PasteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CopyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NameAc As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NameSec As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents CutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TimeOut As System.Windows.Forms.Timer
+    Friend WithEvents DeleteGroup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SerialPort1 As System.IO.Ports.SerialPort
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents Connect As System.Windows.Forms.ToolStripButton
+    Friend WithEvents CycleSec As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents DisConnect As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents NewButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents OpenButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SaveButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SaveAs As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CycleAc As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PropertiesNet As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NameToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StationName As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents AddGroup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StationAdr As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents Insert As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ReStart As System.Windows.Forms.Timer
+    Friend WithEvents AdressToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DataGridMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents AddToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DEleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Group As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddNet As System.Windows.Forms.ToolStripMenuItem
+End Class
