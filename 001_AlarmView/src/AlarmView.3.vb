@@ -198,7 +198,7 @@ Partial Public Class AlarmView
 
     End Sub
 
-    Private Sub BackgroundWorker2_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
+    Private Sub BackgroundWorker2_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker2.DoWork
         Try
             Dim pck As New OfficeOpenXml.ExcelPackage()
             Dim ws As OfficeOpenXml.ExcelWorksheet = pck.Workbook.Worksheets.Add("Sheet 1")
@@ -242,7 +242,7 @@ Partial Public Class AlarmView
         End Try
     End Sub
 
-    Private Sub BackgroundWorker2_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Private Sub BackgroundWorker2_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker2.RunWorkerCompleted
         ' Any error in the registry check or in starting Excel is ignored.
         On Error Resume Next
         Export.Enabled = True
@@ -256,7 +256,7 @@ Partial Public Class AlarmView
     End Sub
 
 
-    Private Sub ToolStripButton1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
         'EXCEL DEĞİLDE CSV OLARAK KAYIT. EXCEL İÇİN İSTENİRSE LİBRARY DOSYALARI INSTAL EDİLMELİ..
         If property_mode = True Then Exit Sub
 

@@ -8,8 +8,6 @@ Imports System.Data.SqlClient
 Partial Public Class AlarmView
     Inherits System.Windows.Forms.UserControl
 
-    Public Property password_level As Integer
-
 
     Private Sub AcknowledgeAll_Click(sender As System.Object, e As System.EventArgs) Handles AcknowledgeAll.Click
         If RemoteAckEnb Then
@@ -176,7 +174,7 @@ ExitStep:
         RefreshListOfAlarm()
     End Sub
 
-    Private Sub HistoricalOld_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub HistoricalOld_Click(sender As System.Object, e As System.EventArgs) Handles HistoricalOld.Click
         On Error Resume Next
         If property_mode Then
             Exit Sub

@@ -318,7 +318,7 @@ hata:
         End Select
 
     End Sub
-    Private Sub ToolStripComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripComboBox1.SelectedIndexChanged
 
         Dim datenotation As DateTimeFormatInfo = CultureInfo.CurrentCulture.DateTimeFormat
         Select Case ToolStripComboBox1.SelectedItem
@@ -493,7 +493,7 @@ hata:
 
 
     End Sub
-    Private Sub HistoricalOld_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub HistoricalOld_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles HistoricalOld.MouseDown
 
         If property_mode = False Then
 
@@ -538,7 +538,7 @@ hata:
         End If
 
     End Sub
-    Private Sub ToolStripButton1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub ToolStripButton1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ToolStripButton1.MouseDown
 
         If property_mode = False Then
 
@@ -602,7 +602,7 @@ hata:
         End If
 
     End Sub
-    Private Sub Seperator_2Seç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Seperator_2Seç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Seperator_2Seç.SelectedIndexChanged
 
         If Seperator_2Seç.SelectedItem = "True" Then
             ToolStripSeparator2.Visible = True
@@ -611,7 +611,7 @@ hata:
         End If
 
     End Sub
-    Private Sub ToolStripComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripComboBox2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripComboBox2.SelectedIndexChanged
 
         If ToolStripComboBox2.SelectedItem = "True" Then
             HistoricalOld.Visible = True
@@ -638,7 +638,7 @@ hata:
         End If
 
     End Sub
-    Private Sub Seperator_3Seç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Seperator_3Seç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Seperator_3Seç.SelectedIndexChanged
 
         If Seperator_3Seç.SelectedItem = "True" Then
             ToolStripSeparator3.Visible = True
@@ -656,7 +656,7 @@ hata:
         End If
 
     End Sub
-    Private Sub TextBSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBSeç.SelectedIndexChanged
 
         If TextBSeç.SelectedItem = "True" Then
             ToolStripButton1.Visible = True
@@ -665,7 +665,7 @@ hata:
         End If
 
     End Sub
-    Private Sub GroupAlgSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub GroupAlgSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupAlgSeç.SelectedIndexChanged
 
         If GroupAlgSeç.SelectedItem = "Left" Then
             GroupCombo.Alignment = ToolStripItemAlignment.Left
@@ -674,7 +674,7 @@ hata:
         End If
 
     End Sub
-    Private Sub PriorityAlgSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PriorityAlgSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PriorityAlgSeç.SelectedIndexChanged
 
         If PriorityAlgSeç.SelectedItem = "Left" Then
             PriorityCombo.Alignment = ToolStripItemAlignment.Left
@@ -683,7 +683,7 @@ hata:
         End If
 
     End Sub
-    Private Sub SeparatorAlgSeç1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SeparatorAlgSeç1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SeparatorAlgSeç1.SelectedIndexChanged
 
         If SeparatorAlgSeç1.SelectedItem = "Left" Then
             ToolStripSeparator1.Alignment = ToolStripItemAlignment.Left
@@ -692,7 +692,7 @@ hata:
         End If
 
     End Sub
-    Private Sub AckAlgSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AckAlgSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AckAlgSeç.SelectedIndexChanged
 
         If AckAlgSeç.SelectedItem = "Left" Then
             Acknowledge.Alignment = ToolStripItemAlignment.Left
@@ -701,7 +701,7 @@ hata:
         End If
 
     End Sub
-    Private Sub AllAckAlgSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AllAckAlgSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AllAckAlgSeç.SelectedIndexChanged
 
         If AllAckAlgSeç.SelectedItem = "Left" Then
             AcknowledgeAll.Alignment = ToolStripItemAlignment.Left
@@ -710,7 +710,7 @@ hata:
         End If
 
     End Sub
-    Private Sub SeparatorAlgSeç2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SeparatorAlgSeç2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SeparatorAlgSeç2.SelectedIndexChanged
 
         If SeparatorAlgSeç2.SelectedItem = "Left" Then
             ToolStripSeparator2.Alignment = ToolStripItemAlignment.Left
@@ -719,7 +719,7 @@ hata:
         End If
 
     End Sub
-    Private Sub HistAlgSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub HistAlgSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HistAlgSeç.SelectedIndexChanged
 
         If HistAlgSeç.SelectedItem = "Left" Then
             Historical.Alignment = ToolStripItemAlignment.Left
@@ -728,7 +728,7 @@ hata:
         End If
 
     End Sub
-    Private Sub ToolStripComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripComboBox3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripComboBox3.SelectedIndexChanged
 
         If ToolStripComboBox3.SelectedItem = "Left" Then
             HistoricalOld.Alignment = ToolStripItemAlignment.Left
@@ -737,7 +737,7 @@ hata:
         End If
 
     End Sub
-    Private Sub ActiveAlgSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ActiveAlgSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ActiveAlgSeç.SelectedIndexChanged
 
         If ActiveAlgSeç.SelectedItem = "Left" Then
             Active.Alignment = ToolStripItemAlignment.Left
@@ -746,7 +746,7 @@ hata:
         End If
 
     End Sub
-    Private Sub SeparatorAlgSeç3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SeparatorAlgSeç3_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SeparatorAlgSeç3.SelectedIndexChanged
 
         If SeparatorAlgSeç3.SelectedItem = "Left" Then
             ToolStripSeparator3.Alignment = ToolStripItemAlignment.Left
@@ -755,7 +755,7 @@ hata:
         End If
 
     End Sub
-    Private Sub ExcelAlgSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExcelAlgSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExcelAlgSeç.SelectedIndexChanged
 
         If ExcelAlgSeç.SelectedItem = "Left" Then
             Export.Alignment = ToolStripItemAlignment.Left
@@ -764,7 +764,7 @@ hata:
         End If
 
     End Sub
-    Private Sub TextAlgSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextAlgSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextAlgSeç.SelectedIndexChanged
 
         If TextAlgSeç.SelectedItem = "Left" Then
             ToolStripButton1.Alignment = ToolStripItemAlignment.Left
@@ -773,19 +773,19 @@ hata:
         End If
 
     End Sub
-    Private Sub ToolStripDockSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripDockSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripDockSeç.SelectedIndexChanged
 
         ToolStrip1.Dock = ToolStripDockSeç.SelectedIndex + 1
 
 
     End Sub
 
-    Private Sub DefaultSeç_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DefaultSeç_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DefaultSeç.Click
 
         ToolStrip1.BackColor = Nothing
 
     End Sub
-    Private Sub BackcolorSeç_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BackcolorSeç_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BackcolorSeç.Click
 
         ColorDialog1.Color = BackcolorSeç.BackColor
         If ColorDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then

@@ -8,9 +8,7 @@ Partial Public Class AlarmView
     Public Delegate Sub MouseUpEventHandler(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
     Public Delegate Sub OpMsgForRedundantEventHandler(ByVal sender As Object, ByVal Msg As String, ByVal AlarmNo As String, ByVal StartTime As Date)
 
-    Private Declare Function Wow64EnableWow64FsRedirection Lib "kernel32.dll" (ByVal Enable As Boolean) As Boolean
-
-    Private Sub ButtonSizeSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ButtonSizeSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSizeSeç.SelectedIndexChanged
 
         Dim a As New Point
 

@@ -521,7 +521,7 @@ L0:
     ''' literal number. Then the type of the column 0 tag sets which cells are locked and what they
     ''' may hold.
     ''' </summary>
-    Private Sub AlarmGrisTest(ByVal RowIndex As Integer, ByVal ColumnIndex As Integer)
+    Friend Sub AlarmGrisTest(ByVal RowIndex As Integer, ByVal ColumnIndex As Integer)
 
         Dim kk As Integer
         Dim s As String

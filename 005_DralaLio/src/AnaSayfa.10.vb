@@ -4,9 +4,61 @@ Imports System.Runtime.InteropServices
 Partial Public Class AnaSayfa
     Inherits System.Windows.Forms.Form
 
-    Private Const WM_QUIT As Integer = &H12
+    ''' <summary>
+    ''' Puts the selected screen on the clipboard as "sayfa_kopyalama" data, the fields that
+    ''' PasteScreenSec_Click reads: the screen (fields 0-18), 42 fields per object, then 35 per
+    ''' tool-strip item.
+    ''' </summary>
+    Private Sub CopyScreenSec_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CopyScreenSeç.Click
+        Dim i, r As Integer
+        For r = 0 To DataGridView1.RowCount - 1
+            If DataGridView1.Rows(r).Cells(1).Value = OpenScreenSeç.Text Then Exit For
+        Next
+        If r > DataGridView1.RowCount - 1 Then
+            MsgBox("Screen Cannot found!")
+            Exit Sub
+        End If
+        Dim d As New System.Text.StringBuilder
+        Dim ekle = Sub(o As Object) d.Append(o).Append("¶")
+        Dim renk = Function(c As Color) If(c = Color.Transparent, "16777215", c.ToArgb.ToString)
+        Dim satir As DataGridViewRow = DataGridView1.Rows(r)
+        Dim anahtar As String = satir.Cells(0).Value
+        ekle("sayfa_kopyalama") : ekle(project_folder) : ekle(anahtar) : ekle(satir.Cells(2).Value)
+        For i = 3 To 6
+            ekle(satir.Cells(i).Value)
+        Next
+        ekle(DataGridView1(0, r).Style.BackColor.ToArgb) : ekle(satir.Cells(7).Value)
+        ekle(satir.Cells(8).Value & ":" & satir.Cells(8).Tag)
+        For i = 9 To 15
+            ekle(satir.Cells(i).Value)
+        Next
+        ekle("")
+        For Each o As DataGridViewRow In DataGridView2.Rows
+            If o.Cells(0).Value <> anahtar Then Continue For
+            ekle(o.Cells(1).Value) : ekle(o.Cells(2).Value) : ekle(o.Cells(3).Value)
+            ekle(font_gotur(o.Cells(1).InheritedStyle.Font))
+            ekle(o.Cells(1).InheritedStyle.ForeColor.ToArgb) : ekle(o.Cells(2).InheritedStyle.ForeColor.ToArgb)
+            ekle(renk(o.Cells(1).Style.BackColor)) : ekle(renk(o.Cells(2).Style.BackColor))
+            For i = 4 To 31
+                ekle(o.Cells(i).Value)
+            Next
+            ekle(o.Cells(22).Tag) : ekle(o.Cells(23).Tag) : ekle(o.Cells(29).Tag) : ekle(o.Cells(30).Tag) : ekle(o.Cells(31).Tag)
+            ekle("")
+        Next
+        For Each t As DataGridViewRow In TSDatagrid.Rows
+            If t.Cells(0).Value <> anahtar Then Continue For
+            For i = 1 To 29
+                ekle(t.Cells(i).Value)
+            Next
+            ekle(font_gotur(t.Cells(1).InheritedStyle.Font))
+            ekle(t.Cells(1).InheritedStyle.ForeColor.ToArgb) : ekle(t.Cells(2).InheritedStyle.ForeColor.ToArgb)
+            ekle(renk(t.Cells(1).Style.BackColor)) : ekle(renk(t.Cells(2).Style.BackColor))
+            ekle("")
+        Next
+        Clipboard.SetData("sayfa_kopyalama", d.ToString)
+    End Sub
 
-    Private Sub PasteScreenSec_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PasteScreenSec_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PasteScreenSeç.Click
         Cursor.Current = Cursors.WaitCursor
         Dim i, j As Integer
         Dim screen_data As String
@@ -350,7 +402,7 @@ END_TOOL_STRIP_ITEM:
         Return screen_name
     End Function
 
-    Private Sub CutScreenSec_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CutScreenSec_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CutScreenSeç.Click
         ' Copy runs first so the screen is on the clipboard before it is deleted.
         CopyScreenSeç.PerformClick()
         DeleteScreenSeç.PerformClick()
@@ -375,7 +427,7 @@ HELP_LANGUAGE:
 
     End Sub
 
-    Private Sub ToolStripButton6_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton6_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButton6.Click
         SplashForm.Show()
     End Sub
 
@@ -411,7 +463,7 @@ HELP_LANGUAGE:
 
     End Function
 
-    Private Sub ShutDownTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ShutDownTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ShutDownTimer.Tick
         ' Disabled first so the tick cannot fire again while the form is closing.
         ShutDownTimer.Enabled = False
         Me.Close()

@@ -461,7 +461,7 @@ Partial Public Class AnaSayfa
     End Function
 
 
-    Private Sub ToolStripButtonBackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButtonBackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonBackup.Click
 
         Dim yedekDialog As New SaveFileDialog
 
@@ -525,7 +525,7 @@ err_:
 
     End Sub
 
-    Private Sub CreateShortcut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CreateShortcut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CreateShortcut.Click
         If Tag_Creator.MeCloseFlag = False Then
 
             CreateShortcutDialog.CheckBox2.Enabled = True
@@ -672,6 +672,65 @@ err_:
         ControlPanel.sql_table_getir(False)
 
     End Sub
+
+    ''' <summary>
+    ''' New project: new_ asks to save the open one and clears everything.
+    ''' </summary>
+    Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
+        new_()
+    End Sub
+
+    Private Sub ToolStripButton7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton7.Click
+        ProjectWizard.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' Save As: asks for the new project file, copies the files of the open project folder into the
+    ''' new one, names the project's database after the project and creates it when it is missing
+    ''' (the project is then usable on another computer), and saves the project there.
+    ''' False when cancelled or when anything fails. baglantiHatasi: called because the database
+    ''' could not be opened.
+    ''' </summary>
+    Public Function SaveAs(ByVal baglantiHatasi As Boolean) As Boolean
+        SaveFileDialog1.Filter = "DralaLio files (*.spr)|*.spr"
+        If SaveFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Return False
+        If ProjeNameKontrol(SaveFileDialog1.FileName) = False Then
+            MessageBox.Show("Project name not accept dot character.", "Invalid project name!")
+            Return False
+        End If
+        Try
+            Dim yeni As String = SaveFileDialog1.FileName
+            Dim yeni_klasor As String = Mid(yeni, 1, yeni.Length - 4)
+            If OpenFileDialog1.FileName <> "" And project_folder <> "" And project_folder <> yeni_klasor Then
+                If System.IO.Directory.Exists(project_folder) Then
+                    My.Computer.FileSystem.CopyDirectory(project_folder, yeni_klasor, True)
+                End If
+            End If
+            Dim ad() As String = Split(yeni_klasor.Replace("/", "\"), "\")
+            Dim cn As New SqlClient.SqlConnection("Server=" & ControlPanel.TextBox6.Text & ";uid=" & ControlPanel.TextBox8.Text & ";pwd=" & ControlPanel.TextBox7.Text)
+            Dim varmi As Object = Nothing
+            Try
+                cn.Open()
+                Dim cmd As New SqlClient.SqlCommand("SELECT DB_ID(@ad)", cn)
+                cmd.Parameters.AddWithValue("@ad", ad(ad.Length - 1))
+                varmi = cmd.ExecuteScalar()
+            Catch ex As Exception
+                MsgBox(ex.Message)
+            Finally
+                cn.Close()
+            End Try
+            If varmi Is Nothing OrElse IsDBNull(varmi) Then
+                If ControlPanel.CreateDataBase(ad(ad.Length - 1)) = False And baglantiHatasi Then Return False
+            Else
+                ControlPanel.ComboBox10.Text = ad(ad.Length - 1)
+            End If
+            OpenFileDialog1.FileName = yeni
+            Return ToolStripButton3Click(True)
+        Catch ex As Exception
+            MsgBox(ex.Message)
+            Return False
+        End Try
+    End Function
 
     Public Function ProjeNameKontrol(ByVal Name As String)
 

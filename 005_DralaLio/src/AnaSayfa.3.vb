@@ -536,6 +536,7 @@ x:
                     RuntimeScreen.WindowState = FormWindowState.Normal
                     RuntimeScreen.WindowState = FormWindowState.Maximized
                 End If
+                RuntimeAcik = True
                 RuntimeScreen.Show()
                 RuntimeScreen.BringToFront()
                 ' The main window is hidden, not closed. err reverses these same three settings.
@@ -566,6 +567,191 @@ err:
         Me.ShowInTaskbar = True
         ' A message appears only when Err holds a description.
         If Err.Description.ToString <> "" Then MsgBox(Err.Description)
+    End Sub
+
+    ''' <summary>
+    ''' "Runtime" button, shown while the runtime runs: back to development. Reverses developmentclick.
+    ''' </summary>
+    Private Sub Runtime_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Runtime.Click
+        On Error Resume Next
+        last_mode_runtime = False
+        RuntimeAcik = False
+        RuntimeScreen.Close()
+        Tag_Creator.DisconnectAllServers()
+        Tag_Creator.MpiDisconnect()
+        Tag_Creator.RtuDisconnect()
+        Tag_Creator.PpiDisconnect()
+        Tag_Creator.RtuSlvDisconnect()
+        Runtime.Visible = False
+        Development.Visible = True
+        DevelopmentRemote.Visible = True
+        ToolStripButton7.Enabled = True
+        ToolStripButton1.Enabled = True
+        ToolStripButtonBackup.Enabled = True
+        CreateShortcut.Enabled = True
+        ToolStripButton2.Enabled = True
+        ToolStripButton3.Enabled = True
+        ToolStripButton4.Enabled = True
+        ToolStripButton9.Enabled = True
+        ToolStripButton6.Enabled = True
+        ToolStripButton8.Enabled = True
+        ToolStripDropDownButton2.Enabled = True
+        ToolStripButton5.Enabled = True
+        Me.Visible = True
+        Me.Opacity = 100
+        Me.ShowInTaskbar = True
+    End Sub
+
+    ''' <summary>
+    ''' "Runtime (Development Continue)": saves the project, copies it to RemoteRuntime\ and starts a
+    ''' second DralaLio on it ("path*": fast runtime type 0, which reads RemoteRuntime\), so the
+    ''' design can go on here.
+    ''' </summary>
+    Private Sub DevelopmentRemote_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DevelopmentRemote.Click
+        If OpenFileDialog1.FileName = "" Then
+            MsgBox("First of all Project Saved!")
+            Exit Sub
+        End If
+        If RemoteRuntimeIsRun() Then
+            MsgBox("This project already runing!")
+            Exit Sub
+        End If
+        If ToolStripButton3Click(True) = False Then Exit Sub
+        runtime_kaydet()
+        Try
+            oProcess = New Diagnostics.Process
+            oProcess.StartInfo.FileName = Application.ExecutablePath
+            oProcess.StartInfo.Arguments = """" & OpenFileDialog1.FileName & "*"""
+            oProcess.Start()
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Connection_Off is shown while the tag editor is open and not connected: connects the tags to
+    ''' their PLCs and servers for live values in development.
+    ''' </summary>
+    Private Sub Connection_Off_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Connection_Off.Click
+        ServerErrorCancel = False
+        Tag_Creator.connection_ac(False)
+        Connection_Off.Visible = False
+        Connection_On.Visible = True
+    End Sub
+
+    ''' <summary>
+    ''' Connection_On (connected): disconnects; Connection_Off comes back enabled when
+    ''' Connect_kp_Timer ticks, once the ports are closed.
+    ''' </summary>
+    Private Sub Connection_On_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Connection_On.Click
+        On Error Resume Next
+        Connection_On.Visible = False
+        Connection_Off.Enabled = False
+        Connection_Off.Visible = True
+        Tag_Creator.DisconnectAllServers()
+        Tag_Creator.MpiDisconnect()
+        Tag_Creator.RtuDisconnect()
+        Tag_Creator.PpiDisconnect()
+        Tag_Creator.RtuSlvDisconnect()
+        Connect_kp_Timer.Enabled = True
+    End Sub
+
+    Private Sub Connect_kp_Timer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Connect_kp_Timer.Tick
+        Connect_kp_Timer.Enabled = False
+        Connection_Off.Enabled = True
+    End Sub
+
+    ''' <summary>
+    ''' Started when the program opens a project whose last mode was runtime: counts 5 seconds while
+    ''' RuntimeStartUp is shown, unless its buttons set say (5000 Runtime, 5001 Development).
+    ''' </summary>
+    Private Sub RuntimeStartBackWork_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles RuntimeStartBackWork.DoWork
+        say = 0
+        Do While say < 50 And Not RuntimeStartBackWork.CancellationPending
+            Threading.Thread.Sleep(100)
+            say += 1
+        Loop
+    End Sub
+
+    Private Sub RuntimeStartBackWork_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles RuntimeStartBackWork.RunWorkerCompleted
+        If RuntimeStartUp.Visible Then RuntimeStartUp.Close()
+        If say = 5001 Then
+            Runtime.PerformClick()
+        Else
+            developmentclick()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Removes the alarms whose tag (column 0) is no longer in the tag table.
+    ''' </summary>
+    Friend Sub SilinmisAlarmTemizle()
+        For i As Integer = Alarm.AlarmGrid.RowCount - 1 To 0 Step -1
+            If Array.IndexOf(Tag_Creator.TagTableTagName, Alarm.AlarmGrid.Rows(i).Cells(0).Value) = -1 Then
+                Alarm.AlarmGrid.Rows.RemoveAt(i)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Lists the project's scripts (*.vbs, *.css) as "project folder\name" with the DLL that runs
+    ''' each (Script_Name_List / Script_Dll_List, read by RuntimeScreen_Client.script_run).
+    ''' </summary>
+    Friend Sub ScriptList_Yap()
+        Dim klasor As String = Mid(OpenFileDialog1.FileName, 1, OpenFileDialog1.FileName.Length - 4)
+        Script_Name_List = New String() {}
+        Script_Dll_List = New String() {}
+        For Each dosya As String In IO.Directory.GetFiles(klasor)
+            If dosya.ToLower.EndsWith(".vbs") Or dosya.ToLower.EndsWith(".css") Then
+                ReDim Preserve Script_Name_List(Script_Name_List.Length)
+                ReDim Preserve Script_Dll_List(Script_Dll_List.Length)
+                Script_Name_List(Script_Name_List.Length - 1) = klasor & "\" & IO.Path.GetFileNameWithoutExtension(dosya)
+                Script_Dll_List(Script_Dll_List.Length - 1) = Script_Maks_Bul(Script_Name_List(Script_Name_List.Length - 1))
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The newest DLL of a script (path without extension): name.dll, or name.N.dll with the highest
+    ''' N (ScriptWriter compiles to name.N.dll when name.dll is still loaded). name.dll when none exists.
+    ''' </summary>
+    Friend Function Script_Maks_Bul(ByVal ad As String) As String
+        Dim ayrac As Integer = Math.Max(ad.LastIndexOf("\"), ad.LastIndexOf("/"))
+        Dim klasor As String = Mid(ad, 1, ayrac + 1)
+        Dim isim As String = ad.Substring(ayrac + 1)
+        Dim sonuc As String = ad & ".dll"
+        Dim maks As Integer = -1
+        Try
+            For Each dosya As String In IO.Directory.GetFiles(klasor)
+                Dim fn As String = IO.Path.GetFileName(dosya)
+                If fn.ToLower.StartsWith(isim.ToLower & ".") And fn.ToLower.EndsWith(".dll") Then
+                    Dim n As Integer = -2
+                    If fn.Length = isim.Length + 4 Then
+                        n = 0
+                    ElseIf IsNumeric(fn.Substring(isim.Length + 1, fn.Length - isim.Length - 5)) Then
+                        n = CInt(fn.Substring(isim.Length + 1, fn.Length - isim.Length - 5))
+                    End If
+                    If n > maks Then
+                        maks = n
+                        sonuc = klasor & fn
+                    End If
+                End If
+            Next
+        Catch ex As Exception
+        End Try
+        Return sonuc
+    End Function
+
+    ''' <summary>
+    ''' Writes Communication.rnt: the value of each tag with its name (value¶name¶ a line), read back
+    ''' by profil_getir and Development_Click.
+    ''' </summary>
+    Friend Sub Communication_rnt_doldur()
+        Dim objWriter As System.IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(project_folder & "\Communication.rnt", False)
+        For a As Integer = 0 To Tag_Creator.DataGridView1.RowCount - 1
+            objWriter.WriteLine(Tag_Creator.DataGridView1.Rows(a).Cells(3).Value & "¶" & Tag_Creator.DataGridView1.Rows(a).Cells(1).Value & "¶")
+        Next
+        objWriter.Close()
     End Sub
 
 End Class

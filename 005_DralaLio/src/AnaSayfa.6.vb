@@ -404,6 +404,9 @@ devamer:
                                     MsgBox(ex.Message)
                                 End Try
                             End If
+                        Else
+                            RuntimeStartBackWork.RunWorkerAsync()
+                            RuntimeStartUp.Show()
                         End If
 
                     End If
@@ -428,7 +431,7 @@ devamer:
 
 
 
-    Private Sub RuntimeTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) 'MG delay the runtime,to wait until teaching aborted
+    Private Sub RuntimeTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RuntimeTimer.Tick 'MG delay the runtime,to wait until teaching aborted
         RuntimeTimer.Enabled = False
 
         developmentclick()

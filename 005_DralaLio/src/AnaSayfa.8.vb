@@ -143,10 +143,10 @@ Partial Public Class AnaSayfa
         ' still looks in this folder.
         project_folder = Mid$(path, 1, path.Length - 4)
 
-        ' ibruRev runs only for projects older than version 121.
+        ' cymetecRev runs only for projects older than version 121.
         If Acves < 121 Then
 
-            ibruRev(project_folder)
+            cymetecRev(project_folder)
 
         End If
 

@@ -94,7 +94,7 @@ Partial Public Class AnaSayfa
 
     End Sub
 
-    Private Sub TagCreatorToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TagCreatorToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TagCreatorToolStripMenuItem.Click
         last_mode_runtime = False
         If OpenFileDialog1.FileName = "" Then
             MsgBox("First of all Project Saved!")
@@ -124,7 +124,7 @@ Partial Public Class AnaSayfa
         Cursor.Current = Cursors.Default()
     End Sub
 
-    Private Sub ScriptWriterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ScriptWriterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScriptWriterToolStripMenuItem.Click
         last_mode_runtime = False
         If OpenFileDialog1.FileName = "" Then
             MsgBox("First of all Project Saved!")
@@ -158,7 +158,7 @@ Partial Public Class AnaSayfa
     End Function
 
 
-    Private Sub AlarmsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AlarmsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AlarmsToolStripMenuItem.Click
         last_mode_runtime = False
         If OpenFileDialog1.FileName = "" Then
             MsgBox("First of all Project Saved!")
@@ -178,7 +178,7 @@ Partial Public Class AnaSayfa
         Cursor.Current = Cursors.Default()
     End Sub
 
-    Private Sub ControlPanelToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ControlPanelToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ControlPanelToolStripMenuItem.Click
         last_mode_runtime = False
 
         If olsunac = False Then
@@ -212,7 +212,7 @@ Partial Public Class AnaSayfa
         Login.ShowDialog()
     End Sub
 
-    Private Sub NewScreenSec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub NewScreenSec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewScreenSec.Click
         If OpenFileDialog1.FileName = "" Then
             MsgBox("First of all Project Saved!")
             Return
@@ -276,7 +276,40 @@ PortControl:
     End Sub
 
 
-    Private Sub OpenScreenSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    ''' <summary>
+    ''' Deletes the screen shown as name (column 1) after a confirmation: its row, its objects
+    ''' (DataGridView2) and tool-strip items (TSDatagrid), both keyed by the screen's column 0.
+    ''' </summary>
+    Friend Function DeleteScreen(ByVal name As String) As Boolean
+        Dim i As Integer
+        For i = 0 To DataGridView1.RowCount - 1
+            If DataGridView1.Rows(i).Cells(1).Value = name Then Exit For
+        Next
+        If i > DataGridView1.RowCount - 1 Then Return False
+        If MsgBox("Are you sure delete " & name & " screen?", MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Return False
+        Dim anahtar As String = DataGridView1.Rows(i).Cells(0).Value
+        For j As Integer = DataGridView2.RowCount - 1 To 0 Step -1
+            If DataGridView2.Rows(j).Cells(0).Value = anahtar Then DataGridView2.Rows.RemoveAt(j)
+        Next
+        For j As Integer = TSDatagrid.RowCount - 1 To 0 Step -1
+            If TSDatagrid.Rows(j).Cells(0).Value = anahtar Then TSDatagrid.Rows.RemoveAt(j)
+        Next
+        DataGridView1.Rows.RemoveAt(i)
+        screen_sec_blok = True
+        OpenScreenSeç.Items.Remove(name)
+        OpenScreenSeç.Text = ""
+        screen_sec_blok = False
+        kayıt_profil = True
+        ControlPanel.doldur(True)
+        Return True
+    End Function
+
+    Private Sub DeleteScreenSec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteScreenSeç.Click
+        If Screen.Visible = True Then Screen.Close()
+        DeleteScreen(OpenScreenSeç.Text)
+    End Sub
+
+    Private Sub OpenScreenSeç_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenScreenSeç.SelectedIndexChanged
         ' Returns while the drop-down list is being refilled.
         If screen_sec_blok = True Then Return
         If OpenFileDialog1.FileName = "" Then
@@ -297,7 +330,7 @@ PortControl:
     End Sub
 
 
-    Private Sub OpenScreenAç_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OpenScreenAç_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenScreenAç.Click
         last_mode_runtime = False
         If screen_sec_blok = True Then Return
         On Error Resume Next
@@ -323,7 +356,7 @@ ekle:
         End If
     End Sub
 
-    Private Sub MultipleScreenDesignerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MultipleScreenDesignerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MultipleScreenDesignerToolStripMenuItem.Click
         On Error Resume Next
         last_mode_runtime = False
         If screen_sec_blok = True Then Return

@@ -212,6 +212,14 @@ Partial Public Class AnaSayfa
 
     Friend fast_runtime_type As Integer
 
+    ' Per SQL table: the last LastValue counter, its minimum and the table name, filled by
+    ' ControlPanel.LastValueDoldur. Shared, as the runtime's worker threads read them too.
+    Friend Shared LastValue As Long() = {}
+    Friend Shared LastValueMinimum As Long() = {}
+    Friend Shared LastValueTableName As String() = {}
+    ' The runtime start-up countdown; RuntimeStartUp sets 5000 (Runtime) or 5001 (Development).
+    Friend say As Integer
+
 #End Region
 
 #Region ""

@@ -487,4 +487,109 @@ Partial Public Class ControlPanel
         Return query
     End Function
 
+
+    ''' <summary>
+    ''' Step 0 of the wizard: reads the columns of the table chosen in SelectTableCombo through the
+    ''' report connection into Report_Taglist (name, table, type) and the start/end tag selectors.
+    ''' False when the table has no columns or cannot be read.
+    ''' </summary>
+    Function Get_SQL_Column() As Boolean
+        Dim kolon As ComboBox = sql_column_getir_rapor(Me.SelectTableCombo.Text)
+        If kolon.Items.Count = 0 Then
+            MsgBox("Table cannot found: " & Me.SelectTableCombo.Text)
+            Return False
+        End If
+        Me.Report_Taglist.Rows.Clear()
+        Me.Report_StartTag.Items.Clear()
+        Me.Report_EndTag.Items.Clear()
+        Me.Report_StartTag.Items.Add("NotSet")
+        Me.Report_EndTag.Items.Add("NotSet")
+        For Each item As String In kolon.Items
+            Dim parca() As String = Split(item, "/")
+            Me.Report_Taglist.Rows.Add(parca(0), Me.SelectTableCombo.Text, parca(1))
+            Me.Report_StartTag.Items.Add(parca(0))
+            Me.Report_EndTag.Items.Add(parca(0))
+        Next
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' True for column types that cannot be summed or averaged (dates, text, bits).
+    ''' </summary>
+    Function GetValueTypeEnb(ByVal ValueType As Object) As Boolean
+        Select Case LCase(CStr(ValueType))
+            Case "tinyint", "smallint", "int", "bigint", "decimal", "numeric", "float", "real", "money", "smallmoney"
+                Return False
+        End Select
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Builds WhereSorgusu from the start and end rows (" WHERE [tag] >= 'x' And [tag] <= 'y'", or empty).
+    ''' </summary>
+    Private Sub WhereSorgusuYap()
+        WhereSorgusu = ""
+        If Me.Report_StartTag.Text <> "" And Me.Report_StartTag.Text <> "NotSet" And Me.Report_comp_start.Text <> "" And Me.Report_comp_start.Text <> "NotSet" Then
+            WhereSorgusu = " WHERE [" & Me.Report_StartTag.Text & "] >= '" & Replace(Me.Report_comp_start.Text, "'", "''") & "'"
+        End If
+        If Me.Report_EndTag.Text <> "" And Me.Report_EndTag.Text <> "NotSet" And Me.Report_compEnd.Text <> "" And Me.Report_compEnd.Text <> "NotSet" Then
+            If WhereSorgusu = "" Then
+                WhereSorgusu = " WHERE [" & Me.Report_EndTag.Text & "] <= '" & Replace(Me.Report_compEnd.Text, "'", "''") & "'"
+            Else
+                WhereSorgusu = WhereSorgusu & " And [" & Me.Report_EndTag.Text & "] <= '" & Replace(Me.Report_compEnd.Text, "'", "''") & "'"
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Selected columns of the table, filtered by the start and end rows; the text ends with
+    ''' WhereSorgusu, which StartOfTime and EndOfTime cut off again.
+    ''' </summary>
+    Function StandartQuery() As String
+        WhereSorgusuYap()
+        Dim q As String = ""
+        For i = 0 To Me.Report_Taglist.RowCount - 1
+            If Me.Report_Taglist.Rows(i).Selected Or Me.Report_Taglist.Rows(i).Cells(0).Selected Then
+                q = q & "[" & Me.Report_Taglist.Rows(i).Cells(0).Value & "],"
+            End If
+        Next
+        If q = "" Then q = "*,"
+        Return "SELECT " & Mid(q, 1, q.Length - 1) & " FROM " & Me.SelectTableCombo.Text & WhereSorgusu
+    End Function
+
+    ''' <summary>
+    ''' One row: the sum of each selected numeric column between the start and end rows.
+    ''' </summary>
+    Function TheSumOfColumnValues() As String
+        WhereSorgusuYap()
+        Dim temp As String = ""
+        For i = 0 To Me.Report_Taglist.RowCount - 1
+            If Me.Report_Taglist.Rows(i).Selected Or Me.Report_Taglist.Rows(i).Cells(0).Selected Then
+                If GetValueTypeEnb(Me.Report_Taglist.Rows(i).Cells(2).Value) = False Then
+                    temp = temp & "Sum([" & Me.Report_Taglist.Rows(i).Cells(0).Value & "]) " & Me.Report_Taglist.Rows(i).Cells(0).Value & ","
+                End If
+            End If
+        Next
+        If temp <> "" Then temp = Mid(temp, 1, temp.Length - 1)
+        Return "SELECT " & temp & " FROM " & Me.SelectTableCombo.Text & WhereSorgusu
+    End Function
+
+    ''' <summary>
+    ''' One row: for each selected numeric column, its largest minus its smallest value between the
+    ''' start and end rows.
+    ''' </summary>
+    Function DifferenceOfColumnValues() As String
+        WhereSorgusuYap()
+        Dim temp As String = ""
+        For i = 0 To Me.Report_Taglist.RowCount - 1
+            If Me.Report_Taglist.Rows(i).Selected Or Me.Report_Taglist.Rows(i).Cells(0).Selected Then
+                If GetValueTypeEnb(Me.Report_Taglist.Rows(i).Cells(2).Value) = False Then
+                    temp = temp & "Max([" & Me.Report_Taglist.Rows(i).Cells(0).Value & "]) - Min([" & Me.Report_Taglist.Rows(i).Cells(0).Value & "]) " & Me.Report_Taglist.Rows(i).Cells(0).Value & ","
+                End If
+            End If
+        Next
+        If temp <> "" Then temp = Mid(temp, 1, temp.Length - 1)
+        Return "SELECT " & temp & " FROM " & Me.SelectTableCombo.Text & WhereSorgusu
+    End Function
+
 End Class

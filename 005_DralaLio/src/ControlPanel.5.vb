@@ -493,4 +493,53 @@ hata:
         MessageBox.Show(Err.Description, "Database connection error!")
         Return False
     End Function
+
+    ''' <summary>
+    ''' Creates the database named in ComboBox10 on the server of TextBox6, then lists it and opens it, so
+    ''' its AlarmTable and EventTable are created by sql_table_getir.
+    ''' </summary>
+    Friend Function CreateDataBase(ByVal DataBaseName As String) As Boolean
+        Try
+            Dim SQL_cn As New SqlClient.SqlConnection
+            SQL_cn.ConnectionString = "Server=" & TextBox6.Text & ";uid=" & TextBox8.Text & ";pwd=" & TextBox7.Text & ";Connection Timeout=" & SQLTimout.Value
+            SQL_cn.Open()
+            Dim SQL_co As New SqlClient.SqlCommand("CREATE DATABASE " & QuoteName(DataBaseName), SQL_cn)
+            SQL_co.CommandTimeout = SQLTimout.Value
+            SQL_co.ExecuteNonQuery()
+            SQL_cn.Close()
+            If Not ComboBox10.Items.Contains(DataBaseName) Then ComboBox10.Items.Add(DataBaseName)
+            ComboBox10.SelectedItem = DataBaseName
+            sql_table_getir(True)
+            Return True
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Database cannot create!")
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Lists the tables of the ComboBox10 database in SqlTableDataGrid (with tip True the list is read
+    ''' from the server; otherwise the listed names stay) and refreshes their LastValue counters.
+    ''' </summary>
+    Friend Sub sql_table_getir(ByVal tip As Boolean)
+        Try
+            If tip Then
+                Dim SQL_cn As New SqlClient.SqlConnection
+                SQL_cn.ConnectionString = "Server=" & TextBox6.Text & ";uid=" & TextBox8.Text & ";pwd=" & TextBox7.Text & ";database=" & ComboBox10.Text & ";Connection Timeout=" & SQLTimout.Value
+                SQL_cn.Open()
+                Dim SQL_co As New SqlClient.SqlCommand("SELECT TABLE_NAME FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_TYPE = 'BASE TABLE' ORDER BY TABLE_NAME", SQL_cn)
+                Dim SQLreader As SqlClient.SqlDataReader = SQL_co.ExecuteReader
+                SqlTableDataGrid.Rows.Clear()
+                While SQLreader.Read
+                    SqlTableDataGrid.Rows.Add(SQLreader.Item(0).ToString)
+                End While
+                SQLreader.Close()
+                SQL_cn.Close()
+            End If
+            LastValueDoldur(True)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Database connection error!")
+        End Try
+    End Sub
+
 End Class

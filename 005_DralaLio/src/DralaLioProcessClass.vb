@@ -71,7 +71,7 @@ Public Class DralaLioProcessClass
             'Demande de toutes les valeurs indispensables
             Packet.AddRange(System.Text.Encoding.Default.GetBytes("Read Answer" & Chr(2)))
             For I = 1 To Request_Array.Length - 2
-                If Tag_Creator.TagTableTagValue.Length >= Request_Array(I) Then
+                If Tag_Creator.TagTableTagValue.Length > Request_Array(I) Then
                     Packet.AddRange(System.Text.Encoding.Default.GetBytes(Request_Array(I) & "¶" & Tag_Creator.TagTableTagValue(Request_Array(I)) & "¶" & Tag_Creator.TagTableTagName(Request_Array(I)) & Chr(2)))
                 End If
             Next

@@ -7,6 +7,7 @@ Public Class DralaLioSession
 
     Sub New(ByVal tcpListener As TcpListener)
         DralaLioSession.tcpListener = tcpListener
+        ControlPanel.CheckBox3_Checked = ControlPanel.CheckBox3.Checked
         If ControlPanel.CheckBox3.Checked = False Then
             ReDim EnableIpAdres(ControlPanel.IpComboBox.Items.Count - 1)
             For I = 0 To ControlPanel.IpComboBox.Items.Count - 1

@@ -192,7 +192,7 @@ Partial Public Class AnaSayfa
     Sub New()
         InitializeComponent()
     End Sub
-    Private Sub ToolStripButton8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripButton8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton8.Click
         Teaching.Show()
 
     End Sub
@@ -224,6 +224,43 @@ Partial Public Class AnaSayfa
             oReader.Close()
         End If
     End Sub
+    ''' <summary>
+    ''' Reads one of the program's user settings (My.Settings) by name, e.g. "Ayarlar" or "TagCount".
+    ''' </summary>
+    Friend Function GetMySettings(ByVal name As String) As String
+        Return My.Settings(name)
+    End Function
+
+    Friend Sub MySettingsSave(ByVal name As String, ByVal value As String)
+        My.Settings(name) = value
+        My.Settings.Save()
+    End Sub
+
+    ''' <summary>
+    ''' Closing asks to save the project through new_ (Cancel keeps the program open), then writes the
+    ''' "Ayarlar" string: s0 last project, s2 last mode was runtime, s3 help language, s4 script zoom,
+    ''' s8 last dongle serial sent, s9 version; the other fields keep their value.
+    ''' </summary>
+    Private Sub AnaSayfa_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        Dim proje As String = OpenFileDialog1.FileName
+        If new_() = False Then
+            e.Cancel = True
+            Exit Sub
+        End If
+        Try
+            Dim s() As String = Split(GetMySettings("Ayarlar"), "¶")
+            If s.Length < 10 Then ReDim Preserve s(9)
+            s(0) = proje
+            s(2) = last_mode_runtime.ToString
+            s(3) = HelpLanguages
+            s(4) = ScriptZooom
+            s(8) = LastSendedSerialNo
+            s(9) = Versiyon
+            MySettingsSave("Ayarlar", Join(s, "¶"))
+        Catch ex As Exception
+        End Try
+    End Sub
+
 End Class
 '*** Memory Flushing Class for reducing user Application assigned RAM Space in Task Manager  ****
 Public Class MemoryManagement

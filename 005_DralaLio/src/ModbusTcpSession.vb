@@ -3,8 +3,15 @@ Public Class ModbusTcpSession
     Public Shared tcpListener As TcpListener
     Public Shared clientSocket As New TcpClient()
     Public Shared EnableIpAdres As String() = {}
+    ' The UI thread's Tag_Creator and its context: the sessions run on worker threads, where the
+    ' default instance would be another form whose ModbusSlaveTimer never ticks.
+    Public Shared TagForm As Tag_Creator
+    Public Shared UiContext As System.Threading.SynchronizationContext
     Public Sub New(ByVal tcpListener As TcpListener)
         ModbusTcpSession.tcpListener = tcpListener
+        TagForm = Tag_Creator
+        UiContext = System.Threading.SynchronizationContext.Current
+        ControlPanel.CheckBox20_Checked = ControlPanel.CheckBox20.Checked
         If Not ControlPanel.CheckBox20.Checked Then
             ReDim EnableIpAdres(ControlPanel.ModbusIpComboBox.Items.Count - 1)
             For i As Integer = 0 To ControlPanel.ModbusIpComboBox.Items.Count - 1
@@ -77,14 +84,14 @@ Public Class ModbusProcessClass
                         If Tag_Creator.TagTableModbus(i) > 0 Then
                             If Tag_Creator.TagTableTagValue(Tag_Creator.TagTableModbus(i) - 1) > 0 Then Output_Bin(pCount) = 1
                         Else
-                            MasterTransmitMessage(7) = MasterTransmitMessage(7) + &H80 : MasterTransmitMessage(8) = 2 : clientStream.Write(MasterTransmitMessage, 0, 9) : GoTo line2
+                            MasterTransmitMessage(7) = MasterTransmitMessage(7) + &H80 : MasterTransmitMessage(8) = 2 : MasterTransmitMessage(5) = 3 : clientStream.Write(MasterTransmitMessage, 0, 9) : GoTo line2
                         End If
                         pCount = pCount + 1
                         If pCount >= 8 Then
                             MasterTransmitMessage(k0 + 9) = (Output_Bin(7) * 128) + (Output_Bin(6) * 64) + (Output_Bin(5) * 32) + (Output_Bin(4) * 16) + (Output_Bin(3) * 8) + (Output_Bin(2) * 4) + (Output_Bin(1) * 2) + Output_Bin(0) : k0 = k0 + 1 : pCount = 0 : ReDim Output_Bin(7)
                         End If
                     Next
-                    If pCount < 8 Then MasterTransmitMessage(k0 + 9) = (Output_Bin(7) * 128) + (Output_Bin(6) * 64) + (Output_Bin(5) * 32) + (Output_Bin(4) * 16) + (Output_Bin(3) * 8) + (Output_Bin(2) * 4) + (Output_Bin(1) * 2) + Output_Bin(0) : k0 = k0 + 1
+                    If pCount > 0 Then MasterTransmitMessage(k0 + 9) = (Output_Bin(7) * 128) + (Output_Bin(6) * 64) + (Output_Bin(5) * 32) + (Output_Bin(4) * 16) + (Output_Bin(3) * 8) + (Output_Bin(2) * 4) + (Output_Bin(1) * 2) + Output_Bin(0) : k0 = k0 + 1
                     MasterTransmitMessage(5) = k0 + 3
                     MasterTransmitMessage(8) = k0 : clientStream.Write(MasterTransmitMessage, 0, (MasterTransmitMessage(8) + 9))
                 Case 1
@@ -100,14 +107,14 @@ Public Class ModbusProcessClass
                         If Tag_Creator.TagTableModbus(i) > 0 Then
                             If Tag_Creator.TagTableTagValue(Tag_Creator.TagTableModbus(i) - 1) > 0 Then Output_Bin(pCount) = 1
                         Else
-                            MasterTransmitMessage(7) = MasterTransmitMessage(7) + &H80 : MasterTransmitMessage(8) = 2 : clientStream.Write(MasterTransmitMessage, 0, 9) : GoTo line2
+                            MasterTransmitMessage(7) = MasterTransmitMessage(7) + &H80 : MasterTransmitMessage(8) = 2 : MasterTransmitMessage(5) = 3 : clientStream.Write(MasterTransmitMessage, 0, 9) : GoTo line2
                         End If
                         pCount = pCount + 1
                         If pCount >= 8 Then
                             MasterTransmitMessage(k0 + 9) = (Output_Bin(7) * 128) + (Output_Bin(6) * 64) + (Output_Bin(5) * 32) + (Output_Bin(4) * 16) + (Output_Bin(3) * 8) + (Output_Bin(2) * 4) + (Output_Bin(1) * 2) + Output_Bin(0) : k0 = k0 + 1 : pCount = 0 : ReDim Output_Bin(7)
                         End If
                     Next
-                    If pCount < 8 Then MasterTransmitMessage(k0 + 9) = (Output_Bin(7) * 128) + (Output_Bin(6) * 64) + (Output_Bin(5) * 32) + (Output_Bin(4) * 16) + (Output_Bin(3) * 8) + (Output_Bin(2) * 4) + (Output_Bin(1) * 2) + Output_Bin(0) : k0 = k0 + 1
+                    If pCount > 0 Then MasterTransmitMessage(k0 + 9) = (Output_Bin(7) * 128) + (Output_Bin(6) * 64) + (Output_Bin(5) * 32) + (Output_Bin(4) * 16) + (Output_Bin(3) * 8) + (Output_Bin(2) * 4) + (Output_Bin(1) * 2) + Output_Bin(0) : k0 = k0 + 1
                     MasterTransmitMessage(5) = k0 + 3
                     MasterTransmitMessage(8) = k0 : clientStream.Write(MasterTransmitMessage, 0, (MasterTransmitMessage(8) + 9))
                 Case 2
@@ -166,7 +173,7 @@ Public Class ModbusProcessClass
 
                             End Select
                         Else
-                            MasterTransmitMessage(7) = MasterTransmitMessage(7) + &H80 : MasterTransmitMessage(8) = 2 : clientStream.Write(MasterTransmitMessage, 0, 9) : GoTo line2
+                            MasterTransmitMessage(7) = MasterTransmitMessage(7) + &H80 : MasterTransmitMessage(8) = 2 : MasterTransmitMessage(5) = 3 : clientStream.Write(MasterTransmitMessage, 0, 9) : GoTo line2
                         End If
                     Next
                     clientStream.Write(MasterTransmitMessage, 0, (MasterTransmitMessage(8) + 9))
@@ -226,7 +233,7 @@ Public Class ModbusProcessClass
 
                             End Select
                         Else
-                            MasterTransmitMessage(7) = MasterTransmitMessage(7) + &H80 : MasterTransmitMessage(8) = 2 : clientStream.Write(MasterTransmitMessage, 0, 9) : GoTo line2
+                            MasterTransmitMessage(7) = MasterTransmitMessage(7) + &H80 : MasterTransmitMessage(8) = 2 : MasterTransmitMessage(5) = 3 : clientStream.Write(MasterTransmitMessage, 0, 9) : GoTo line2
                         End If
                     Next
                     clientStream.Write(MasterTransmitMessage, 0, (MasterTransmitMessage(8) + 9))
@@ -410,8 +417,8 @@ line1:
             If Tag_Creator.TagTableModbusSetIndex.IndexOf(DataAdr) = -1 Then
                 Tag_Creator.TagTableModbusSetIndex.Add(DataAdr)
             End If
-            If Not Tag_Creator.ModbusSlaveTimer.Enabled Then
-                Tag_Creator.ModbusSlaveTimer.Enabled = True
+            If Not ModbusTcpSession.TagForm.ModbusSlaveTimer.Enabled Then
+                ModbusTcpSession.UiContext.Post(Sub(o) ModbusTcpSession.TagForm.ModbusSlaveTimer.Enabled = True, Nothing)
             End If
         End If
     End Sub

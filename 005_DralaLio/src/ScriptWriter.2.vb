@@ -39,6 +39,9 @@ Partial Public Class ScriptWriter
             params.ReferencedAssemblies.Add("System.data.dll")
             params.ReferencedAssemblies.Add("System.xml.dll")
             params.ReferencedAssemblies.Add("System.Drawing.dll")
+            ' A VB script's MainClass is looked up below as DralaLio.MainClass: the root namespace and
+            ' the imports the scripts are written under.
+            If script_tip = "vbs" Then params.CompilerOptions = "/rootnamespace:DralaLio /imports:Microsoft.VisualBasic,System,System.Collections,System.Collections.Generic,System.Data,System.Drawing,System.Diagnostics,System.Windows.Forms"
 
             Dim asmdir As String
             asmdir = System.Windows.Forms.Application.ExecutablePath

@@ -5,13 +5,6 @@ Imports System.Text.RegularExpressions
 Partial Public Class ScriptWriter
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents SaveAsScript As System.Windows.Forms.ToolStripButton
-    Friend WithEvents SaveScript As System.Windows.Forms.ToolStripButton
-    Friend WithEvents TreeView1 As System.Windows.Forms.TreeView
-    Friend WithEvents ToolStripComboBox1 As System.Windows.Forms.ToolStripComboBox
-    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton
-    Friend WithEvents txtSourceCode As System.Windows.Forms.RichTextBox
 
     Dim kaydet As Boolean
     Dim blok As Boolean
@@ -484,13 +477,6 @@ Partial Public Class ScriptWriter
         End If
     End Sub
 
-    Private Const WM_SETREDRAW As Integer = &HB
-    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal handle As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByRef lParam As Integer) As Integer
-    ''' <summary>
-    ''' The calls pass IntPtr.Zero, which selects this overload rather than the ByRef Integer one.
-    ''' </summary>
-    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wParam As Integer, ByVal lParam As IntPtr) As IntPtr
-    Dim blok_ As Boolean
 
     Private Sub txtSourceCode_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSourceCode.TextChanged
         ' Paste, undo and redo set blok_ and do their own highlighting. Otherwise only the caret's

@@ -2,17 +2,6 @@ Imports System.Text.RegularExpressions
 Partial Public Class ScriptWriter
     Inherits System.Windows.Forms.Form
 
-    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" ( _
-                                            ByVal handle As IntPtr, _
-                                            ByVal wMsg As Integer, _
-                                            ByVal wParam As Integer, _
-                                            ByRef lParam As Integer) _
-                                            As Integer
-
-    ''' <summary>
-    ''' Every call in this class passes IntPtr.Zero as lParam, so each call binds to this overload.
-    ''' </summary>
-    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wParam As Integer, ByVal lParam As IntPtr) As IntPtr
     Private Sub Comment_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Comment.Click
 
         ' blok_ stays True for the whole rebuild and is cleared at the end.

@@ -49,6 +49,20 @@ Partial Public Class ScriptWriter
     Friend WithEvents ToolStripButton3 As System.Windows.Forms.ToolStripButton
 
     ''' <summary>
+    ''' How the editor was opened: 0 from the main window, 1 the SMS sender script of Control Panel
+    ''' (OpenFileDialog1.FileName set), 2 an existing script (OpenFileDialog1_FileName), 3 a new
+    ''' script for an ActiveX object.
+    ''' </summary>
+    Friend StartTip As Integer
+    Friend OpenFileDialog1_FileName As String = ""
+    ''' <summary>
+    ''' "vbs" compiles the script as Visual Basic, "css" as C# (ToolStripComboBox1 index 0 / 1).
+    ''' </summary>
+    Friend script_tip As String = "vbs"
+    Dim sgs As String
+    Dim sdf As Integer
+
+    ''' <summary>
     ''' Shadows the built-in Chr within this class, mapping one byte through the system ANSI code
     ''' page (Encoding.Default), so results depend on the machine's regional settings.
     ''' </summary>
@@ -143,6 +157,140 @@ Partial Public Class ScriptWriter
             End If
             Exit Sub
         End If
+    End Sub
+
+    Private Sub ScriptWriter_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        ReDim keywords_vb(218)
+        ReDim keywords_c(139)
+        ReDim undo_str(100)
+        ReDim undo_crs(100)
+        ReDim undo_tip(100)
+        keyword()
+        TagListDoldur()
+        If AnaSayfa.ScriptZooom >= 0.5 Then txtSourceCode.ZoomFactor = AnaSayfa.ScriptZooom
+        blok = True
+        ToolStripComboBox1.SelectedIndex = 0
+        blok = False
+        SaveFileDialog1.FileName = ""
+        Select Case StartTip
+            Case 1
+                ScriptAc(OpenFileDialog1.FileName)
+            Case 2
+                ScriptAc(OpenFileDialog1_FileName)
+        End Select
+        undo_str(0) = txtSourceCode.Text
+        undo_tip(0) = ToolStripComboBox1.SelectedIndex
+        kaydet = False
+    End Sub
+
+    ''' <summary>
+    ''' Loads a script file: the language from its extension (.vbs / .css), the run type recorded for
+    ''' it, its cross references.
+    ''' </summary>
+    Private Sub ScriptAc(ByVal dosya As String)
+        If dosya = "" OrElse Not My.Computer.FileSystem.FileExists(dosya) Then Exit Sub
+        blok = True
+        ToolStripComboBox1.SelectedIndex = If(dosya.ToLower.EndsWith(".css"), 1, 0)
+        blok = False
+        script_tip = If(ToolStripComboBox1.SelectedIndex = 0, "vbs", "css")
+        blok_ = True
+        txtSourceCode.Text = My.Computer.FileSystem.ReadAllText(dosya)
+        Parse_full(False)
+        If AnaSayfa.ScriptRunTypeGet(dosya) Then RadioButton2.Checked = True Else RadioButton1.Checked = True
+        crossreferance(dosya)
+        SaveFileDialog1.FileName = dosya
+        Text = "Script Writer - " & dosya
+        kaydet = False
+    End Sub
+
+    ''' <summary>
+    ''' The tag names for the tag list (refreshed by Tag_Creator when its tags change).
+    ''' </summary>
+    Friend Sub TagListDoldur()
+        ListBox1.Items.Clear()
+        For Each t As String In Tag_Creator.TagTableTagName
+            If t <> "" Then ListBox1.Items.Add(t)
+        Next
+    End Sub
+
+    Private Sub ToolStripComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripComboBox1.SelectedIndexChanged
+        If ToolStripComboBox1.SelectedIndex = 0 Then script_tip = "vbs" Else script_tip = "css"
+        If blok Then
+            blok = False
+            Exit Sub
+        End If
+        blok_ = True
+        Parse_full(False)
+    End Sub
+
+    Private Sub NewScript_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewScript.Click
+        If KaydetSor() = False Then Exit Sub
+        blok_ = True
+        txtSourceCode.Text = ""
+        blok_ = False
+        lvwErrors.Items.Clear()
+        TreeView1.Nodes.Clear()
+        SaveFileDialog1.FileName = ""
+        SaveScript.Enabled = False
+        SaveAsScript.Enabled = False
+        Text = "Script Writer"
+        kaydet = False
+    End Sub
+
+    Private Sub OpenScript_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenScript.Click
+        If KaydetSor() = False Then Exit Sub
+        OpenFileDialog1.InitialDirectory = AnaSayfa.project_folder
+        OpenFileDialog1.Filter = "Scripts (*.vbs;*.css)|*.vbs;*.css"
+        OpenFileDialog1.FileName = ""
+        If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then ScriptAc(OpenFileDialog1.FileName)
+    End Sub
+
+    ''' <summary>
+    ''' Save (enabled after a clean Test): writes the source beside the project (name.vbs / name.css),
+    ''' compiles name.dll through script_test and records the run type.
+    ''' </summary>
+    Private Sub SaveScript_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveScript.Click
+        If SaveFileDialog1.FileName = "" Then
+            SaveAsScript.PerformClick()
+            Exit Sub
+        End If
+        ScriptKaydet(SaveFileDialog1.FileName)
+    End Sub
+
+    Private Sub SaveAsScript_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveAsScript.Click
+        SaveFileDialog1.InitialDirectory = AnaSayfa.project_folder
+        If script_tip = "vbs" Then SaveFileDialog1.Filter = "VB Script (*.vbs)|*.vbs" Else SaveFileDialog1.Filter = "C# Script (*.css)|*.css"
+        If SaveFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
+        ScriptKaydet(SaveFileDialog1.FileName)
+    End Sub
+
+
+    Friend Sub ScriptKaydet(ByVal dosya As String)
+        My.Computer.FileSystem.WriteAllText(dosya, txtSourceCode.Text, False)
+        script_test(False, Mid(dosya, 1, dosya.Length - 3) & "dll")
+        AnaSayfa.ScriptRunTypeSet(IO.Path.GetFileName(dosya), RadioButton2.Checked)
+        crossreferance(dosya)
+        Text = "Script Writer - " & dosya
+        kaydet = False
+        AnaSayfa.kayıt_profil = True
+    End Sub
+
+    ''' <summary>
+    ''' Asks to save unsaved changes: False when the user cancels.
+    ''' </summary>
+    Private Function KaydetSor() As Boolean
+        If kaydet = False Then Return True
+        Select Case MsgBox("Script not saved! If you want to save press yes", MsgBoxStyle.YesNoCancel)
+            Case MsgBoxResult.Yes
+                If SaveScript.Enabled Then SaveScript.PerformClick() Else MsgBox("First of all test the script!") : Return False
+            Case MsgBoxResult.Cancel
+                Return False
+        End Select
+        Return True
+    End Function
+
+    Private Sub ScriptWriter_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If KaydetSor() = False Then e.Cancel = True
     End Sub
 
 

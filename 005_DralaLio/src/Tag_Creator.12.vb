@@ -476,4 +476,47 @@ L2:
 
     End Function
 
+
+    ''' <summary>
+    ''' Collects the rows whose column 4 asks for logging ("Periodically,Table1", "Changes,Table1",
+    ''' "Every Minute,Table1", …) with their tables, for historical_yaz.
+    ''' </summary>
+    Private Sub historical_doldur()
+        historical_satır_cnt = 0
+        ReDim historical_satır(-1)
+        ReDim historical_tableName(-1)
+        ReDim old_value(-1)
+        periodic_var = False : every_min_var = False : every_hour_var = False : every_day_var = False
+        For i As Integer = 0 To DataGridView1.RowCount - 1
+            Dim h() As String = Split(CStr(DataGridView1.Rows(i).Cells(4).Value), ",")
+            If h.Length < 2 Or h(0).StartsWith("Trig") Then Continue For
+            ReDim Preserve historical_satır(historical_satır_cnt)
+            ReDim Preserve historical_tableName(historical_satır_cnt)
+            ReDim Preserve old_value(historical_satır_cnt)
+            historical_satır(historical_satır_cnt) = i
+            historical_tableName(historical_satır_cnt) = h(1)
+            old_value(historical_satır_cnt) = Chr(2)
+            historical_satır_cnt += 1
+            If h(0) = "Periodically" Or h(0) = "Changes" Then periodic_var = True
+            If h(0) = "Every Minute" Then every_min_var = True
+            If h(0) = "Every Hour" Then every_hour_var = True
+            If h(0) = "Every Day" Then every_day_var = True
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Logging clock of the runtime: Periodically and Changes rows each tick (ControlPanel's
+    ''' recording period), the others when the minute, hour or day turns.
+    ''' </summary>
+    Private Sub Cycle_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cycle.Tick
+        If periodic_var Then historical_yaz("Periodically")
+        If Now.Minute <> cycle_son.Minute Or Now.Hour <> cycle_son.Hour Or Now.Date <> cycle_son.Date Then
+            If every_min_var Then historical_yaz("Every Minute")
+            If every_hour_var And Now.Hour <> cycle_son.Hour Then historical_yaz("Every Hour")
+            If every_day_var And Now.Date <> cycle_son.Date Then historical_yaz("Every Day")
+            cycle_son = Now
+        End If
+    End Sub
+    Private cycle_son As DateTime = Now
+
 End Class

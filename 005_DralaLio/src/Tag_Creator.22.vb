@@ -461,4 +461,83 @@ err1:
         End If
     End Sub
 
+
+    ''' <summary>
+    ''' Connects the tags to their sources: checks the tag table, marks the sources of scaled tags,
+    ''' collects the historical tags, asks the servers this program is a client of for their tags,
+    ''' and starts every configured PLC network and OPC server. runtime: called by the runtime
+    ''' start, so the historical log (Cycle) runs too.
+    ''' </summary>
+    Friend Sub connection_ac(ByVal runtime As Boolean)
+        Tag_table_test()
+        For i As Integer = 0 To DataGridView1.RowCount - 1
+            If CStr(DataGridView1.Rows(i).Cells(1).Tag) = "ScaleMainTag" Then DataGridView1.Rows(i).Cells(1).Tag = Nothing
+        Next
+        For i As Integer = 0 To DataGridView1.RowCount - 1
+            Dim st() As String = Split(CStr(DataGridView1.Rows(i).Cells(0).Value), "\")
+            If st.Length > 6 AndAlso st(0) = "Internal" AndAlso st(1) = "Scale" Then
+                Dim kaynak As Integer = Array.IndexOf(TagTableTagName, st(2))
+                If kaynak > -1 Then DataGridView1.Rows(kaynak).Cells(1).Tag = "ScaleMainTag"
+            End If
+        Next
+        historical_doldur()
+        Connected = True
+        ServerTagTest()
+        If SplitContainer5.Panel2.Controls.Count > 0 Then MpiConnec(True)
+        If SplitContainer6.Panel2.Controls.Count > 0 Then RtuConnec(True)
+        If SplitContainer1.Panel2.Controls.Count > 0 Then PpiConnec(True)
+        If SplitContainer7.Panel2.Controls.Count > 0 Then RtuSlvConnec(True)
+        If SplitContainer8.Panel2.Controls.Count > 0 Then ProfinetConnec(True)
+        If SplitContainer9.Panel2.Controls.Count > 0 Then HostlinkConnec(True)
+        If SplitContainer10.Panel2.Controls.Count > 0 Then MewtocolConnec(True)
+        If OPC_TO_WIN_Grid.RowCount > 0 Then All_opc_connect()
+        If runtime Then
+            Cycle.Interval = ControlPanel.NumericUpDown4.Value
+            Cycle.Enabled = True
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Before the project is saved: ends any edit in the grids and checks the tag table again.
+    ''' </summary>
+    Friend Sub Tag_Creator_kapaniyor()
+        DataGridView1.EndEdit()
+        OPC_TO_WIN_Grid.EndEdit()
+        Tag_table_test()
+    End Sub
+
+    ''' <summary>
+    ''' A scaled tag (row index, "Internal\Scale\source\min\max\scaledMin\scaledMax\decimals") was
+    ''' written: its source tag gets the value back in the source range and is sent on.
+    ''' </summary>
+    Friend Sub scaled_value_yaz(ByVal index As Integer)
+        Dim st() As String = Split(CStr(DataGridView1.Rows(index).Cells(0).Value), "\")
+        Dim kaynak As Integer = Array.IndexOf(TagTableTagName, st(2))
+        If kaynak < 0 Or st.Length < 7 Then Exit Sub
+        Dim oran As Double = (Val(st(4)) - Val(st(3))) / (Val(st(6)) - Val(st(5)))
+        Dim ham As Double = (Val(DataGridView1.Rows(index).Cells(3).Value) - Val(st(5))) * oran + Val(st(3))
+        If CStr(DataGridView1.Rows(kaynak).Cells(2).Value) <> "Floatpoint" Then ham = Math.Round(ham)
+        If DataGridView1.Rows(kaynak).Cells(3).Value = CStr(ham) Then Exit Sub
+        DataGridView1.Rows(kaynak).Cells(3).Value = CStr(ham)
+        TagTableTagValue(kaynak) = CStr(ham)
+        ValueWriteToPlc(kaynak)
+    End Sub
+
+    ''' <summary>
+    ''' A source of scaled tags (row index) changed: each scaled tag on it gets the value in its
+    ''' range, rounded to its decimals.
+    ''' </summary>
+    Friend Sub scale_Value_yaz(ByVal index As Integer)
+        For i As Integer = 0 To DataGridView1.RowCount - 1
+            Dim st() As String = Split(CStr(DataGridView1.Rows(i).Cells(0).Value), "\")
+            If st.Length > 6 AndAlso st(0) = "Internal" AndAlso st(1) = "Scale" AndAlso st(2) = CStr(DataGridView1.Rows(index).Cells(1).Value) Then
+                Dim oran As Double = (Val(st(6)) - Val(st(5))) / (Val(st(4)) - Val(st(3)))
+                Dim deger As Double = (Val(DataGridView1.Rows(index).Cells(3).Value) - Val(st(3))) * oran + Val(st(5))
+                If st.Length > 7 Then deger = Math.Round(deger, CInt(Val(st(7))))
+                DataGridView1.Rows(i).Cells(3).Value = CStr(deger)
+                TagTableTagValue(i) = CStr(deger)
+            End If
+        Next
+    End Sub
+
 End Class

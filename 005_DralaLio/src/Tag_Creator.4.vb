@@ -338,4 +338,14 @@ Partial Public Class Tag_Creator
         grid_ac_kp(True)
     End Sub
 
+
+    ''' <summary>
+    ''' Opens (True) or closes (False) the tag grid for editing, and redraws it after the table
+    ''' changed.
+    ''' </summary>
+    Friend Sub grid_ac_kp(ByVal ac As Boolean)
+        If DataGridView1.ReadOnly = ac Then DataGridView1.ReadOnly = Not ac
+        DataGridView1.Refresh()
+    End Sub
+
 End Class

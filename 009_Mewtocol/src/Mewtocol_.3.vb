@@ -22,7 +22,6 @@ Partial Public Class Mewtocol_
 
     'Broadcast Datalar
     'Network property settings
-    Public Event GenericErr As GenericErr_EventHandler
 
     Private Sub Acılıs()
         ' The port uses the same code page as Chr and Asc, so bytes map one to one between frames
@@ -76,7 +75,7 @@ Partial Public Class Mewtocol_
         ' tags there is still one element.
         ReDim bit_word_list(boolCount)
         ReDim bit_word_val(boolCount)
-        ' An empty tag list skips connecting but still falls through to L1 and raises GenericErr.
+        ' An empty tag list skips connecting but still falls through to L1 and raises GenericErr_.
         If DataGridView2.RowCount < 1 Then
             msg = "Tag list empty! First of all creating Tag."
         Else
@@ -199,10 +198,10 @@ L0:
             msg = "Mewtocol connection error!"
             ConOff()
         End If
-' This is reached from a table error, an empty list or a port failure. All three raise GenericErr
+' This is reached from a table error, an empty list or a port failure. All three raise GenericErr_
 ' and set ConFault and CommErr.
 L1:
-        RaiseEvent GenericErr(Me, msg)
+        RaiseEvent GenericErr_(Me, msg)
         ConFault = True
         CommErr = True
     End Sub

@@ -26,7 +26,7 @@ Partial Public Class Mewtocol_
         End If
     End Function
     ''' <summary>
-    ''' Rejects empty text and any separator character, raising GenericErr with the first one found.
+    ''' Rejects empty text and any separator character, raising GenericErr_ with the first one found.
     ''' The apostrophe must be excluded because node text is split on it.
     ''' </summary>
     Function karekter(ByVal str As String)
@@ -45,7 +45,7 @@ Partial Public Class Mewtocol_
         ' When the scan finds nothing, the loop ends with i one past the last character.
         If i > str.Length Then Return True
         str = Mid(str, i, 1) + " Illegal Character"
-        RaiseEvent GenericErr(Me, str)
+        RaiseEvent GenericErr_(Me, str)
         Return False
     End Function
     Function integer_kontrol(ByVal tip As String, ByVal textt As String)

@@ -1,7 +1,6 @@
 Imports System.IO.Ports
 Imports System.Text
 Imports System.Security.Cryptography
-Imports System.String
 Imports System.TimeSpan
 Imports System.IO
 Partial Public Class Mewtocol_

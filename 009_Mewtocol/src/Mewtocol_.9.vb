@@ -525,10 +525,6 @@ Partial Public Class Mewtocol_
 
     Public Delegate Sub Connected_EventHandler(ByVal sender As Object, ByVal Status As Boolean)
     Public Delegate Sub GenericErr_EventHandler(ByVal sender As Object, ByVal Message As String)
-    Public Delegate Sub KeyDownEventHandler(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
-    Public Delegate Sub MouseDownEventHandler(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-    Public Delegate Sub MouseMoveEventHandler(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-    Public Delegate Sub MouseUpEventHandler(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
     Public Delegate Sub ReadErr_EventHandler(ByVal sender As Object, ByVal TagId As UInteger)
     Public Delegate Sub ReadValue_EventHandler(ByVal sender As Object, ByVal TagId As UInteger, ByVal Value As String)
     Public Delegate Sub SetErr_EventHandler(ByVal sender As Object, ByVal TagId As UInteger)

@@ -126,15 +126,15 @@ Partial Public Class Mewtocol_
     Public Connection_ As Boolean
 
     ''' <summary>
-    ''' Being Private, these events can be handled and raised only inside this class.
+    ''' Public, so the host can subscribe to them.
     ''' </summary>
-    Private Event Connected_ As Connected_EventHandler
-    Private Event ReadValue_ As ReadValue_EventHandler
-    Private Event ReadErr_ As ReadErr_EventHandler
-    Private Event SetErr_ As SetErr_EventHandler
+    Public Event Connected_ As Connected_EventHandler
+    Public Event ReadValue_ As ReadValue_EventHandler
+    Public Event ReadErr_ As ReadErr_EventHandler
+    Public Event SetErr_ As SetErr_EventHandler
 
-    Private Event TimeOut_ As TimeOut_EventHandler
-    Private Event GenericErr_ As GenericErr_EventHandler
+    Public Event TimeOut_ As TimeOut_EventHandler
+    Public Event GenericErr_ As GenericErr_EventHandler
 
     ''' <summary>
     ''' Declared without bounds, so this stays Nothing until assigned, unlike the -1 arrays above,

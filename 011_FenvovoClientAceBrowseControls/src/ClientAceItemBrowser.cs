@@ -1537,7 +1537,7 @@ namespace Fenvovo.ClientAce.BrowseControls{
                                                                 {
                                                                                 listItem.SubItems.Add(m_WriteOnly);
                                                                 }
-                                                                else if(child.Item.AccessRights == AccessRights.UNSPECIFIED)
+                                                                else if(child.Item.AccessRights == AccessRights.NOTDEFINED)
                                                                 {
                                                                                 listItem.SubItems.Add(m_NotDefined);
                                                                 }

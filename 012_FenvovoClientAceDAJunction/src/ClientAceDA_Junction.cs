@@ -806,14 +806,16 @@ namespace Fenvovo.ClientAce.DA_Junction
 
     private void CallbackMethod(int clientSubscription, bool allQualitiesGood, bool noErrors, ItemValueCallback[] items)
     {
-      // Ends the oldest pending invoke, not necessarily the one running now. Each callback removes
+      // Removes the oldest pending invoke, usually the one running now, which is ended only once
+      // it has completed (EndInvoke on a running call blocks this thread). Each callback removes
       // exactly one entry, so the queue stays balanced with the BeginInvoke calls.
       lock (m_AsyncCallbacks.SyncRoot)
       {
         if (m_AsyncCallbacks.Count > 0)
         {
           IAsyncResult result = m_AsyncCallbacks[0] as IAsyncResult;
-          ((Control)this.m_Parent).EndInvoke(result);
+          if (result.IsCompleted)
+            ((Control)this.m_Parent).EndInvoke(result);
           m_AsyncCallbacks.Remove(result);
           result = null;
         }

@@ -1306,7 +1306,7 @@ namespace Fenvovo.ClientAce.DA_Junction
 				&& (connection.PropertyName.Length == 0 || connection.PropertyName == "Select a property.")
 				&& (connection.ItemName.Length == 0 || connection.ItemName == "Drop or type an item ID.")
 				&& (connection.Server.Length == 0 || connection.Server == "Drop an item or type an url.")
-				&& connection.Direction == Direction.NONE)
+				&& connection.Direction == Direction.NOTDEFINED)
 			{
 				return false;
 			}

@@ -255,7 +255,7 @@ namespace Fenvovo.ClientAce.DA_Junction
 			{
 				if(m_Connection.Direction == Direction.WRITE || m_Connection.Direction == Direction.READWRITE)
 				{
-					if(m_Connection.ItemAccessRights == AccessRights.read)
+					if(m_Connection.ItemAccessRights == AccessRights.READONLY)
 					{
 						m_Builder.Append(m_OpcItemIsReadonly);
 						m_Builder.Append(Environment.NewLine);
@@ -267,7 +267,7 @@ namespace Fenvovo.ClientAce.DA_Junction
 				}
 				if(m_Connection.Direction == Direction.READ || m_Connection.Direction == Direction.READWRITE)
 				{
-					if( m_Connection.ItemAccessRights == AccessRights.write)
+					if( m_Connection.ItemAccessRights == AccessRights.WRITEONLY)
 					{
 						m_Builder.Append(m_OpcItemIsWriteonly);
 						m_Builder.Append(Environment.NewLine);

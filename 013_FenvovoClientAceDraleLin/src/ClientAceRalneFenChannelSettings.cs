@@ -1783,9 +1783,9 @@ namespace Fenvovo.ClientAce.DraleLin
 					
 					IAsyncResult res = m_AsyncCallbacks[0] as IAsyncResult;
 					// EndInvoke on a call that is still running on this same thread would block,
-					// so this relies on the oldest entry having already finished before this
-					// callback runs.
-					this.EndInvoke(res);
+					// so the oldest entry (usually this very callback) is ended only once finished.
+					if(res.IsCompleted)
+						this.EndInvoke(res);
 					m_AsyncCallbacks.Remove(res);
 					res = null;
 				}
@@ -1834,7 +1834,7 @@ namespace Fenvovo.ClientAce.DraleLin
 								if(controlHandle == AvailableNetworkAdapters)
 								{
 									ArrayList avAdapters = new ArrayList();
-									GetAdapters(0, item.Value.ToString(), avAdapters);
+									GetAdapters(0, item.Value is string[] ? string.Join(";", (string[])item.Value) : item.Value.ToString(), avAdapters);
 									// The list is appended to and never cleared, so each new
 									// update of the available adapters adds the entries again as
 									// duplicates. Because the combo box is DropDownList, the

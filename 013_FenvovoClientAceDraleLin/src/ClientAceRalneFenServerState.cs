@@ -335,15 +335,16 @@ namespace Fenvovo.ClientAce.DraleLin
         private void CallbackMethod(int clientSubscription, bool allQualitiesGood, bool noErrors,
             ItemValueCallback[] itemValues)
         {
-            // This is the same lock the producer holds while queuing. Each callback ends and
-            // removes only the oldest pending result, so the queue shrinks by one per delivered
-            // update.
+            // This is the same lock the producer holds while queuing. Each callback removes only
+            // the oldest pending result (usually this very callback, ended only once completed:
+            // EndInvoke on a running call blocks), so the queue shrinks by one per delivered update.
             lock (m_AsyncCallbacks.SyncRoot)
             {
                 if (m_AsyncCallbacks.Count > 0)
                 {
                     System.IAsyncResult aresult = m_AsyncCallbacks[0] as System.IAsyncResult;
-                    EndInvoke(aresult);
+                    if (aresult.IsCompleted)
+                        EndInvoke(aresult);
                     m_AsyncCallbacks.Remove(aresult);
                     aresult = null;
                 }

@@ -9,28 +9,28 @@ Partial Public Class PpiServer
 
 #End Region
     ''' <summary>
-    ''' Shadows the VB Chr so frame bytes become text through Encoding.Default, the same encoding
-    ''' Acılıs gives SerialPort1. A value above 255 throws OverflowException when stored into the
+    ''' Shadows the VB Chr so frame bytes become text through Latin-1 (code page 28591, one
+    ''' character for each byte 0-255 on every system), the same encoding Acılıs gives SerialPort1. A value above 255 throws OverflowException when stored into the
     ''' byte.
     ''' </summary>
     Function Chr(ByVal i As Integer) 'Byte kodlarını Karaktere çevirir
         Dim tmpbytearray(0) As Byte
         tmpbytearray(0) = i
-        Chr = Encoding.Default.GetString(tmpbytearray, 0, 1)
+        Chr = Encoding.GetEncoding(28591).GetString(tmpbytearray, 0, 1)
 
     End Function
     ''' <summary>
     ''' Returns only the first byte, so a character that encodes to several bytes loses the rest.
     ''' </summary>
     Function Asc(ByVal c As Char) 'Karakteri byte koduna  çevirir
-        Dim tmpbytearray As [Byte]() = System.Text.Encoding.Default.GetBytes(CStr(c))
+        Dim tmpbytearray As [Byte]() = System.Text.Encoding.GetEncoding(28591).GetBytes(CStr(c))
         Asc = tmpbytearray(0)
 
     End Function
     Private Sub Acılıs()
         ' Must match the encoding used by Chr, or the frame strings in cells 13 and 14 would not
         ' go out as the same bytes.
-        SerialPort1.Encoding = System.Text.Encoding.Default
+        SerialPort1.Encoding = System.Text.Encoding.GetEncoding(28591)
         Ayrac = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator.ToString
         DataGridView1.RowHeadersWidth = 50
     End Sub

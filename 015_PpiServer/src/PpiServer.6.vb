@@ -5,8 +5,6 @@ Imports System.Threading.Thread
 Partial Public Class PpiServer
     Inherits System.Windows.Forms.UserControl
 
-    Public Event GenericErr As GenericErr_EventHandler
-
     ''' <summary>
     ''' This returns the largest number after Tag_ found in column 1, in DataGridView2 column 4 and
     ''' in NotAvaTagName, plus one. Tag_3 and Tag_12 give Tag_13; with no such names the result is
@@ -393,7 +391,7 @@ ErrorHere:
 
     Private Sub SaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveAs.Click
         ' An empty tree stops saving before the dialog opens; Cancel keeps the old FileName_.
-        If (TreeView1.Nodes.Count = 0) Then RaiseEvent GenericErr(Me, "Project is empty!") : Exit Sub
+        If (TreeView1.Nodes.Count = 0) Then RaiseEvent GenericErr_(Me, "Project is empty!") : Exit Sub
         If SaveFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             FileName_ = SaveFileDialog1.FileName
         Else                    'Cancel Tepkisi
@@ -403,7 +401,7 @@ ErrorHere:
     End Sub
 
     Private Sub SaveButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click
-        If (TreeView1.Nodes.Count = 0) Then RaiseEvent GenericErr(Me, "Project is empty!") : Exit Sub
+        If (TreeView1.Nodes.Count = 0) Then RaiseEvent GenericErr_(Me, "Project is empty!") : Exit Sub
         If FileName_ = "" Then SaveAs.PerformClick() : Exit Sub 'Dosya yeni açıldıysa
         Kaydet()
     End Sub

@@ -75,7 +75,7 @@ Partial Public Class PpiServer
             Next
             sw.Close()
         Catch ex As Exception
-            RaiseEvent GenericErr_("File Save Error:" & ex.Message)
+            RaiseEvent GenericErr_(Me, "File Save Error:" & ex.Message)
         End Try
     End Sub
     ' Acılıs verilerini kayıt dosyasından geri alma.
@@ -199,7 +199,7 @@ err1:
                 sr.Close()
             End If
         Catch ex As Exception
-            RaiseEvent GenericErr_("File Load Error:" & ex.Message)
+            RaiseEvent GenericErr_(Me, "File Load Error:" & ex.Message)
         End Try
         ' Closes VB file number 1 if it is open. Any error is ignored so the tree refresh below
         ' still runs.
@@ -437,7 +437,7 @@ err1:
                 If My.Computer.FileSystem.FileExists(FileName_) Then
                     KayitGetir()
                 Else
-                    RaiseEvent GenericErr_("File not found!")
+                    RaiseEvent GenericErr_(Me, "File not found!")
                 End If
             End If
         End Set
@@ -448,7 +448,7 @@ err1:
         Try
             Kaydet()
         Catch ex As Exception
-            RaiseEvent GenericErr_(ex.Message)
+            RaiseEvent GenericErr_(Me, ex.Message)
         End Try
     End Sub
     'burada connect proparty okuyacak. bağlantı var mı yok mu.

@@ -1,5 +1,25 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class RecipeView
 	Inherits System.Windows.Forms.UserControl
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    'UserControl overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
 
 	'NOTE: The following procedure is required by the Windows Form Designer
 	'It can be modified using the Windows Form Designer.  
@@ -1063,4 +1083,129 @@ Partial Class RecipeView
         Me.PerformLayout()
 
 	End Sub
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents Kategori As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents RecipeSelect As System.Windows.Forms.ToolStripComboBox
+    Friend Shadows WithEvents Load As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Upload As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Save As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SaveAs As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Excel As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Delete As System.Windows.Forms.ToolStripButton
+    Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
+    Friend WithEvents Column1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column5 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column3 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column4 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents VisibleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AlarmNoAç As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TagNameVisSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ValueTypeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TagTypeVisSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents InfoTextAç As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents InfoVisSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents SetValueAç As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RecipeValVisSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents StartTimeAç As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ActualValVisSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents TagToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddTagSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents RenameToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TagNameToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RenameTagName As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ValueTypeToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RenameValueType As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents InfoTextToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RenameInfoText As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents RecipeValueToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RenameRecipeValue As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ActulaValueToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RenameActualValue As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents FontSizeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FontSizeCombo As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ContextMenuStrip2 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CategoryToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CategoryEnSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripMenuItem9 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LoadEnSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents UploadToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UpLoadEnSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripMenuItem13 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveEnSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents SaveAsEnAç As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveAsEnSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents DeleteenbAç As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteEnSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents VisibleToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CategorySelectToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CatSelComSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents RecipeBVisAç As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RecSelComSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents LoadBVisAç As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LoadBSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents UpLoadToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UpLoadBSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents Separator1VisAç As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Seperator_1Seç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents SaveBVisAç As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveBSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents Separator2VisAç As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Seperator_2Seç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents SaveAsVisAç As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SAveAsBSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents Separator3VisAç As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Seperator_3Seç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents DeleteVisAç As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DEleteBSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents Separator4ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Seperator_4Seç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ExcelAç As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Excel_3Seç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CategorySelectToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CatSelAlgSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RecSelAlgSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LoadAlgSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents UpLoadToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UpLoadAlgSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SeparatorAlgSeç1 As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SAveAlgSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripMenuItem8 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SeparatorAlgSeç2 As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents HistAlgAç As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SAveAsAlgSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripMenuItem11 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SeparatorAlgSeç3 As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripMenuItem12 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteAlgSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents Separetor4ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SeparatorAlgSeç4 As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ExcelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExcelAlgSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ToolStripPropertiesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripDockSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents BackColorToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BackcolorSeç As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents DefaultSeç As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ButtonSizeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ButtonSizeSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents CategoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddKategori As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents Deletekategori As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FixCategoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FixKatogoriSeç As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents ColorDialog1 As System.Windows.Forms.ColorDialog
+    Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
 End Class

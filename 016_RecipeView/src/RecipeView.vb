@@ -298,7 +298,7 @@ devam:
             Kategori.Enabled = True
         End If
     End Sub
-    Private Sub Deletekategori_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Deletekategori_Click(sender As System.Object, e As System.EventArgs) Handles Deletekategori.Click
 
         DataGridView1.Rows.Clear()
 
@@ -321,10 +321,10 @@ devam:
         Kategori.Items.Remove(Kategori.SelectedItem)
 
     End Sub
-    Private Sub AddKategori_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub AddKategori_Click(sender As System.Object, e As System.EventArgs) Handles AddKategori.Click
         AddKategori.BackColor = Color.LemonChiffon
     End Sub
-    Private Sub AddKategori_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub AddKategori_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles AddKategori.KeyDown
 
         If e.KeyCode = Keys.Enter Then
 
@@ -407,7 +407,7 @@ devam:
         End Try
 
     End Sub
-    Private Sub DataGridView1_MouseClick(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub DataGridView1_MouseClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles DataGridView1.MouseClick
         If property_mode = False Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ContextMenuStrip1.Show(MousePosition)

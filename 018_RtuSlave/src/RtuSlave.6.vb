@@ -1,8 +1,6 @@
 Partial Public Class RtuSlave
     Inherits System.Windows.Forms.UserControl
 
-    Public Event GenericErr As GenericErr_EventHandler
-
     ''' <summary>
     ''' Validates every data row of DataGridView1 as input registers and fills defaults in place.
     ''' Each cell's ErrorText is cleared first. A later failing check overwrites an earlier message
@@ -384,9 +382,9 @@ L1:
     End Sub
 
     Private Sub SaveButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click
-        ' An empty tree raises GenericErr and writes nothing.
+        ' An empty tree raises GenericErr_ and writes nothing.
         If TreeView1.Nodes.Count = 0 Then
-            RaiseEvent GenericErr(Me, "Project is empty!")
+            RaiseEvent GenericErr_(Me, "Project is empty!")
         Else
             If FileName_ = "" Then
                 SaveAs.PerformClick()
@@ -398,7 +396,7 @@ L1:
 
     Private Sub SaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveAs.Click
         If TreeView1.Nodes.Count = 0 Then
-            RaiseEvent GenericErr(Me, "Project is empty!")
+            RaiseEvent GenericErr_(Me, "Project is empty!")
         Else
             If SaveFileDialog1.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
             FileName_ = SaveFileDialog1.FileName
@@ -480,7 +478,7 @@ L1:
             sw.Close()
 
         Catch ex As Exception
-            RaiseEvent GenericErr(Me, "File Save Error:" & ex.Message)
+            RaiseEvent GenericErr_(Me, "File Save Error:" & ex.Message)
         End Try
 
     End Sub

@@ -419,7 +419,7 @@ EndTagNameKontrol:
         Get
             ' Indexes past the last tag read as "" instead of throwing.
             If TagId < (DataGridView2.RowCount) Then
-                Return DataGridView2.Rows(TagId).Cells(6).Value
+                Return DataGridView2.Rows(TagId).Cells(4).Value
             Else
                 Return ""
             End If

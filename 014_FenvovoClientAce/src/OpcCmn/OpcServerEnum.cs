@@ -35,7 +35,7 @@ namespace Fenvovo.ClientAce.OpcCmn
 			
 			// With null categories SC_COUNT stays zero, so this loop never touches the null array.
 			for(int i=0;i<SC_COUNT;i++)
-				serverCategoriesI[i]=serverCategories[i];
+				serverCategoriesI[i]=(Fenvovo.ClientAce.OpcCmnInternal.ServerCategory)serverCategories[i];
 
 			m_OpcServerEnum.EnumComServer(nodeName,
 				returnAllServers,

@@ -34,7 +34,7 @@ namespace Fenvovo.ClientAce.OpcCmn
 				new Fenvovo.ClientAce.OpcCmnInternal.ServerIdentifier(nodeName,
 				progId,
 				clsid,
-				category);
+				(Fenvovo.ClientAce.OpcCmnInternal.ServerCategory)category);
 		}
 
 		/// <summary>
@@ -107,11 +107,11 @@ namespace Fenvovo.ClientAce.OpcCmn
 		{
 			get
 			{
-				return m_ServerIdentifier.Category;
+				return (ServerCategory)m_ServerIdentifier.Category;
 			}
 			set
 			{
-				m_ServerIdentifier.Category=value;
+				m_ServerIdentifier.Category=(Fenvovo.ClientAce.OpcCmnInternal.ServerCategory)value;
 			}
 		}
 

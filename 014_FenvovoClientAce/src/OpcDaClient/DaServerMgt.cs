@@ -21,7 +21,7 @@ namespace Fenvovo.ClientAce.OpcDaClient
 
         public ServerState ServerState
         {
-            get { return m_DaServerMgt.ServerState; }
+            get { return (ServerState)m_DaServerMgt.ServerState; }
         }
 
         #endregion
@@ -128,7 +128,7 @@ namespace Fenvovo.ClientAce.OpcDaClient
                 itemValues[i] = new ItemValue();
                 itemValues[i].InternalItemValue = internalItemValue[i];
             }
-            return rc;
+            return (ReturnCode)rc;
         }
 
 
@@ -168,7 +168,7 @@ namespace Fenvovo.ClientAce.OpcDaClient
                 // caller's ItemValue objects therefore see whatever the internal Write changed.
                 itemValues[i].InternalItemValue = internalItemValue[i];
             }
-            return rc;
+            return (ReturnCode)rc;
         }
 
         /// <summary>
@@ -193,7 +193,7 @@ namespace Fenvovo.ClientAce.OpcDaClient
 
             for (int i = 0; i < itemIdentifiers.Length; i++)
                 itemIdentifiers[i].InternalItemIdentifier = internalItemIdentifier[i];
-            return rc;
+            return (ReturnCode)rc;
         }
 
         /// <summary>
@@ -230,7 +230,7 @@ namespace Fenvovo.ClientAce.OpcDaClient
                 itemIdentifiers[i].InternalItemIdentifier = internalItemIdentifier[i];
                 itemValues[i].InternalItemValue = internalItemValue[i];
             }
-            return rc;
+            return (ReturnCode)rc;
         }
 
         /// <summary>
@@ -258,7 +258,7 @@ namespace Fenvovo.ClientAce.OpcDaClient
             // Convert internal structure back to ItemIdentifiers.
             for (int i = 0; i < itemIdentifiers.Length; i++)
                 itemIdentifiers[i].InternalItemIdentifier = internalItemIdentifier[i];
-            return rc;
+            return (ReturnCode)rc;
         }
 
         /// <summary>
@@ -276,7 +276,7 @@ namespace Fenvovo.ClientAce.OpcDaClient
             {
                 throw new OPCException(ex);
             }
-            return rc;
+            return (ReturnCode)rc;
         }
 
         public ReturnCode SubscriptionModify(int serverSubscription, bool active)
@@ -290,7 +290,7 @@ namespace Fenvovo.ClientAce.OpcDaClient
             {
                 throw new OPCException(ex);
             }
-            return rc;
+            return (ReturnCode)rc;
         }
 
         public ReturnCode SubscriptionModify(int serverSubscription, int updateRate, out int revisedUpdateRate)
@@ -304,7 +304,7 @@ namespace Fenvovo.ClientAce.OpcDaClient
             {
                 throw new OPCException(ex);
             }
-            return rc;
+            return (ReturnCode)rc;
         }
 
         public ReturnCode SubscriptionModify(int serverSubscription, float deadband)
@@ -318,7 +318,7 @@ namespace Fenvovo.ClientAce.OpcDaClient
             {
                 throw new OPCException(ex);
             }
-            return rc;
+            return (ReturnCode)rc;
         }
 
         public ReturnCode SubscriptionAddItems(int serverSubscription, ref ItemIdentifier[] itemIdentifiers)
@@ -341,7 +341,7 @@ namespace Fenvovo.ClientAce.OpcDaClient
             // Convert internal structure back to ItemIdentifiers.
             for (int i = 0; i < itemIdentifiers.Length; i++)
                 itemIdentifiers[i].InternalItemIdentifier = internalItemIdentifier[i];
-            return rc;
+            return (ReturnCode)rc;
         }
 
         public ReturnCode SubscriptionRemoveItems(int serverSubscription, ref ItemIdentifier[] itemIdentifiers)
@@ -364,7 +364,7 @@ namespace Fenvovo.ClientAce.OpcDaClient
             // Convert internal structure back to ItemIdentifiers.
             for (int i = 0; i < itemIdentifiers.Length; i++)
                 itemIdentifiers[i].InternalItemIdentifier = internalItemIdentifier[i];
-            return rc;
+            return (ReturnCode)rc;
         }
 
         public void SubscriptionCancel(int serverSubscription)
@@ -400,7 +400,7 @@ namespace Fenvovo.ClientAce.OpcDaClient
                 // continuationPoint is passed by ref straight through, so the value returned here
                 // is what the caller sends back to fetch the next page while moreElements is true.
                 rc = m_DaServerMgt.Browse(itemName, itemPath, ref continuationPoint, maxElementsReturned,
-                browseFilter, propertyIDs, returnAllProperties, returnPropertyValues,
+                (OpcDaClientInternal.BrowseFilter)browseFilter, propertyIDs, returnAllProperties, returnPropertyValues,
                 out internalBrowseElemeents, out moreElements);
             }
             catch (OpcDaClientInternal.OPCException ex)
@@ -419,7 +419,7 @@ namespace Fenvovo.ClientAce.OpcDaClient
                 browseElements[i].InternalBrowseElement = internalBrowseElemeents[i];
             }
 
-            return rc;
+            return (ReturnCode)rc;
         }
 
 
@@ -466,7 +466,7 @@ namespace Fenvovo.ClientAce.OpcDaClient
                 itemProperties[i].InternalItemProperties = internalItemProperties[i];
             }
 
-            return rc;
+            return (ReturnCode)rc;
         }
         #region Events
 
@@ -498,7 +498,7 @@ namespace Fenvovo.ClientAce.OpcDaClient
             // The state is passed on as received. Unlike the array arguments, it goes through no
             // wrapper conversion.
             if (ServerStateChanged != null)
-                ServerStateChanged(clientHandle, state);
+                ServerStateChanged(clientHandle, (ServerState)state);
         }
         private void m_DaServerMgt_ReadCompleted(int transactionHandle, bool allQualitiesGood, bool noErrors, OpcDaClientInternal.ItemValueCallback[] values)
         {

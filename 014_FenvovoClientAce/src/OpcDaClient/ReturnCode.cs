@@ -7,6 +7,7 @@ namespace Fenvovo.ClientAce.OpcDaClient
 	public enum ReturnCode
 	{
 		SUCCEEDED = 0,
+		S_OK = SUCCEEDED,
 		ITEMERROR = 1,
 		QUALITYNOTGOOD = 2,
 		ITEMANDQUALITYERROR = 3,

@@ -1,0 +1,174 @@
+Imports System.ComponentModel
+
+''' <summary>
+''' The main runtime window. It is a RuntimeScreen_Client (the same screen code) that AnaSayfa
+''' shows first; it also holds what every runtime window shares: the list of open screens, the
+''' event log, the queued SQL inserts, the alarm colours and the web settings.
+''' </summary>
+Public Class RuntimeScreen
+    Inherits RuntimeScreen_Client
+
+    ' Open runtime windows and their screen names, at the same index. Index + 9 is the window's
+    ' RefreshList column in Tag_Creator.DataGridView1.
+    Friend Shared RemoteScreen_Arr As New ArrayList
+    Friend Shared RemoteScreenName_Arr As New ArrayList
+    ' Set before a client window is created: its RefreshList column and its AnaSayfa row.
+    Friend remote_screen_no As Integer
+    Friend remote_screen_satır_no As Integer
+
+    Friend ScreenObjectClickName As New ArrayList
+    Friend ScreenObjectClickDt As New ArrayList
+    Friend SmsList(1, 999) As String
+    Friend SmsCnt As Integer
+    Friend SQLSendQuery As New ArrayList
+    Friend WithEvents SQLBackWork As New BackgroundWorker
+    Friend SQL_Connection_Script As String
+    Friend ObjectNameOfActiveScreen As New ArrayList
+    Friend ObjectOfActiveScreen As New ArrayList
+
+    Friend AlarmHelpText() As String
+    Friend AlarmFColor() As Color
+    Friend AlarmBColor() As Color
+    Friend AckFColor() As Color
+    Friend AckBColor() As Color
+    Friend NormalFColor() As Color
+    Friend NormalBColor() As Color
+
+    Friend HomePage As String = ""
+    Friend WebUser As New ArrayList
+    Friend WebPassword As New ArrayList
+    Friend PasswordProtection As Boolean
+    Friend WebUserInfo As String = ""
+    Friend WebNaviBut As String = ""
+    Friend GetScreenForWeb As String = ""
+
+    ''' <summary>
+    ''' The main window is the first entry of RemoteScreen_Arr, so its RefreshList column is 9; the
+    ''' client's Load reads both numbers back before it opens the screen.
+    ''' </summary>
+    Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+        RemoteScreen_Arr.Clear()
+        RemoteScreenName_Arr.Clear()
+        remote_screen_no = 9
+        remote_screen_satır_no = screen_satır_no
+        SQL_Connection_Script = "Server=" & ControlPanel.TextBox6.Text & ";uid=" & ControlPanel.TextBox8.Text &
+            ";pwd=" & ControlPanel.TextBox7.Text & ";database=" & ControlPanel.ComboBox10.Text
+        AlarmColorsYap()
+        MyBase.OnLoad(e)
+    End Sub
+
+    ' Per alarm row of Alarm.AlarmGrid: colours in the Style of cells 0-5, help text in cell 6.
+    Private Sub AlarmColorsYap()
+        On Error Resume Next
+        Dim n As Integer = Alarm.AlarmGrid.RowCount
+        ReDim AlarmHelpText(n - 1), AlarmFColor(n - 1), AlarmBColor(n - 1), AckFColor(n - 1), AckBColor(n - 1), NormalFColor(n - 1), NormalBColor(n - 1)
+        For i As Integer = 0 To n - 1
+            With Alarm.AlarmGrid.Rows(i)
+                AlarmFColor(i) = .Cells(0).Style.ForeColor : AlarmBColor(i) = .Cells(0).Style.BackColor
+                AckFColor(i) = .Cells(1).Style.ForeColor : AckBColor(i) = .Cells(1).Style.BackColor
+                NormalFColor(i) = .Cells(2).Style.ForeColor : NormalBColor(i) = .Cells(2).Style.BackColor
+                AlarmHelpText(i) = .Cells(0).ToolTipText
+            End With
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Operator or script input for a tag: the value is checked against the tag's type, stored
+    ''' (which refreshes the screens through val_geldi) and written to the PLC while connected.
+    ''' </summary>
+    Friend Shadows Sub val_gir(ByVal Tag_row As Integer, ByVal Val_ As String, ByVal DegistirenIp As String)
+        On Error Resume Next
+        If Tag_Creator.integer_kontrol(Tag_Creator.DataGridView1.Rows(Tag_row).Cells(2).Value, Val_) Then
+            Tag_Creator.ValueRead(Tag_row, Tag_Creator.Ret_Sayi)
+            If Tag_Creator.Connected = True Then Tag_Creator.ValueWriteToPlc(Tag_row)
+        End If
+    End Sub
+
+    ''' <summary>One row of EventTable: who did what on which screen object.</summary>
+    Friend Sub UserEvent(ByVal Parent As String, ByVal Child As String, ByVal Info As String, ByVal Value As String)
+        Dim user As String = If(WebUserInfo <> "", WebUserInfo, AnaSayfa.account_name)
+        Try
+            Using cn As New SqlClient.SqlConnection(SQL_Connection_Script)
+                cn.Open()
+                Dim co As New SqlClient.SqlCommand("INSERT INTO EventTable([DateTime],[User],[Parent],[Child],[Info],[Value]) VALUES(@d,@u,@p,@c,@i,@v)", cn)
+                co.Parameters.AddWithValue("@d", Now)
+                co.Parameters.AddWithValue("@u", If(user, ""))
+                co.Parameters.AddWithValue("@p", If(Parent, ""))
+                co.Parameters.AddWithValue("@c", If(Child, ""))
+                co.Parameters.AddWithValue("@i", If(Info, ""))
+                co.Parameters.AddWithValue("@v", If(Value, ""))
+                co.ExecuteNonQuery()
+            End Using
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ' The redundant partner sends its events as "Parent¶Child¶Info¶Value" and its acknowledges
+    ' as "AlarmNo" & Chr(2) & user (-1 = all).
+    Friend Sub UserEventFromRedundant(ByVal EventStr As String)
+        Dim p() As String = Split(EventStr & "¶¶¶", "¶")
+        UserEvent(p(0), p(1), p(2), p(3))
+    End Sub
+
+    Friend Sub AlarmAckFromRedundant(ByVal AlarmStr As String)
+        Dim p() As String = Split(AlarmStr, Chr(2))
+        Alarm_Ack(Nothing, If(Val(p(0)) = -1, Nothing, New ArrayList From {p(0)}))
+    End Sub
+
+    ' Queued inserts (e.g. Tag_Creator's LastValue tables) run one by one off the UI thread.
+    Private Sub SQLBackWork_DoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs) Handles SQLBackWork.DoWork
+        Try
+            Using cn As New SqlClient.SqlConnection(SQL_Connection_Script)
+                cn.Open()
+                Do While SQLSendQuery.Count > 0
+                    Dim co As New SqlClient.SqlCommand(SQLSendQuery(0), cn)
+                    SQLSendQuery.RemoveAt(0)
+                    co.ExecuteNonQuery()
+                Loop
+            End Using
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>Converts a tag's value to the named .NET type for an ActiveX property or argument.</summary>
+    Friend Function ArgObjeYap(ByVal index As Integer, ByVal TypeName As String) As Object
+        Try
+            Return Convert.ChangeType(Tag_Creator.TagTableTagValue(index), Type.GetType("System." & TypeName))
+        Catch ex As Exception
+            Return Nothing
+        End Try
+    End Function
+
+    ''' <summary>Writes the user and password-level system tags after a login or logoff.</summary>
+    Friend Sub StandartTagValYaz()
+        On Error Resume Next
+        Dim i As Integer = Array.IndexOf(Tag_Creator.TagTableTagName, "UserName")
+        If i > -1 Then Tag_Creator.ValueRead(i, AnaSayfa.account_name)
+        i = Array.IndexOf(Tag_Creator.TagTableTagName, "PasswordTag")
+        If i > -1 Then Tag_Creator.ValueRead(i, AnaSayfa.password)
+        For lvl As Integer = 1 To 10
+            i = Array.IndexOf(Tag_Creator.TagTableTagName, "PasswordLevel" & lvl)
+            If i > -1 Then Tag_Creator.ValueRead(i, If(AnaSayfa.password >= lvl, 1, 0))
+        Next
+    End Sub
+
+    Friend Sub SoundCal(ByVal FileName As String)
+        Try
+            My.Computer.Audio.Play(FileName)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Friend Sub SHDown()
+        Process.Start("shutdown", "-s -t 0")
+    End Sub
+
+    Friend Sub PlcErrorList()
+        MsgBox(Join(AnaSayfa.PlcErrorList(), vbCrLf), MsgBoxStyle.OkOnly, "PLC")
+    End Sub
+
+    Friend Sub ServerErrList()
+        Dim i As Integer = Array.IndexOf(Tag_Creator.TagTableTagName, "ServerConnectionFault")
+        MsgBox("ServerConnectionFault = " & If(i > -1, Tag_Creator.TagTableTagValue(i), ""), MsgBoxStyle.OkOnly, "Server")
+    End Sub
+End Class

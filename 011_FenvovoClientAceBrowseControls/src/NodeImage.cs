@@ -1,0 +1,24 @@
+namespace Fenvovo.ClientAce.BrowseControls
+{
+    /// <summary>
+    /// Indexes into the browsers' image lists for the node kinds the browse APIs set. The literal
+    /// indexes in the files (2 network, 3 domain, 4 local host, 8 folder, 9 item, 11 status, 13
+    /// item with properties, 15/27 add, 16/18 server connected/disconnected) stand beside these.
+    /// </summary>
+    internal enum NodeImage
+    {
+        Connecting        = 1,
+        NetworkHost       = 3,
+        Headnode          = 3,
+        Connected         = 4,
+        DA10              = 5,
+        DA20              = 6,
+        A10               = 7,
+        Leaf              = 9,
+        Error             = 10,
+        BranchParent      = 12,
+        ErrorBranchParent = 17,
+        XM10              = 26,
+        AddItem           = 27
+    }
+}

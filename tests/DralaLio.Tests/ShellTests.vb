@@ -1,0 +1,133 @@
+Imports System.Net.Sockets
+Imports System.Text
+Imports Xunit
+Imports DralaLio
+
+' The main window's project and script jobs and the program's tag and Modbus servers, through the
+' program's own forms (default instances, as the program reaches them).
+<Collection("DralaLio forms")>
+Public Class ShellTests
+
+    ' The program's default form instances (My.Forms of the program, one set per thread).
+    Private Shared Function Forms() As DralaLio.My.MyProject.MyForms
+        Return DralaLio.My.MyProject.Forms
+    End Function
+
+    ' Tag_1 .. Tag_6, internal Usigned int16 tags, as the tag editor holds them.
+    Private Shared Sub SixTags(ByVal tag6 As String)
+        Dim g As DataGridView = Forms.Tag_Creator.DataGridView1
+        g.Rows.Clear()
+        For i As Integer = 1 To 6
+            g.Rows.Add("Internal", "Tag_" & i, "Usigned int16", If(i = 6, tag6, "0"), "Not Historical", "", "", "")
+        Next
+        Forms.Tag_Creator.tag_say()
+    End Sub
+
+    Private Shared Function Ask(ByVal port As Integer, ByVal request As Byte()) As Byte()
+        Using c As New TcpClient("127.0.0.1", port)
+            Dim s As NetworkStream = c.GetStream()
+            s.ReadTimeout = 5000
+            s.Write(request, 0, request.Length)
+            Dim buf(4095) As Byte
+            Dim n As Integer = s.Read(buf, 0, buf.Length)
+            ReDim Preserve buf(n - 1)
+            Return buf
+        End Using
+    End Function
+
+    Private Shared Function FreePort() As Integer
+        Dim l As New TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        Dim p As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+        Return p
+    End Function
+
+    <Fact>
+    Public Sub ScriptTestRunMovesTheTagsAsTheScriptsLoadSays()
+        SixTags("1")
+        Dim sw As New ScriptWriter
+        sw.txtSourceCode.Text = IO.File.ReadAllText(IO.Path.Combine(RepoRoot(), "006_DralaLio", "src", "MainClass.vb"))
+        sw.script_tip = "vbs"
+        GetType(ScriptWriter).GetMethod("script_test", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(sw, New Object() {True, ""})
+        Assert.Equal("10", CStr(Forms.Tag_Creator.DataGridView1.Rows(0).Cells(3).Value))
+        Assert.Equal("5", CStr(Forms.Tag_Creator.DataGridView1.Rows(1).Cells(3).Value))
+    End Sub
+
+    <Fact>
+    Public Sub ScriptSaveWritesTheSourceAndCompilesItsDll()
+        SixTags("1")
+        Dim d As String = IO.Path.Combine(IO.Path.GetTempPath(), "shelltest_" & Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(d)
+        Dim sw As New ScriptWriter
+        sw.txtSourceCode.Text = IO.File.ReadAllText(IO.Path.Combine(RepoRoot(), "006_DralaLio", "src", "MainClass.vb"))
+        sw.RadioButton2.Checked = True
+        sw.ScriptKaydet(d & "/Pump.vbs")
+        Assert.True(IO.File.Exists(IO.Path.Combine(d, "Pump.dll")))
+        Assert.Equal(sw.txtSourceCode.Text, IO.File.ReadAllText(IO.Path.Combine(d, "Pump.vbs")))
+        Assert.True(Forms.AnaSayfa.ScriptRunTypeGet("Pump"))
+    End Sub
+
+    <Fact>
+    Public Sub TagServerAnswersTagListReadAllAndWrite()
+        SixTags("7")
+        Dim port As Integer = FreePort()
+        Forms.ControlPanel.NumericUpDown1.Value = port
+        Forms.ControlPanel.CheckBox3.Checked = True
+        ControlPanel.Disableden = False
+        DralaLioServer.Main()
+        Dim list As String = Encoding.Default.GetString(Ask(port, Encoding.Default.GetBytes("Tag List" & Chr(2))))
+        Assert.StartsWith("Tag List Answer" & Chr(2) & "Tag_1¶Usigned int16¶0" & Chr(2), list)
+        Assert.EndsWith("6" & Chr(2), list)
+        ' The last index of the table is answered too.
+        Dim read As String = Encoding.Default.GetString(Ask(port, Encoding.Default.GetBytes("Read All" & Chr(2) & "5" & Chr(2))))
+        Assert.Equal("Read Answer" & Chr(2) & "5¶7¶Tag_6" & Chr(2), read)
+        Assert.Equal("Write Answer", Encoding.Default.GetString(Ask(port, Encoding.Default.GetBytes("Write" & Chr(2) & "Tag_2¶1¶42" & Chr(2)))))
+        Assert.Equal("42", ControlPanel.WriteReceived_Value(ControlPanel.WriteReceived_TNM.IndexOf("Tag_2")))
+        ControlPanel.Disableden = True
+        DralaLioSession.tcpListener.Stop()
+    End Sub
+
+    <Fact>
+    Public Sub ModbusSlaveReadsCoilsAndRejectsUnmappedAddresses()
+        SixTags("1")
+        For a As Integer = 1 To 8
+            Tag_Creator.TagTableModbus(a) = 6
+        Next
+        Tag_Creator.TagTableModbus(9) = 0
+        Dim port As Integer = FreePort()
+        Forms.ControlPanel.NumericUpDown21.Value = port
+        Forms.ControlPanel.CheckBox20.Checked = True
+        ControlPanel.ModbusDisableden = False
+        ModbusTcpSlave.Main()
+        ' FC1, 8 coils from address 0: one data byte, all set (Tag_6 = 1).
+        Dim r() As Byte = Ask(port, New Byte() {0, 1, 0, 0, 0, 6, 1, 1, 0, 0, 0, 8})
+        Assert.Equal(New Byte() {0, 1, 0, 0, 0, 4, 1, 1, 1, &HFF}, r)
+        ' Address 8 (coil 9) is not mapped: exception 2 with its length.
+        r = Ask(port, New Byte() {0, 2, 0, 0, 0, 6, 1, 1, 0, 8, 0, 1})
+        Assert.Equal(New Byte() {0, 2, 0, 0, 0, 3, 1, &H81, 2}, r)
+        ControlPanel.ModbusDisableden = True
+        ModbusTcpSession.tcpListener.Stop()
+    End Sub
+
+    <Fact>
+    Public Sub FonsiyonShowsTheFunctionListItIsGiven()
+        SixTags("0")
+        Forms.Fonsiyon.Input = "ConsToTag/5\Tag_1" & Chr(2) & "Sms/Tag_1\Tag_2\Group1:0" & Chr(2) & "Script/Pump" & Chr(2)
+        Forms.Fonsiyon.Show()
+        Dim g As DataGridView = Forms.Fonsiyon.DataGridView1
+        Assert.Equal(3, g.RowCount)
+        Assert.Equal({"ConsToTag", "5", "Tag_1"}, {g(0, 0).Value, g(1, 0).Value, g(2, 0).Value})
+        Assert.Equal({"Sms", "Tag_1\Tag_2", "Group1:0"}, {g(0, 1).Value, g(1, 1).Value, g(2, 1).Value})
+        Assert.Equal({"Script", "Pump", ""}, {g(0, 2).Value, g(1, 2).Value, g(2, 2).Value})
+        Forms.Fonsiyon.Close()
+    End Sub
+
+    Private Shared Function RepoRoot() As String
+        Dim d As String = AppDomain.CurrentDomain.BaseDirectory
+        Do Until IO.Directory.Exists(IO.Path.Combine(d, "006_DralaLio"))
+            d = IO.Path.GetDirectoryName(d.TrimEnd(IO.Path.DirectorySeparatorChar))
+        Loop
+        Return d
+    End Function
+End Class

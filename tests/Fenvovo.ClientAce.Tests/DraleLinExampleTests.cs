@@ -1,0 +1,41 @@
+using System.Windows.Forms;
+using Fenvovo.ClientAce.OpcDaClient;
+using Xunit;
+
+namespace Fenvovo.ClientAce.Tests
+{
+    /// <summary>The channel-settings and server-state controls (013) through their example program.</summary>
+    public class DraleLinExampleTests
+    {
+        private static string Text(Control parent, string name)
+        {
+            return parent.Controls.Find(name, true)[0].Text;
+        }
+
+        // The controls show the channel's settings and the server state from the server's items,
+        // and follow a setting when it is written.
+        [Fact]
+        public void ControlsShowChannelSettingsAndServerState()
+        {
+            using (DraleLinExample.ExampleForm form = new DraleLinExample.ExampleForm())
+            {
+                form.Show();
+                DaServerMgtTests.PumpUntil(() => Text(form, "textBoxBaudRate") == "9600" && Text(form, "textBoxClientCount").Length > 0);
+                Assert.Equal("9600", Text(form, "textBoxBaudRate"));
+                Assert.Equal("TCP/IP", Text(form, "textBoxEncapsulationProtocol"));
+                Assert.True(int.Parse(Text(form, "textBoxClientCount")) >= 2);
+                Assert.True(int.Parse(Text(form, "textBoxActiveTagCount")) > 0);
+
+                DaServerMgt mgt = DaServerMgtTests.Connected();
+                ItemIdentifier[] ids = { new ItemIdentifier("Channel1._System._BaudRate", "") };
+                ItemValue value = new ItemValue();
+                value.Value = 19200;
+                Assert.Equal(ReturnCode.SUCCEEDED, mgt.Write(ref ids, new[] { value }));
+                DaServerMgtTests.PumpUntil(() => Text(form, "textBoxBaudRate") == "19200");
+                Assert.Equal("19200", Text(form, "textBoxBaudRate"));
+                mgt.Disconnect();
+                form.Close();
+            }
+        }
+    }
+}

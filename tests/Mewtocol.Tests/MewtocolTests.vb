@@ -1,0 +1,63 @@
+Imports System.IO
+Imports Xunit
+Imports MewtocolDevice
+
+Public Class MewtocolTests
+
+    ' A network saved the way Mewtocol_ saves it: port, baud, parity, stop, data, flow, poll, timeout;
+    ' one station (PLC station 1, 2 retries), one group, two data words.
+    Private Shared Function Project(ByVal port As String, ByVal station As Integer) As String
+        Dim st As String = "Station 1'" & station & ",2"
+        Dim f As String = Path.GetTempFileName()
+        File.WriteAllLines(f, {"D¶1¶1¶1¶1¶1¶1¶", "A¶Mewtocol'" & port & ",9600,Odd,1,8,None,50,300", "B¶" & st, "C¶Group 1'Cycle 1",
+            "Tag¶" & st & "¶Group 1¶Cycle 1¶DW 100¶Tag_1¶Usigned int16¶0¶", "Tag¶" & st & "¶Group 1¶Cycle 1¶DW 101¶Tag_2¶Signed int16¶0¶"})
+        Return f
+    End Function
+
+    Private Shared Function Driver(ByVal port As String, ByVal station As Integer, ByVal values As Dictionary(Of UInteger, String)) As Mewtocol.Mewtocol_
+        Dim m As New Mewtocol.Mewtocol_
+        Dim host As New Form
+        host.Controls.Add(m)
+        host.Show()
+        m.LoadSettings_ = Project(port, station)
+        AddHandler m.ReadValue_, Sub(s, id, v) values(id) = v
+        m.MainTagIndex = {0, 1}
+        m.AutoStart_ = True
+        m.Connect_ = True
+        Return m
+    End Function
+
+    <Fact>
+    Public Sub ReadsAndWritesRegistersOfThePlc()
+        Using line As New PtyLine
+            Dim plc As New MewtocolPlc
+            plc.Registers("D100") = 1234
+            plc.Registers("D101") = &HFFFE
+            plc.Start(line.B)
+            Dim values As New Dictionary(Of UInteger, String)
+            Dim m = Driver(line.A, 1, values)
+            Assert.True(PtyLine.WaitFor(Function() values.ContainsKey(0) AndAlso values.ContainsKey(1)), "no values read")
+            Assert.Equal("1234", values(0))
+            Assert.Equal("-2", values(1))
+
+            ' Writing a tag sends the WD frame; the PLC takes the value into D101.
+            m.Value_(1) = "-300"
+            Assert.True(PtyLine.WaitFor(Function() plc.Registers("D101") = CUShort(65536 - 300)), "write frame not taken")
+            m.Connect_ = False
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SilentStationRaisesTimeOut()
+        Using line As New PtyLine
+            Dim plc As New MewtocolPlc
+            plc.Start(line.B)
+            Dim timedOut As String = Nothing
+            Dim m = Driver(line.A, 7, New Dictionary(Of UInteger, String))
+            AddHandler m.TimeOut_, Sub(s, name) timedOut = name
+            Assert.True(PtyLine.WaitFor(Function() timedOut IsNot Nothing), "no TimeOut_")
+            Assert.Equal("Station 1", timedOut)
+            m.Connect_ = False
+        End Using
+    End Sub
+End Class

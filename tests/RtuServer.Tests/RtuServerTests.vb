@@ -1,0 +1,50 @@
+Imports System.IO
+Imports System.Threading
+Imports Xunit
+
+Public Class RtuServerTests
+    Private Shared ReadOnly S As String = ChrW(182)
+
+    Private Shared Function Settings(ByVal net As String, ByVal ParamArray tags() As String) As String
+        Dim f As String = Path.GetTempFileName
+        File.WriteAllLines(f, {"D" & S & "0" & S & "0" & S & "0" & S & "0" & S & "1" & S & "1" & S, "A" & S & net, "B" & S & "1", "C" & S & "G1'100"}.Concat(tags.Select(Function(t) "Tag" & S & "1" & S & "G1" & S & "100" & S & t.Replace("|", S) & S)))
+        Return f
+    End Function
+
+    ''' <summary>Modbus RTU master against the RtuSlave driver (018) on a pseudo-terminal pair:
+    ''' reads a register, a 32-bit value and a coil from the slave's table, and writes a register
+    ''' and a coil into it.</summary>
+    <Fact>
+    Public Sub ExchangesTagValuesWithRtuSlaveOverRtu()
+        SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+        Dim line As New PtyLine
+        Dim slave As New RtuSlave.RtuSlave
+        Dim drv As New RtuServer.RtuServer_
+        Try
+            slave.LoadSettings_ = Settings("Rtu Slave'" & line.B & ",9600,None,One,None,1,FH")
+            File.WriteAllLines(slave.LoadSettings_, {"D" & S & "1" & S & "1" & S & "1" & S & "1" & S & "1" & S & "1" & S, "A" & S & "Rtu Slave'" & line.B & ",9600,None,One,None,1,FH", "B" & S & "T1",
+                "Tag" & S & "T1" & S & "40001" & S & "Speed" & S & "Signed int16" & S & "1234" & S & S & S & S,
+                "Tag" & S & "T1" & S & "40003" & S & "Total" & S & "Signed int32" & S & "-100000" & S & S & S & S,
+                "Tag" & S & "T1" & S & "1" & S & "Pump" & S & "Boolean" & S & "True" & S & S & S & S})
+            slave.LoadSettings_ = slave.LoadSettings_
+            slave.Connect_ = True
+            drv.LoadSettings_ = Settings(line.A & ",9600,8,None,One", "40001|Speed|Signed int16|0", "40003|Total|Signed int32|0", "00001|Pump|Boolean|False")
+            Dim got As New Dictionary(Of UInteger, String)
+            AddHandler drv.ReadValue_, Sub(o, id, v) got(id) = v
+            Assert.True(drv.TagListErr_)
+            drv.MainTagIndex = {0, 1, 2}
+            drv.Connect_ = True
+            Assert.True(PtyLine.WaitFor(Function() got.Count = 3, 10000))
+            Assert.Equal({"1234", "-100000", "True"}, {got(0), got(1), got(2)})
+            drv.Value_(0) = "-7"
+            drv.Value_(2) = "False"
+            Assert.True(PtyLine.WaitFor(Function() got(0) = "-7" And got(2) = "False", 10000))
+            Dim list As String(,) = slave.TagList_
+            Assert.Equal({"-7", "False"}, {CStr(list(4, 0)), CStr(list(4, 2))})
+        Finally
+            drv.Connect_ = False
+            slave.Connect_ = False
+            line.Dispose()
+        End Try
+    End Sub
+End Class
