@@ -171,8 +171,7 @@ Partial Public Class AlarmView
         startrow = DataGridView1.FirstDisplayedScrollingRowIndex
         endrow = GetDisplayedRowsEndIndex()
         For rowloop1 = startrow To endrow
-            ' This path writes column 11, while the result handler writes column 12.
-            DataGridView1.Rows(rowloop1).Cells(11).Value = Now
+            DataGridView1.Rows(rowloop1).Cells(12).Value = Now
         Next
         RemoveHandler DataGridView1.CellFormatting, New DataGridViewCellFormattingEventHandler(AddressOf Me.DataGridView1_CellFormatting)
     End Sub
@@ -187,7 +186,7 @@ Partial Public Class AlarmView
         startrow = DataGridView1.FirstDisplayedScrollingRowIndex
         endrow = GetDisplayedRowsEndIndex()
         For rowloop1 = startrow To endrow
-            DataGridView1.Rows(rowloop1).Cells(11).Value = Now
+            DataGridView1.Rows(rowloop1).Cells(12).Value = Now
         Next
         RemoveHandler DataGridView1.CellFormatting, New DataGridViewCellFormattingEventHandler(AddressOf Me.DataGridView1_CellFormatting)
     End Sub

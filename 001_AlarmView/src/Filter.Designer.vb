@@ -56,6 +56,37 @@ Partial Class Filter
         CType(Me.NumericUpDown8, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.DataGridView5, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
+        Me.CheckBox2.Name = "CheckBox2"
+        Me.StartDate.Name = "StartDate"
+        Me.EndDate.Name = "EndDate"
+        Me.CheckBox1.Name = "CheckBox1"
+        Me.DateTimePicker2.Name = "DateTimePicker2"
+        Me.DateTimePicker1.Name = "DateTimePicker1"
+        Me.CheckBox3.Name = "CheckBox3"
+        Me.DateTimePicker4.Name = "DateTimePicker4"
+        Me.DateTimePicker3.Name = "DateTimePicker3"
+        Me.CheckBox4.Name = "CheckBox4"
+        Me.NumericUpDown1.Name = "NumericUpDown1"
+        Me.NumericUpDown2.Name = "NumericUpDown2"
+        Me.CheckBox5.Name = "CheckBox5"
+        Me.NumericUpDown3.Name = "NumericUpDown3"
+        Me.NumericUpDown4.Name = "NumericUpDown4"
+        Me.Label11.Name = "Label11"
+        Me.NumericUpDown5.Name = "NumericUpDown5"
+        Me.NumericUpDown6.Name = "NumericUpDown6"
+        Me.Label12.Name = "Label12"
+        Me.NumericUpDown8.Name = "NumericUpDown8"
+        Me.NumericUpDown7.Name = "NumericUpDown7"
+        Me.CheckBox6.Name = "CheckBox6"
+        Me.RadioButton1.Name = "RadioButton1"
+        Me.RadioButton2.Name = "RadioButton2"
+        Me.Button10.Name = "Button10"
+        Me.TextBox1.Name = "TextBox1"
+        Me.Button8.Name = "Button8"
+        Me.TextBox2.Name = "TextBox2"
+        Me.DataGridView5.Name = "DataGridView5"
+        Me.OK_Button.Name = "OK_Button"
+        Me.Cancel_Button.Name = "Cancel_Button"
         '
         'Range rows: a check box (or label) with the From and To controls beside it
         '

@@ -16,6 +16,8 @@ Public Class BarCodeReader
     End Sub
     Public Sub Start()
         Try
+            ' Load starts the reader, and its host may call Start again: the port is opened once.
+            If SerialPort2.IsOpen Then Exit Sub
             Port_Settings = Split(Port_Set, ";")
             ' Port_Set holds 11 semicolon-separated fields: name, baud, parity, handshake, data
             ' bits, stop bits, encoding, terminator code, wake flag, wake char code, wake period
@@ -71,6 +73,8 @@ Public Class BarCodeReader
         Try
         ' DataReceived only sets this flag. Reading waits four 10 ms ticks after it, about 40 ms,
         ' so the scanner can finish sending before ReadExisting.
+        ' Mono raises no DataReceived, so bytes already waiting set the flag here as well.
+        If TimeOutSyc = False AndAlso SerialPort2.BytesToRead > 0 Then TimeOutSyc = True
         If TimeOutSyc = False Then Exit Sub
         PollSyc += CByte(1)
         If PollSyc < 4 Then Exit Sub

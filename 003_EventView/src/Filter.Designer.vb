@@ -44,6 +44,31 @@ Partial Class Filter
         CType(Me.NumericUpDown2, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.DataGridView5, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
+        Me.Panel1.Name = "Panel1"
+        Me.Panel2.Name = "Panel2"
+        Me.Panel3.Name = "Panel3"
+        Me.Panel4.Name = "Panel4"
+        Me.Panel5.Name = "Panel5"
+        Me.Panel6.Name = "Panel6"
+        Me.Button10.Name = "Button10"
+        Me.Button8.Name = "Button8"
+        Me.Button6.Name = "Button6"
+        Me.Button4.Name = "Button4"
+        Me.Button1.Name = "Button1"
+        Me.ComboBox1.Name = "ComboBox1"
+        Me.ComboBox2.Name = "ComboBox2"
+        Me.ComboBox3.Name = "ComboBox3"
+        Me.ComboBox4.Name = "ComboBox4"
+        Me.ComboBox5.Name = "ComboBox5"
+        Me.CheckBox1.Name = "CheckBox1"
+        Me.NumericUpDown1.Name = "NumericUpDown1"
+        Me.NumericUpDown2.Name = "NumericUpDown2"
+        Me.CheckBox2.Name = "CheckBox2"
+        Me.StartDate.Name = "StartDate"
+        Me.EndDate.Name = "EndDate"
+        Me.DataGridView5.Name = "DataGridView5"
+        Me.OK_Button.Name = "OK_Button"
+        Me.Cancel_Button.Name = "Cancel_Button"
         '
         'Panel2-6: one column each (User, Parent, Child, Info, Value); the button adds the
         'combo's text as a row of DataGridView5

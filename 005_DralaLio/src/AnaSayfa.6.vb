@@ -9,12 +9,15 @@ Partial Public Class AnaSayfa
     Private Sub AnaSayfa_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         SplashForm.Show()
 
-        ' Create instance of WMI management class
-        Dim Mgmt_Class As New System.Management.ManagementClass
-        Dim Mgmt_Instance As New System.Management.ManagementObject
+        Try
+            ' Create instance of WMI management class (Mono has no WMI: there it throws)
+            Dim Mgmt_Class As New System.Management.ManagementClass
+            Dim Mgmt_Instance As New System.Management.ManagementObject
 
-        ' Get win32_operatingsystem information from WMI (Windows Management Instrumentation)
-        Mgmt_Class.Path.RelativePath = "win32_operatingsystem"
+            ' Get win32_operatingsystem information from WMI (Windows Management Instrumentation)
+            Mgmt_Class.Path.RelativePath = "win32_operatingsystem"
+        Catch ex As Exception
+        End Try
 
         OsBits = False
 

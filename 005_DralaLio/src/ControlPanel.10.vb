@@ -592,4 +592,166 @@ Partial Public Class ControlPanel
         Return "SELECT " & temp & " FROM " & Me.SelectTableCombo.Text & WhereSorgusu
     End Function
 
+    ''' <summary>
+    ''' Connection string of the report wizard (GroupBox9); with the database when withDb.
+    ''' </summary>
+    Private Function RaporBaglanti(ByVal withDb As Boolean) As String
+        Dim cs As String = "Server=" & Report_ServerName.Text & ";uid=" & Report_Accunt.Text & ";pwd=" & Report_Password.Text
+        If withDb Then cs &= ";database=" & Report_Databaselistesi.Text
+        Return cs & ";Connection Timeout=" & SQLTimout.Value
+    End Function
+
+    Private Sub Report_TestConn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Report_TestConn.Click
+        Try
+            Using conn As New SqlClient.SqlConnection(RaporBaglanti(False))
+                conn.Open()
+            End Using
+            MsgBox("Connected")
+        Catch ex As Exception
+            MsgBox("Not Connected Message: " & ex.Message)
+        End Try
+    End Sub
+
+    Private Sub Report_ListingDatabase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Report_ListingDatabase.Click
+        Try
+            Using conn As New SqlClient.SqlConnection(RaporBaglanti(False))
+                conn.Open()
+                Dim reader As SqlClient.SqlDataReader = New SqlClient.SqlCommand("Use master; EXEC sp_helpdb", conn).ExecuteReader
+                Report_Databaselistesi.Items.Clear()
+                While reader.Read
+                    Report_Databaselistesi.Items.Add(reader.Item(0).ToString)
+                End While
+                reader.Close()
+            End Using
+        Catch ex As Exception
+            MsgBox("Not Connected Message: " & ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Fill Table List: the tables of the report database into SelectTableCombo.
+    ''' </summary>
+    Private Sub Button28_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button28.Click
+        Try
+            Using conn As New SqlClient.SqlConnection(RaporBaglanti(True))
+                conn.Open()
+                Dim reader As SqlClient.SqlDataReader = New SqlClient.SqlCommand("SELECT TABLE_NAME FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_TYPE = 'BASE TABLE' ORDER BY TABLE_NAME", conn).ExecuteReader
+                Dim eski As String = SelectTableCombo.Text
+                SelectTableCombo.Items.Clear()
+                While reader.Read
+                    SelectTableCombo.Items.Add(reader.Item(0).ToString)
+                End While
+                reader.Close()
+                SelectTableCombo.Text = eski
+            End Using
+        Catch ex As Exception
+            MsgBox("Not Connected Message: " & ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Calculate Query: the query with the start and end tags replaced by their values now, as the
+    ''' runtime runs it.
+    ''' </summary>
+    Private Sub Button18_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button18.Click
+        Dim sorgu As String = Report_Query.Text
+        For Each t As String In New String() {Report_comp_start.Text, Report_compEnd.Text}
+            Dim a As Integer = Array.IndexOf(Tag_Creator.TagTableTagName, t)
+            If a > -1 Then sorgu = Replace(sorgu, "'" & t & "'", "'" & Replace(CStr(Tag_Creator.DataGridView1.Rows(a).Cells(3).Value), "'", "''") & "'")
+        Next
+        Report_Query2.Text = sorgu
+        Button19.Enabled = sorgu <> ""
+    End Sub
+
+    ''' <summary>
+    ''' Execute Query: runs the calculated query on the report database into Report_Result.
+    ''' </summary>
+    Private Sub Button19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button19.Click
+        Try
+            Report_Result.Rows.Clear()
+            Report_Result.Columns.Clear()
+            Using conn As New SqlClient.SqlConnection(RaporBaglanti(True))
+                conn.Open()
+                Dim reader As SqlClient.SqlDataReader = New SqlClient.SqlCommand(Report_Query2.Text, conn).ExecuteReader
+                For i As Integer = 0 To reader.FieldCount - 1
+                    Report_Result.Columns.Add(reader.GetName(i), reader.GetName(i))
+                Next
+                While reader.Read
+                    Dim satir(reader.FieldCount - 1) As Object
+                    reader.GetValues(satir)
+                    Report_Result.Rows.Add(satir)
+                End While
+                reader.Close()
+            End Using
+            ButtonNext.Enabled = True
+        Catch ex As Exception
+            MsgBox("Query error: " & ex.Message)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' One wizard page back (see ButtonNext_Click).
+    ''' </summary>
+    Private Sub ButtonBack_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonBack.Click
+        Select Case step_
+            Case 1
+                GroupBox11.Visible = False
+                GroupBox9.Visible = True
+                ButtonBack.Enabled = False
+            Case 2
+                GroupBox14.Visible = False
+                GroupBox11.Visible = True
+            Case 3
+                GroupBox15.Visible = False
+                GroupBox14.Visible = True
+        End Select
+        If step_ > 0 Then step_ -= 1
+        ButtonNext.Enabled = True
+    End Sub
+
+    Private Sub ButtonNewReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonNewReport.Click
+        reportgetirblok = True
+        ReportTemplate.SelectedIndex = -1
+        clear_report()
+        reportgetirblok = False
+    End Sub
+
+    Private Sub ButtonDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonDel.Click
+        If ReportTemplate.SelectedIndex < 0 Then Exit Sub
+        ReportTmpcrossref()
+        If ReportCross.Items.Count > 0 Then
+            MsgBox("Template cannot delete! Because using.")
+            Exit Sub
+        End If
+        For i = ReportDatagrid.RowCount - 1 To 0 Step -1
+            If ReportDatagrid.Rows(i).Cells(0).Value = ReportTemplate.SelectedItem Then ReportDatagrid.Rows.RemoveAt(i)
+        Next
+        reportgetirblok = True
+        ReportTemplate.Items.Remove(ReportTemplate.SelectedItem)
+        ReportTemplate.SelectedIndex = -1
+        clear_report()
+        reportgetirblok = False
+    End Sub
+
+    Private Sub ReportSelectScreen_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReportSelectScreen.SelectedIndexChanged
+        If reportgetirblok Then Exit Sub
+        ScreenNesneListYap()
+        Dim var As Boolean = ReportSelectScreen.SelectedIndex > -1 And ReportSelectScreen.Text <> "NotSet"
+        ReportUseDatagrid.Enabled = var
+        ReportUseChart.Enabled = var
+        UsePdf.Enabled = var
+        CheckBox8.Enabled = var
+    End Sub
+
+    Private Sub ReportUseDatagrid_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReportUseDatagrid.CheckedChanged
+        ReportSelectDatagrid.Enabled = ReportUseDatagrid.Checked
+        If Not ReportUseDatagrid.Checked Then ReportSelectDatagrid.SelectedIndex = -1
+    End Sub
+
+    Private Sub ReportUseChart_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReportUseChart.CheckedChanged
+        ReportSelectChart.Enabled = ReportUseChart.Checked
+        ChartXaxisTag_.Enabled = ReportUseChart.Checked
+        If Not ReportUseChart.Checked Then ReportSelectChart.SelectedIndex = -1
+    End Sub
+
 End Class

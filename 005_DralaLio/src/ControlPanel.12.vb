@@ -482,6 +482,15 @@ Hata:
 
     End Sub
  
+    ''' <summary>
+    ''' Starts the DralaLio tag server that clients of this station connect to.
+    ''' </summary>
+    Friend Sub EnableClient()
+        On Error Resume Next
+        Disableden = False
+        DralaLioServer.Main()
+    End Sub
+
     Friend Sub EnableRedundant()
         On Error Resume Next
         Red_Disableden = False
@@ -528,6 +537,85 @@ Hata:
         'keep copy dan kopya verı tabanını oluştur farklı varsa farklı olanları sıl yenısını ekle
         VerifyDatabase(1)
     End Sub
- 
+
+    ''' <summary>
+    ''' Worker of RedundantConnect (args: kind, partner ip, port, timeout ms, tag grid, address flag,
+    ''' server ip pairs, poke time). Kind 0 asks the partner for its tag list ("Tag List") and
+    ''' returns {0, grid comparing it with ours, "", flag}; kind 1 reads the partner's values
+    ''' ("Read All") and returns {1, values, names, flag}. Without an answer: {kind, flag}. Like
+    ''' Tag_Creator's RedundantBackWork, the second address of the pair is tried once.
+    ''' </summary>
+    Private Sub RedTcp_BackWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+        Dim args As ArrayList = e.Argument
+        Dim tip As Integer = args(0), ipSira As Boolean = args(5)
+        Dim sunucu As String = args(1) & ":" & args(2)
+        Dim cevap As String = ""
+        For deneme As Integer = 0 To 1
+            Dim adres As String = sunucu
+            Dim ilk() As String = args(6), ikinci() As String = args(7)
+            If ipSira And ilk IsNot Nothing AndAlso Array.IndexOf(ilk, sunucu) > -1 Then adres = ikinci(Array.IndexOf(ilk, sunucu))
+            Try
+                Dim parca() As String = Split(adres, ":")
+                Using client As New System.Net.Sockets.TcpClient
+                    Dim ar As IAsyncResult = client.BeginConnect(parca(0), CInt(parca(1)), Nothing, Nothing)
+                    If ar.AsyncWaitHandle.WaitOne(CInt(args(3)), True) AndAlso client.Connected Then
+                        Dim akis As System.Net.Sockets.NetworkStream = client.GetStream()
+                        akis.ReadTimeout = args(3)
+                        Dim gonder() As Byte = System.Text.Encoding.Default.GetBytes(IIf(tip = 0, "Tag List", "Read All") & Chr(2))
+                        akis.Write(gonder, 0, gonder.Length)
+                        Dim tampon(client.ReceiveBufferSize - 1) As Byte, n As Integer
+                        Dim alinan As New System.Text.StringBuilder
+                        Do
+                            n = akis.Read(tampon, 0, tampon.Length)
+                            alinan.Append(System.Text.Encoding.Default.GetString(tampon, 0, n))
+                        Loop While n > 0
+                        cevap = alinan.ToString
+                        Exit For
+                    End If
+                End Using
+            Catch ex As Exception
+            End Try
+            If ilk Is Nothing OrElse Array.IndexOf(IIf(ipSira, ilk, ikinci), sunucu) < 0 Then Exit For
+            ipSira = Not ipSira
+        Next
+        Dim sonuc As New ArrayList From {tip}
+        Dim satirlar() As String = Split(cevap, Chr(2))
+        If tip = 0 And cevap.StartsWith("Tag List Answer") Then
+            Dim grid As DataGridView = args(4)
+            Dim tablo As New DataGridView
+            tablo.AllowUserToAddRows = False
+            tablo.Columns.Add("Tag", "Tag Name")
+            tablo.Columns.Add("Type", "Type")
+            tablo.Columns.Add("Partner", "Partner Type")
+            tablo.Columns.Add("Result", "Result")
+            Dim karsi As New Dictionary(Of String, String)
+            For i As Integer = 1 To satirlar.Length - 3
+                Dim t() As String = Split(satirlar(i), "¶")
+                If t.Length > 1 Then karsi(t(0)) = t(1)
+            Next
+            For i As Integer = 0 To grid.RowCount - 1
+                Dim ad As String = CStr(grid.Rows(i).Cells(1).Value), tur As String = CStr(grid.Rows(i).Cells(2).Value)
+                Dim karsiTur As String = IIf(karsi.ContainsKey(ad), karsi(ad), "")
+                tablo.Rows.Add(ad, tur, karsiTur, IIf(karsiTur = tur, "OK", IIf(karsiTur = "", "Not found", "Different type")))
+                karsi.Remove(ad)
+            Next
+            For Each k As KeyValuePair(Of String, String) In karsi
+                tablo.Rows.Add(k.Key, "", k.Value, "Not found")
+            Next
+            sonuc.Add(tablo)
+            sonuc.Add("")
+        ElseIf tip = 1 And cevap.Contains("¶") Then
+            Dim degerler As New ArrayList, adlar As New ArrayList
+            For i As Integer = 0 To satirlar.Length - 2
+                Dim t() As String = Split(satirlar(i), "¶")
+                degerler.Add(t(0))
+                adlar.Add(t(1))
+            Next
+            sonuc.Add(degerler)
+            sonuc.Add(adlar)
+        End If
+        sonuc.Add(ipSira)
+        e.Result = sonuc
+    End Sub
 
 End Class

@@ -413,6 +413,31 @@ Partial Public Class ControlPanel
 
 #End Region
 
+#Region "PASTE SCHEDULE"
+
+    ''' <summary>
+    ''' Inserts the rows that CopySchedule put on the clipboard before the current row, with the
+    ''' tags of columns 0, 1 and 4.
+    ''' </summary>
+    Private Sub PasteSchedule()
+        If Not Clipboard.ContainsData("CopyRow_Schedule") Then Exit Sub
+        Dim kayitlar() As String = Split(CStr(Clipboard.GetData("CopyRow_Schedule")), ChrW(182))
+        If kayitlar(0) <> "CopyRow_Schedule" Then Exit Sub
+        Dim satir As Integer = ScheduleGrid.CurrentCellAddress.Y
+        If satir < 0 Then satir = ScheduleGrid.RowCount - 1
+        For i As Integer = 1 To kayitlar.Length - 2
+            Dim h() As String = Split(kayitlar(i), ChrW(167))
+            If h.Length < 8 Then Continue For
+            ScheduleGrid.Rows.Insert(satir, h(0), h(1), h(2), h(3), h(4))
+            ScheduleGrid.Rows(satir).Cells(0).Tag = h(5)
+            ScheduleGrid.Rows(satir).Cells(1).Tag = h(6)
+            ScheduleGrid.Rows(satir).Cells(4).Tag = h(7)
+            satir += 1
+        Next
+    End Sub
+
+#End Region
+
 
 #End Region
 

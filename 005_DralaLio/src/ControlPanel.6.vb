@@ -109,7 +109,7 @@ Partial Public Class ControlPanel
                 If Mid(ctrl.name, 1, 6) = "Label_" Then
                     ToString(kntr) = ctrl.Text
                     kntr = kntr + 1
-                    ctrl.Text = ValueGetir(ctrl.Text)
+                    ctrl.Text = PrintPanel.ValueGetir(ctrl.Text)
                     PanelSayfa.FillRectangle(New SolidBrush(ctrl.Backcolor), New Rectangle(CInt((girilendeger * ctrl.Location.X) / LogicalDpi), CInt((girilendeger * ctrl.Location.y) / LogicalDpi), CInt((girilendeger * ctrl.Width) / LogicalDpi), CInt((girilendeger * ctrl.Height) / LogicalDpi)))
                     PanelSayfa.DrawString(ctrl.Text, ctrl.Font, New SolidBrush(ctrl.Forecolor), (girilendeger * ctrl.Location.X) / LogicalDpi, (girilendeger * ctrl.Location.Y) / LogicalDpi)
                 End If
@@ -120,8 +120,8 @@ Partial Public Class ControlPanel
                     Dim Formatlayici As New BinaryFormatter()
                     BarcodeWizard.BarcodeBuilderUI1.Barcode = Formatlayici.Deserialize(AkisNesnesi)
                     AkisNesnesi.Close()
-                    If mystr(1) <> "NotSet" Then BarcodeWizard.BarcodeBuilderUI1.Barcode.Code = ValueGetir(mystr(1))
-                    If mystr(2) <> "NotSet" Then BarcodeWizard.BarcodeBuilderUI1.Barcode.Text = ValueGetir(mystr(2))
+                    If mystr(1) <> "NotSet" Then BarcodeWizard.BarcodeBuilderUI1.Barcode.Code = PrintPanel.ValueGetir(mystr(1))
+                    If mystr(2) <> "NotSet" Then BarcodeWizard.BarcodeBuilderUI1.Barcode.Text = PrintPanel.ValueGetir(mystr(2))
                     Dim konum As New Point
                     konum.X = girilendeger * ctrl.Location.X \ LogicalDpi
                     konum.Y = girilendeger * ctrl.Location.Y \ LogicalDpi

@@ -222,4 +222,97 @@ Partial Public Class ControlPanel
             ciz(obje.Height + 5, obje.Width + 5, obje.Location.X - 3, obje.Location.Y - 3)
         End If
     End Sub
+
+    ''' <summary>
+    ''' End of a drag on Panel2: the object takes the marker's place. A right click opens the label's
+    ''' or the barcode's menu.
+    ''' </summary>
+    Private Sub obje_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
+        Cursor.Current = Cursors.Default
+        If obje Is Nothing Or işaret Is Nothing Then Exit Sub
+        If e.Button = System.Windows.Forms.MouseButtons.Left Then
+            obje.Location = New Point(işaret.Location.X + 5, işaret.Location.Y + 5)
+            ciz(obje.Height + 5, obje.Width + 5, obje.Location.X - 3, obje.Location.Y - 3)
+            ToolStripStatusLabel3.Text = "X: " & obje.Location.X
+            ToolStripStatusLabel4.Text = "Y: " & obje.Location.Y
+        ElseIf e.Button = System.Windows.Forms.MouseButtons.Right Then
+            If Mid(obje.Name, 1, 6) = "Label_" Then
+                getirblok = True
+                ToolStripComboBox1.SelectedItem = obje.Text
+                getirblok = False
+                TagMenu.Show(MousePosition)
+            ElseIf Mid(obje.Name, 1, 6) = "Barcod" Then
+                Dim bilgi() As String = Split(obje.Tag, Chr(2))
+                getirblok = True
+                SelectTemplate.SelectedItem = Mid(bilgi(0), 1, bilgi(0).Length - 4)
+                ValueTagSec.SelectedItem = bilgi(1)
+                TextTagSec.SelectedItem = bilgi(2)
+                getirblok = False
+                BarcodeMenu.Show(MousePosition)
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Draws the print template chosen in TemplateCombo on Panel2 from DataGridView4 (size,
+    ''' background, printer, folder, resolution, orientation) and DataGridView5 (its tag labels and
+    ''' barcodes); an empty panel when none is chosen.
+    ''' </summary>
+    Friend Sub panel2refresh()
+        Panel2.Controls.Clear()
+        Panel2.BackgroundImage = Nothing
+        BackImgPath = ""
+        işaret = Nothing
+        obje = Nothing
+        If TemplateCombo.SelectedIndex < 0 Then Exit Sub
+        Dim ad As String = TemplateCombo.SelectedItem
+        For i As Integer = 0 To DataGridView4.RowCount - 1
+            If DataGridView4.Rows(i).Cells(0).Value = ad Then
+                PrinterCombo.Text = DataGridView4.Rows(i).Cells(1).Value
+                BackImgPath = DataGridView4.Rows(i).Cells(2).Value
+                If BackImgPath <> "" AndAlso My.Computer.FileSystem.FileExists(BackImgPath) Then Panel2.BackgroundImage = Image.FromFile(BackImgPath)
+                Panel2.Height = Val(DataGridView4.Rows(i).Cells(3).Value)
+                Panel2.Width = Val(DataGridView4.Rows(i).Cells(4).Value)
+                FolderBrowserDialog1.SelectedPath = DataGridView4.Rows(i).Cells(5).Value
+                PrintResolution.Text = DataGridView4.Rows(i).Cells(6).Value
+                PrintResolution.BackColor = Color.LightGreen
+                PrinterLandspace.Text = DataGridView4.Rows(i).Cells(7).Value
+                Exit For
+            End If
+        Next
+        Dim yol As String = Mid(AnaSayfa.OpenFileDialog1.FileName, 1, AnaSayfa.OpenFileDialog1.FileName.Length - 4)
+        For i As Integer = 0 To DataGridView5.RowCount - 1
+            If DataGridView5.Rows(i).Cells(0).Value <> ad Then Continue For
+            Dim konum() As String = Split(DataGridView5.Rows(i).Cells(5).Value, ";")
+            Dim ctrl As Control
+            If Mid(DataGridView5.Rows(i).Cells(1).Value, 1, 6) = "Label_" Then
+                ctrl = New Label
+                ctrl.Text = DataGridView5.Rows(i).Cells(3).Value
+                ctrl.Font = DataGridView5(3, i).Style.Font
+                ctrl.ForeColor = DataGridView5(3, i).Style.ForeColor
+                ctrl.BackColor = DataGridView5(3, i).Style.BackColor
+                CType(ctrl, Label).AutoSize = True
+            Else
+                ctrl = New PictureBox
+                ctrl.Tag = DataGridView5.Rows(i).Cells(2).Value & Chr(2) & DataGridView5.Rows(i).Cells(3).Value & Chr(2) & DataGridView5.Rows(i).Cells(4).Value
+                Try
+                    Using fs As New IO.FileStream(yol & "\" & DataGridView5.Rows(i).Cells(2).Value, IO.FileMode.Open)
+                        BarcodeWizard.BarcodeBuilderUI1.Barcode = New Runtime.Serialization.Formatters.Binary.BinaryFormatter().Deserialize(fs)
+                    End Using
+                    CType(ctrl, PictureBox).Image = BarcodeWizard.BarcodeBuilderUI1.Barcode.Image
+                    CType(ctrl, PictureBox).SizeMode = PictureBoxSizeMode.AutoSize
+                Catch ex As Exception
+                End Try
+            End If
+            ctrl.Name = DataGridView5.Rows(i).Cells(1).Value
+            ctrl.Location = New Point(Val(konum(0)), Val(konum(1)))
+            AddHandler ctrl.MouseUp, AddressOf obje_MouseUp
+            AddHandler ctrl.MouseDown, AddressOf obje_MouseDown
+            AddHandler ctrl.MouseMove, AddressOf obje_MouseMove
+            Panel2.Controls.Add(ctrl)
+            ctrl.BringToFront()
+            ToolTip1.SetToolTip(ctrl, ctrl.Name)
+        Next
+    End Sub
+
 End Class

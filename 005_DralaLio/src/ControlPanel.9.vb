@@ -16,11 +16,11 @@ Partial Public Class ControlPanel
             fs.Close()
 
             If bilgi(1) <> "NotSet" Then
-                dosya = ValueGetir(bilgi(1))
+                dosya = PrintPanel.ValueGetir(bilgi(1))
                 BarcodeWizard.BarcodeBuilderUI1.Barcode.Code = dosya
             End If
             If bilgi(2) <> "NotSet" Then
-                dosya = ValueGetir(bilgi(2))
+                dosya = PrintPanel.ValueGetir(bilgi(2))
                 BarcodeWizard.BarcodeBuilderUI1.Barcode.Text = dosya
             End If
             BarcodeWizard.TextBox1.Visible = False
@@ -43,11 +43,11 @@ Partial Public Class ControlPanel
                         bilgi = Split(barcod.Tag, Chr(2))
                         If bilgi(0) = sablon Then
                             If bilgi(1) <> "NotSet" Then
-                                dosya = ValueGetir(bilgi(1))
+                                dosya = PrintPanel.ValueGetir(bilgi(1))
                                 BarcodeWizard.BarcodeBuilderUI1.Barcode.Code = dosya
                             End If
                             If bilgi(2) <> "NotSet" Then
-                                dosya = ValueGetir(bilgi(2))
+                                dosya = PrintPanel.ValueGetir(bilgi(2))
                                 BarcodeWizard.BarcodeBuilderUI1.Barcode.Text = dosya
                             End If
                             barcod.Image = BarcodeWizard.BarcodeBuilderUI1.Barcode.Image
@@ -265,6 +265,130 @@ cik:            End If
 
         reportgetirblok = False
 
+    End Sub
+
+    ''' <summary>
+    ''' Empties the report wizard and takes it back to its first page (the SQL connection).
+    ''' </summary>
+    Friend Sub clear_report()
+        step_ = 0
+        GroupBox9.Visible = True
+        GroupBox11.Visible = False
+        GroupBox14.Visible = False
+        GroupBox15.Visible = False
+        ButtonBack.Enabled = False
+        ButtonNext.Enabled = True
+        ButtonSave.Enabled = False
+        ButtonSaveAs.Enabled = False
+        ButtonDel.Enabled = False
+        ReportCross.Items.Clear()
+        Report_ServerName.Text = "" : Report_Accunt.Text = "" : Report_Password.Text = ""
+        Report_Databaselistesi.Text = ""
+        Report_StartTag.Text = "" : Report_comp_start.Text = "" : Report_EndTag.Text = "" : Report_compEnd.Text = ""
+        last_tag_list = ""
+        Report_Query.Text = "" : Report_Query2.Text = ""
+        Report_Taglist.Rows.Clear()
+        Report_Result.Rows.Clear()
+        Report_Result.Columns.Clear()
+        ReportSelectScreen.SelectedIndex = -1
+        ReportUseDatagrid.Checked = False : ReportUseChart.Checked = False
+        ReportSelectDatagrid.Items.Clear() : ReportSelectChart.Items.Clear() : ChartXaxisTag_.Items.Clear()
+        UsePdf.Checked = False : TextBox20.Text = ""
+        CheckBox6.Checked = False : CheckBox9.Checked = False : CheckBox8.Checked = False
+        CheckBox7.Checked = False : CheckBox11.Checked = False
+        DataGridView7.Rows.Clear() : DataGridView8.Rows.Clear()
+        RadioButton5.Checked = True
+        TextBox22.Text = "" : TextBox21.Text = ""
+        ReportCheckBox_topla.Checked = False
+        For Each cb As ComboBox In New ComboBox() {ReportComBox_L1, ReportComBox_L2, ReportComBox_L3, ReportComBox_L4, ReportComBox_L5, ReportComBox_R1, ReportComBox_R2, ReportComBox_R3, ReportComBox_R4, ReportComBox_R5}
+            cb.Text = ""
+        Next
+        SelectTableCombo.Text = "Table1"
+        ReportQueryTypeCombo.Text = "Standart Query"
+    End Sub
+
+    ''' <summary>
+    ''' Lists in ReportCross where the report template ReportTemplate is run ("CreateReport/&lt;name&gt;"
+    ''' in the functions of screen objects, toolstrip items, schedule lines and alarms).
+    ''' </summary>
+    Friend Sub ReportTmpcrossref()
+        ReportCross.Items.Clear()
+        Dim aranan As String = "CreateReport/" & ReportTemplate.SelectedItem
+        Dim kullanir = Function(f As Object) Array.IndexOf(Split(CStr(f), Chr(2)), aranan) > -1
+        For i = 0 To AnaSayfa.DataGridView2.RowCount - 1
+            If kullanir(AnaSayfa.DataGridView2.Rows(i).Cells(20).Value) Then ReportCross.Items.Add(AnaSayfa.DataGridView2.Rows(i).Cells(0).Value & " / " & AnaSayfa.DataGridView2.Rows(i).Cells(1).Value)
+        Next
+        For i = 0 To AnaSayfa.TSDatagrid.RowCount - 1
+            If kullanir(AnaSayfa.TSDatagrid.Rows(i).Cells(29).Value) Then ReportCross.Items.Add(AnaSayfa.TSDatagrid.Rows(i).Cells(0).Value & " / " & AnaSayfa.TSDatagrid.Rows(i).Cells(20).Value & " / " & AnaSayfa.TSDatagrid.Rows(i).Cells(1).Value)
+        Next
+        For i = 0 To ScheduleGrid.RowCount - 1
+            If kullanir(ScheduleGrid.Rows(i).Cells(4).Tag) Then ReportCross.Items.Add("Schedule / Line " & i)
+        Next
+        For i = 0 To Alarm.AlarmGrid.RowCount - 1
+            If kullanir(Alarm.AlarmGrid.Rows(i).Cells(10).Value) Or kullanir(Alarm.AlarmGrid.Rows(i).Cells(12).Value) Then ReportCross.Items.Add("Alarm / Line " & i)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Fills ReportSelectDatagrid and ReportSelectChart with the grids and charts of the screen in
+    ''' ReportSelectScreen (AnaSayfa.DataGridView2: screen, object name).
+    ''' </summary>
+    Friend Sub ScreenNesneListYap()
+        ReportSelectDatagrid.Items.Clear()
+        ReportSelectChart.Items.Clear()
+        For i = 0 To AnaSayfa.DataGridView2.RowCount - 1
+            If AnaSayfa.DataGridView2.Rows(i).Cells(0).Value = ReportSelectScreen.Text Then
+                Dim ad As String = CStr(AnaSayfa.DataGridView2.Rows(i).Cells(1).Value)
+                If ad.StartsWith("DataGr") Then ReportSelectDatagrid.Items.Add(ad)
+                If ad.StartsWith("Chart") Then ReportSelectChart.Items.Add(ad)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Checks the wizard before a template is saved: a query, and the grid, chart and folders that
+    ''' the chosen outputs need. False (with a message) when something is missing.
+    ''' </summary>
+    Friend Function SaveKontrol() As Boolean
+        Dim hata As String = ""
+        If Report_Query.Text.Trim = "" Then hata = "Report query is empty!"
+        If ReportUseDatagrid.Checked And ReportSelectDatagrid.Text = "" Then hata = "Select a data grid!"
+        If ReportUseChart.Checked And (ReportSelectChart.Text = "" Or ChartXaxisTag_.Text = "") Then hata = "Select a chart and its X axis!"
+        If UsePdf.Checked And TextBox20.Text = "" Then hata = "Select the pdf folder!"
+        If CheckBox8.Checked And TextBox21.Text = "" Then hata = "Select the excel folder!"
+        If hata <> "" Then
+            MsgBox(hata)
+            Return False
+        End If
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Adds the wizard's settings as one ReportDatagrid row named TemplateName, in the column order
+    ''' that ReportTemplate_SelectedIndexChanged reads back.
+    ''' </summary>
+    Friend Sub ReportTempSave(ByVal TemplateName As String)
+        last_tag_list = ""
+        For i = 0 To Report_Taglist.RowCount - 1
+            If Report_Taglist.Rows(i).Selected Or Report_Taglist.Rows(i).Cells(0).Selected Then last_tag_list &= Report_Taglist.Rows(i).Cells(0).Value & Chr(2)
+        Next
+        Dim pdfListe As String = "", excelListe As String = ""
+        For i = 0 To DataGridView7.RowCount - 1
+            If DataGridView7.Rows(i).Cells(0).Value IsNot Nothing Then pdfListe &= DataGridView7.Rows(i).Cells(0).Value & Chr(2)
+        Next
+        For i = 0 To DataGridView8.RowCount - 1
+            If DataGridView8.Rows(i).Cells(0).Value IsNot Nothing Then excelListe &= DataGridView8.Rows(i).Cells(0).Value & Chr(2)
+        Next
+        ReportDatagrid.Rows.Add(New Object() {TemplateName, Report_ServerName.Text, Report_Accunt.Text, Report_Password.Text, _
+            Report_Databaselistesi.Text, Report_StartTag.Text, Report_comp_start.Text, Report_EndTag.Text, Report_compEnd.Text, _
+            last_tag_list, Report_Query.Text, ReportSelectScreen.Text, ReportUseDatagrid.Checked, ReportUseChart.Checked, _
+            ReportSelectDatagrid.Text, ReportSelectChart.Text, ChartXaxisTag_.Text, UsePdf.Checked, TextBox20.Text, _
+            CheckBox6.Checked, CheckBox9.Checked, pdfListe, CheckBox8.Checked, RadioButton5.Checked, TextBox22.Text, _
+            TextBox21.Text, CheckBox7.Checked, CheckBox11.Checked, excelListe, ReportCheckBox_topla.Checked, _
+            ReportComBox_L1.Text, ReportComBox_L2.Text, ReportComBox_L3.Text, ReportComBox_L4.Text, ReportComBox_L5.Text, _
+            ReportComBox_R1.Text, ReportComBox_R2.Text, ReportComBox_R3.Text, ReportComBox_R4.Text, ReportComBox_R5.Text, _
+            SelectTableCombo.Text, ReportQueryTypeCombo.Text})
+        ButtonDel.Enabled = True
     End Sub
 
 End Class

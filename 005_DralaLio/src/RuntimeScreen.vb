@@ -41,6 +41,7 @@ Public Class RuntimeScreen
     Friend WebUserInfo As String = ""
     Friend WebNaviBut As String = ""
     Friend GetScreenForWeb As String = ""
+    Friend WithEvents WebScreenTimer As New Timer With {.Interval = 500, .Enabled = True}
 
     ''' <summary>
     ''' The main window is the first entry of RemoteScreen_Arr, so its RefreshList column is 9; the
@@ -161,6 +162,33 @@ Public Class RuntimeScreen
 
     Friend Sub SHDown()
         Process.Start("shutdown", "-s -t 0")
+    End Sub
+
+    ''' <summary>
+    ''' Opens the screen a web client asked for (GetScreenForWeb) as a web window inside
+    ''' WebMainForm; the web server thread is handed to this form's thread first.
+    ''' </summary>
+    Friend Sub WebRefresh()
+        If InvokeRequired Then Invoke(New MethodInvoker(AddressOf WebRefresh)) : Exit Sub
+        Dim ad As String = GetScreenForWeb
+        GetScreenForWeb = ""
+        If ad = "" Or AnaSayfa.RuntimeAcik = False Then Exit Sub
+        For st As Integer = 0 To AnaSayfa.DataGridView1.RowCount - 1
+            If AnaSayfa.DataGridView1.Rows(st).Cells(1).Value = ad Then
+                remote_screen_satır_no = st
+                remote_screen_no = RemoteScreen_Arr.Count + 9
+                Dim sc As New RuntimeScreen_Client
+                sc.Tag = "Web"
+                sc.MdiParent = WebMainForm
+                WebMainForm.Show()
+                sc.Show()
+                Exit Sub
+            End If
+        Next
+    End Sub
+
+    Private Sub WebScreenTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles WebScreenTimer.Tick
+        If GetScreenForWeb <> "" Then WebRefresh()
     End Sub
 
     Friend Sub PlcErrorList()

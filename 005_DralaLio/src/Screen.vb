@@ -157,6 +157,9 @@ Public Class Screen
         If ScreenClosingScriptSeç.Text <> "" Then r.Cells(13).Value = ScreenClosingScriptSeç.Text
         If Val(RefreshTimeSeç.Text) > 0 Then r.Cells(14).Value = CInt(Val(RefreshTimeSeç.Text))
         If Val(Opacity_Seç.Text) > 0 Then r.Cells(15).Value = CInt(Val(Opacity_Seç.Text))
+        For k As Integer = 0 To DataGridView1.RowCount - 1
+            AyarYaz(k)
+        Next
         SatirlariYaz(AnaSayfa.DataGridView2, DataGridView1, eskiAd)
         SatirlariYaz(AnaSayfa.TSDatagrid, TSDatagrid, eskiAd)
         AnaSayfa.kayıt_profil = True
@@ -253,14 +256,27 @@ Public Class Screen
         DataGridView1.Item(1, d).Style.BackColor = If(prefix = "TextBox_", Color.White, SystemColors.Control)
         obje_satır = d
         obje_getir()
+        AyarYaz(d)
         Return obje
     End Function
+
+    ' The views keep their layout in the settings file of cell 1.
+    Private Sub AyarYaz(ByVal k As Integer)
+        Dim yol As String = DataGridView1.Rows(k).Cells(1).Value
+        If yol = "" Then Exit Sub
+        Dim c() As Control = Controls.Find(DataGridView1.Rows(k).Cells(0).Value, False)
+        If c.Length = 0 Then Exit Sub
+        If TypeOf c(0) Is AlarmView.AlarmView Then CType(c(0), AlarmView.AlarmView).ayar_gotur(yol)
+        If TypeOf c(0) Is EventView.Viewer Then CType(c(0), EventView.Viewer).Ayar_gotur(yol)
+        If TypeOf c(0) Is RecipeView.RecipeView Then CType(c(0), RecipeView.RecipeView).ayar_gotur(yol)
+    End Sub
 
     ' A free numbered settings file in the project folder, as AnaSayfa.ayar_kopyala names them.
     Private Function AyarDosyasi(ByVal prefix As String) As String
         Dim p As String = AnaSayfa.OpenFileDialog1.FileName
         If p = "" Then Return ""
         p = Mid(p, 1, p.Length - 4) & "\"
+        IO.Directory.CreateDirectory(p)
         Dim i As Integer = 1
         Do While IO.File.Exists(p & prefix & i & ".Xml") OrElse KullanimdaMi(p & prefix & i & ".Xml")
             i += 1
@@ -310,6 +326,21 @@ Public Class Screen
                 Case "DateTi" : c = New DateTimePicker
                 Case "GroupB" : c = New GroupBox
                 Case "Pictur" : c = New PictureBox
+                Case "AlarmV"
+                    Dim v As New AlarmView.AlarmView
+                    v.property_mode = True
+                    If IO.File.Exists(r.Cells(1).Value) Then v.ayar_getir(r.Cells(1).Value)
+                    c = v
+                Case "EventV"
+                    Dim v As New EventView.Viewer
+                    v.property_mode = True
+                    If IO.File.Exists(r.Cells(1).Value) Then v.AyarGetir(r.Cells(1).Value)
+                    c = v
+                Case "Recipe"
+                    Dim v As New RecipeView.RecipeView
+                    v.property_mode = True
+                    If IO.File.Exists(r.Cells(1).Value) Then v.ayar_getir(r.Cells(1).Value)
+                    c = v
                 Case Else
                     c = New Label
                     CType(c, Label).BorderStyle = BorderStyle.FixedSingle
@@ -333,7 +364,7 @@ Public Class Screen
             Case "Progre", "Numeri", "HScrol", "VScrol"
                 CObj(c).Minimum = Val(r.Cells(1).Value)
                 CObj(c).Maximum = Val(r.Cells(2).Value)
-            Case "DateTi", "Pictur"
+            Case "DateTi", "Pictur", "AlarmV", "EventV", "Recipe"
             Case Else
                 c.Text = ad
         End Select

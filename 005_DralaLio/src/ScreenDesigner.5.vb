@@ -1,4 +1,4 @@
-#Region "Imports"
+﻿#Region "Imports"
 
 Imports System.Windows.Forms
 Imports System.Windows.Forms.ToolStripMenuItem
@@ -404,11 +404,7 @@ Partial Public Class ScreenDesigner
             Exit Sub
         End If
 
-        yol = Application.ExecutablePath
-        ' This keeps all but the last 9 characters of the executable path, so it assumes the file
-        ' name is exactly 9 characters long. For example, "D:\Panel\abcde.exe" becomes
-        ' "D:\Panel\", and "image\" is then appended to it.
-        yol = Mid(yol, 1, yol.Length - 9) + "image\"
+        yol = Application.StartupPath & "\image\"
         Select Case TreeView1.SelectedNode.Text
             Case "Button" : bmp = New System.Drawing.Bitmap(yol + "Button.png")
             Case "Check Box" : bmp = New System.Drawing.Bitmap(yol + "Checkbox.png")

@@ -36,8 +36,8 @@ Partial Public Class ScriptWriter
             params.ReferencedAssemblies.Add("System.dll")
             params.ReferencedAssemblies.Add("System.Windows.Forms.dll")
             params.ReferencedAssemblies.Add("Microsoft.VisualBasic.dll")
-            params.ReferencedAssemblies.Add("System.data.dll")
-            params.ReferencedAssemblies.Add("System.xml.dll")
+            params.ReferencedAssemblies.Add("System.Data.dll")
+            params.ReferencedAssemblies.Add("System.Xml.dll")
             params.ReferencedAssemblies.Add("System.Drawing.dll")
             ' A VB script's MainClass is looked up below as DralaLio.MainClass: the root namespace and
             ' the imports the scripts are written under.

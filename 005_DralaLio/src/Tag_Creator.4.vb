@@ -348,4 +348,114 @@ Partial Public Class Tag_Creator
         DataGridView1.Refresh()
     End Sub
 
+    ''' <summary>
+    ''' A new row at the end (satir = -1) or before row satir: address adres, the next free Tag_N
+    ''' name, Usigned int16, value 0, not historical.
+    ''' </summary>
+    Private Sub TagSatiriEkle(ByVal adres As String, ByVal satir As Integer)
+        Dim names As New ArrayList
+        For i As Integer = 0 To DataGridView1.RowCount - 1
+            names.Add(CStr(DataGridView1.Rows(i).Cells(1).Value))
+        Next
+        If satir < 0 Then
+            satir = DataGridView1.Rows.Add()
+        Else
+            DataGridView1.Rows.Insert(satir, 1)
+        End If
+        DataGridView1.Rows(satir).Cells(0).Value = adres
+        DataGridView1.Rows(satir).Cells(1).Value = tag_name_bul(names)
+        DataGridView1.Rows(satir).Cells(2).Value = "Usigned int16"
+        DataGridView1.Rows(satir).Cells(3).Value = "0"
+        DataGridView1.Rows(satir).Cells(4).Value = "Not Historical"
+        DataGridView1.CurrentCell = DataGridView1.Rows(satir).Cells(1)
+        tag_say()
+        Tag_table_test()
+        grid_ac_kp(True)
+    End Sub
+
+    Private Sub AddToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddToolStripMenuItem1.Click
+        TagSatiriEkle("Internal", -1)
+    End Sub
+
+    Private Sub InsertToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InsertToolStripMenuItem1.Click
+        TagSatiriEkle("Internal", DataGridView1.CurrentCellAddress.Y)
+    End Sub
+
+    Private Sub SQLInpTagAd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SQLInpTagAd.Click
+        TagSatiriEkle("SQL Inp.\Out.", -1)
+    End Sub
+
+    Private Sub SQLInpTagInsert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SQLInpTagInsert.Click
+        TagSatiriEkle("SQL Inp.\Out.", DataGridView1.CurrentCellAddress.Y)
+    End Sub
+
+    ''' <summary>
+    ''' Deletes the rows of the selected cells (the menu allows it only for SQL, internal and bit
+    ''' tags).
+    ''' </summary>
+    Private Sub DeleteTag_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteTag.Click
+        Dim satirlar As New List(Of DataGridViewRow)
+        For Each cell As DataGridViewCell In DataGridView1.SelectedCells
+            If Not satirlar.Contains(cell.OwningRow) Then satirlar.Add(cell.OwningRow)
+        Next
+        For Each row As DataGridViewRow In satirlar
+            DataGridView1.Rows.Remove(row)
+        Next
+        tag_say()
+        Tag_table_test()
+        grid_ac_kp(True)
+    End Sub
+
+    ''' <summary>
+    ''' Deletes every SQL, internal and bit tag after asking; network tags go with their networks.
+    ''' </summary>
+    Private Sub DeleteAllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteAllToolStripMenuItem.Click
+        If MsgBox("If You Want To All Internal, Bit And SQL Tags Delete Press yes", MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Exit Sub
+        For i As Integer = DataGridView1.RowCount - 1 To 0 Step -1
+            Dim adres As String = CStr(DataGridView1.Rows(i).Cells(0).Value)
+            If adres = "SQL Inp.\Out." Or adres.StartsWith("Internal") Or adres.StartsWith("Bit") Then DataGridView1.Rows.RemoveAt(i)
+        Next
+        tag_say()
+        Tag_table_test()
+        grid_ac_kp(True)
+    End Sub
+
+    Private Sub UsedButCannotFoundTagToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UsedButCannotFoundTagToolStripMenuItem.Click
+        TreeView1.Nodes.Clear()
+        If TagNotFoundTest() = False Then TreeView1.Nodes.Add("Error not found")
+    End Sub
+
+    ''' <summary>
+    ''' Lists in TreeView1 the tags synchronised with the DralaLio servers (column 6:
+    ''' "server/index\..."), one node per server.
+    ''' </summary>
+    Private Sub SynchronousTagToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SynchronousTagToolStripMenuItem.Click
+        TreeView1.Nodes.Clear()
+        For i As Integer = 0 To DataGridView1.RowCount - 1
+            Dim parca() As String = Split(CStr(DataGridView1.Rows(i).Cells(6).Value), "\")
+            For j As Integer = 0 To parca.Length - 2
+                Dim sunucu As String = Split(parca(j), "/")(0)
+                If Not TreeView1.Nodes.ContainsKey(sunucu) Then TreeView1.Nodes.Add(sunucu, sunucu)
+                TreeView1.Nodes(sunucu).Nodes.Add(CStr(DataGridView1.Rows(i).Cells(1).Value))
+            Next
+        Next
+        If TreeView1.Nodes.Count = 0 Then TreeView1.Nodes.Add("Synchronous tag not found")
+        TreeView1.ExpandAll()
+    End Sub
+
+    Private Sub Tag_Creator_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        tag_say()
+    End Sub
+
+    ''' <summary>
+    ''' The tag list lives as long as the program: closing the editor only hides it.
+    ''' </summary>
+    Private Sub Tag_Creator_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Tag_Creator_kapaniyor()
+            Hide()
+        End If
+    End Sub
+
 End Class

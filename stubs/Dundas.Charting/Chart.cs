@@ -421,37 +421,44 @@ namespace Dundas.Charting.WinControl
     public class ChartPrinting
     {
         readonly Chart chart;
-        readonly PrintDocument document = new PrintDocument();
+        PrintDocument document;
 
-        internal ChartPrinting(Chart chart)
+        internal ChartPrinting(Chart chart) { this.chart = chart; }
+
+        PrintDocument Document
         {
-            this.chart = chart;
-            document.PrintPage += (s, e) =>
+            get
             {
-                var m = e.MarginBounds;
-                float scale = Math.Min(m.Width / (float)Math.Max(1, chart.Width), m.Height / (float)Math.Max(1, chart.Height));
-                e.Graphics.TranslateTransform(m.X, m.Y);
-                e.Graphics.ScaleTransform(scale, scale);
-                chart.Render(e.Graphics, new Rectangle(0, 0, chart.Width, chart.Height));
-            };
+                if (document != null) return document;
+                document = new PrintDocument();
+                document.PrintPage += (s, e) =>
+                {
+                    var m = e.MarginBounds;
+                    float scale = Math.Min(m.Width / (float)Math.Max(1, chart.Width), m.Height / (float)Math.Max(1, chart.Height));
+                    e.Graphics.TranslateTransform(m.X, m.Y);
+                    e.Graphics.ScaleTransform(scale, scale);
+                    chart.Render(e.Graphics, new Rectangle(0, 0, chart.Width, chart.Height));
+                };
+                return document;
+            }
         }
 
         public void PageSetup()
         {
-            using (var d = new PageSetupDialog { Document = document }) d.ShowDialog();
+            using (var d = new PageSetupDialog { Document = Document }) d.ShowDialog();
         }
 
         public void PrintPreview()
         {
-            using (var d = new PrintPreviewDialog { Document = document }) d.ShowDialog();
+            using (var d = new PrintPreviewDialog { Document = Document }) d.ShowDialog();
         }
 
         public void Print(bool showPrintDialog)
         {
             if (showPrintDialog)
-                using (var d = new PrintDialog { Document = document })
+                using (var d = new PrintDialog { Document = Document })
                     if (d.ShowDialog() != DialogResult.OK) return;
-            document.Print();
+            Document.Print();
         }
     }
 }

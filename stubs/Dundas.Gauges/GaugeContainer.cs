@@ -105,7 +105,7 @@ namespace Dundas.Gauges.WinControl
         public GaugeContainer()
         {
             Serializer = new GaugeSerializer(this);
-            SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.UserPaint, true);
+            SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.UserPaint | ControlStyles.SupportsTransparentBackColor, true);
             Size = new Size(200, 200);
             Action redraw = () => Invalidate();
             CircularGauges.Changed = LinearGauges.Changed = NumericIndicators.Changed = StateIndicators.Changed = redraw;

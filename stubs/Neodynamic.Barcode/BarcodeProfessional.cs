@@ -35,6 +35,13 @@ namespace Neodynamic.SDK
             { Symbology.PDF417, BarcodeFormat.PDF_417 }, { Symbology.Aztec, BarcodeFormat.AZTEC },
         };
 
+        Bitmap Blank(int width, int height)
+        {
+            var b = new Bitmap(width, height);
+            using (var g = Graphics.FromImage(b)) g.Clear(BackColor);
+            return b;
+        }
+
         bool IsTwoDimensional => Symbology == Symbology.QRCode || Symbology == Symbology.DataMatrix || Symbology == Symbology.PDF417 || Symbology == Symbology.Aztec;
 
         /// <summary>The barcode drawn from Code in its symbology, with its text below the bars.</summary>
@@ -48,7 +55,8 @@ namespace Neodynamic.SDK
                     Options = new EncodingOptions { Width = IsTwoDimensional ? 150 : 300, Height = IsTwoDimensional ? 150 : 80, Margin = 10, PureBarcode = true },
                     Renderer = new ZXing.Rendering.BitmapRenderer { Foreground = ForeColor, Background = BackColor }
                 };
-                Bitmap bars = writer.Write(Code ?? "");
+                // With no code there are no bars to draw: a blank image of the barcode's size.
+                Bitmap bars = string.IsNullOrEmpty(Code) ? Blank(writer.Options.Width, writer.Options.Height) : writer.Write(Code);
                 if (IsTwoDimensional) return bars;
                 string caption = string.IsNullOrEmpty(Text) ? Code : Text;
                 using (var font = new Font(FontFamily.GenericSansSerif, 10))

@@ -127,6 +127,7 @@ namespace Fenvovo.ClientAce.OpcDaClientInternal
 				ThreadPool.QueueUserWorkItem(_ => action());
 		}
 
+		/// <summary>The connected server; calls made while disconnected fail with CONNECT_E_NOCONNECTION.</summary>
 		private StandInServer Server
 		{
 			get
@@ -222,10 +223,10 @@ namespace Fenvovo.ClientAce.OpcDaClientInternal
 		#region Subscriptions
 		public ReturnCode Subscribe(int clientSubscription, bool active, int updateRate, out int revisedUpdateRate, float deadband, ref ItemIdentifier[] itemIdentifiers, out int serverSubscription)
 		{
+			StandInServer server = Server;
 			Subscription s = new Subscription();
 			lock (m_Subscriptions)
 			{
-				Server.ToString();
 				s.ClientHandle = clientSubscription;
 				s.ServerHandle = m_NextHandle++;
 				s.Active = active;
@@ -241,7 +242,7 @@ namespace Fenvovo.ClientAce.OpcDaClientInternal
 
 		private Subscription Find(int serverSubscription)
 		{
-			Server.ToString();
+			StandInServer server = Server;
 			Subscription s;
 			lock (m_Subscriptions)
 				if (m_Subscriptions.TryGetValue(serverSubscription, out s))

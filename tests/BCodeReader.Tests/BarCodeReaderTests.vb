@@ -1,24 +1,14 @@
-Imports System.Diagnostics
 Imports System.IO
-Imports System.Threading
-Imports System.Windows.Forms
 Imports Xunit
 
 Public Class BarCodeReaderTests
-    ' A barcode line written into one end of a socat pseudo-terminal pair is reported by the
-    ' reader on the other end, without its terminator, with the reader's tag index.
+    ' A barcode line written into one end of a pseudo-terminal pair is reported by the reader on
+    ' the other end, cut at its terminator (13), with the reader's tag index.
     <Fact>
     Public Sub BarcodeLineOnSerialPortRaisesReadBarcode()
-        Dim dir As String = Path.Combine(Path.GetTempPath(), "bcr" & Process.GetCurrentProcess().Id)
-        Directory.CreateDirectory(dir)
-        Dim socat As Process = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & dir & "/a pty,raw,echo=0,link=" & dir & "/b") With {.UseShellExecute = False})
-        Try
-            For i = 1 To 50
-                If File.Exists(dir & "/a") And File.Exists(dir & "/b") Then Exit For
-                Thread.Sleep(100)
-            Next
+        Using line As New PtyLine()
             Dim reader As New BCodeReader.BarCodeReader()
-            reader.Port_Set = dir & "/a;9600;None;None;8;1;ASCII;13;False;0;0"
+            reader.Port_Set = line.A & ";9600;None;None;8;1;ASCII;13;False;0;0"
             reader.Tag_Index = 7
             Dim gotTag As UInteger = 0, gotValue As String = Nothing
             AddHandler reader.ReadBarcode_, Sub(s, tagId, value)
@@ -26,20 +16,14 @@ Public Class BarCodeReaderTests
                                                 gotValue = value
                                             End Sub
             reader.Start()
-            Using scanner As New FileStream(dir & "/b", FileMode.Open, FileAccess.Write)
-                Dim line() As Byte = Text.Encoding.ASCII.GetBytes("8691234567890" & vbCr)
-                scanner.Write(line, 0, line.Length)
+            Using scanner As New FileStream(line.B, FileMode.Open, FileAccess.Write)
+                Dim code() As Byte = Text.Encoding.ASCII.GetBytes("8691234567890" & vbCr & vbLf)
+                scanner.Write(code, 0, code.Length)
                 scanner.Flush()
-                Dim until As Date = Now.AddSeconds(5)
-                While gotValue Is Nothing And Now < until
-                    Application.DoEvents()
-                    Thread.Sleep(10)
-                End While
+                PtyLine.WaitFor(Function() gotValue IsNot Nothing)
             End Using
             Assert.Equal("8691234567890", gotValue)
             Assert.Equal(7UI, gotTag)
-        Finally
-            socat.Kill()
-        End Try
+        End Using
     End Sub
 End Class

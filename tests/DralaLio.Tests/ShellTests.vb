@@ -123,6 +123,19 @@ Public Class ShellTests
         Forms.Fonsiyon.Close()
     End Sub
 
+    <Fact>
+    Public Sub LoginSetsTheLevelOfAUserFromControlPanel()
+        Forms.ControlPanel.DataGridView1.Rows.Clear()
+        Forms.ControlPanel.DataGridView1.Rows.Add("Operator", "1234", "5")
+        Forms.AnaSayfa.password = 0
+        Forms.Login.Show()
+        Forms.Login.ComboBox1.SelectedItem = "Operator"
+        Forms.Login.PasswordTextBox.Text = "1234"
+        Forms.Login.OK.PerformClick()
+        Assert.Equal(5, Forms.AnaSayfa.password)
+        Assert.Equal("Operator", Forms.AnaSayfa.account_name)
+    End Sub
+
     Private Shared Function RepoRoot() As String
         Dim d As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until IO.Directory.Exists(IO.Path.Combine(d, "006_DralaLio"))

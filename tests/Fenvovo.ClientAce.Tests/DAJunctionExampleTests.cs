@@ -11,25 +11,28 @@ namespace Fenvovo.ClientAce.Tests
         [Fact]
         public void TriggerWritesBoundPropertyAndReadConnectionShowsIt()
         {
-            using (DAJunctionExample.ExampleForm form = new DAJunctionExample.ExampleForm())
+            DaServerMgtTests.OnUiThread(() =>
             {
-                form.Show();
-                DaServerMgtTests.PumpUntil(() => form.labelValue.Text.Length > 0);
-                Assert.NotEqual("", form.labelValue.Text);
+                using (DAJunctionExample.ExampleForm form = new DAJunctionExample.ExampleForm())
+                {
+                    form.Show();
+                    DaServerMgtTests.PumpUntil(() => form.labelValue.Text.Length > 0);
+                    Assert.NotEqual("", form.labelValue.Text);
 
-                form.textBoxSetpoint.Text = "0815";
-                form.buttonWrite.PerformClick();
-                DaServerMgtTests.PumpUntil(() => form.labelValue.Text == "815");
-                Assert.Equal("815", form.labelValue.Text);
+                    form.textBoxSetpoint.Text = "0815";
+                    form.buttonWrite.PerformClick();
+                    DaServerMgtTests.PumpUntil(() => form.labelValue.Text == "815");
+                    Assert.Equal("815", form.labelValue.Text);
 
-                DaServerMgt mgt = DaServerMgtTests.Connected();
-                ItemIdentifier[] ids = { new ItemIdentifier(DAJunctionExample.ExampleForm.Item, "") };
-                ItemValue[] values;
-                mgt.Read(0, ref ids, out values);
-                Assert.Equal(815, values[0].Value);
-                mgt.Disconnect();
-                form.Close();
-            }
+                    DaServerMgt mgt = DaServerMgtTests.Connected();
+                    ItemIdentifier[] ids = { new ItemIdentifier(DAJunctionExample.ExampleForm.Item, "") };
+                    ItemValue[] values;
+                    mgt.Read(0, ref ids, out values);
+                    Assert.Equal(815, values[0].Value);
+                    mgt.Disconnect();
+                    form.Close();
+                }
+            });
         }
     }
 }

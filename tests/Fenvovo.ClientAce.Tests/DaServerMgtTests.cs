@@ -34,6 +34,45 @@ namespace Fenvovo.ClientAce.Tests
             return mgt;
         }
 
+        private static readonly System.Collections.Concurrent.BlockingCollection<Action> s_UiWork = new System.Collections.Concurrent.BlockingCollection<Action>();
+        private static Thread s_UiThread;
+
+        /// <summary>
+        /// Runs a test body on the one UI thread of the tests, with a Windows Forms synchronisation
+        /// context as a program's UI thread has (Mono marshals every such context to one thread).
+        /// </summary>
+        internal static void OnUiThread(Action body)
+        {
+            lock (s_UiWork)
+            {
+                if (s_UiThread == null)
+                {
+                    s_UiThread = new Thread(() =>
+                    {
+                        SynchronizationContext.SetSynchronizationContext(new WindowsFormsSynchronizationContext());
+                        foreach (Action work in s_UiWork.GetConsumingEnumerable())
+                            work();
+                    });
+                    s_UiThread.IsBackground = true;
+                    s_UiThread.SetApartmentState(ApartmentState.STA);
+                    s_UiThread.Start();
+                }
+            }
+            Exception failure = null;
+            using (ManualResetEvent done = new ManualResetEvent(false))
+            {
+                s_UiWork.Add(() =>
+                {
+                    try { body(); }
+                    catch (Exception e) { failure = e; }
+                    finally { done.Set(); }
+                });
+                done.WaitOne();
+            }
+            if (failure != null)
+                throw new Exception(failure.Message, failure);
+        }
+
         internal static void PumpUntil(Func<bool> done)
         {
             DateTime until = DateTime.Now.AddSeconds(5);
@@ -49,9 +88,7 @@ namespace Fenvovo.ClientAce.Tests
         [Fact]
         public void WrittenValueComesBackInDataChangedOnCallersThread()
         {
-            SynchronizationContext old = SynchronizationContext.Current;
-            SynchronizationContext.SetSynchronizationContext(new WindowsFormsSynchronizationContext());
-            try
+            OnUiThread(() =>
             {
                 DaServerMgt mgt = Connected();
                 List<ItemValueCallback> changes = new List<ItemValueCallback>();
@@ -89,11 +126,7 @@ namespace Fenvovo.ClientAce.Tests
                 Assert.Equal("OPC_QUALITY_GOOD", changes[0].Quality.Name);
                 mgt.Disconnect();
                 Assert.False(mgt.IsConnected);
-            }
-            finally
-            {
-                SynchronizationContext.SetSynchronizationContext(old);
-            }
+            });
         }
 
         // Unknown items fail with E_UNKNOWNITEMID while the good ones are taken; a read-only item

@@ -17,25 +17,28 @@ namespace Fenvovo.ClientAce.Tests
         [Fact]
         public void ControlsShowChannelSettingsAndServerState()
         {
-            using (DraleLinExample.ExampleForm form = new DraleLinExample.ExampleForm())
+            DaServerMgtTests.OnUiThread(() =>
             {
-                form.Show();
-                DaServerMgtTests.PumpUntil(() => Text(form, "textBoxBaudRate") == "9600" && Text(form, "textBoxClientCount").Length > 0);
-                Assert.Equal("9600", Text(form, "textBoxBaudRate"));
-                Assert.Equal("TCP/IP", Text(form, "textBoxEncapsulationProtocol"));
-                Assert.True(int.Parse(Text(form, "textBoxClientCount")) >= 2);
-                Assert.True(int.Parse(Text(form, "textBoxActiveTagCount")) > 0);
+                using (DraleLinExample.ExampleForm form = new DraleLinExample.ExampleForm())
+                {
+                    form.Show();
+                    DaServerMgtTests.PumpUntil(() => Text(form, "textBoxBaudRate") == "9600" && Text(form, "textBoxClientCount").Length > 0);
+                    Assert.Equal("9600", Text(form, "textBoxBaudRate"));
+                    Assert.Equal("TCP/IP", Text(form, "textBoxEncapsulationProtocol"));
+                    Assert.True(int.Parse(Text(form, "textBoxClientCount")) >= 2);
+                    Assert.True(int.Parse(Text(form, "textBoxActiveTagCount")) > 0);
 
-                DaServerMgt mgt = DaServerMgtTests.Connected();
-                ItemIdentifier[] ids = { new ItemIdentifier("Channel1._System._BaudRate", "") };
-                ItemValue value = new ItemValue();
-                value.Value = 19200;
-                Assert.Equal(ReturnCode.SUCCEEDED, mgt.Write(ref ids, new[] { value }));
-                DaServerMgtTests.PumpUntil(() => Text(form, "textBoxBaudRate") == "19200");
-                Assert.Equal("19200", Text(form, "textBoxBaudRate"));
-                mgt.Disconnect();
-                form.Close();
-            }
+                    DaServerMgt mgt = DaServerMgtTests.Connected();
+                    ItemIdentifier[] ids = { new ItemIdentifier("Channel1._System._BaudRate", "") };
+                    ItemValue value = new ItemValue();
+                    value.Value = 19200;
+                    Assert.Equal(ReturnCode.SUCCEEDED, mgt.Write(ref ids, new[] { value }));
+                    DaServerMgtTests.PumpUntil(() => Text(form, "textBoxBaudRate") == "19200");
+                    Assert.Equal("19200", Text(form, "textBoxBaudRate"));
+                    mgt.Disconnect();
+                    form.Close();
+                }
+            });
         }
     }
 }

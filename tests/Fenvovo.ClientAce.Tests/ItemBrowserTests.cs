@@ -37,60 +37,66 @@ namespace Fenvovo.ClientAce.Tests
         [Fact]
         public void ItemBrowserListsTheServersItems()
         {
-            using (Form form = new Form())
+            DaServerMgtTests.OnUiThread(() =>
             {
-                ClientAceItemBrowser browser = new ClientAceItemBrowser();
-                browser.Dock = DockStyle.Fill;
-                form.Controls.Add(browser);
-                form.Show();
-                browser.Connect(DaServerMgtTests.StandInUrl());
+                using (Form form = new Form())
+                {
+                    ClientAceItemBrowser browser = new ClientAceItemBrowser();
+                    browser.Dock = DockStyle.Fill;
+                    form.Controls.Add(browser);
+                    form.Show();
+                    browser.Connect(DaServerMgtTests.StandInUrl());
 
-                TreeView tree = new List<TreeView>(Find<TreeView>(browser))[0];
-                TreeNode root = tree.Nodes[tree.Nodes.Count - 1];
-                root.Expand();
-                DaServerMgtTests.PumpUntil(() => FindNode(tree.Nodes, "Simulation") != null);
-                TreeNode branch = FindNode(tree.Nodes, "Simulation");
-                Assert.NotNull(branch);
-                branch.Expand();
-                tree.SelectedNode = branch;
-                Application.DoEvents();
+                    TreeView tree = new List<TreeView>(Find<TreeView>(browser))[0];
+                    TreeNode root = tree.Nodes[tree.Nodes.Count - 1];
+                    root.Expand();
+                    DaServerMgtTests.PumpUntil(() => FindNode(tree.Nodes, "Simulation") != null);
+                    TreeNode branch = FindNode(tree.Nodes, "Simulation");
+                    Assert.NotNull(branch);
+                    branch.Expand();
+                    tree.SelectedNode = branch;
+                    Application.DoEvents();
 
-                ListView list = new List<ListView>(Find<ListView>(browser)).Find(l => l.Items.Count > 0);
-                Assert.NotNull(list);
-                foreach (ListViewItem item in list.Items)
-                    item.Selected = true;
-                OpcDaItem[] selected = browser.GetSelectedItems();
-                OpcDaItem int16 = System.Array.Find(selected, i => i.ItemName == "Simulation.Int16");
-                Assert.NotNull(int16);
-                Assert.Equal(typeof(short), int16.DataType);
-                Assert.Equal(AccessRights.READWRITE, int16.AccessRights);
-                Assert.Equal(7, selected.Length);
-                browser.DisconnectAll();
-            }
+                    ListView list = new List<ListView>(Find<ListView>(browser)).Find(l => l.Items.Count > 0);
+                    Assert.NotNull(list);
+                    foreach (ListViewItem item in list.Items)
+                        item.Selected = true;
+                    OpcDaItem[] selected = browser.GetSelectedItems();
+                    OpcDaItem int16 = System.Array.Find(selected, i => i.ItemName == "Simulation.Int16");
+                    Assert.NotNull(int16);
+                    Assert.Equal(typeof(short), int16.DataType);
+                    Assert.Equal(AccessRights.READWRITE, int16.AccessRights);
+                    Assert.Equal(7, selected.Length);
+                    browser.DisconnectAll();
+                }
+            });
         }
 
         // NewServerForm: the server browser lists the stand-in under the local machine.
         [Fact]
         public void ServerBrowserListsTheStandInServer()
         {
-            using (Form form = new Form())
+            DaServerMgtTests.OnUiThread(() =>
             {
-                ClientAceServerBrowser browser = new ClientAceServerBrowser();
-                ((System.ComponentModel.ISupportInitialize)browser).BeginInit();
-                browser.Dock = DockStyle.Fill;
-                ((System.ComponentModel.ISupportInitialize)browser).EndInit();
-                form.Controls.Add(browser);
-                form.Show();
-                TreeView tree = new List<TreeView>(Find<TreeView>(browser))[0];
-                TreeNode local = tree.Nodes[0];
-                local.Expand();
-                DaServerMgtTests.PumpUntil(() => FindNode(local.Nodes, "Fenvovo.OpcDaStandIn.1") != null);
-                TreeNode server = FindNode(local.Nodes, "Fenvovo.OpcDaStandIn.1");
-                Assert.NotNull(server);
-                tree.SelectedNode = server;
-                Application.DoEvents();
-                Assert.Equal(DaServerMgtTests.StandInUrl(), browser.GetSelectedServer().Url);
-            }
+                using (Form form = new Form())
+                {
+                    ClientAceServerBrowser browser = new ClientAceServerBrowser();
+                    ((System.ComponentModel.ISupportInitialize)browser).BeginInit();
+                    browser.Dock = DockStyle.Fill;
+                    ((System.ComponentModel.ISupportInitialize)browser).EndInit();
+                    form.Controls.Add(browser);
+                    form.Show();
+                    TreeView tree = new List<TreeView>(Find<TreeView>(browser))[0];
+                    TreeNode local = tree.Nodes[0];
+                    local.Expand();
+                    DaServerMgtTests.PumpUntil(() => FindNode(local.Nodes, "Fenvovo.OpcDaStandIn.1") != null);
+                    TreeNode server = FindNode(local.Nodes, "Fenvovo.OpcDaStandIn.1");
+                    Assert.NotNull(server);
+                    tree.SelectedNode = server;
+                    Application.DoEvents();
+                    Assert.Equal(DaServerMgtTests.StandInUrl(), browser.GetSelectedServer().Url);
+                }
+            });
         }
     }
 }

@@ -56,7 +56,7 @@ namespace Neodynamic.SDK.BarcodeBuilderUI
 
         void Preview()
         {
-            try { preview.Image = barcode.Code == "" ? null : barcode.Image; }
+            try { preview.Image = barcode.Image; }
             catch (Exception) { preview.Image = null; } // a code the symbology cannot hold shows no preview
         }
     }
