@@ -179,6 +179,7 @@ Partial Public Class ControlPanel
             GroupBox18.Visible = True
             On Error Resume Next
             HTTPSession.RuntimeKapandı = False
+            WebServer.Main()
         End If
     End Sub
 
@@ -590,5 +591,193 @@ hata:
 
 #End Region
 
+#Region "Sms And E-mail"
+
+    Private Sub GsmRadio_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GsmRadio.CheckedChanged, GsmScriptRadio.CheckedChanged
+        GroupBox7.Enabled = GsmRadio.Checked
+        Button29.Enabled = GsmScriptRadio.Checked
+        If Not GsmRadio.Checked AndAlso SerialPort1.IsOpen Then SerialPort1.Close()
+    End Sub
+
+    Private Sub CheckBox4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox4.CheckedChanged
+        TextBox12.Enabled = CheckBox4.Checked
+    End Sub
+
+    ''' <summary>
+    ''' Opens SerialPort1 with the modem settings (port, baud, parity, handshake, data and stop bits);
+    ''' GsmTimeOutTimer closes it again when it stays unused.
+    ''' </summary>
+    Private Sub ModemAc()
+        GsmTimeOutTimer.Stop()
+        If Not SerialPort1.IsOpen Then
+            SerialPort1.PortName = ComboBox13.Text
+            SerialPort1.BaudRate = Val(ComboBox12.Text)
+            SerialPort1.Parity = [Enum].Parse(GetType(Parity), IIf(ComboBox11.Text = "", "None", ComboBox11.Text))
+            SerialPort1.Handshake = [Enum].Parse(GetType(Handshake), Replace(IIf(ComboBox9.Text = "", "None", ComboBox9.Text), "ReqToSend XOnXOff", "RequestToSendXOnXOff"))
+            SerialPort1.DataBits = NumericUpDown8.Value
+            SerialPort1.StopBits = NumericUpDown9.Value
+            SerialPort1.Open()
+        End If
+        GsmTimeOutTimer.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Sends an AT command and collects the answer in ResponseData until it holds bekle (True) or
+    ''' ERROR, or GsmTimeOutTimer's interval passes; ResponseErr then tells why.
+    ''' </summary>
+    Private Function ModemKomut(ByVal komut As String, ByVal bekle As String) As Boolean
+        ResponseData = ""
+        ResponseErr = ""
+        SerialPort1.DiscardInBuffer()
+        SerialPort1.Write(komut)
+        Dim son As Date = Now.AddMilliseconds(GsmTimeOutTimer.Interval)
+        Do
+            ResponseData &= SerialPort1.ReadExisting()
+            If ResponseData.Contains(bekle) Then Return True
+            If ResponseData.Contains("ERROR") Then
+                ResponseErr = ResponseData
+                Return False
+            End If
+            Thread.Sleep(20)
+        Loop While Now < son
+        ResponseErr = "Time out"
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Sends one SMS through the GSM modem (text mode; the message centre number first when
+    ''' CheckBox4 asks for it). False with ResponseErr set when the modem refuses or is silent.
+    ''' </summary>
+    Friend Function SmsGonder(ByVal Numara As String, ByVal Mesaj As String) As Boolean
+        Try
+            ModemAc()
+            If Not ModemKomut("AT" & vbCr, "OK") Then Return False
+            If Not ModemKomut("AT+CMGF=1" & vbCr, "OK") Then Return False
+            If CheckBox4.Checked AndAlso Not ModemKomut("AT+CSCA=""" & TextBox12.Text & """" & vbCr, "OK") Then Return False
+            If Not ModemKomut("AT+CMGS=""" & Numara & """" & vbCr, ">") Then Return False
+            Return ModemKomut(Mesaj & Chr(26), "OK")
+        Catch ex As Exception
+            ResponseErr = ex.Message
+            Return False
+        Finally
+            GsmTimeOutTimer.Start()
+        End Try
+    End Function
+
+    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
+        Try
+            ModemAc()
+            If ModemKomut("AT" & vbCr, "OK") Then
+                TextBox5.Text = "Connected"
+            Else
+                TextBox5.Text = "Not Connected: " & ResponseErr
+            End If
+        Catch ex As Exception
+            TextBox5.Text = "Not Connected: " & ex.Message
+        End Try
+    End Sub
+
+    Private Sub GsmTimeOutTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GsmTimeOutTimer.Tick
+        GsmTimeOutTimer.Stop()
+        If SerialPort1.IsOpen Then SerialPort1.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Send: a test SMS of TextBox10 to TextBox11.
+    ''' </summary>
+    Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
+        If TextBox11.Text = "" Then Exit Sub
+        If SmsGonder(TextBox11.Text, TextBox10.Text) Then
+            MsgBox("Sms was sent")
+        Else
+            MsgBox("Sms cannot send: " & ResponseErr)
+        End If
+    End Sub
+
+    Private Sub Button12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button12.Click
+        If TextBox11.Text.Trim = "" Or ComboBox14.Items.Contains(TextBox11.Text.Trim) Then Exit Sub
+        ComboBox14.Items.Add(TextBox11.Text.Trim)
+    End Sub
+
+    Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
+        If ComboBox14.SelectedIndex > -1 Then ComboBox14.Items.RemoveAt(ComboBox14.SelectedIndex)
+        ComboBox14.Text = ""
+    End Sub
+
+    Private Sub ComboBox14_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox14.SelectedIndexChanged
+        If ComboBox14.SelectedIndex > -1 Then TextBox11.Text = ComboBox14.SelectedItem
+    End Sub
+
+    ''' <summary>
+    ''' Where a phone number or mail address is used by a Sms / E-mail function ("Sms/tags\number:0").
+    ''' </summary>
+    Private Sub AliciKullananlar(ByVal metod As String, ByVal alici As String)
+        Dim liste As New ArrayList
+        Dim kaynaklar As New List(Of KeyValuePair(Of String, String))
+        For i = 0 To AnaSayfa.DataGridView2.RowCount - 1
+            kaynaklar.Add(New KeyValuePair(Of String, String)(AnaSayfa.DataGridView2.Rows(i).Cells(0).Value & " / " & AnaSayfa.DataGridView2.Rows(i).Cells(1).Value, CStr(AnaSayfa.DataGridView2.Rows(i).Cells(20).Value)))
+        Next
+        For i = 0 To ScheduleGrid.RowCount - 1
+            kaynaklar.Add(New KeyValuePair(Of String, String)("Schedule / Line " & i, CStr(ScheduleGrid.Rows(i).Cells(4).Tag)))
+        Next
+        For i = 0 To Alarm.AlarmGrid.RowCount - 1
+            kaynaklar.Add(New KeyValuePair(Of String, String)("Alarm / Line " & i, Alarm.AlarmGrid.Rows(i).Cells(10).Value & Chr(2) & Alarm.AlarmGrid.Rows(i).Cells(12).Value))
+        Next
+        For Each k As KeyValuePair(Of String, String) In kaynaklar
+            For Each f As String In Split(k.Value, Chr(2))
+                Dim p() As String = Split(f, "/", 2)
+                If p(0) = metod AndAlso p.Length > 1 Then
+                    Dim a() As String = Split(p(1), "\")
+                    If Split(a(a.Length - 1), ":")(0) = alici And Not liste.Contains(k.Key) Then liste.Add(k.Key)
+                End If
+            Next
+        Next
+        If liste.Count = 0 Then
+            MsgBox(alici & " is not used.")
+        Else
+            MsgBox(alici & " is used by:" & vbNewLine & String.Join(vbNewLine, liste.ToArray(GetType(String))))
+        End If
+    End Sub
+
+    Private Sub Button16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button16.Click
+        AliciKullananlar("Sms", ComboBox14.Text)
+    End Sub
+
+    Private Sub Button17_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button17.Click
+        AliciKullananlar("E-mail", ComboBox15.Text)
+    End Sub
+
+    Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button15.Click
+        If TextBox18.Text.Trim = "" Or ComboBox15.Items.Contains(TextBox18.Text.Trim) Then Exit Sub
+        ComboBox15.Items.Add(TextBox18.Text.Trim)
+    End Sub
+
+    Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
+        If ComboBox15.SelectedIndex > -1 Then ComboBox15.Items.RemoveAt(ComboBox15.SelectedIndex)
+        ComboBox15.Text = ""
+    End Sub
+
+    Private Sub ComboBox15_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox15.SelectedIndexChanged
+        If ComboBox15.SelectedIndex > -1 Then TextBox18.Text = ComboBox15.SelectedItem
+    End Sub
+
+    ''' <summary>
+    ''' Send: a test mail (From TextBox19, To TextBox18, Subject TextBox17, text TextBox16) through the
+    ''' SMTP server of the e-mail setup, as the runtime's E-mail function sends.
+    ''' </summary>
+    Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button13.Click
+        Try
+            Dim message As New Mail.MailMessage(TextBox19.Text, TextBox18.Text, TextBox17.Text, TextBox16.Text)
+            Dim smtp As New Mail.SmtpClient(TextBox15.Text, CInt(NumericUpDown10.Value))
+            smtp.EnableSsl = CheckBox5.Checked
+            smtp.Credentials = New NetworkCredential(TextBox14.Text, TextBox13.Text)
+            smtp.Send(message)
+            MsgBox("E-mail was sent")
+        Catch ex As Exception
+            MsgBox("E-mail cannot send: " & ex.Message)
+        End Try
+    End Sub
+
+#End Region
 
 End Class

@@ -595,8 +595,8 @@ Hata:
             Next
             For i As Integer = 0 To grid.RowCount - 1
                 Dim ad As String = CStr(grid.Rows(i).Cells(1).Value), tur As String = CStr(grid.Rows(i).Cells(2).Value)
-                Dim karsiTur As String = IIf(karsi.ContainsKey(ad), karsi(ad), "")
-                tablo.Rows.Add(ad, tur, karsiTur, IIf(karsiTur = tur, "OK", IIf(karsiTur = "", "Not found", "Different type")))
+                Dim karsiTur As String = If(karsi.ContainsKey(ad), karsi(ad), "")
+                tablo.Rows.Add(ad, tur, karsiTur, If(karsiTur = tur, "OK", If(karsiTur = "", "Not found", "Different type")))
                 karsi.Remove(ad)
             Next
             For Each k As KeyValuePair(Of String, String) In karsi
@@ -617,5 +617,240 @@ Hata:
         sonuc.Add(ipSira)
         e.Result = sonuc
     End Sub
+
+    ''' <summary>
+    ''' Adds the address typed in the combo to its permit list (DralaLio clients or Modbus TCP
+    ''' masters), once.
+    ''' </summary>
+    Private Sub IpEkle(ByVal combo As ComboBox)
+        Dim ip As System.Net.IPAddress = Nothing
+        If Not System.Net.IPAddress.TryParse(combo.Text.Trim, ip) Then
+            MsgBox("Invalid IP address!")
+            Exit Sub
+        End If
+        If Not combo.Items.Contains(ip.ToString) Then combo.Items.Add(ip.ToString)
+        combo.SelectedItem = ip.ToString
+    End Sub
+
+    Private Sub Button30_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button30.Click
+        IpEkle(IpComboBox)
+    End Sub
+
+    Private Sub Button31_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button31.Click
+        If IpComboBox.SelectedIndex > -1 Then IpComboBox.Items.RemoveAt(IpComboBox.SelectedIndex)
+        IpComboBox.Text = ""
+    End Sub
+
+    Private Sub Button38_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button38.Click
+        IpEkle(ModbusIpComboBox)
+    End Sub
+
+    Private Sub Button36_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button36.Click
+        If ModbusIpComboBox.SelectedIndex > -1 Then ModbusIpComboBox.Items.RemoveAt(ModbusIpComboBox.SelectedIndex)
+        ModbusIpComboBox.Text = ""
+    End Sub
+
+    ''' <summary>
+    ''' Restart of the DralaLio tag server: the new port and permit list take effect.
+    ''' </summary>
+    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+        On Error Resume Next
+        Disableden = True
+        DralaLioSession.tcpListener.Stop()
+        EnableClient()
+    End Sub
+
+    ''' <summary>
+    ''' Restart of the Modbus TCP slave, when it is enabled.
+    ''' </summary>
+    Private Sub Button39_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button39.Click
+        On Error Resume Next
+        ModbusDisableden = True
+        ModbusTcpSession.tcpListener.Stop()
+        If CheckBox19.Checked Then
+            ModbusDisableden = False
+            ModbusTcpSlave.Main()
+        End If
+    End Sub
+
+    Private Sub CheckBox19_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox19.CheckedChanged
+        On Error Resume Next
+        If CheckBox19.Checked Then
+            ModbusDisableden = False
+            ModbusTcpSlave.Main()
+        Else
+            ModbusDisableden = True
+            ModbusTcpSession.tcpListener.Stop()
+        End If
+    End Sub
+
+    Private Sub CheckBox20_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox20.CheckedChanged
+        CheckBox20_Checked = CheckBox20.Checked
+        ModbusIpComboBox.Enabled = Not CheckBox20.Checked
+        Button38.Enabled = Not CheckBox20.Checked
+        Button36.Enabled = Not CheckBox20.Checked
+    End Sub
+
+#Region "Servers this client connects to"
+
+    ''' <summary>
+    ''' Connect: asks the DralaLio server TextBox2:NumericUpDown2 for its tag list and adds its tags
+    ''' to DataGridView3 (server, tag, type, client tag, access, client tag id), keeping rows already
+    ''' there.
+    ''' </summary>
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Dim sunucu As String = TextBox2.Text.Trim & ":" & NumericUpDown2.Value
+        Dim cevap As String = ""
+        Try
+            Using client As New System.Net.Sockets.TcpClient
+                Dim ar As IAsyncResult = client.BeginConnect(TextBox2.Text.Trim, CInt(NumericUpDown2.Value), Nothing, Nothing)
+                If ar.AsyncWaitHandle.WaitOne(CInt(NumericUpDown6.Value), True) AndAlso client.Connected Then
+                    Dim akis As System.Net.Sockets.NetworkStream = client.GetStream()
+                    akis.ReadTimeout = NumericUpDown6.Value
+                    Dim gonder() As Byte = System.Text.Encoding.Default.GetBytes("Tag List" & Chr(2))
+                    akis.Write(gonder, 0, gonder.Length)
+                    Dim tampon(client.ReceiveBufferSize - 1) As Byte, n As Integer
+                    Dim alinan As New System.Text.StringBuilder
+                    Do
+                        n = akis.Read(tampon, 0, tampon.Length)
+                        alinan.Append(System.Text.Encoding.Default.GetString(tampon, 0, n))
+                    Loop While n > 0
+                    cevap = alinan.ToString
+                End If
+            End Using
+        Catch ex As Exception
+        End Try
+        If Not cevap.StartsWith("Tag List Answer") Then
+            MsgBox(sunucu & " Not Connected!")
+            Exit Sub
+        End If
+        Dim satirlar() As String = Split(cevap, Chr(2))
+        For i As Integer = 1 To satirlar.Length - 3
+            Dim t() As String = Split(satirlar(i), "¶")
+            Dim var As Boolean = False
+            For Each r As DataGridViewRow In DataGridView3.Rows
+                If r.Cells(0).Value = sunucu And r.Cells(1).Value = t(0) Then var = True
+            Next
+            If Not var Then DataGridView3.Rows.Add(sunucu, t(0), t(1), "", "Read Write", "")
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Writes the synchronisation table into the tag list: column 6 of each client tag gets
+    ''' "server/server tag:access\" for every row naming it (the form the runtime reads).
+    ''' </summary>
+    Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
+        For i As Integer = 0 To Tag_Creator.DataGridView1.RowCount - 1
+            Tag_Creator.DataGridView1.Rows(i).Cells(6).Value = ""
+        Next
+        For Each r As DataGridViewRow In DataGridView3.Rows
+            Dim index As Integer = Array.IndexOf(Tag_Creator.TagTableTagName, r.Cells(3).Value)
+            r.Cells(5).Value = IIf(index > -1, CStr(index), "")
+            If index < 0 Then Continue For
+            Tag_Creator.DataGridView1.Rows(index).Cells(6).Value &= r.Cells(0).Value & "/" & r.Cells(1).Value & ":" & r.Cells(4).Value & "\"
+        Next
+        Tag_Creator.tag_say()
+        Tag_Creator.Tag_table_test()
+    End Sub
+
+    Private Sub Button34_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button34.Click
+        If GroupBox6.Dock = DockStyle.Fill Then
+            GroupBox6.Dock = DockStyle.None
+            Button34.Text = "Full Screen"
+        Else
+            GroupBox6.Dock = DockStyle.Fill
+            GroupBox6.BringToFront()
+            Button34.Text = "Normal Screen"
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Right click on the table: the access menu on the Read/Write column, else the synchronisation
+    ''' menu with the client tags of the row's type.
+    ''' </summary>
+    Private Sub DataGridView3_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DataGridView3.MouseClick
+        If e.Button <> System.Windows.Forms.MouseButtons.Right Then Exit Sub
+        Dim hit As DataGridView.HitTestInfo = DataGridView3.HitTest(e.X, e.Y)
+        If hit.RowIndex < 0 Then Exit Sub
+        If Not DataGridView3.Rows(hit.RowIndex).Selected Then
+            DataGridView3.ClearSelection()
+            DataGridView3.CurrentCell = DataGridView3.Rows(hit.RowIndex).Cells(Math.Max(hit.ColumnIndex, 0))
+            DataGridView3.Rows(hit.RowIndex).Selected = True
+        End If
+        If hit.ColumnIndex = 4 Then
+            ServerReadWriteSet.Show(MousePosition)
+            Exit Sub
+        End If
+        ToolStripTextBox1.Text = DataGridView3.Rows(hit.RowIndex).Cells(1).Value
+        getirblok = True
+        Synchronization.Items.Clear()
+        For i As Integer = 0 To Tag_Creator.DataGridView1.RowCount - 1
+            If Tag_Creator.DataGridView1.Rows(i).Cells(2).Value = DataGridView3.Rows(hit.RowIndex).Cells(2).Value Then Synchronization.Items.Add(Tag_Creator.DataGridView1.Rows(i).Cells(1).Value)
+        Next
+        getirblok = False
+        ContextMenuStrip1.Show(MousePosition)
+    End Sub
+
+    Private Function SeciliSunucuSatirlari() As List(Of DataGridViewRow)
+        Dim liste As New List(Of DataGridViewRow)
+        For Each c As DataGridViewCell In DataGridView3.SelectedCells
+            If Not liste.Contains(c.OwningRow) Then liste.Add(c.OwningRow)
+        Next
+        For Each r As DataGridViewRow In DataGridView3.SelectedRows
+            If Not liste.Contains(r) Then liste.Add(r)
+        Next
+        Return liste
+    End Function
+
+    Private Sub Synchronization_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Synchronization.SelectedIndexChanged
+        If getirblok Or Synchronization.SelectedIndex < 0 Or DataGridView3.CurrentRow Is Nothing Then Exit Sub
+        DataGridView3.CurrentRow.Cells(3).Value = Synchronization.SelectedItem
+        ContextMenuStrip1.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Add New Tag in Client: an internal tag named and typed as each selected server tag, which is
+    ''' then its synchronous tag.
+    ''' </summary>
+    Private Sub AddNewTagForClient_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddNewTagForClient.Click
+        For Each r As DataGridViewRow In SeciliSunucuSatirlari()
+            Dim ad As String = r.Cells(1).Value
+            If Array.IndexOf(Tag_Creator.TagTableTagName, ad) < 0 Then
+                Tag_Creator.DataGridView1.Rows.Add("Internal", ad, r.Cells(2).Value, "0", "Not Historical", "", "", "")
+                Tag_Creator.tag_say()
+            End If
+            r.Cells(3).Value = ad
+        Next
+        Tag_Creator.Tag_table_test()
+    End Sub
+
+    Private Sub DeSynchronization_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeSynchronization.Click
+        For Each r As DataGridViewRow In SeciliSunucuSatirlari()
+            r.Cells(3).Value = ""
+            r.Cells(5).Value = ""
+        Next
+    End Sub
+
+    Private Sub ClearAsenkronTagToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearAsenkronTagToolStripMenuItem.Click
+        For i As Integer = DataGridView3.RowCount - 1 To 0 Step -1
+            If CStr(DataGridView3.Rows(i).Cells(3).Value) = "" Then DataGridView3.Rows.RemoveAt(i)
+        Next
+    End Sub
+
+    Private Sub DeleteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteToolStripMenuItem.Click
+        For Each r As DataGridViewRow In SeciliSunucuSatirlari()
+            DataGridView3.Rows.Remove(r)
+        Next
+    End Sub
+
+    Private Sub ServerReadWriteSetCombo_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ServerReadWriteSetCombo.SelectedIndexChanged
+        If ServerReadWriteSetCombo.SelectedIndex < 0 Then Exit Sub
+        For Each r As DataGridViewRow In SeciliSunucuSatirlari()
+            r.Cells(4).Value = ServerReadWriteSetCombo.SelectedItem
+        Next
+        ServerReadWriteSet.Close()
+    End Sub
+
+#End Region
 
 End Class

@@ -542,4 +542,36 @@ hata:
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Table list buttons: column 2 empties the table, column 3 lists its columns, column 4 drops it
+    ''' (both after asking); the list is read again.
+    ''' </summary>
+    Private Sub SqlTableDataGrid_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles SqlTableDataGrid.CellClick
+        If e.RowIndex < 0 Then Exit Sub
+        Dim tablo As String = CStr(SqlTableDataGrid.Rows(e.RowIndex).Cells(0).Value)
+        Dim sql As String = ""
+        Select Case e.ColumnIndex
+            Case 2
+                If MsgBox("All rows of " & tablo & " will be deleted. Continue?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then sql = "DELETE FROM " & QuoteName(tablo)
+            Case 3
+                Dim hucre As DataGridViewComboBoxCell = SqlTableDataGrid.Rows(e.RowIndex).Cells(3)
+                hucre.Items.Clear()
+                For Each kolon As Object In CType(sql_column_getir(tablo), ComboBox).Items
+                    hucre.Items.Add(kolon)
+                Next
+            Case 4
+                If MsgBox(tablo & " will be deleted. Continue?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then sql = "DROP TABLE " & QuoteName(tablo)
+        End Select
+        If sql = "" Then Exit Sub
+        Try
+            Using cn As New SqlClient.SqlConnection("Server=" & TextBox6.Text & ";uid=" & TextBox8.Text & ";pwd=" & TextBox7.Text & ";database=" & ComboBox10.Text & ";Connection Timeout=" & SQLTimout.Value)
+                cn.Open()
+                Call New SqlClient.SqlCommand(sql, cn).ExecuteNonQuery()
+            End Using
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+        sql_table_getir(True)
+    End Sub
+
 End Class

@@ -315,4 +315,141 @@ Partial Public Class ControlPanel
         Next
     End Sub
 
+    Private Sub TemplateCombo_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TemplateCombo.SelectedIndexChanged
+        panel2refresh()
+        TempCrossReferance.Items.Clear()
+        If TemplateCombo.SelectedIndex > -1 Then TempCrossReferance.Items.AddRange(FonksiyonKullananlar("PrintDocument/" & TemplateCombo.SelectedItem).ToArray)
+    End Sub
+
+    ''' <summary>
+    ''' Writes Panel2 as the template ad: one DataGridView4 row (printer, background, height, width,
+    ''' print folder, resolution, orientation) and a DataGridView5 row per label and barcode.
+    ''' </summary>
+    Private Sub SablonKaydet(ByVal ad As String)
+        Panel2.Controls.Remove(işaret)
+        For i As Integer = DataGridView4.RowCount - 1 To 0 Step -1
+            If DataGridView4.Rows(i).Cells(0).Value = ad Then DataGridView4.Rows.RemoveAt(i)
+        Next
+        For i As Integer = DataGridView5.RowCount - 1 To 0 Step -1
+            If DataGridView5.Rows(i).Cells(0).Value = ad Then DataGridView5.Rows.RemoveAt(i)
+        Next
+        DataGridView4.Rows.Add(ad, PrinterCombo.Text, BackImgPath, Panel2.Height, Panel2.Width, FolderBrowserDialog1.SelectedPath, PrintResolution.Text, IIf(PrinterLandspace.Text = "", "Portrait", PrinterLandspace.Text))
+        For Each ctrl As Control In Panel2.Controls
+            Dim konum As String = ctrl.Location.X & ";" & ctrl.Location.Y
+            If Mid(ctrl.Name, 1, 6) = "Label_" Then
+                Dim n As Integer = DataGridView5.Rows.Add(ad, ctrl.Name, "", ctrl.Text, "", konum)
+                DataGridView5(3, n).Style.Font = ctrl.Font
+                DataGridView5(3, n).Style.ForeColor = ctrl.ForeColor
+                DataGridView5(3, n).Style.BackColor = ctrl.BackColor
+            ElseIf Mid(ctrl.Name, 1, 6) = "Barcod" Then
+                Dim bilgi() As String = Split(ctrl.Tag, Chr(2))
+                DataGridView5.Rows.Add(ad, ctrl.Name, bilgi(0), bilgi(1), bilgi(2), konum)
+            End If
+        Next
+    End Sub
+
+    Private Sub SaveTemplate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveTemplate.Click
+        If TemplateCombo.SelectedIndex < 0 Then
+            SaveAsTemplate.PerformClick()
+        Else
+            SablonKaydet(TemplateCombo.SelectedItem)
+        End If
+    End Sub
+
+    Private Sub SaveAsTemplate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveAsTemplate.Click
+        Template_.Kime = "Print"
+        If Template_.ShowDialog <> DialogResult.OK Then Exit Sub
+        If TemplateCombo.Items.Contains(Template_.TextBox1.Text) Then
+            MsgBox(Template_.TextBox1.Text & " already exists!")
+            Exit Sub
+        End If
+        SablonKaydet(Template_.TextBox1.Text)
+        TemplateCombo.Items.Add(Template_.TextBox1.Text)
+        TemplateCombo.SelectedItem = Template_.TextBox1.Text
+    End Sub
+
+    Private Sub DeleteTemplate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteTemplate.Click
+        If TemplateCombo.SelectedIndex < 0 Then Exit Sub
+        If TempCrossReferance.Items.Count > 0 Then
+            MsgBox("Template cannot delete! Because using.")
+            Exit Sub
+        End If
+        Dim ad As String = TemplateCombo.SelectedItem
+        For i As Integer = DataGridView4.RowCount - 1 To 0 Step -1
+            If DataGridView4.Rows(i).Cells(0).Value = ad Then DataGridView4.Rows.RemoveAt(i)
+        Next
+        For i As Integer = DataGridView5.RowCount - 1 To 0 Step -1
+            If DataGridView5.Rows(i).Cells(0).Value = ad Then DataGridView5.Rows.RemoveAt(i)
+        Next
+        TemplateCombo.Items.Remove(ad)
+        TemplateCombo.SelectedIndex = -1
+        panel2refresh()
+    End Sub
+
+    Private Sub SelectObjectSec_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectObjectSec.DropDownClosed
+        If SelectObjectSec.SelectedIndex < 0 Then Exit Sub
+        For Each ctrl As Control In Panel2.Controls
+            If ctrl.Name = SelectObjectSec.SelectedItem And ctrl.Name <> "işaret" Then
+                obje = ctrl
+                ciz(obje.Height + 5, obje.Width + 5, obje.Location.X - 3, obje.Location.Y - 3)
+                ToolStripStatusLabel5.Text = "Object Name: " & obje.name
+                Exit For
+            End If
+        Next
+    End Sub
+
+    Private Sub ToolStripComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripComboBox1.SelectedIndexChanged
+        If getirblok Or obje Is Nothing OrElse Mid(obje.Name, 1, 6) <> "Label_" Then Exit Sub
+        obje.Text = ToolStripComboBox1.SelectedItem
+        ciz(obje.Height + 5, obje.Width + 5, obje.Location.X - 3, obje.Location.Y - 3)
+    End Sub
+
+    Private Sub Font_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Font.Click
+        If obje Is Nothing Then Exit Sub
+        FontDialog1.Font = obje.Font
+        If FontDialog1.ShowDialog = DialogResult.OK Then obje.Font = FontDialog1.Font
+    End Sub
+
+    Private Sub ForeColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ForeColor.Click
+        If obje Is Nothing Then Exit Sub
+        If ColorDialog1.ShowDialog = DialogResult.OK Then obje.ForeColor = ColorDialog1.Color
+    End Sub
+
+    Private Sub BackColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BackColor.Click
+        If obje Is Nothing Then Exit Sub
+        If ColorDialog1.ShowDialog = DialogResult.OK Then obje.BackColor = ColorDialog1.Color
+    End Sub
+
+    Private Sub TagDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TagDelete.Click
+        If obje Is Nothing Then Exit Sub
+        Panel2.Controls.Remove(obje)
+        Panel2.Controls.Remove(işaret)
+        obje = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' The barcode's template (SelectTemplate, "&lt;name&gt;.Dat"), code tag (ValueTagSec) and text tag
+    ''' (TextTagSec) are kept in its Tag; the picture is drawn again with the tags' values.
+    ''' </summary>
+    Private Sub BarkodAyari(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectTemplate.SelectedIndexChanged, ValueTagSec.SelectedIndexChanged, TextTagSec.SelectedIndexChanged
+        If getirblok Or obje Is Nothing OrElse Mid(obje.Name, 1, 6) <> "Barcod" Then Exit Sub
+        Dim bilgi() As String = Split(obje.Tag, Chr(2))
+        If SelectTemplate.SelectedIndex > -1 Then bilgi(0) = SelectTemplate.SelectedItem & ".Dat"
+        If ValueTagSec.SelectedIndex > -1 Then bilgi(1) = ValueTagSec.SelectedItem
+        If TextTagSec.SelectedIndex > -1 Then bilgi(2) = TextTagSec.SelectedItem
+        obje.Tag = bilgi(0) & Chr(2) & bilgi(1) & Chr(2) & bilgi(2)
+        Try
+            Dim yol As String = Mid(AnaSayfa.OpenFileDialog1.FileName, 1, AnaSayfa.OpenFileDialog1.FileName.Length - 4)
+            Using fs As New IO.FileStream(yol & "\" & bilgi(0), IO.FileMode.Open)
+                BarcodeWizard.BarcodeBuilderUI1.Barcode = New Runtime.Serialization.Formatters.Binary.BinaryFormatter().Deserialize(fs)
+            End Using
+            If bilgi(1) <> "NotSet" Then BarcodeWizard.BarcodeBuilderUI1.Barcode.Code = PrintPanel.ValueGetir(bilgi(1))
+            If bilgi(2) <> "NotSet" Then BarcodeWizard.BarcodeBuilderUI1.Barcode.Text = PrintPanel.ValueGetir(bilgi(2))
+            obje.Image = BarcodeWizard.BarcodeBuilderUI1.Barcode.Image
+            ciz(obje.Height + 5, obje.Width + 5, obje.Location.X - 3, obje.Location.Y - 3)
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+    End Sub
+
 End Class

@@ -313,21 +313,30 @@ cik:            End If
     ''' </summary>
     Friend Sub ReportTmpcrossref()
         ReportCross.Items.Clear()
-        Dim aranan As String = "CreateReport/" & ReportTemplate.SelectedItem
+        ReportCross.Items.AddRange(FonksiyonKullananlar("CreateReport/" & ReportTemplate.SelectedItem).ToArray)
+    End Sub
+
+    ''' <summary>
+    ''' Where a function entry (e.g. "PrintDocument/Label1") is used: screen objects, toolstrip items,
+    ''' schedule lines and alarms, in the form AnaSayfa.screen_crossreferance lists them.
+    ''' </summary>
+    Friend Function FonksiyonKullananlar(ByVal aranan As String) As ArrayList
+        Dim liste As New ArrayList
         Dim kullanir = Function(f As Object) Array.IndexOf(Split(CStr(f), Chr(2)), aranan) > -1
         For i = 0 To AnaSayfa.DataGridView2.RowCount - 1
-            If kullanir(AnaSayfa.DataGridView2.Rows(i).Cells(20).Value) Then ReportCross.Items.Add(AnaSayfa.DataGridView2.Rows(i).Cells(0).Value & " / " & AnaSayfa.DataGridView2.Rows(i).Cells(1).Value)
+            If kullanir(AnaSayfa.DataGridView2.Rows(i).Cells(20).Value) Then liste.Add(AnaSayfa.DataGridView2.Rows(i).Cells(0).Value & " / " & AnaSayfa.DataGridView2.Rows(i).Cells(1).Value)
         Next
         For i = 0 To AnaSayfa.TSDatagrid.RowCount - 1
-            If kullanir(AnaSayfa.TSDatagrid.Rows(i).Cells(29).Value) Then ReportCross.Items.Add(AnaSayfa.TSDatagrid.Rows(i).Cells(0).Value & " / " & AnaSayfa.TSDatagrid.Rows(i).Cells(20).Value & " / " & AnaSayfa.TSDatagrid.Rows(i).Cells(1).Value)
+            If kullanir(AnaSayfa.TSDatagrid.Rows(i).Cells(29).Value) Then liste.Add(AnaSayfa.TSDatagrid.Rows(i).Cells(0).Value & " / " & AnaSayfa.TSDatagrid.Rows(i).Cells(20).Value & " / " & AnaSayfa.TSDatagrid.Rows(i).Cells(1).Value)
         Next
         For i = 0 To ScheduleGrid.RowCount - 1
-            If kullanir(ScheduleGrid.Rows(i).Cells(4).Tag) Then ReportCross.Items.Add("Schedule / Line " & i)
+            If kullanir(ScheduleGrid.Rows(i).Cells(4).Tag) Then liste.Add("Schedule / Line " & i)
         Next
         For i = 0 To Alarm.AlarmGrid.RowCount - 1
-            If kullanir(Alarm.AlarmGrid.Rows(i).Cells(10).Value) Or kullanir(Alarm.AlarmGrid.Rows(i).Cells(12).Value) Then ReportCross.Items.Add("Alarm / Line " & i)
+            If kullanir(Alarm.AlarmGrid.Rows(i).Cells(10).Value) Or kullanir(Alarm.AlarmGrid.Rows(i).Cells(12).Value) Then liste.Add("Alarm / Line " & i)
         Next
-    End Sub
+        Return liste
+    End Function
 
     ''' <summary>
     ''' Fills ReportSelectDatagrid and ReportSelectChart with the grids and charts of the screen in
@@ -389,6 +398,33 @@ cik:            End If
             ReportComBox_R1.Text, ReportComBox_R2.Text, ReportComBox_R3.Text, ReportComBox_R4.Text, ReportComBox_R5.Text, _
             SelectTableCombo.Text, ReportQueryTypeCombo.Text})
         ButtonDel.Enabled = True
+    End Sub
+
+    ''' <summary>
+    ''' Add (barcode menu): a new barcode template from BarcodeWizard, saved as "&lt;name&gt;.Dat" in the
+    ''' project folder, listed in SelectTemplate and given to the selected barcode.
+    ''' </summary>
+    Private Sub AddTemplate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddTemplate.Click
+        Try
+            BarcodeWizard.TextBox1.Visible = True
+            BarcodeWizard.Label1.Visible = True
+            BarcodeWizard.TextBox1.Text = ""
+            If BarcodeWizard.ShowDialog <> DialogResult.OK Then Exit Sub
+            Dim ad As String = BarcodeWizard.TextBox1.Text.Trim
+            If SelectTemplate.Items.Contains(ad) Then
+                MsgBox(ad & " already exists!")
+                Exit Sub
+            End If
+            Dim dizin As String = Mid(AnaSayfa.OpenFileDialog1.FileName, 1, AnaSayfa.OpenFileDialog1.FileName.Length - 4)
+            Using fs As New FileStream(dizin & "\" & ad & ".Dat", FileMode.Create)
+                Dim b As New BinaryFormatter()
+                b.Serialize(fs, BarcodeWizard.BarcodeBuilderUI1.Barcode)
+            End Using
+            SelectTemplate.Items.Add(ad)
+            SelectTemplate.SelectedItem = ad
+        Catch ex As Exception
+            MessageBox.Show(ex.ToString, ex.Message)
+        End Try
     End Sub
 
 End Class

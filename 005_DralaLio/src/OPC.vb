@@ -42,7 +42,7 @@ Public Class OPCServer
         ' DaServerMgt.
         Disconnect()
 
-        Dim connected As Boolean = True
+        Dim connectFailed As Boolean = True
 
         Dim info As New ConnectInfo()
         info.LocalID = "en"
@@ -54,18 +54,18 @@ Public Class OPCServer
         info.RetryInitialConnection = False
 
         Try
-            daServerMgt.Connect(tUrl, tClientHandle, info, connected)
+            daServerMgt.Connect(tUrl, tClientHandle, info, connectFailed)
         Catch opcExcept As OPCException
             MsgBox("Handled Connect OPC exception. Code: " _
                             & opcExcept.ResultID.Code & " Reason: " _
                             & opcExcept.Message & " from " & tUrl.ToString())
-            connected = False
+            connectFailed = True
         Catch e As Exception
             MsgBox("Handled Connect exception. Reason: " & e.Message)
-            connected = False
+            connectFailed = True
         End Try
 
-        Return Not connected
+        Return Not connectFailed
     End Function
 
     Public Sub Disconnect()
@@ -254,6 +254,13 @@ Public Class OPCServer
         On Error GoTo Err_1
         Dim changedValue As ItemValueCallback
         For Each changedValue In itemValues
+            ' The item keeps its latest value, quality and time stamp (read by WriteItemForm,
+            ' AddTagInDralaLio and TagAccess). A runtime item's handle is its OPC_TO_WIN_Grid row.
+            Dim latest As OPCItem = TryCast(changedValue.ClientHandle, OPCItem)
+            If latest Is Nothing Then latest = Tag_Creator.OpcWriteItem(changedValue.ClientHandle)
+            latest.Value = changedValue.Value
+            latest.Quality = changedValue.Quality
+            latest.Timestamp = changedValue.TimeStamp
             If AnaSayfa.RuntimeAcik = True Then
                 ' Item client handles must equal row positions in OPC_TO_WIN_Grid, because each
                 ' handle is used directly as a row index and column 3 of that row supplies the tag
@@ -304,7 +311,7 @@ Public Class OPCServer
                             ' Be sure we're updating the correct item.
                             If (itemNumber > -1) Then
                                 Tag_Creator.ItemView.Items(itemNumber).SubItems(2).Text = changedValue.Value
-                                Tag_Creator.ItemView.Items(itemNumber).SubItems(3).Text = changedValue.Quality.ToString
+                                Tag_Creator.ItemView.Items(itemNumber).SubItems(3).Text = QualityIdToString(changedValue.Quality)
                                 Tag_Creator.ItemView.Items(itemNumber).SubItems(4).Text = changedValue.TimeStamp.ToString()
                             End If
                         End If
@@ -549,7 +556,7 @@ Public Class OPCSubscription
 
         ' Update the subscription's normal level data
         tName = name
-        tUpdateRate = updateRate
+        tUpdateRate = revisedUpdateRate
         tDeadband = deadband
         tIsActive = active
 

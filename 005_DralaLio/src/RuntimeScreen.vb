@@ -51,6 +51,11 @@ Public Class RuntimeScreen
         RemoteScreen_Arr.Clear()
         RemoteScreenName_Arr.Clear()
         remote_screen_no = 9
+        ' The tag grid has 8 columns; column 8 is the main window's slot before the refresh columns.
+        If Tag_Creator.DataGridView1.ColumnCount < 9 Then
+            Tag_Creator.DataGridView1.Columns.Add("RefreshList_1", "RefreshList_1")
+            Tag_Creator.DataGridView1.Columns(8).Visible = False
+        End If
         remote_screen_satır_no = screen_satır_no
         SQL_Connection_Script = "Server=" & ControlPanel.TextBox6.Text & ";uid=" & ControlPanel.TextBox8.Text &
             ";pwd=" & ControlPanel.TextBox7.Text & ";database=" & ControlPanel.ComboBox10.Text

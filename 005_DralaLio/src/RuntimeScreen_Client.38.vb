@@ -22,24 +22,28 @@ Partial Public Class RuntimeScreen_Client
         Return True
     End Function
 
-    ' Row of DataGridView1 that describes the object (the runtime's copy of the screen rows).
+    ' Row of DataGridView1 that describes the object (the runtime's copy of the screen rows); it
+    ' becomes obje_satır. A name not found gives RowCount, which the callers test for.
     Friend Function obje_satır_bul(ByVal Name As String) As Integer
-        For i As Integer = 0 To DataGridView1.RowCount - 1
-            If DataGridView1.Rows(i).Cells(0).Value = Name Then Return i
+        Dim i As Integer
+        For i = 0 To DataGridView1.RowCount - 1
+            If DataGridView1.Rows(i).Cells(0).Value = Name Then Exit For
         Next
-        Return -1
+        If i < DataGridView1.RowCount Then obje_satır = i
+        Return i
     End Function
 
     Friend Function obje_satır_bul_2(ByVal Name As String) As Integer
         Return obje_satır_bul(Name)
     End Function
 
-    ' Row of TSDatagrid for a tool-strip item; column 0 holds the item name.
+    ' Row of TSDatagrid for a tool-strip item; column 0 holds the item name (RowCount if none).
     Friend Function TS_obje_satır_bul(ByVal Name As String) As Integer
-        For i As Integer = 0 To TSDatagrid.RowCount - 1
-            If TSDatagrid.Rows(i).Cells(0).Value = Name Then Return i
+        Dim i As Integer
+        For i = 0 To TSDatagrid.RowCount - 1
+            If TSDatagrid.Rows(i).Cells(0).Value = Name Then Exit For
         Next
-        Return -1
+        Return i
     End Function
 
     ''' <summary>
@@ -81,7 +85,7 @@ Partial Public Class RuntimeScreen_Client
     Private Sub obje_ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
         If ValueBlok Or obje_yap_blok Then Exit Sub
         Dim k As Integer = obje_satır_bul(sender.Name)
-        If k < 0 Then Exit Sub
+        If k >= DataGridView1.RowCount Then Exit Sub
         If DataGridView1.Rows(k).Cells(20).Value > -1 Then
             val_gir(DataGridView1.Rows(k).Cells(20).Value, CStr(sender.Value), "")
             RuntimeScreen.UserEvent(Me.Text, sender.Name, ToolTip1.GetToolTip(sender), CStr(sender.Value))
@@ -95,7 +99,7 @@ Partial Public Class RuntimeScreen_Client
     Private Sub obje_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
         If ValueBlok Or obje_yap_blok Then Exit Sub
         Dim k As Integer = obje_satır_bul(sender.Name)
-        If k < 0 Then Exit Sub
+        If k >= DataGridView1.RowCount Then Exit Sub
         If DataGridView1.Rows(k).Cells(20).Value > -1 Then
             val_gir(DataGridView1.Rows(k).Cells(20).Value, CStr(sender.SelectedIndex), "")
             RuntimeScreen.UserEvent(Me.Text, sender.Name, ToolTip1.GetToolTip(sender), CStr(sender.SelectedIndex))
@@ -106,7 +110,7 @@ Partial Public Class RuntimeScreen_Client
     Private Sub obje_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
         If ValueBlok Or obje_yap_blok Then Exit Sub
         Dim k As Integer = obje_satır_bul(sender.Name)
-        If k < 0 Then Exit Sub
+        If k >= DataGridView1.RowCount Then Exit Sub
         If DataGridView1.Rows(k).Cells(20).Value > -1 Then
             val_gir(DataGridView1.Rows(k).Cells(20).Value, If(sender.Checked, "1", "0"), "")
             RuntimeScreen.UserEvent(Me.Text, sender.Name, ToolTip1.GetToolTip(sender), If(sender.Checked, "1", "0"))

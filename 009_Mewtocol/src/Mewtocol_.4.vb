@@ -323,4 +323,14 @@ yenileştir:
         ' SerialPort raises DataReceived on a worker thread, so only the flag is set here.
         TimeOutSyc = False
     End Sub
+    ''' <summary>
+    ''' Reads what has arrived. Mono raises no DataReceived, so arriving bytes clear TimeOutSyc here
+    ''' as well; and its ReadExisting waits for a byte when none has come, so it is only called when
+    ''' there are some.
+    ''' </summary>
+    Private Function Oku() As String
+        If SerialPort1.BytesToRead = 0 Then Return ""
+        Oku = SerialPort1.ReadExisting
+        If Oku <> "" Then TimeOutSyc = False
+    End Function
 End Class

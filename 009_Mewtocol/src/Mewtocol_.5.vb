@@ -28,7 +28,7 @@ Partial Public Class Mewtocol_
         If PollSyc_ < PollTime Then Exit Sub
         If QueryWait > 0 Then GoTo L_101
 
-        RcvStr = RcvStr & SerialPort1.ReadExisting
+        RcvStr = RcvStr & Oku()
         ' A stalled reply of more than 4 chars is a failure even if it never completes.
         If BytCntOnc_ = RcvStr.Length And RcvStr.Length > 4 Then
             RaiseEvent ReadErr_(Me, RowNo_) '-------
@@ -41,7 +41,7 @@ Partial Public Class Mewtocol_
         ' The last 3 chars are the two checksum chars and the CR, and the checksum covers
         ' everything before them. Chars 4-5 must be "$R"; any reply that is not complete by now
         ' also fails here.
-        If Mid(RcvStr, RcvStr.Length - 2, 2) = Checksum(Mid(RcvStr, 1, RcvStr.Length - 3)) And Mid(RcvStr, 4, 2) = "$R" Then
+        If RcvStr.Length > 3 AndAlso Mid(RcvStr, RcvStr.Length - 2, 2) = Checksum(Mid(RcvStr, 1, RcvStr.Length - 3)) AndAlso Mid(RcvStr, 4, 2) = "$R" Then
             Dim i As Integer
             For i = 0 To TreeView1.Nodes.Item(0).Nodes.Count - 1
                 If TreeView1.Nodes.Item(0).Nodes(i).Text = DataGridView2.Rows(RowNo_).Cells(0).Value Then
@@ -91,7 +91,7 @@ L_101:
             Exit Sub
         End If
 
-        RcvStr = RcvStr & SerialPort1.ReadExisting
+        RcvStr = RcvStr & Oku()
 
         ' A write reply that stalls under 9 chars is a failure; a longer one is still checked
         ' below.

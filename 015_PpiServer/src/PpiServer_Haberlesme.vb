@@ -253,8 +253,9 @@ L1:
             Exit Sub
         End If
 
+        ' Mono's ReadExisting waits for a byte when none has come, so it is only called when there are some.
+        If SerialPort1.BytesToRead = 0 Then Exit Sub
         Dim Gelen As String = SerialPort1.ReadExisting
-        If Gelen.Length = 0 Then Exit Sub
         TimeOutSyc = 0
         For i As Integer = 1 To Gelen.Length
             If BytCnt_ <= 200 Then Byt_(BytCnt_) = Asc(Mid(Gelen, i, 1))

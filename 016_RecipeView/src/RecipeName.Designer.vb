@@ -20,6 +20,9 @@ Partial Class RecipeName
         Me.OK_Button = New System.Windows.Forms.Button()
         Me.Cancel_Button = New System.Windows.Forms.Button()
         Me.SuspendLayout()
+        Me.TextBox1.Name = "TextBox1"
+        Me.OK_Button.Name = "OK_Button"
+        Me.Cancel_Button.Name = "Cancel_Button"
         Me.TextBox1.Location = New System.Drawing.Point(12, 12)
         Me.TextBox1.MaxLength = 100
         Me.TextBox1.Size = New System.Drawing.Size(260, 20)

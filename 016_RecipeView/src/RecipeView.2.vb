@@ -26,6 +26,7 @@ Partial Public Class RecipeView
     Public onscrkeyboard As Boolean
     ''' <summary>The folder of the settings file, ending with its separator.</summary>
     Public proje_klasor As String = ""
+    ''' <summary>The last category and recipe chosen; the host keeps them per screen.</summary>
     Public Son_Kategori As String
     Public Son_Recete As String
     Private password_val As Integer
@@ -66,13 +67,13 @@ Partial Public Class RecipeView
             Next
         End If
         If fix IsNot Nothing Then FixKatogoriSeç.SelectedItem = fix
-        If secili IsNot Nothing And Kategori.Enabled Then Kategori.SelectedItem = secili
+        If secili IsNot Nothing Then Kategori.SelectedItem = secili
     End Sub
 
     Private Sub Kategori_SelectedIndexChanged(sender As Object, e As EventArgs) Handles Kategori.SelectedIndexChanged
         DataGridView1.Rows.Clear()
         RecipeSelect.Items.Clear()
-        If Kategori.SelectedIndex < 0 Then Exit Sub
+        If Kategori.SelectedIndex < 0 Or proje_klasor = "" Then Exit Sub
         hata_blok = True
         Dim dosya As String = proje_klasor & Kategori.SelectedItem & ".ctg"
         If File.Exists(dosya) Then
@@ -85,6 +86,7 @@ Partial Public Class RecipeView
         For Each rcp As String In Directory.GetFiles(proje_klasor, Kategori.SelectedItem & "@*.rcp")
             RecipeSelect.Items.Add(Mid(Path.GetFileNameWithoutExtension(rcp), Kategori.SelectedItem.ToString.Length + 2))
         Next
+        Son_Kategori = Kategori.SelectedItem
         RaiseEvent recipe_category(Me, Kategori.SelectedItem)
     End Sub
 
@@ -101,6 +103,7 @@ Partial Public Class RecipeView
             Next
         Next
         hata_blok = False
+        Son_Recete = RecipeSelect.SelectedItem
         RaiseEvent recipe_recipe_name(Me, RecipeSelect.SelectedItem)
     End Sub
 
@@ -224,6 +227,9 @@ Partial Public Class RecipeView
         Try
             If ExportLicense = False Then Excel.Enabled = False
             proje_klasor = Mid(path, 1, Math.Max(InStrRev(path, "\"), InStrRev(path, "/")))
+            ' Add Tag offers the tags in tag_list order, so its index is also the tag_type index.
+            AddTagSeç.Items.Clear()
+            AddTagSeç.Items.AddRange(tag_list)
             kategori_yenile()
             If File.Exists(path) Then
                 Dim satirlar() As String = File.ReadAllLines(path)

@@ -42,7 +42,7 @@ Partial Public Class RecipeView
             ' to the full name comparison below.
             If Mid(_file, _file.Length - 2, 3) = "rcp" Then
 
-                tag_arr = Split(_file, "\")
+                tag_arr = Split(_file, Path.DirectorySeparatorChar)
 
                 If tag_arr(tag_arr.Length - 1) = Kategori.SelectedItem & "@" & RecipeName.TextBox1.Text & ".rcp" Then
 

@@ -160,7 +160,8 @@ L1:     RaiseEvent GenericErr_(Me, errMsg)
         End If
         ' A frame counts as complete once a whole tick passes with no DataReceived clearing Poke_.
         ' The buffered bytes are then handled as one request.
-        If Poke_ = True Then
+        ' Bytes still waiting count as a DataReceived (which Mono does not raise): the frame stays open.
+        If Poke_ = True And SerialPort1.BytesToRead = 0 Then
             Poke_ = False
             ' Frames for another station address are dropped whole.
             If (Byt_(0) = PcAddress) Then
@@ -169,7 +170,9 @@ L1:     RaiseEvent GenericErr_(Me, errMsg)
                 BytCnt_ = 0
             End If
         Else
-            stg = SerialPort1.ReadExisting()
+            ' Mono's ReadExisting waits for a byte when none has come, so it is only called when there are some.
+            stg = ""
+            If SerialPort1.BytesToRead > 0 Then stg = SerialPort1.ReadExisting()
             For index = 1 To stg.Length
                 Poke_ = True
                 ' Byt_ needs 256 elements. A longer burst restarts the count at 0 without storing

@@ -458,6 +458,9 @@ Partial Public Class RtuSlave
                             WordByt = BitConverter.GetBytes(Bcd)
                         ' Every other type, including both 16-bit integer types, is sent as the
                         ' cell value converted to UInt16.
+                        Case "Signed int16"
+                            ' A negative value does not fit the UInt16 below.
+                            WordByt = BitConverter.GetBytes(CShort(DataGridView2.Rows(indis).Cells(4).Value))
                         Case Else
                             Dim UI16 As UInt16
                             UI16 = DataGridView2.Rows(indis).Cells(4).Value

@@ -86,7 +86,7 @@ Public MustInherit Class DriverPanel
 
 #Region "Tag list"
     Public Function TagList_()
-        Dim n As Integer = DataGridView1.Rows.Count - If(DataGridView1.AllowUserToAddRows, 1, 0)
+        Dim n As Integer = DataGridView1.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow)
         Dim list(Fields - 1, n - 1) As String
         For r As Integer = 0 To n - 1
             For c As Integer = 0 To Fields - 1
@@ -120,7 +120,8 @@ Public MustInherit Class DriverPanel
         For r As Integer = 0 To list.GetLength(1) - 1
             Dim t As New TagDef With {.Index = r, .Station = list(0, r) & "", .Group = list(1, r) & "", .Address = (list(3, r) & "").Trim.ToUpper, .Name = list(4, r) & "", .Type = list(5, r) & ""}
             t.Unit = Val(t.Station)
-            t.Cycle = Math.Max(10, Val(System.Text.RegularExpressions.Regex.Replace(list(2, r) & "", "[^0-9]", "")))
+            t.Cycle = Val(System.Text.RegularExpressions.Regex.Replace(list(2, r) & "", "[^0-9]", ""))
+            If t.Cycle < 10 Then t.Cycle = If(t.Cycle = 0, 100, 10)
             t.Length = If(Fields > 7, Math.Max(1, Val(list(7, r) & "")), 1)
             t.Size = TypeSize(t.Type, t.Length)
             l.Add(t)
@@ -139,11 +140,15 @@ Public MustInherit Class DriverPanel
 
     Public Property GroupEnable_(ByVal Name As String) As Boolean
         Get
-            Return Not GroupOff.Contains(Name)
+            SyncLock GroupOff
+                Return Not GroupOff.Contains(Name)
+            End SyncLock
         End Get
         Set(ByVal value As Boolean)
-            GroupOff.Remove(Name)
-            If Not value Then GroupOff.Add(Name)
+            SyncLock GroupOff
+                GroupOff.Remove(Name)
+                If Not value Then GroupOff.Add(Name)
+            End SyncLock
         End Set
     End Property
 
@@ -445,6 +450,9 @@ Public MustInherit Class DriverPanel
                 Catch ex As Exception
                     Dim m As String = ex.Message
                     Post(Sub() RaiseGenericErr(m))
+                    For Each t As TagDef In Tags
+                        StationState(t.Station, True)
+                    Next
                     nextTry = Now.AddSeconds(2)
                     Continue Do
                 End Try
@@ -458,7 +466,7 @@ Public MustInherit Class DriverPanel
             End SyncLock
             If job Is Nothing Then
                 For i As Integer = 0 To Tags.Length - 1
-                    If Now >= due(i) AndAlso Not GroupOff.Contains(Tags(i).Group) Then
+                    If Now >= due(i) AndAlso GroupEnable_(Tags(i).Group) Then
                         job = Tags(i) : due(i) = Now.AddMilliseconds(job.Cycle)
                         Exit For
                     End If
@@ -550,7 +558,7 @@ Public MustInherit Class DriverPanel
             Case "Simatic Time"
                 Dim w As Integer = BitConverter.ToUInt16(le, 0)
                 Return (CInt((w And &HFFF).ToString("X")) * {10, 100, 1000, 10000}((w >> 12) And 3)).ToString & "ms"
-            Case Else : Return System.Text.Encoding.Default.GetString(b).TrimEnd(ChrW(0))
+            Case Else : Return System.Text.Encoding.GetEncoding(28591).GetString(b).TrimEnd(ChrW(0))
         End Select
     End Function
 
@@ -583,7 +591,7 @@ Public MustInherit Class DriverPanel
                 Loop
                 b = BitConverter.GetBytes(CUShort((tb << 12) Or Convert.ToInt32(CInt(n / {10, 100, 1000, 10000}(tb)).ToString, 16)))
             Case Else
-                b = System.Text.Encoding.Default.GetBytes(v.PadRight(t.Size, ChrW(0)).Substring(0, t.Size))
+                b = System.Text.Encoding.GetEncoding(28591).GetBytes(v.PadRight(t.Size, ChrW(0)).Substring(0, t.Size))
                 Return b
         End Select
         Return Words(b.Reverse.ToArray)

@@ -252,7 +252,7 @@ namespace Dundas.Gauges.WinControl
             owner.CircularGauges.Clear(); owner.LinearGauges.Clear(); owner.NumericIndicators.Clear(); owner.StateIndicators.Clear();
             var root = doc.DocumentElement;
             if (root.HasAttribute("BackColor")) owner.BackColor = ColorTranslator.FromHtml(root.GetAttribute("BackColor"));
-            foreach (XmlElement e in root.ChildNodes.OfType())
+            foreach (XmlElement e in root.ChildNodes.Elements())
             {
                 PlacedElement placed;
                 switch (e.Name)
@@ -269,7 +269,7 @@ namespace Dundas.Gauges.WinControl
                 {
                     g.Minimum = D(e, "Minimum", 0);
                     g.Maximum = D(e, "Maximum", 100);
-                    foreach (XmlElement p in e.ChildNodes.OfType())
+                    foreach (XmlElement p in e.ChildNodes.Elements())
                     {
                         Pointer pointer = p.Name == "Knob" ? new Knob() : p.Name == "Pointer" ? new Pointer() : null;
                         if (pointer == null) continue;
@@ -286,7 +286,7 @@ namespace Dundas.Gauges.WinControl
 
     static class XmlExtensions
     {
-        internal static IEnumerable<XmlElement> OfType(this XmlNodeList nodes)
+        internal static IEnumerable<XmlElement> Elements(this XmlNodeList nodes)
         {
             foreach (XmlNode n in nodes) if (n is XmlElement e) yield return e;
         }

@@ -9,7 +9,7 @@ Public Class MewtocolPlc
     ''' <summary>Words by area letter and word number as the frames name them, e.g. "D100", "R1".</summary>
     Public ReadOnly Registers As New Dictionary(Of String, UShort)
     Public Station As Integer = 1
-    Private line As FileStream
+    Private line, lineOut As FileStream
 
     Public Shared Sub Main(ByVal args() As String)
         Dim plc As New MewtocolPlc
@@ -24,7 +24,9 @@ Public Class MewtocolPlc
 
     ''' <summary>Opens the line and answers frames on a background thread.</summary>
     Public Sub Start(ByVal path As String)
-        line = New FileStream(path, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1)
+        ' Separate read and write streams: a read-write FileStream on a terminal writes back what it has buffered.
+        line = New FileStream(path, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1)
+        lineOut = New FileStream(path, FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1)
         Dim t As New Thread(AddressOf Serve) With {.IsBackground = True}
         t.Start()
     End Sub
@@ -37,12 +39,12 @@ Public Class MewtocolPlc
                 If b(0) <> 13 Then
                     frame.Append(ChrW(b(0)))
                 Else
-                    Dim answer As String = Answer(frame.ToString())
+                    Dim resp As String = Answer(frame.ToString())
                     frame.Clear()
-                    If answer IsNot Nothing Then
-                        Dim bytes() As Byte = System.Text.Encoding.ASCII.GetBytes(answer & vbCr)
-                        line.Write(bytes, 0, bytes.Length)
-                        line.Flush()
+                    If resp IsNot Nothing Then
+                        Dim bytes() As Byte = System.Text.Encoding.ASCII.GetBytes(resp & vbCr)
+                        lineOut.Write(bytes, 0, bytes.Length)
+                        lineOut.Flush()
                     End If
                 End If
             Loop

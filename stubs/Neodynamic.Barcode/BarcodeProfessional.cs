@@ -61,12 +61,13 @@ namespace Neodynamic.SDK
                 string caption = string.IsNullOrEmpty(Text) ? Code : Text;
                 using (var font = new Font(FontFamily.GenericSansSerif, 10))
                 {
-                    var image = new Bitmap(bars.Width, bars.Height + font.Height + 4);
+                    // A quiet zone of 10 pixels on each side of the bars, the text under them.
+                    var image = new Bitmap(bars.Width + 20, bars.Height + font.Height + 4);
                     using (var g = Graphics.FromImage(image))
                     using (var brush = new SolidBrush(ForeColor))
                     {
                         g.Clear(BackColor);
-                        g.DrawImage(bars, 0, 0, bars.Width, bars.Height);
+                        g.DrawImage(bars, 10, 0, bars.Width, bars.Height);
                         var size = g.MeasureString(caption, font);
                         g.DrawString(caption, font, brush, (image.Width - size.Width) / 2, bars.Height);
                     }

@@ -32,6 +32,8 @@ namespace Fenvovo.ClientAce.OpcDaClientInternal
 			/// <summary>Last value sent of each computed (_System) item, to send it again only when it changes.</summary>
 			public readonly Dictionary<ItemIdentifier, object> Computed = new Dictionary<ItemIdentifier, object>();
 			public Timer Timer;
+			/// <summary>1 while an update runs, so a slow one is not overtaken by the next tick.</summary>
+			public int Flushing;
 		}
 
 		private StandInServer m_Server;
@@ -119,12 +121,24 @@ namespace Fenvovo.ClientAce.OpcDaClientInternal
 			Raise(() => { ServerStateChangedEventHandler h = ServerStateChanged; if (h != null) h(handle, state); });
 		}
 
+		/// <summary>
+		/// Queues a callback. As with a COM server's callback, an exception thrown by a handler (e.g.
+		/// BeginInvoke on a control already closed) ends at the callback and never reaches the
+		/// caller's message loop; a context that is gone (at shutdown) drops the callback.
+		/// </summary>
 		private void Raise(Action action)
 		{
-			if (m_Context != null)
-				m_Context.Post(_ => action(), null);
-			else
-				ThreadPool.QueueUserWorkItem(_ => action());
+			SendOrPostCallback callback = _ => { try { action(); } catch (Exception) { } };
+			try
+			{
+				if (m_Context != null)
+					m_Context.Post(callback, null);
+				else
+					ThreadPool.QueueUserWorkItem(_ => callback(null));
+			}
+			catch (Exception)
+			{
+			}
 		}
 
 		/// <summary>The connected server; calls made while disconnected fail with CONNECT_E_NOCONNECTION.</summary>
@@ -363,6 +377,20 @@ namespace Fenvovo.ClientAce.OpcDaClientInternal
 		private void Flush(object state)
 		{
 			Subscription s = (Subscription)state;
+			if (Interlocked.Exchange(ref s.Flushing, 1) == 1)
+				return;
+			try
+			{
+				Flush(s);
+			}
+			finally
+			{
+				s.Flushing = 0;
+			}
+		}
+
+		private void Flush(Subscription s)
+		{
 			StandInServer server = m_Server;
 			ItemIdentifier[] due;
 			List<ItemValueCallback> values = new List<ItemValueCallback>();

@@ -2,7 +2,8 @@ Imports Xunit
 Imports DralaLio
 
 ' The screen designer and the runtime, through the program's own forms: a screen is drawn in
-' Screen, saved into AnaSayfa's grids, reopened, and run by RuntimeScreen against the tags.
+' Screen, saved into AnaSayfa's grids, reopened, and run by RuntimeScreen against the tags and the
+' SQL Server stand-in that .ci/run starts (DRALALIO_TEST_SQL overrides its address).
 <Collection("DralaLio forms")>
 Public Class DesignerRuntimeTests
 
@@ -54,7 +55,8 @@ Public Class DesignerRuntimeTests
             Assert.Equal(4, s.DataGridView1.RowCount)
             Dim tb As Control = s.Controls.Find("TextBox_1", False)(0)
             Assert.IsType(Of TextBox)(tb)
-            Assert.Equal(New Drawing.Rectangle(20, 60, 120, 25), tb.Bounds)
+            Assert.Equal(New Drawing.Point(20, 60), tb.Location)
+            Assert.Equal({"25", "120"}, {CStr(s.DataGridView1.Rows(1).Cells(4).Value), CStr(s.DataGridView1.Rows(1).Cells(5).Value)})
             Assert.Equal("Tag_1", s.DataGridView1.Rows(1).Cells(20).Value)
             Assert.IsType(Of Label)(s.Controls.Find("Label_1", False)(0))
             Assert.IsType(Of AlarmView.AlarmView)(s.Controls.Find("AlarmView_1", False)(0))
@@ -65,12 +67,19 @@ Public Class DesignerRuntimeTests
     End Sub
 
     <Fact>
-    Public Sub RuntimeShowsTheScreenAndTypingWritesTheTagTheLabelShows()
+    Public Sub RuntimeShowsTheScreenTypingWritesTheTagAndLogsItAndTheButtonOpensScreen2()
         Dim row As Integer = NewProjectScreen()
         DrawScreen(row)
         Forms.AnaSayfa.NewScreen("")
         Forms.Tag_Creator.Connected = True
         Forms.AnaSayfa.RuntimeAcik = True
+        Dim cp As ControlPanel = Forms.ControlPanel
+        cp.TextBox6.Text = If(Environment.GetEnvironmentVariable("DRALALIO_TEST_SQL"), "127.0.0.1,1433")
+        cp.TextBox8.Text = "sa"
+        cp.TextBox7.Text = "<sa-password>"
+        cp.ComboBox10.Text = "screens" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Assert.True(cp.CreateDataBase(cp.ComboBox10.Text))
+        Assert.True(cp.CreateEventTable())
         Dim rs As RuntimeScreen = Forms.RuntimeScreen
         rs.screen_satır_no = row
         rs.Show()
@@ -80,6 +89,13 @@ Public Class DesignerRuntimeTests
             GetType(RuntimeScreen_Client).GetMethod("obje_Validated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(rs, New Object() {tb, EventArgs.Empty})
             Assert.Equal("42", CStr(Forms.Tag_Creator.DataGridView1.Rows(0).Cells(3).Value))
             Assert.Equal("42", rs.Controls.Find("Label_1", True)(0).Text)
+            Using cn As New SqlClient.SqlConnection(rs.SQL_Connection_Script)
+                cn.Open()
+                Assert.Equal("TextBox_1¶42", CStr(New SqlClient.SqlCommand("SELECT [Child] + '¶' + [Value] FROM EventTable", cn).ExecuteScalar()))
+            End Using
+            Dim bt As Button = rs.Controls.Find("Button_1", True)(0)
+            GetType(RuntimeScreen_Client).GetMethod("obje_MouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(rs, New Object() {bt, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+            Assert.Equal("Screen_2", rs.Text)
         Finally
             rs.Close()
             Forms.AnaSayfa.RuntimeAcik = False

@@ -124,6 +124,22 @@ Public Class ShellTests
     End Sub
 
     <Fact>
+    Public Sub ANewProjectIsSavedClosedAndOpenedAgainWithItsScreens()
+        SixTags("3")
+        Dim proje As String = IO.Path.Combine(IO.Path.GetTempPath(), "shelltest_" & Guid.NewGuid.ToString("N").Substring(0, 8) & ".spr")
+        Dim ana = Forms.AnaSayfa
+        ana.new_()
+        ana.NewScreen("Main")
+        Assert.True(ana.profil_kaydet(proje))
+        ana.new_()
+        Assert.Equal(0, ana.DataGridView1.RowCount)
+        GetType(AnaSayfa).GetMethod("profil_getir", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ana, New Object() {proje})
+        Assert.Equal("Main", CStr(ana.DataGridView1.Rows(0).Cells(1).Value))
+        Assert.Equal(6, Forms.Tag_Creator.DataGridView1.RowCount)
+        Assert.Equal("Tag_6", CStr(Forms.Tag_Creator.DataGridView1.Rows(5).Cells(1).Value))
+    End Sub
+
+    <Fact>
     Public Sub LoginSetsTheLevelOfAUserFromControlPanel()
         Forms.ControlPanel.DataGridView1.Rows.Clear()
         Forms.ControlPanel.DataGridView1.Rows.Add("Operator", "1234", "5")
@@ -136,11 +152,8 @@ Public Class ShellTests
         Assert.Equal("Operator", Forms.AnaSayfa.account_name)
     End Sub
 
-    Private Shared Function RepoRoot() As String
-        Dim d As String = AppDomain.CurrentDomain.BaseDirectory
-        Do Until IO.Directory.Exists(IO.Path.Combine(d, "006_DralaLio"))
-            d = IO.Path.GetDirectoryName(d.TrimEnd(IO.Path.DirectorySeparatorChar))
-        Loop
-        Return d
+    ' The repository's root, two folders above this source file.
+    Private Shared Function RepoRoot(<Runtime.CompilerServices.CallerFilePath> Optional ByVal here As String = "") As String
+        Return IO.Path.GetFullPath(IO.Path.Combine(IO.Path.GetDirectoryName(here), "..", ".."))
     End Function
 End Class

@@ -1,14 +1,41 @@
+Imports System.Reflection
 Imports Xunit
 Imports DralaLio
 
-' The tag editor, the control panel and the alarm definitions, through the program's own forms
-' (default instances, as the program reaches them).
+' The tag editor, the control panel and the redundancy link, through the program's own forms
+' (default instances, as the program reaches them). The SQL tests use the SQL Server stand-in that
+' .ci/run starts (DRALALIO_TEST_SQL overrides its address).
 <Collection("DralaLio forms")>
 Public Class TagsControlPanelTests
 
     Private Shared Function Forms() As DralaLio.My.MyProject.MyForms
         Return DralaLio.My.MyProject.Forms
     End Function
+
+    ' Points the control panel's SQL tab at the stand-in and makes a new database there.
+    Private Shared Function NewDatabase() As String
+        Dim cp As ControlPanel = Forms.ControlPanel
+        cp.TextBox6.Text = If(Environment.GetEnvironmentVariable("DRALALIO_TEST_SQL"), "127.0.0.1,1433")
+        cp.TextBox8.Text = "sa"
+        cp.TextBox7.Text = "<sa-password>"
+        Dim name As String = "tags" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        cp.ComboBox10.Text = name
+        Assert.True(cp.CreateDataBase(name))
+        Return name
+    End Function
+
+    Private Shared Function Scalar(ByVal sql As String) As Object
+        Dim cp As ControlPanel = Forms.ControlPanel
+        Using cn As New SqlClient.SqlConnection("Server=" & cp.TextBox6.Text & ";uid=sa;pwd=" & cp.TextBox7.Text & ";database=" & cp.ComboBox10.Text)
+            cn.Open()
+            Return New SqlClient.SqlCommand(sql, cn).ExecuteScalar()
+        End Using
+    End Function
+
+    ' A button of a form that is not shown: its Click handler, as the button would run it.
+    Private Shared Sub Press(ByVal form As Form, ByVal handler As String)
+        form.GetType().GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, New Object() {Nothing, EventArgs.Empty})
+    End Sub
 
     <Fact>
     Public Sub TagEditorAddsInsertsAndDeletesInternalTags()
@@ -25,5 +52,197 @@ Public Class TagsControlPanelTests
         tc.DataGridView1.Rows(0).Cells(1).Selected = True
         tc.DeleteTag.PerformClick()
         Assert.Equal(New String() {"Tag_3", "Tag_2"}, tc.TagTableTagName)
+    End Sub
+
+    <Fact>
+    Public Sub SqlTabCreatesADatabaseWithItsAlarmAndEventTablesAndListsIt()
+        Dim name As String = NewDatabase()
+        Dim cp As ControlPanel = Forms.ControlPanel
+        Dim tables As New List(Of String)
+        For Each r As DataGridViewRow In cp.SqlTableDataGrid.Rows
+            tables.Add(CStr(r.Cells(0).Value))
+        Next
+        Assert.Contains("AlarmTable", tables)
+        Assert.Contains("EventTable", tables)
+        Press(cp, "Button3_Click")
+        Assert.Contains(name, cp.ComboBox10.Items.Cast(Of Object).Select(Function(o) CStr(o)))
+    End Sub
+
+    <Fact>
+    Public Sub HistoricalTagGetsARowWhenItChangesOnTheCycleTimer()
+        NewDatabase()
+        Dim cp As ControlPanel = Forms.ControlPanel
+        Assert.True(cp.CreateTable("Table1"))
+        Scalar("ALTER TABLE [Table1] ADD [Level] float")
+        cp.sql_table_getir(True)
+        Dim tc As Tag_Creator = Forms.Tag_Creator
+        tc.DataGridView1.Rows.Clear()
+        tc.DataGridView1.Rows.Add("Internal", "Level", "Floatpoint", "1.5", "Changes,Table1", "", "", "")
+        tc.DataGridView1.Rows.Add("Internal", "Other", "Floatpoint", "7", "Not Historical", "", "", "")
+        Forms.RuntimeScreen.SQL_Connection_Script = "Server=" & cp.TextBox6.Text & ";uid=sa;pwd=" & cp.TextBox7.Text & ";database=" & cp.ComboBox10.Text
+        tc.connection_ac(False)
+        Dim tick As MethodInfo = GetType(Tag_Creator).GetMethod("Cycle_Tick", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim rows = Function() As Integer
+                       tick.Invoke(tc, New Object() {Nothing, EventArgs.Empty})
+                       Dim t As Date = Now.AddSeconds(10)
+                       While (Forms.RuntimeScreen.SQLBackWork.IsBusy Or Forms.RuntimeScreen.SQLSendQuery.Count > 0) And Now < t
+                           Threading.Thread.Sleep(20)
+                           Application.DoEvents()
+                       End While
+                       Return CInt(Scalar("SELECT COUNT(*) FROM [Table1]"))
+                   End Function
+        Assert.Equal(1, rows())
+        Assert.Equal(1, rows())
+        tc.DataGridView1.Rows(0).Cells(3).Value = "2.5"
+        Assert.Equal(2, rows())
+        Assert.Equal(2.5, CDbl(Scalar("SELECT MAX([Level]) FROM [Table1]")))
+    End Sub
+
+    <Fact>
+    Public Sub ReportTemplateIsSavedAndReadBack()
+        Dim cp As ControlPanel = Forms.ControlPanel
+        cp.ReportDatagrid.Rows.Clear()
+        cp.ReportTemplate.Items.Clear()
+        cp.ReportTemplate.Items.Add("Daily")
+        cp.ReportTemplate.SelectedItem = "Daily"
+        cp.Report_ServerName.Text = "srv"
+        cp.Report_Databaselistesi.Text = "plant"
+        cp.Report_Query.Text = "SELECT [Level] FROM Table1"
+        cp.SelectTableCombo.Text = "Table1"
+        cp.ButtonSave.PerformClick()
+        Assert.Equal(1, cp.ReportDatagrid.RowCount)
+        cp.ButtonNewReport.PerformClick()
+        Assert.Equal("", cp.Report_Query.Text)
+        cp.ReportTemplate.SelectedItem = "Daily"
+        Assert.Equal("srv", cp.Report_ServerName.Text)
+        Assert.Equal("plant", cp.Report_Databaselistesi.Text)
+        Assert.Equal("SELECT [Level] FROM Table1", cp.Report_Query.Text)
+        Assert.Equal("Table1", cp.SelectTableCombo.Text)
+    End Sub
+
+    <Fact>
+    Public Sub RedundantPartnerTagListIsComparedAndItsValuesRead()
+        Dim tc As Tag_Creator = Forms.Tag_Creator
+        tc.DataGridView1.Rows.Clear()
+        tc.DataGridView1.Rows.Add("Internal", "Tag_1", "Usigned int16", "3", "Not Historical", "", "", "")
+        tc.DataGridView1.Rows.Add("Internal", "Tag_2", "Floatpoint", "4.5", "Not Historical", "", "", "")
+        tc.tag_say()
+        Dim cp As ControlPanel = Forms.ControlPanel
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+        cp.RedLocPortNm.Value = port
+        cp.RedPartIpTxtB.Text = "127.0.0.1"
+        ' No second addresses, as a project without ServerIpConfig.txt loads them.
+        tc.ServerIpArray = {}
+        tc.ServerIp2Array = {}
+        ControlPanel.Red_Disableden = False
+        RedundantServer.Main()
+        ' Our list differs from the partner's in the type of Tag_2 and has a Tag_3 it lacks.
+        Dim ours As New DataGridView With {.AllowUserToAddRows = False}
+        ours.Columns.Add("a", "a") : ours.Columns.Add("b", "b") : ours.Columns.Add("c", "c")
+        ours.Rows.Add("Internal", "Tag_1", "Usigned int16")
+        ours.Rows.Add("Internal", "Tag_2", "String")
+        ours.Rows.Add("Internal", "Tag_3", "Boolean")
+        Dim work As MethodInfo = GetType(ControlPanel).GetMethod("RedTcp_BackWorker_DoWork", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim run = Function(kind As Integer) As ArrayList
+                      Dim args As New ArrayList From {kind, "127.0.0.1", port, 3000, ours, False, New String() {}, New String() {}, 1}
+                      Dim e As New ComponentModel.DoWorkEventArgs(args)
+                      work.Invoke(cp, New Object() {Nothing, e})
+                      Return e.Result
+                  End Function
+        Dim r As ArrayList = run(0)
+        Dim grid As DataGridView = r(1)
+        Assert.Equal({"OK", "Different type", "Not found"}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(x) CStr(x.Cells(3).Value)).ToArray())
+        ' The partner answers its values only while it is the one that communicates.
+        ControlPanel.CommFromRedundant = False
+        Assert.Equal(2, run(1).Count)
+        ControlPanel.CommFromRedundant = True
+        r = run(1)
+        Assert.Equal({"3", "4.5"}, CType(r(1), ArrayList).ToArray())
+        Assert.Equal({"Tag_1", "Tag_2"}, CType(r(2), ArrayList).ToArray())
+        ControlPanel.CommFromRedundant = False
+        ControlPanel.Red_Disableden = True
+        RedundantSession.tcpListener.Stop()
+    End Sub
+
+    <Fact>
+    Public Sub ServerTagsAreListedAndTheirSynchronisationWrittenToTheTagList()
+        Dim tc As Tag_Creator = Forms.Tag_Creator
+        tc.DataGridView1.Rows.Clear()
+        tc.DataGridView1.Rows.Add("Internal", "Tag_1", "Usigned int16", "3", "Not Historical", "", "", "")
+        tc.DataGridView1.Rows.Add("Internal", "Tag_2", "Floatpoint", "4.5", "Not Historical", "", "", "")
+        tc.tag_say()
+        Dim cp As ControlPanel = Forms.ControlPanel
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+        cp.NumericUpDown1.Value = port
+        cp.CheckBox3.Checked = True
+        cp.EnableClient()
+        cp.DataGridView3.Rows.Clear()
+        cp.TextBox2.Text = "127.0.0.1"
+        cp.NumericUpDown2.Value = port
+        Press(cp, "Button1_Click")
+        ControlPanel.Disableden = True
+        DralaLioSession.tcpListener.Stop()
+        Assert.Equal(2, cp.DataGridView3.RowCount)
+        Assert.Equal({"127.0.0.1:" & port, "Tag_2", "Floatpoint"}, {cp.DataGridView3(0, 1).Value, cp.DataGridView3(1, 1).Value, cp.DataGridView3(2, 1).Value})
+        cp.DataGridView3(3, 1).Value = "Tag_2"
+        cp.DataGridView3(4, 1).Value = "Read Only"
+        Press(cp, "Button8_Click")
+        Assert.Equal("127.0.0.1:" & port & "/Tag_2:Read Only\", CStr(tc.DataGridView1.Rows(1).Cells(6).Value))
+        Assert.Equal("", CStr(tc.DataGridView1.Rows(0).Cells(6).Value))
+        Assert.Equal("1", CStr(cp.DataGridView3(5, 1).Value))
+    End Sub
+
+    <Fact>
+    Public Sub AlarmDialogEditsTheAlarmRowItWasOpenedFor()
+        Dim tc As Tag_Creator = Forms.Tag_Creator
+        tc.DataGridView1.Rows.Clear()
+        tc.DataGridView1.Rows.Add("Internal", "Level", "Floatpoint", "1.5", "Not Historical", "", "", "")
+        tc.tag_say()
+        Dim g As DataGridView = Forms.Alarm.AlarmGrid
+        g.Rows.Clear()
+        g.Rows.Add()
+        g(0, 0).Value = "Level"
+        g(4, 0).Value = ">"
+        Forms.AlarmDialog.AlarmDialogIndex = 0
+        Forms.AlarmDialog.Show()
+        Dim props As DataGridView = Forms.AlarmDialog.DataGridView1
+        Dim row = Function(h As String) props.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = h)
+        Assert.Equal(">", CStr(row("Expression").Cells(1).Value))
+        row("Compare Value Or Tag").Cells(1).Value = "80"
+        row("Alarm Message").Cells(1).Value = "Level high"
+        Press(Forms.AlarmDialog, "OK_Button_Click")
+        Forms.AlarmDialog.Close()
+        Assert.Equal("80", CStr(g(3, 0).Value))
+        Assert.Equal("Level high", CStr(g(6, 0).Value))
+        Assert.Equal("Level", CStr(g(0, 0).Value))
+    End Sub
+
+    <Fact>
+    Public Sub HistoricalSettingsGiveTheLoggingKindAndTable()
+        Dim tc As Tag_Creator = Forms.Tag_Creator
+        tc.DataGridView1.Rows.Clear()
+        tc.DataGridView1.Rows.Add("Internal", "Level", "Floatpoint", "1.5", "Not Historical", "", "", "")
+        AnaSayfa.LastValueTableName = {"AlarmTable", "EventTable", "Table1", "Table2"}
+        tc.selected_histori_type = "Every Hour,Table2"
+        Dim hs As Historical_Settings = Forms.Historical_Settings
+        hs.CurrentRowIndex = 0
+        hs.Show()
+        Assert.Equal({"Table1", "Table2"}, hs.ComboBox1.Items.Cast(Of Object).Select(Function(o) CStr(o)).ToArray())
+        Assert.Equal("Every Hour", hs.ComboBox2.Text)
+        Assert.Equal("Table2", hs.ComboBox1.Text)
+        hs.ComboBox2.SelectedItem = "Changes"
+        hs.ComboBox1.SelectedItem = "Table1"
+        Press(hs, "OK_Button_Click")
+        Assert.Equal("Changes,Table1", tc.selected_histori_type)
+        hs.ComboBox2.SelectedIndex = 0
+        Press(hs, "OK_Button_Click")
+        Assert.Equal("Not Historical", tc.selected_histori_type)
+        hs.Close()
     End Sub
 End Class

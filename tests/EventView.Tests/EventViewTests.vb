@@ -16,6 +16,14 @@ Public Class EventViewTests
         End Using
     End Sub
 
+    ''' <summary>A database with EventTable as ControlPanel creates it.</summary>
+    Private Shared Function NewDatabase() As String
+        Dim db As String = "eventview" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Execute("master", "CREATE DATABASE " & db)
+        Execute(db, "CREATE TABLE EventTable([LastValue] bigint Identity(1, 1) PRIMARY KEY , [DateTime] datetime, [NotSet] smallint,[User] varchar(256), [Parent] varchar(256), [Child] varchar(256), [Info] varchar(256), [Value] varchar(4096), [OperatorMessage] varchar(256))")
+        Return db
+    End Function
+
     Private Shared Sub UserEvent(ByVal db As String, ByVal user As String, ByVal value As String)
         Execute(db, "INSERT INTO EventTable([DateTime],[User],[Parent],[Child],[Info],[Value]) VALUES(@p0,@p1,@p2,@p3,@p4,@p5)", Now, user, "Main", "Setpoint", "Value changed", value)
     End Sub
@@ -24,9 +32,7 @@ Public Class EventViewTests
     ' written later appears at the top on its remote refresh.
     <Fact>
     Public Sub UserEventsAppearInTheList()
-        Dim db As String = "eventview" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        Execute("master", "CREATE DATABASE " & db)
-        Execute(db, "CREATE TABLE EventTable([LastValue] bigint Identity(1, 1) PRIMARY KEY , [DateTime] datetime, [NotSet] smallint,[User] varchar(256), [Parent] varchar(256), [Child] varchar(256), [Info] varchar(256), [Value] varchar(4096), [OperatorMessage] varchar(256))")
+        Dim db As String = NewDatabase()
         UserEvent(db, "op1", "10")
 
         Dim view As New Global.EventView.Viewer()
@@ -51,9 +57,7 @@ Public Class EventViewTests
     ' Zoom: the Filter dialog's User row limits the list to that user's events.
     <Fact>
     Public Sub ZoomListsTheEventsOfTheFilteredUser()
-        Dim db As String = "eventview" & Guid.NewGuid().ToString("N").Substring(0, 8)
-        Execute("master", "CREATE DATABASE " & db)
-        Execute(db, "CREATE TABLE EventTable([LastValue] bigint Identity(1, 1) PRIMARY KEY , [DateTime] datetime, [NotSet] smallint,[User] varchar(256), [Parent] varchar(256), [Child] varchar(256), [Info] varchar(256), [Value] varchar(4096), [OperatorMessage] varchar(256))")
+        Dim db As String = NewDatabase()
         UserEvent(db, "op1", "10")
         UserEvent(db, "op2", "20")
         UserEvent(db, "op1", "30")
@@ -85,5 +89,72 @@ Public Class EventViewTests
             Application.DoEvents()
         End While
         Assert.Equal({"op2", "20"}, {grid.Rows(0).Cells(2).Value, grid.Rows(0).Cells(6).Value})
+    End Sub
+    ' Export writes the listed events into an Excel workbook, headers in row 1.
+    <Fact>
+    Public Sub ExportWritesTheEventsToExcel()
+        Dim db As String = NewDatabase()
+        UserEvent(db, "op1", "10")
+        Dim view As New Global.EventView.Viewer()
+        view.SQLConnectionScript = Server & ";database=" & db
+        view.property_mode = False
+        view.AyarGetir("")
+        Dim grid As DataGridView = view.Controls.Find("DataGridView1", True)(0)
+        Dim until As Date = Now.AddSeconds(10)
+        While grid.RowCount < 1 And Now < until
+            Application.DoEvents()
+        End While
+
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        Dim operatorHand As New Timer With {.Interval = 100}
+        AddHandler operatorHand.Tick, Sub()
+                                          Dim dialog As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Text = "Save As")
+                                          If dialog Is Nothing Then Exit Sub
+                                          operatorHand.Stop()
+                                          dialog.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) And c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                                          dialog.Controls.OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
+                                      End Sub
+        operatorHand.Start()
+        Dim export As ToolStripItem = CType(view.Controls("ToolStrip1"), ToolStrip).Items("Export")
+        export.PerformClick()
+        until = Now.AddSeconds(10)
+        While Not (export.Enabled And IO.File.Exists(file)) And Now < until
+            Application.DoEvents()
+        End While
+        Using book As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(file))
+            Dim sheet = book.Workbook.Worksheets(1)
+            Assert.Equal({"User Name", "op1"}, {sheet.Cells(1, 3).Value, sheet.Cells(2, 3).Value})
+        End Using
+    End Sub
+    ' A click on the operator-message cell asks for the text and stores it with that event.
+    <Fact>
+    Public Sub OperatorMessageIsStoredForTheClickedEvent()
+        Dim db As String = NewDatabase()
+        UserEvent(db, "op1", "10")
+        UserEvent(db, "op2", "20")
+        Dim view As New Global.EventView.Viewer()
+        view.SQLConnectionScript = Server & ";database=" & db
+        view.property_mode = False
+        view.AyarGetir("")
+        Dim grid As DataGridView = view.Controls.Find("DataGridView1", True)(0)
+        Dim until As Date = Now.AddSeconds(10)
+        While grid.RowCount < 2 And Now < until
+            Application.DoEvents()
+        End While
+        Dim operatorHand As New Timer With {.Interval = 100}
+        AddHandler operatorHand.Tick, Sub()
+                                          Dim ask As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Text = "Alarm information:")
+                                          If ask Is Nothing Then Exit Sub
+                                          operatorHand.Stop()
+                                          ask.Controls.OfType(Of TextBox).First().Text = "checked"
+                                          ask.AcceptButton.PerformClick()
+                                      End Sub
+        operatorHand.Start()
+        ' The user's click on row 0 (the newest event, op2's), column 7.
+        GetType(DataGridView).GetMethod("OnCellMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {New DataGridViewCellMouseEventArgs(7, 0, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))})
+        Using cn As New SqlConnection(Server & ";database=" & db)
+            cn.Open()
+            Assert.Equal("checked", New SqlCommand("SELECT [OperatorMessage] FROM EventTable WHERE [User] = 'op2'", cn).ExecuteScalar())
+        End Using
     End Sub
 End Class

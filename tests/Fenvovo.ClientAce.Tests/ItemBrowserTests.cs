@@ -41,10 +41,21 @@ namespace Fenvovo.ClientAce.Tests
             {
                 using (Form form = new Form())
                 {
+                    // Set up as NewItemForm's designer does.
                     ClientAceItemBrowser browser = new ClientAceItemBrowser();
+                    browser.AllowMultipleServers = false;
+                    browser.ShowInternalServerBrowser = false;
+                    browser.ShowItemList = true;
+                    browser.ShowItemsInTree = true;
+                    browser.ShowPropertiesInBrackets = false;
+                    browser.ShowPropertiesInTree = false;
+                    browser.ShowPropertyList = true;
                     browser.Dock = DockStyle.Fill;
+                    int selectedCount = 0;
+                    browser.ItemsSelected += (sender, count) => selectedCount = count;
                     form.Controls.Add(browser);
                     form.Show();
+                    browser.AddServer(DaServerMgtTests.StandInUrl());
                     browser.Connect(DaServerMgtTests.StandInUrl());
 
                     TreeView tree = new List<TreeView>(Find<TreeView>(browser))[0];
@@ -61,6 +72,8 @@ namespace Fenvovo.ClientAce.Tests
                     Assert.NotNull(list);
                     foreach (ListViewItem item in list.Items)
                         item.Selected = true;
+                    Application.DoEvents();
+                    Assert.Equal(7, selectedCount);
                     OpcDaItem[] selected = browser.GetSelectedItems();
                     OpcDaItem int16 = System.Array.Find(selected, i => i.ItemName == "Simulation.Int16");
                     Assert.NotNull(int16);

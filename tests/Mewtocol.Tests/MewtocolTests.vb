@@ -14,15 +14,19 @@ Public Class MewtocolTests
         Return f
     End Function
 
-    Private Shared Function Driver(ByVal port As String, ByVal station As Integer, ByVal values As Dictionary(Of UInteger, String)) As Mewtocol.Mewtocol_
+    Private Shared Function Loaded(ByVal file As String) As Mewtocol.Mewtocol_
         Dim m As New Mewtocol.Mewtocol_
         Dim host As New Form
         host.Controls.Add(m)
         host.Show()
-        m.LoadSettings_ = Project(port, station)
+        m.LoadSettings_ = file
+        Return m
+    End Function
+
+    Private Shared Function Driver(ByVal port As String, ByVal station As Integer, ByVal values As Dictionary(Of UInteger, String)) As Mewtocol.Mewtocol_
+        Dim m = Loaded(Project(port, station))
         AddHandler m.ReadValue_, Sub(s, id, v) values(id) = v
         m.MainTagIndex = {0, 1}
-        m.AutoStart_ = True
         m.Connect_ = True
         Return m
     End Function
@@ -59,5 +63,19 @@ Public Class MewtocolTests
             Assert.Equal("Station 1", timedOut)
             m.Connect_ = False
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditorSavesAndReloadsItsNetwork()
+        Dim first = Loaded(Project("/dev/ttyS9", 1))
+        Dim saved As String = Path.GetTempFileName()
+        first.SaveSettings_(saved)
+        Dim second = Loaded(saved)
+        Dim again As String = Path.GetTempFileName()
+        second.SaveSettings_(again)
+        Assert.Equal(File.ReadAllLines(saved), File.ReadAllLines(again))
+        Assert.Contains("A¶Mewtocol'/dev/ttyS9,9600,Odd,1,8,None,50,300", File.ReadAllLines(again))
+        Dim tags = CType(second.TagList_(), String(,))
+        Assert.Equal({"DW 101", "Tag_2", "Signed int16"}, {tags(3, 1), tags(4, 1), tags(5, 1)})
     End Sub
 End Class

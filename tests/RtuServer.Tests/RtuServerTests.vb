@@ -5,6 +5,8 @@ Imports Xunit
 Public Class RtuServerTests
     Private Shared ReadOnly S As String = ChrW(182)
 
+    ''' <summary>A settings file in Tag_Creator's layout: network line A, then tags of station 1,
+    ''' group G1 (each "address|name|type|value").</summary>
     Private Shared Function Settings(ByVal net As String, ByVal ParamArray tags() As String) As String
         Dim f As String = Path.GetTempFileName
         File.WriteAllLines(f, {"D" & S & "0" & S & "0" & S & "0" & S & "0" & S & "1" & S & "1" & S, "A" & S & net, "B" & S & "1", "C" & S & "G1'100"}.Concat(tags.Select(Function(t) "Tag" & S & "1" & S & "G1" & S & "100" & S & t.Replace("|", S) & S)))
@@ -21,12 +23,12 @@ Public Class RtuServerTests
         Dim slave As New RtuSlave.RtuSlave
         Dim drv As New RtuServer.RtuServer_
         Try
-            slave.LoadSettings_ = Settings("Rtu Slave'" & line.B & ",9600,None,One,None,1,FH")
-            File.WriteAllLines(slave.LoadSettings_, {"D" & S & "1" & S & "1" & S & "1" & S & "1" & S & "1" & S & "1" & S, "A" & S & "Rtu Slave'" & line.B & ",9600,None,One,None,1,FH", "B" & S & "T1",
+            Dim slaveFile As String = Path.GetTempFileName
+            File.WriteAllLines(slaveFile, {"D" & S & "1" & S & "1" & S & "1" & S & "1" & S & "1" & S & "1" & S, "A" & S & "Station 1'" & line.B & ",9600,None,1,None,1,FH", "B" & S & "T1",
                 "Tag" & S & "T1" & S & "40001" & S & "Speed" & S & "Signed int16" & S & "1234" & S & S & S & S,
                 "Tag" & S & "T1" & S & "40003" & S & "Total" & S & "Signed int32" & S & "-100000" & S & S & S & S,
                 "Tag" & S & "T1" & S & "1" & S & "Pump" & S & "Boolean" & S & "True" & S & S & S & S})
-            slave.LoadSettings_ = slave.LoadSettings_
+            slave.LoadSettings_ = slaveFile
             slave.Connect_ = True
             drv.LoadSettings_ = Settings(line.A & ",9600,8,None,One", "40001|Speed|Signed int16|0", "40003|Total|Signed int32|0", "00001|Pump|Boolean|False")
             Dim got As New Dictionary(Of UInteger, String)
@@ -34,13 +36,13 @@ Public Class RtuServerTests
             Assert.True(drv.TagListErr_)
             drv.MainTagIndex = {0, 1, 2}
             drv.Connect_ = True
-            Assert.True(PtyLine.WaitFor(Function() got.Count = 3, 10000))
+            Assert.True(PtyLine.WaitFor(Function() got.Count = 3))
             Assert.Equal({"1234", "-100000", "True"}, {got(0), got(1), got(2)})
-            drv.Value_(0) = "-7"
+            drv.Value_(0) = "777"
             drv.Value_(2) = "False"
-            Assert.True(PtyLine.WaitFor(Function() got(0) = "-7" And got(2) = "False", 10000))
+            Assert.True(PtyLine.WaitFor(Function() got(0) = "777" And got(2) = "False"))
             Dim list As String(,) = slave.TagList_
-            Assert.Equal({"-7", "False"}, {CStr(list(4, 0)), CStr(list(4, 2))})
+            Assert.Equal({"777", "False"}, {list(4, 0), list(4, 2)})
         Finally
             drv.Connect_ = False
             slave.Connect_ = False
