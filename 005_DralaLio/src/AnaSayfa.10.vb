@@ -411,13 +411,13 @@ END_TOOL_STRIP_ITEM:
     Private Sub ToolStripButton9_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButton9.Click
 
 HELP_LANGUAGE:
-        ' Case 0 opens the language dialog and evaluates again whatever it returns, so the dialog
-        ' keeps reopening until HelpLanguages is 1 or 2. Any value above 2 does nothing.
+        ' Case 0 opens the language dialog; after OK the choice is evaluated again, closing the
+        ' dialog shows no help. Any value above 2 does nothing.
         Select Case HelpLanguages
             Case 0
                 If Languages_.ShowDialog = Windows.Forms.DialogResult.OK Then
+                    GoTo HELP_LANGUAGE
                 End If
-                GoTo HELP_LANGUAGE
             Case 1
                 Help.ShowHelp(Me, "DralaLio_En_Help.chm", "Main_Page.html")
             Case 2

@@ -123,6 +123,10 @@ Partial Public Class AnaSayfa
         Tag_Creator.RtuDisconnect()
         Tag_Creator.PpiDisconnect()
         Tag_Creator.RtuSlvDisconnect()
+        Tag_Creator.ProfinetDisconnect()
+        Tag_Creator.HostlinkDisconnect()
+        Tag_Creator.MewtocolDisconnect()
+        Tag_Creator.Cycle.Enabled = False
 
 
         Tag_Creator.SplitContainer1.Panel2.Controls.Clear()

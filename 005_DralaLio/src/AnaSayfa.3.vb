@@ -478,10 +478,10 @@ tekrar:
         For say = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(say).Cells(1).Value = ControlPanel.ComboBox7.SelectedItem Then
                 ' When the required level is above password, the login dialog is shown. The switch
-                ' continues only if the level is then below password.
+                ' continues only if the required level is then not above password.
                 If ControlPanel.RunTimeOpenNuUpDown.Value > password Then
                     Login.ShowDialog()
-                    If ControlPanel.RunTimeOpenNuUpDown.Value < password Then GoTo x
+                    If ControlPanel.RunTimeOpenNuUpDown.Value <= password Then GoTo x
                     Exit Sub
                 End If
 x:
@@ -536,6 +536,7 @@ x:
                     RuntimeScreen.WindowState = FormWindowState.Normal
                     RuntimeScreen.WindowState = FormWindowState.Maximized
                 End If
+                ControlPanel.BarcodeReader_Runtime()
                 RuntimeAcik = True
                 RuntimeScreen.Show()
                 RuntimeScreen.BringToFront()
@@ -582,6 +583,11 @@ err:
         Tag_Creator.RtuDisconnect()
         Tag_Creator.PpiDisconnect()
         Tag_Creator.RtuSlvDisconnect()
+        Tag_Creator.ProfinetDisconnect()
+        Tag_Creator.HostlinkDisconnect()
+        Tag_Creator.MewtocolDisconnect()
+        Tag_Creator.Cycle.Enabled = False
+        ControlPanel.BarcodeReader_Close()
         Runtime.Visible = False
         Development.Visible = True
         DevelopmentRemote.Visible = True

@@ -762,20 +762,33 @@ hata:
     End Sub
 
     ''' <summary>
-    ''' Send: a test mail (From TextBox19, To TextBox18, Subject TextBox17, text TextBox16) through the
-    ''' SMTP server of the e-mail setup, as the runtime's E-mail function sends.
+    ''' Sends a mail through the SMTP server of the e-mail setup (server, port, SSL, user and
+    ''' password), from TextBox19, as the runtime's E-mail function sends. False with ResponseErr set
+    ''' when the server refuses it.
     ''' </summary>
-    Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button13.Click
+    Friend Function MailGonder(ByVal Kime As String, ByVal Konu As String, ByVal Ileti As String) As Boolean
         Try
-            Dim message As New Mail.MailMessage(TextBox19.Text, TextBox18.Text, TextBox17.Text, TextBox16.Text)
+            Dim message As New Mail.MailMessage(TextBox19.Text, Kime, Konu, Ileti)
             Dim smtp As New Mail.SmtpClient(TextBox15.Text, CInt(NumericUpDown10.Value))
             smtp.EnableSsl = CheckBox5.Checked
             smtp.Credentials = New NetworkCredential(TextBox14.Text, TextBox13.Text)
             smtp.Send(message)
-            MsgBox("E-mail was sent")
+            Return True
         Catch ex As Exception
-            MsgBox("E-mail cannot send: " & ex.Message)
+            ResponseErr = ex.Message
+            Return False
         End Try
+    End Function
+
+    ''' <summary>
+    ''' Send: a test mail (To TextBox18, Subject TextBox17, text TextBox16).
+    ''' </summary>
+    Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button13.Click
+        If MailGonder(TextBox18.Text, TextBox17.Text, TextBox16.Text) Then
+            MsgBox("E-mail was sent")
+        Else
+            MsgBox("E-mail cannot send: " & ResponseErr)
+        End If
     End Sub
 
 #End Region

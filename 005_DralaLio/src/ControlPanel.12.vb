@@ -198,8 +198,7 @@ Partial Public Class ControlPanel
         Dim script_acici As New ScriptWriter
         Dim dosya_iismi As String = AnaSayfa.project_folder & "\SmsSenderScript.vbs"
         If My.Computer.FileSystem.FileExists(dosya_iismi) = False Then
-            Dim defsmsaddres As String = Application.ExecutablePath
-            defsmsaddres = Mid(defsmsaddres, 1, defsmsaddres.Length - 9) & "SmsDefault.vbs"
+            Dim defsmsaddres As String = IO.Path.Combine(Application.StartupPath, "SmsDefault.vbs")
             System.IO.File.Copy(defsmsaddres, dosya_iismi)
         End If
         script_acici.StartTip = 1

@@ -280,7 +280,6 @@ Partial Public Class ControlPanel
                 Exit For
             End If
         Next
-        Dim yol As String = Mid(AnaSayfa.OpenFileDialog1.FileName, 1, AnaSayfa.OpenFileDialog1.FileName.Length - 4)
         For i As Integer = 0 To DataGridView5.RowCount - 1
             If DataGridView5.Rows(i).Cells(0).Value <> ad Then Continue For
             Dim konum() As String = Split(DataGridView5.Rows(i).Cells(5).Value, ";")
@@ -296,6 +295,7 @@ Partial Public Class ControlPanel
                 ctrl = New PictureBox
                 ctrl.Tag = DataGridView5.Rows(i).Cells(2).Value & Chr(2) & DataGridView5.Rows(i).Cells(3).Value & Chr(2) & DataGridView5.Rows(i).Cells(4).Value
                 Try
+                    Dim yol As String = Mid(AnaSayfa.OpenFileDialog1.FileName, 1, AnaSayfa.OpenFileDialog1.FileName.Length - 4)
                     Using fs As New IO.FileStream(yol & "\" & DataGridView5.Rows(i).Cells(2).Value, IO.FileMode.Open)
                         BarcodeWizard.BarcodeBuilderUI1.Barcode = New Runtime.Serialization.Formatters.Binary.BinaryFormatter().Deserialize(fs)
                     End Using

@@ -34,13 +34,14 @@ Public Class RuntimeScreen
     Friend NormalFColor() As Color
     Friend NormalBColor() As Color
 
-    Friend HomePage As String = ""
-    Friend WebUser As New ArrayList
-    Friend WebPassword As New ArrayList
-    Friend PasswordProtection As Boolean
+    ' Read by the web server's threads (WebProcessClass), so shared by every instance.
+    Friend Shared HomePage As String = ""
+    Friend Shared WebUser As New ArrayList
+    Friend Shared WebPassword As New ArrayList
+    Friend Shared PasswordProtection As Boolean
+    Friend Shared GetScreenForWeb As String = ""
     Friend WebUserInfo As String = ""
     Friend WebNaviBut As String = ""
-    Friend GetScreenForWeb As String = ""
     Friend WithEvents WebScreenTimer As New Timer With {.Interval = 500, .Enabled = True}
 
     ''' <summary>
@@ -63,17 +64,23 @@ Public Class RuntimeScreen
         MyBase.OnLoad(e)
     End Sub
 
-    ' Per alarm row of Alarm.AlarmGrid: colours in the Style of cells 0-5, help text in cell 6.
+    ' Closing the main runtime window goes back to development, as AnaSayfa's Runtime button does.
+    Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
+        MyBase.OnFormClosing(e)
+        If AnaSayfa.RuntimeAcik Then AnaSayfa.Runtime.PerformClick()
+    End Sub
+
+    ' Per alarm row of Alarm.AlarmGrid: the Alr./Ack./Norm. colour cells (16-18) and the help text (19).
     Private Sub AlarmColorsYap()
         On Error Resume Next
         Dim n As Integer = Alarm.AlarmGrid.RowCount
         ReDim AlarmHelpText(n - 1), AlarmFColor(n - 1), AlarmBColor(n - 1), AckFColor(n - 1), AckBColor(n - 1), NormalFColor(n - 1), NormalBColor(n - 1)
         For i As Integer = 0 To n - 1
             With Alarm.AlarmGrid.Rows(i)
-                AlarmFColor(i) = .Cells(0).Style.ForeColor : AlarmBColor(i) = .Cells(0).Style.BackColor
-                AckFColor(i) = .Cells(1).Style.ForeColor : AckBColor(i) = .Cells(1).Style.BackColor
-                NormalFColor(i) = .Cells(2).Style.ForeColor : NormalBColor(i) = .Cells(2).Style.BackColor
-                AlarmHelpText(i) = .Cells(0).ToolTipText
+                AlarmFColor(i) = .Cells(16).Style.ForeColor : AlarmBColor(i) = .Cells(16).Style.BackColor
+                AckFColor(i) = .Cells(17).Style.ForeColor : AckBColor(i) = .Cells(17).Style.BackColor
+                NormalFColor(i) = .Cells(18).Style.ForeColor : NormalBColor(i) = .Cells(18).Style.BackColor
+                AlarmHelpText(i) = .Cells(19).Value
             End With
         Next
     End Sub
@@ -171,10 +178,15 @@ Public Class RuntimeScreen
 
     ''' <summary>
     ''' Opens the screen a web client asked for (GetScreenForWeb) as a web window inside
-    ''' WebMainForm; the web server thread is handed to this form's thread first.
+    ''' WebMainForm, on the thread of the open runtime window (the web server calls from its own).
     ''' </summary>
-    Friend Sub WebRefresh()
-        If InvokeRequired Then Invoke(New MethodInvoker(AddressOf WebRefresh)) : Exit Sub
+    Friend Shared Sub WebRefresh()
+        For Each f As Form In Application.OpenForms
+            If TypeOf f Is RuntimeScreen Then f.BeginInvoke(New MethodInvoker(AddressOf CType(f, RuntimeScreen).WebScreenOpen)) : Exit Sub
+        Next
+    End Sub
+
+    Private Sub WebScreenOpen()
         Dim ad As String = GetScreenForWeb
         GetScreenForWeb = ""
         If ad = "" Or AnaSayfa.RuntimeAcik = False Then Exit Sub
@@ -193,7 +205,7 @@ Public Class RuntimeScreen
     End Sub
 
     Private Sub WebScreenTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles WebScreenTimer.Tick
-        If GetScreenForWeb <> "" Then WebRefresh()
+        If GetScreenForWeb <> "" Then WebScreenOpen()
     End Sub
 
     Friend Sub PlcErrorList()

@@ -147,15 +147,16 @@ Partial Public Class RuntimeScreen_Client
     End Sub
 
     ''' <summary>
-    ''' .NET controls from a DLL (cell 1's Tag "ProgId&amp;Path&amp;TypeName&amp;Kind" as
-    ''' ActiveXBrowser wrote it) are made by reflection; ActiveX/COM controls can't be hosted here.
+    ''' Cell 2 holds "ProgId&amp;Path&amp;TypeName" as ActiveXBrowser picked it (for a .NET
+    ''' control: type full name, DLL, assembly). .NET controls are made by reflection; an
+    ''' ActiveX/COM control fails here (no COM host) and the object is reported.
     ''' </summary>
     Private Function CreateActiveX() As Object
         Try
             Dim p() As String = Split(DataGridView1.Rows(obje_satır).Cells(2).Value, "&")
-            If p.Length > 2 AndAlso IO.File.Exists(p(1)) Then
-                Dim asm As Reflection.Assembly = Reflection.Assembly.LoadFrom(p(1))
-                Return Activator.CreateInstance(asm.GetType(p(2)))
+            If p.Length > 1 AndAlso IO.File.Exists(p(1)) Then
+                Dim t As Type = Reflection.Assembly.LoadFrom(p(1)).GetType(p(0))
+                If Not t Is Nothing Then Return Activator.CreateInstance(t)
             End If
             Return Activator.CreateInstance(Type.GetTypeFromProgID(p(0), True))
         Catch ex As Exception

@@ -142,7 +142,6 @@ Public Class Screen
     Friend Sub Kaydet_Screen()
         Dim r As DataGridViewRow = AnaSayfa.DataGridView1.Rows(screen_satır_no)
         Dim eskiAd As String = r.Cells(1).Value
-        If ScreenNameSeç.Text <> "" Then Text = ScreenNameSeç.Text
         r.Cells(1).Value = Text
         r.Cells(3).Value = Height
         r.Cells(4).Value = Width
@@ -191,13 +190,17 @@ Public Class Screen
         On Error Resume Next
         ' A deleted screen (SaveAsFromMdiForm set by the delete command) is not written back.
         If SaveAsFromMdiForm = False Then Kaydet_Screen()
-        If TypeOf MdiParent Is ScreenDesigner Then CType(MdiParent, ScreenDesigner).OpenCombo.Items.Remove(Text)
     End Sub
 
     ''' <summary>Adds an object of a toolbox kind at a point with the defaults the runtime needs.</summary>
     Friend Function AddObject(ByVal ToolText As String, ByVal X As Integer, ByVal Y As Integer) As Control
         Dim prefix As String = ObjePrefix(ToolText)
         If prefix = "" Then Return Nothing
+        If prefix = "ActiveX_" Then
+            Dim b As New ActiveXBrowser
+            b.MyParentForm = Me
+            If b.ShowDialog() <> DialogResult.OK Then Return Nothing
+        End If
         Dim n As Integer = 1
         Do While ObjeSatirBul(prefix & n) > -1
             n += 1
@@ -243,6 +246,9 @@ Public Class Screen
                     .Cells(9).Value = 1
                     .Cells(10).Value = If(prefix = "NumericUpDown_", 0, 10)
                     .Cells(11).Value = 1
+                Case "ActiveX_"
+                    .Cells(2).Value = AxProgId & "&" & AxPath & "&" & AxTypeName
+                    .Cells(4).Value = 100
                 Case "AlarmView_", "EventView_", "RecipeView_", "Chart_", "DataGridView_"
                     .Cells(4).Value = 200
                     .Cells(5).Value = 400

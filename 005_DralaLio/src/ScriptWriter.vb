@@ -93,12 +93,11 @@ Partial Public Class ScriptWriter
     End Function
     Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, ByVal keyData As System.Windows.Forms.Keys) As Boolean
         If keyData = Keys.F1 Then
-            ' Repeats while HelpLanguages stays 0, reshowing the language dialog until a value
-            ' other than 0 is set.
+            ' Repeats after OK in the language dialog; closing it shows no help.
             Do
                 Select Case AnaSayfa.HelpLanguages
                     Case Is = 0
-                        Languages_.ShowDialog()
+                        If Languages_.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Do
                     Case Is = 1
                         Help.ShowHelp(Me, "DralaLio_En_Help.chm", "Script_Writer_En.html")
                         Exit Do

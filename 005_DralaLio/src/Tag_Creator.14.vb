@@ -11,7 +11,7 @@ Partial Public Class Tag_Creator
     Public Sub RemoveSelectedSeverViewNode()
         On Error Resume Next
 
-        ServerView.Nodes.Remove(selNode)
+        selNode.Remove()
         selServer = Nothing
         selSubscription = Nothing
         selNode = Nothing

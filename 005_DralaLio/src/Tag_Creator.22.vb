@@ -473,11 +473,21 @@ err1:
         For i As Integer = 0 To DataGridView1.RowCount - 1
             If CStr(DataGridView1.Rows(i).Cells(1).Tag) = "ScaleMainTag" Then DataGridView1.Rows(i).Cells(1).Tag = Nothing
         Next
+        ' Bit tags ("Bit\main\bit"): MainTagRow gives a bit row its main row, ChildTagRow a main row
+        ' its bit rows (each followed by Chr(2)), for BitInTag_val_yaz and BitInTag_Bit_Yaz.
+        ReDim MainTagRow(DataGridView1.RowCount - 1)
+        ReDim ChildTagRow(DataGridView1.RowCount - 1)
         For i As Integer = 0 To DataGridView1.RowCount - 1
             Dim st() As String = Split(CStr(DataGridView1.Rows(i).Cells(0).Value), "\")
             If st.Length > 6 AndAlso st(0) = "Internal" AndAlso st(1) = "Scale" Then
                 Dim kaynak As Integer = Array.IndexOf(TagTableTagName, st(2))
                 If kaynak > -1 Then DataGridView1.Rows(kaynak).Cells(1).Tag = "ScaleMainTag"
+            ElseIf st.Length > 2 AndAlso st(0) = "Bit" Then
+                Dim ana As Integer = Array.IndexOf(TagTableTagName, st(1))
+                If ana > -1 Then
+                    MainTagRow(i) = ana
+                    ChildTagRow(ana) &= i & Chr(2)
+                End If
             End If
         Next
         historical_doldur()
@@ -508,7 +518,8 @@ err1:
 
     ''' <summary>
     ''' A scaled tag (row index, "Internal\Scale\source\min\max\scaledMin\scaledMax\decimals") was
-    ''' written: its source tag gets the value back in the source range and is sent on.
+    ''' written: its source tag gets the value back in the source range (with its bit tags) and is
+    ''' sent on.
     ''' </summary>
     Friend Sub scaled_value_yaz(ByVal index As Integer)
         Dim st() As String = Split(CStr(DataGridView1.Rows(index).Cells(0).Value), "\")
@@ -518,8 +529,7 @@ err1:
         Dim ham As Double = (Val(DataGridView1.Rows(index).Cells(3).Value) - Val(st(5))) * oran + Val(st(3))
         If CStr(DataGridView1.Rows(kaynak).Cells(2).Value) <> "Floatpoint" Then ham = Math.Round(ham)
         If DataGridView1.Rows(kaynak).Cells(3).Value = CStr(ham) Then Exit Sub
-        DataGridView1.Rows(kaynak).Cells(3).Value = CStr(ham)
-        TagTableTagValue(kaynak) = CStr(ham)
+        ValueRead(kaynak, CStr(ham))
         ValueWriteToPlc(kaynak)
     End Sub
 

@@ -26,7 +26,7 @@ Public Class MpiServer
     Private ReadOnly Linked As New List(Of Integer)
 
     Public Sub New()
-        MyBase.New("S7 Mpi", "COM1,38400,0", {"Boolean", "Usigned int8", "Signed int8", "Usigned int16", "Signed int16", "Usigned int32", "Signed int32", "Floatpoint", "Counter", "Date", "Time", "Simatic Time", "Time Of Day"}, True, 7)
+        MyBase.New("S7 Mpi", "port,baud,own MPI address[,timeout ms]; station = PLC MPI address", "COM1,38400,0", {"Boolean", "Usigned int8", "Signed int8", "Usigned int16", "Signed int16", "Usigned int32", "Signed int32", "Floatpoint", "Counter", "Date", "Time", "Simatic Time", "Time Of Day"}, True, 7)
     End Sub
 
     Protected Overrides Sub RaiseRead(ByVal TagId As UInteger, ByVal Value As String)

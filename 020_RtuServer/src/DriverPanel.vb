@@ -54,7 +54,7 @@ Public MustInherit Class DriverPanel
     ''' <summary>True where 32-bit values stand low word first (Omron).</summary>
     Protected SwapWords As Boolean
 
-    Protected Sub New(ByVal LicenceSuffix As String, ByVal NetDefault As String, ByVal Types As String(), ByVal HasStation As Boolean, ByVal FieldCount As Integer)
+    Protected Sub New(ByVal LicenceSuffix As String, ByVal NetHint As String, ByVal NetDefault As String, ByVal Types As String(), ByVal HasStation As Boolean, ByVal FieldCount As Integer)
         Suffix = LicenceSuffix
         Fields = FieldCount
         Dim heads() As String = {"Station", "Group", "Cycle", "Address", "Tag Name", "Value Type", "Value", "Length"}
@@ -75,11 +75,13 @@ Public MustInherit Class DriverPanel
         DataGridView1.Dock = DockStyle.Fill
         NetText.Dock = DockStyle.Top
         NetText.Text = NetDefault
+        Dim hint As New Label With {.Text = "Network: " & NetHint, .Dock = DockStyle.Top, .AutoSize = True}
         ToolStrip1.Items.AddRange(New ToolStripItem() {OpenButton, SaveButton, Connect, DisConnect})
         DisConnect.Enabled = False
         StatusStrip1.Items.Add(StatusText)
         Controls.Add(DataGridView1)
         Controls.Add(NetText)
+        Controls.Add(hint)
         Controls.Add(ToolStrip1)
         Controls.Add(StatusStrip1)
     End Sub
@@ -129,7 +131,7 @@ Public MustInherit Class DriverPanel
         Return l
     End Function
 
-    Public Shared Function TypeSize(ByVal Type As String, ByVal Length As Integer) As Integer
+    Private Shared Function TypeSize(ByVal Type As String, ByVal Length As Integer) As Integer
         Select Case Type
             Case "Boolean", "Usigned int8", "Signed int8" : Return 1
             Case "Usigned int16", "Signed int16", "Bcd", "Counter", "Date", "Simatic Time" : Return 2
@@ -479,6 +481,8 @@ Public MustInherit Class DriverPanel
             End If
             Try
                 If data IsNot Nothing Then
+                    ' The next read reports the value again, whether the write took or not.
+                    job.Last = Nothing
                     WriteTag(job, data)
                     due(job.Index) = Now
                 Else
@@ -538,7 +542,7 @@ Public MustInherit Class DriverPanel
     End Function
 
     ''' <summary>Turns the bytes read (high byte first) into the text of the tag's type.</summary>
-    Public Function Decode(ByVal t As TagDef, ByVal raw() As Byte) As String
+    Private Function Decode(ByVal t As TagDef, ByVal raw() As Byte) As String
         Dim b() As Byte = Words(raw)
         Dim le() As Byte = b.Reverse.ToArray
         Select Case t.Type
@@ -564,7 +568,7 @@ Public MustInherit Class DriverPanel
 
     ''' <summary>Turns a value text into the bytes to write, high byte first; throws on a value
     ''' that does not fit the type.</summary>
-    Public Function Encode(ByVal t As TagDef, ByVal v As String) As Byte()
+    Private Function Encode(ByVal t As TagDef, ByVal v As String) As Byte()
         Dim b() As Byte
         Dim ms As String = v.Replace("ms", "").Trim
         Select Case t.Type

@@ -28,7 +28,7 @@ Public Class RtuServer_
     Private Trans As UShort
 
     Public Sub New()
-        MyBase.New("ModRtu", "COM1,9600,8,None,One", {"Boolean", "Usigned int16", "Signed int16", "Bcd", "Usigned int32", "Signed int32", "Long Bcd", "Floatpoint", "Time Of Day", "Date"}, True, 7)
+        MyBase.New("ModRtu", "port,baud,data bits,parity,stop bits[,timeout ms] for RTU or host:port[,timeout ms] for TCP; station = unit number", "COM1,9600,8,None,One", {"Boolean", "Usigned int16", "Signed int16", "Bcd", "Usigned int32", "Signed int32", "Long Bcd", "Floatpoint", "Time Of Day", "Date"}, True, 7)
     End Sub
 
     Protected Overrides Sub RaiseRead(ByVal TagId As UInteger, ByVal Value As String)
@@ -171,7 +171,8 @@ Public Class RtuServer_
 
     Protected Overrides Sub WriteTag(ByVal t As TagDef, ByVal data() As Byte)
         Dim hi As Byte = CByte(t.Offset >> 8), lo As Byte = CByte(t.Offset And 255)
-        If t.Area = 1 Or t.Area = 3 Then Throw New TimeoutException("Read only")
+        ' Inputs and input registers take no writes; the next read shows their value again.
+        If t.Area = 1 Or t.Area = 3 Then Exit Sub
         If t.Area = 0 Then
             Ask(t.Unit, {5, hi, lo, If(data(0) <> 0, &HFF, 0), 0})
         ElseIf t.Bit >= 0 Then

@@ -20,7 +20,7 @@ Public Class Profinet
     Private Ref As UShort
 
     Public Sub New()
-        MyBase.New("Profinet", "127.0.0.1:102,0,2", {"Boolean", "Usigned int8", "Signed int8", "Usigned int16", "Signed int16", "Usigned int32", "Signed int32", "Floatpoint", "Counter", "Date", "Time", "Simatic Time", "Time Of Day", "String"}, False, 8)
+        MyBase.New("Profinet", "host[:port],rack,slot[,timeout ms]", "127.0.0.1:102,0,2", {"Boolean", "Usigned int8", "Signed int8", "Usigned int16", "Signed int16", "Usigned int32", "Signed int32", "Floatpoint", "Counter", "Date", "Time", "Simatic Time", "Time Of Day", "String"}, False, 8)
     End Sub
 
     Protected Overrides Sub RaiseRead(ByVal TagId As UInteger, ByVal Value As String)

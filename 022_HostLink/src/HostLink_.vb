@@ -20,7 +20,7 @@ Public Class HostLink_
     Private Shared ReadOnly Codes() As String = {"D", "R", "R", "H", "L", "J"}
 
     Public Sub New()
-        MyBase.New("HostLink", "COM1,9600,7,Even,Two", {"Boolean", "Usigned int16", "Signed int16", "Bcd", "Usigned int32", "Signed int32", "Long Bcd", "Floatpoint", "Time Of Day", "Date"}, True, 7)
+        MyBase.New("HostLink", "port,baud,data bits,parity,stop bits[,timeout ms]; station = unit number", "COM1,9600,7,Even,Two", {"Boolean", "Usigned int16", "Signed int16", "Bcd", "Usigned int32", "Signed int32", "Long Bcd", "Floatpoint", "Time Of Day", "Date"}, True, 7)
         SwapWords = True
     End Sub
 

@@ -66,8 +66,8 @@ Public Class DesignerRuntimeTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub RuntimeShowsTheScreenTypingWritesTheTagAndLogsItAndTheButtonOpensScreen2()
+    ' The drawn screen opened by the runtime, with a new database on the SQL Server stand-in.
+    Private Shared Function OpenRuntime() As RuntimeScreen
         Dim row As Integer = NewProjectScreen()
         DrawScreen(row)
         Forms.AnaSayfa.NewScreen("")
@@ -79,27 +79,81 @@ Public Class DesignerRuntimeTests
         cp.TextBox7.Text = "<sa-password>"
         cp.ComboBox10.Text = "screens" & Guid.NewGuid.ToString("N").Substring(0, 8)
         Assert.True(cp.CreateDataBase(cp.ComboBox10.Text))
-        Assert.True(cp.CreateEventTable())
         Dim rs As RuntimeScreen = Forms.RuntimeScreen
         rs.screen_satır_no = row
         rs.Show()
+        Return rs
+    End Function
+
+    Private Shared Sub CloseRuntime(ByVal rs As RuntimeScreen)
+        Forms.AnaSayfa.RuntimeAcik = False
+        Forms.Tag_Creator.Connected = False
+        rs.Close()
+    End Sub
+
+    Private Shared Function Scalar(ByVal rs As RuntimeScreen, ByVal sql As String) As Object
+        Using cn As New SqlClient.SqlConnection(rs.SQL_Connection_Script)
+            cn.Open()
+            Return New SqlClient.SqlCommand(sql, cn).ExecuteScalar()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub RuntimeShowsTheScreenTypingWritesTheTagAndLogsItAndTheButtonOpensScreen2()
+        Dim rs As RuntimeScreen = OpenRuntime()
         Try
             Dim tb As TextBox = rs.Controls.Find("TextBox_1", True)(0)
             tb.Text = "42"
             GetType(RuntimeScreen_Client).GetMethod("obje_Validated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(rs, New Object() {tb, EventArgs.Empty})
             Assert.Equal("42", CStr(Forms.Tag_Creator.DataGridView1.Rows(0).Cells(3).Value))
             Assert.Equal("42", rs.Controls.Find("Label_1", True)(0).Text)
-            Using cn As New SqlClient.SqlConnection(rs.SQL_Connection_Script)
-                cn.Open()
-                Assert.Equal("TextBox_1¶42", CStr(New SqlClient.SqlCommand("SELECT [Child] + '¶' + [Value] FROM EventTable", cn).ExecuteScalar()))
-            End Using
+            Assert.Equal("TextBox_1¶42", CStr(Scalar(rs, "SELECT [Child] + '¶' + [Value] FROM EventTable")))
             Dim bt As Button = rs.Controls.Find("Button_1", True)(0)
             GetType(RuntimeScreen_Client).GetMethod("obje_MouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(rs, New Object() {bt, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
             Assert.Equal("Screen_2", rs.Text)
         Finally
-            rs.Close()
-            Forms.AnaSayfa.RuntimeAcik = False
-            Forms.Tag_Creator.Connected = False
+            CloseRuntime(rs)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AcknowledgeAllOfTheRuntimeAlarmViewStampsTheOpenAlarms()
+        Dim rs As RuntimeScreen = OpenRuntime()
+        Try
+            Scalar(rs, "INSERT INTO AlarmTable([DateTime],[AlarmNo],[Message]) VALUES(GETDATE(), 1, 'High')")
+            Dim av As AlarmView.AlarmView = rs.Controls.Find("AlarmView_1", True)(0)
+            Dim ackAll As ToolStripItem = GetType(AlarmView.AlarmView).GetProperty("AcknowledgeAll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(av)
+            ackAll.PerformClick()
+            Assert.Equal(0, CInt(Scalar(rs, "SELECT COUNT(*) FROM AlarmTable WHERE [Acknowledge] IS NULL")))
+        Finally
+            CloseRuntime(rs)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MultipleDesignerMakesANewScreenAndSavesItAsACopy()
+        Dim row As Integer = NewProjectScreen()
+        Dim cp As ControlPanel = Forms.ControlPanel
+        cp.TextBox6.Text = If(Environment.GetEnvironmentVariable("DRALALIO_TEST_SQL"), "127.0.0.1,1433")
+        cp.TextBox8.Text = "sa"
+        cp.TextBox7.Text = "<sa-password>"
+        cp.ComboBox10.Text = "master"
+        Dim sd As ScreenDesigner = Forms.ScreenDesigner
+        sd.Show()
+        Try
+            sd.NewButton.PerformClick()
+            Dim s As DralaLio.Screen = sd.ActiveMdiChild
+            Assert.Equal("Screen_2", s.Text)
+            s.AddObject("Button", 30, 40)
+            sd.SaveAsButton.PerformClick()
+            Assert.Equal("Screen_3", s.Text)
+            Dim copies As Integer = 0
+            For Each r As DataGridViewRow In Forms.AnaSayfa.DataGridView2.Rows
+                If r.Cells(0).Value = "Screen_3" AndAlso r.Cells(1).Value = "Button_1" Then copies += 1
+            Next
+            Assert.Equal(1, copies)
+        Finally
+            sd.Close()
         End Try
     End Sub
 End Class

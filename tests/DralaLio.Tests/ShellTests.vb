@@ -89,6 +89,22 @@ Public Class ShellTests
     End Sub
 
     <Fact>
+    Public Sub RedundancyServerAnswersItsPartner()
+        SixTags("4")
+        Dim port As Integer = FreePort()
+        Forms.ControlPanel.RedLocPortNm.Value = port
+        Forms.ControlPanel.RedPartIpTxtB.Text = "127.0.0.1"
+        ControlPanel.CommFromRedundant = False
+        Forms.ControlPanel.EnableRedundant()
+        Assert.Equal("Sendenim", Encoding.Default.GetString(Ask(port, Encoding.Default.GetBytes("Runtime" & Chr(2)))))
+        ControlPanel.RedundantWrite.Clear()
+        Assert.Equal("OK", Encoding.Default.GetString(Ask(port, Encoding.Default.GetBytes("Redundant" & Chr(2) & "Tag" & Chr(2) & "1" & Chr(2) & "Tag_2" & Chr(2) & "42" & Chr(2)))))
+        Assert.Equal("1" & Chr(2) & "42", ControlPanel.RedundantWrite(0))
+        ControlPanel.Red_Disableden = True
+        RedundantSession.tcpListener.Stop()
+    End Sub
+
+    <Fact>
     Public Sub ModbusSlaveReadsCoilsAndRejectsUnmappedAddresses()
         SixTags("1")
         For a As Integer = 1 To 8
@@ -125,10 +141,13 @@ Public Class ShellTests
 
     <Fact>
     Public Sub ANewProjectIsSavedClosedAndOpenedAgainWithItsScreens()
-        SixTags("3")
-        Dim proje As String = IO.Path.Combine(IO.Path.GetTempPath(), "shelltest_" & Guid.NewGuid.ToString("N").Substring(0, 8) & ".spr")
+        Dim ad As String = "shelltest_" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim proje As String = IO.Path.Combine(IO.Path.GetTempPath(), ad & ".spr")
         Dim ana = Forms.AnaSayfa
         ana.new_()
+        ' The project's database, as Save As makes it.
+        Assert.True(Forms.ControlPanel.CreateDataBase(ad))
+        SixTags("3")
         ana.NewScreen("Main")
         Assert.True(ana.profil_kaydet(proje))
         ana.new_()
@@ -137,6 +156,25 @@ Public Class ShellTests
         Assert.Equal("Main", CStr(ana.DataGridView1.Rows(0).Cells(1).Value))
         Assert.Equal(6, Forms.Tag_Creator.DataGridView1.RowCount)
         Assert.Equal("Tag_6", CStr(Forms.Tag_Creator.DataGridView1.Rows(5).Cells(1).Value))
+    End Sub
+
+    <Fact>
+    Public Sub RuntimeStartsFromDevelopmentOnTheStartUpScreen()
+        Dim ad As String = "shelltest_" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim ana = Forms.AnaSayfa
+        ana.new_()
+        Assert.True(Forms.ControlPanel.CreateDataBase(ad))
+        SixTags("0")
+        ana.NewScreen("Main")
+        Assert.True(ana.profil_kaydet(IO.Path.Combine(IO.Path.GetTempPath(), ad & ".spr")))
+        Forms.ControlPanel.doldur(True)
+        Forms.ControlPanel.ComboBox7.SelectedItem = "Main"
+        ana.Development.PerformClick()
+        Assert.True(ana.RuntimeAcik)
+        Assert.True(Forms.RuntimeScreen.Visible)
+        ' (Runtime_Click would show the main window, whose first showing runs the start-up.)
+        Forms.RuntimeScreen.Hide()
+        ana.RuntimeAcik = False
     End Sub
 
     <Fact>

@@ -1,43 +1,26 @@
-Imports System.IO
-Imports System.Threading
 Imports Xunit
 
 Public Class HostLinkTests
-    ''' <summary>Loads a network from a settings file in Tag_Creator's format, connects over a
-    ''' pseudo-terminal pair, reads a DM word, a low-word-first double word and a CIO bit from the
-    ''' Host Link stand-in and writes a BCD word back.</summary>
+    ''' <summary>A Host Link network that Tag_Creator builds from the project folder and connects
+    ''' over a pseudo-terminal pair reads a DM word, a low-word-first double word and a CIO bit
+    ''' from the Omron stand-in, and a written BCD value reaches its DM area.</summary>
     <Fact>
     Public Sub ExchangesTagValuesWithHostLinkPlc()
-        SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
-        Dim dir As String = Path.Combine(Path.GetTempPath, "hl" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(dir)
         Dim line As New PtyLine
         Dim plc As New HostLinkDevice.HostLinkPlc With {.Unit = 1}
-        Dim drv As New Global.HostLink.HostLink_
+        plc.Words("D"c)(100) = 1234
+        plc.Words("D"c)(200) = &H7960 : plc.Words("D"c)(201) = &HFFFE
+        plc.Words("R"c)(10) = &H20
+        plc.Start(line.B)
+        Dim folder As String = NewProject({"Hostlink / 1", "Level", "Usigned int16"}, {"Hostlink / 1", "Count", "Signed int32"}, {"Hostlink / 1", "Pump", "Boolean"}, {"Hostlink / 1", "Recipe", "Usigned int16"})
+        NetworkFile(folder & "Hostlink_1.hst", line.A & ",9600,7,Even,Two", "1|G1|100|DM100|Level|Usigned int16|0", "1|G1|100|DM200|Count|Signed int32|0", "1|G1|100|CIO10.05|Pump|Boolean|False", "1|G1|100|DM300|Recipe|Bcd|0")
         Try
-            plc.Words("D"c)(100) = 1234
-            plc.Words("D"c)(200) = &H7960 : plc.Words("D"c)(201) = &HFFFE
-            plc.Words("R"c)(10) = &H20
-            plc.Start(line.B)
-            Dim s As String = ChrW(182), settings As String = Path.Combine(dir, "Hostlink_1.hst")
-            IO.File.WriteAllLines(settings, {"D" & s & "0" & s & "0" & s & "0" & s & "0" & s & "1" & s & "1" & s, "A" & s & line.A & ",9600,7,Even,Two", "B" & s & "1", "C" & s & "G1'100",
-                "Tag" & s & "1" & s & "G1" & s & "100" & s & "DM100" & s & "Level" & s & "Usigned int16" & s & "0" & s,
-                "Tag" & s & "1" & s & "G1" & s & "100" & s & "DM200" & s & "Count" & s & "Signed int32" & s & "0" & s,
-                "Tag" & s & "1" & s & "G1" & s & "100" & s & "CIO10.05" & s & "Pump" & s & "Boolean" & s & "False" & s,
-                "Tag" & s & "1" & s & "G1" & s & "100" & s & "DM300" & s & "Recipe" & s & "Bcd" & s & "0" & s})
-            drv.LoadSettings_ = settings
-            Dim got As New Dictionary(Of UInteger, String)
-            AddHandler drv.ReadValue_, Sub(o, id, v) got(id) = v
-            Assert.True(drv.TagListErr_)
-            drv.MainTagIndex = {0, 1, 2, 3}
-            drv.Connect_ = True
-            Assert.True(PtyLine.WaitFor(Function() got.Count = 4))
-            Assert.Equal({"1234", "-100000", "True", "0"}, {got(0), got(1), got(2), got(3)})
-            drv.Value_(3) = "1234"
-            Assert.True(PtyLine.WaitFor(Function() got(3) = "1234"))
-            Assert.Equal(&H1234US, plc.Words("D"c)(300))
+            BuildAndConnect("Hostlink")
+            Assert.True(Until(Function() Value(0) = "1234" And Value(1) = "-100000" And Value(2) = "1"))
+            WriteTag(3, "1234")
+            Assert.True(Until(Function() plc.Words("D"c)(300) = &H1234))
         Finally
-            drv.Connect_ = False
+            Disconnect("Hostlink")
             plc.Stop()
             line.Dispose()
         End Try
