@@ -61,6 +61,13 @@ Public Class RuntimeScreen
         SQL_Connection_Script = "Server=" & ControlPanel.TextBox6.Text & ";uid=" & ControlPanel.TextBox8.Text &
             ";pwd=" & ControlPanel.TextBox7.Text & ";database=" & ControlPanel.ComboBox10.Text
         AlarmColorsYap()
+        ' The web server's login checks the users and passwords of the Control Panel.
+        WebUser.Clear()
+        WebPassword.Clear()
+        For Each r As DataGridViewRow In ControlPanel.DataGridView1.Rows
+            If Not r.IsNewRow AndAlso CStr(r.Cells(0).Value) <> "" Then WebUser.Add(r.Cells(0).Value) : WebPassword.Add(CStr(r.Cells(1).Value))
+        Next
+        PasswordProtection = ControlPanel.CheckBox14.Checked
         MyBase.OnLoad(e)
     End Sub
 

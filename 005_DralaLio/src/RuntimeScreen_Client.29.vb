@@ -62,6 +62,7 @@ Partial Public Class RuntimeScreen_Client
         ' Keeps the previous caption before it is replaced by the screen name.
         Return_Screen_Name = MyBase.Text
         MyBase.Text = AnaSayfa.DataGridView1.Rows(screen_satır_no).Cells(1).Value
+        WebKullanicilari()
         ' The name and the form are appended together so both lists share an index.
         RuntimeScreen.RemoteScreenName_Arr.Add(MyBase.Text)
         RuntimeScreen.RemoteScreen_Arr.Add(Me)

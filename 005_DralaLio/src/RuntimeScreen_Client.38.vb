@@ -269,6 +269,22 @@ Partial Public Class RuntimeScreen_Client
         ExcelRaporBackWorker_RunWorkerCompleted(sender, e)
     End Sub
 
+    ''' <summary>
+    ''' The web users allowed to see this screen: its row of ControlPanel.DataGridView9 lists them
+    ''' (column 2, "a,b," or "All Users" = every user of ControlPanel.DataGridView1).
+    ''' </summary>
+    Private Sub WebKullanicilari()
+        MyUsersListForWeb.Clear()
+        For Each r As DataGridViewRow In ControlPanel.DataGridView9.Rows
+            If Not r.IsNewRow AndAlso r.Cells(0).Value = Text Then
+                Dim izinli() As String = Split(CStr(r.Cells(2).Value), ",")
+                For Each u As DataGridViewRow In ControlPanel.DataGridView1.Rows
+                    If Not u.IsNewRow AndAlso CStr(u.Cells(0).Value) <> "" AndAlso (r.Cells(2).Value = "All Users" Or Array.IndexOf(izinli, u.Cells(0).Value) > -1) Then MyUsersListForWeb.Add(u.Cells(0).Value)
+                Next
+            End If
+        Next
+    End Sub
+
     Private Sub RefreshTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles RefreshTimer.Tick
         refresh_sub()
     End Sub

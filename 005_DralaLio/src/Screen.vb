@@ -29,7 +29,7 @@ Public Class Screen
     Private SurukleBoyut As Boolean
     Private SurukleNokta As Point
     Private DropAlti As Boolean
-    Private Shared Pano As Object()
+    Private Shared Pano As New List(Of Object())
 
     ''' <summary>Toolbox text → object name prefix (the runtime picks the kind by the first six letters).</summary>
     Friend Shared Function ObjePrefix(ByVal ToolText As String) As String
@@ -79,6 +79,16 @@ Public Class Screen
         ScrBackImgLyAç.Items.AddRange(New Object() {"None", "Tile", "Center", "Stretch", "Zoom"})
         ScreenStyleSeç.Items.AddRange(New Object() {"None", "FixedSingle", "Fixed3D", "FixedDialog", "Sizable", "FixedToolWindow", "SizableToolWindow"})
         ScreenTopMostSeç.Items.AddRange(New Object() {"True", "False"})
+        BackImageLayoutSeç.Items.AddRange(New Object() {"None", "Tile", "Center", "Stretch", "Zoom"})
+        DecimalPlaceSeç.Items.AddRange(New Object() {"0", "0,0", "0,00", "0,000", "0,0000", "0,00000", "0,000000", "0,0000000", "0,00000000", "0,000000000"})
+        DashStyleSeç.Items.AddRange(New Object() {"———————", "– – – – – – – –", "..................", "– ∙ – ∙ – ∙ – ∙ – ", "– ∙ ∙ – ∙ ∙ – ∙ ∙ – ", "∙∙∙∙∙∙∙∙∙∙∙∙∙∙∙∙∙∙∙∙∙∙∙"})
+        For i As Integer = 1 To 50
+            LineWidthSeç.Items.Add(CStr(i))
+        Next
+        For Each cb As ComboBox In New ComboBox() {ThousandSeparatorSec, MultiLineSeç, ReadOnlySeç, EnableAddingSeç, EnableDeletingSeç}
+            cb.Items.AddRange(New Object() {"False", "True"})
+        Next
+        MasterSlaveSeç.Items.AddRange(New Object() {"Local", "Remote"})
         ekran_getir()
         tag_doldur()
         screen_script_doldur()
@@ -411,6 +421,7 @@ Public Class Screen
         obje = c
         obje_satır = ObjeSatirBul(c.Name)
         işaret_ciz()
+        KombolariDoldur()
         If RefreshBlok = False And TypeOf MdiParent Is ScreenDesigner Then
             Dim sd As ScreenDesigner = MdiParent
             sd.CutCopyPast(True)
@@ -419,6 +430,8 @@ Public Class Screen
     End Sub
 
     Private Sub Obje_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+        If Control.ModifierKeys = Keys.Control Then GrupEkle(sender) : Exit Sub
+        If grupsecim Then Screen_MouseDownFunc(e)
         Obje_Sec(sender)
         Surukle = (e.Button = MouseButtons.Left)
         SurukleNokta = e.Location
@@ -463,6 +476,55 @@ Public Class Screen
         obje_satır = -1
         If Not işaret.IsDisposed Then işaret.Visible = False
         grupsecim = False
+        Grup.Clear()
+        For Each c As Control In GrupIsaretleri()
+            Controls.Remove(c)
+            c.Dispose()
+        Next
+    End Sub
+
+    ' ---- Group selection: Ctrl+click marks objects with a "GrupIsaret_<object>" marker, which
+    ' ScreenDesigner.GroupSelect counts to offer the align, spacing and sizing commands ----
+    Private Function GrupIsaretleri() As List(Of Control)
+        Dim l As New List(Of Control)
+        For Each c As Control In Controls
+            If c.Name.StartsWith("GrupIsaret_") Then l.Add(c)
+        Next
+        Return l
+    End Function
+
+    ' The group in the order it was gathered.
+    Private Grup As New List(Of Control)
+
+    Friend Function GrupObjeleri() As List(Of Control)
+        Return Grup.Where(Function(c) Not c.IsDisposed).ToList
+    End Function
+
+    Friend Sub GrupEkle(ByVal c As Control)
+        If grupsecim = False And Not obje Is Nothing Then
+            Dim ilk As Control = obje
+            If Not işaret.IsDisposed Then işaret.Visible = False
+            grupsecim = True
+            If ilk IsNot c Then GrupEkle(ilk)
+        End If
+        grupsecim = True
+        If Controls.Find("GrupIsaret_" & c.Name, False).Length = 0 Then
+            Dim m As New Label
+            m.Name = "GrupIsaret_" & c.Name
+            m.Size = New Size(6, 6)
+            m.BackColor = Color.Blue
+            Controls.Add(m)
+            Grup.Add(c)
+        End If
+        GrupIsaretCiz()
+        If TypeOf MdiParent Is ScreenDesigner Then CType(MdiParent, ScreenDesigner).GroupSelect()
+    End Sub
+
+    Private Sub GrupIsaretCiz()
+        For Each m As Control In GrupIsaretleri()
+            Dim k() As Control = Controls.Find(Mid(m.Name, 12), False)
+            If k.Length > 0 Then m.Location = New Point(k(0).Left - 6, k(0).Top - 6) : m.BringToFront()
+        Next
     End Sub
 
     Private Sub Screen_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles MyBase.MouseDown
@@ -578,40 +640,50 @@ Public Class Screen
     ' ---- Edit commands (ScreenDesigner's toolbar) ----
     Friend Sub CopyObje()
         If obje_satır < 0 Then Exit Sub
+        Pano = New List(Of Object())
+        PanoyaKopyala(obje_satır)
+    End Sub
+
+    Private Sub PanoyaKopyala(ByVal k As Integer)
         Dim satir(DataGridView1.ColumnCount + 1) As Object
         For c As Integer = 0 To DataGridView1.ColumnCount - 1
-            satir(c) = DataGridView1.Rows(obje_satır).Cells(c).Value
+            satir(c) = DataGridView1.Rows(k).Cells(c).Value
         Next
-        satir(DataGridView1.ColumnCount) = DataGridView1.Item(0, obje_satır).Style.Clone
-        satir(DataGridView1.ColumnCount + 1) = DataGridView1.Item(1, obje_satır).Style.Clone
-        Pano = satir
+        satir(DataGridView1.ColumnCount) = DataGridView1.Item(0, k).Style.Clone
+        satir(DataGridView1.ColumnCount + 1) = DataGridView1.Item(1, k).Style.Clone
+        Pano.Add(satir)
         Clipboard.SetData("DralaLio_Obje", "objekopyala")
     End Sub
 
     Friend Sub CopyGroup(ByVal Kes As Boolean)
-        CopyObje()
+        If grupsecim = False Then CopyObje() : Exit Sub
+        Pano = New List(Of Object())
+        For Each c As Control In GrupObjeleri()
+            PanoyaKopyala(ObjeSatirBul(c.Name))
+        Next
     End Sub
 
     Friend Sub Paste(ByVal Grup As Boolean)
-        If Pano Is Nothing Then Exit Sub
-        Dim ad As String = Pano(0)
-        Dim prefix As String = ad.TrimEnd("0123456789".ToCharArray)
-        Dim n As Integer = 1
-        Do While ObjeSatirBul(prefix & n) > -1
-            n += 1
-        Loop
-        DataGridView1.Rows.Add()
-        Dim d As Integer = DataGridView1.RowCount - 1
-        For c As Integer = 0 To DataGridView1.ColumnCount - 1
-            DataGridView1.Rows(d).Cells(c).Value = Pano(c)
+        For Each satir As Object() In Pano
+            Dim ad As String = satir(0)
+            Dim prefix As String = ad.TrimEnd("0123456789".ToCharArray)
+            Dim n As Integer = 1
+            Do While ObjeSatirBul(prefix & n) > -1
+                n += 1
+            Loop
+            DataGridView1.Rows.Add()
+            Dim d As Integer = DataGridView1.RowCount - 1
+            For c As Integer = 0 To DataGridView1.ColumnCount - 1
+                DataGridView1.Rows(d).Cells(c).Value = satir(c)
+            Next
+            DataGridView1.Rows(d).Cells(0).Value = prefix & n
+            DataGridView1.Rows(d).Cells(6).Value = Val(satir(6)) + 10
+            DataGridView1.Rows(d).Cells(7).Value = Val(satir(7)) + 10
+            DataGridView1.Item(0, d).Style = satir(DataGridView1.ColumnCount).Clone
+            DataGridView1.Item(1, d).Style = satir(DataGridView1.ColumnCount + 1).Clone
+            obje_satır = d
+            obje_getir()
         Next
-        DataGridView1.Rows(d).Cells(0).Value = prefix & n
-        DataGridView1.Rows(d).Cells(6).Value = Val(Pano(6)) + 10
-        DataGridView1.Rows(d).Cells(7).Value = Val(Pano(7)) + 10
-        DataGridView1.Item(0, d).Style = Pano(DataGridView1.ColumnCount).Clone
-        DataGridView1.Item(1, d).Style = Pano(DataGridView1.ColumnCount + 1).Clone
-        obje_satır = d
-        obje_getir()
     End Sub
 
     Friend Sub Ts_Paste()
@@ -625,26 +697,84 @@ Public Class Screen
         Screen_MouseDownFunc(Nothing)
     End Sub
 
+    ' Deletes the group (or the single selection).
     Friend Sub DeleteToolStripMenuItem_Click()
-        DeleteObject_Click_sil()
+        If grupsecim = False Then DeleteObject_Click_sil() : Exit Sub
+        For Each c As Control In GrupObjeleri()
+            DataGridView1.Rows.RemoveAt(ObjeSatirBul(c.Name))
+            Controls.Remove(c)
+            c.Dispose()
+        Next
+        Screen_MouseDownFunc(Nothing)
     End Sub
 
-    ' Alignment and spacing act on a group selection; a single selection has nothing to align.
+    ' Writes a group object's frame (cells 4-7) and redraws it.
+    Private Sub GrupYaz(ByVal c As Control, ByVal X As Integer, ByVal Y As Integer, ByVal W As Integer, ByVal H As Integer)
+        obje_satır = ObjeSatirBul(c.Name)
+        DataGridView1.Rows(obje_satır).Cells(4).Value = H
+        DataGridView1.Rows(obje_satır).Cells(5).Value = W
+        DataGridView1.Rows(obje_satır).Cells(6).Value = X
+        DataGridView1.Rows(obje_satır).Cells(7).Value = Y
+        obje_getir()
+        işaret.Visible = False
+    End Sub
+
+    ' Aligning and equal sizing follow the first object of the group.
+    Private Sub Hizala(ByVal Kenar As String)
+        Dim g As List(Of Control) = GrupObjeleri()
+        If g.Count < 2 Then Exit Sub
+        Dim r As Control = g(0)
+        For Each c As Control In g
+            Select Case Kenar
+                Case "Left" : GrupYaz(c, r.Left, c.Top, c.Width, c.Height)
+                Case "Right" : GrupYaz(c, r.Right - c.Width, c.Top, c.Width, c.Height)
+                Case "Top" : GrupYaz(c, c.Left, r.Top, c.Width, c.Height)
+                Case "Bottom" : GrupYaz(c, c.Left, r.Bottom - c.Height, c.Width, c.Height)
+                Case "Width" : GrupYaz(c, c.Left, c.Top, r.Width, c.Height)
+                Case "Height" : GrupYaz(c, c.Left, c.Top, c.Width, r.Height)
+            End Select
+        Next
+        GrupIsaretCiz()
+    End Sub
+
+    ' Equal gaps between the first and the last object (in position order) of the group.
+    Private Sub Aralikla(ByVal Yatay As Boolean)
+        Dim g As List(Of Control) = GrupObjeleri()
+        If g.Count < 3 Then Exit Sub
+        g = g.OrderBy(Function(c) If(Yatay, c.Left, c.Top)).ToList
+        Dim toplam As Integer = g.Sum(Function(c) If(Yatay, c.Width, c.Height))
+        Dim bosluk As Double = ((If(Yatay, g(g.Count - 1).Right - g(0).Left, g(g.Count - 1).Bottom - g(0).Top)) - toplam) / (g.Count - 1)
+        Dim yer As Double = If(Yatay, g(0).Left, g(0).Top)
+        For Each c As Control In g
+            If Yatay Then GrupYaz(c, CInt(yer), c.Top, c.Width, c.Height) Else GrupYaz(c, c.Left, CInt(yer), c.Width, c.Height)
+            yer += If(Yatay, c.Width, c.Height) + bosluk
+        Next
+        GrupIsaretCiz()
+    End Sub
+
     Friend Sub LeftClick()
+        Hizala("Left")
     End Sub
     Friend Sub RightClick()
+        Hizala("Right")
     End Sub
     Friend Sub TopClick()
+        Hizala("Top")
     End Sub
     Friend Sub BottomClick()
+        Hizala("Bottom")
     End Sub
     Friend Sub SpaceObjectHorizontalEqualClick()
+        Aralikla(True)
     End Sub
     Friend Sub SpaceObjectVerticalEqualClick()
+        Aralikla(False)
     End Sub
     Friend Sub SizeObjectHorizontalEqualClick()
+        Hizala("Width")
     End Sub
     Friend Sub SizeObjectVerticalEqualClick()
+        Hizala("Height")
     End Sub
 
     Friend Sub AddQuickObjectFunction()
@@ -955,6 +1085,136 @@ Public Class Screen
                 d.MyParentForm = Me
                 d.ShowDialog()
         End Select
+    End Sub
+
+    ' ---- Choice editors: ScreenDesigner selects the same item here that its own combo shows
+    ' (StyleGetir, TextGetir, ValueGetir…); the index or value goes to the cell the runtime reads.
+    Private KomboDolum As Boolean
+    Private Shared Hizalar As Object() = {"TopLeft", "TopCenter", "TopRight", "MiddleLeft", "MiddleCenter", "MiddleRight", "BottomLeft", "BottomCenter", "BottomRight"}
+
+    Private Function Tur() As String
+        If obje Is Nothing Or obje_satır < 0 Then Return ""
+        Return Mid(obje.Name, 1, 6)
+    End Function
+
+    ' The lists that depend on the kind of the selected object, in the order of their enums.
+    Private Sub KombolariDoldur()
+        KomboDolum = True
+        Dim t As String = Tur()
+        Dim stil As Object() = {}
+        Select Case t
+            Case "ToolSt" : stil = {"StackWithOverflow", "HorizontalStackWithOverflow", "VerticalStackWithOverflow", "Flow", "Table"}
+            Case "HScrol" : stil = {"Left", "Right"}
+            Case "VScrol" : stil = {"Top", "Bottom"}
+            Case "DataGr", "TabPag", "Pictur", "Numeri", "TextBo", "Label_" : stil = {"None", "FixedSingle", "Fixed3D"}
+            Case "TabCon" : stil = {"Normal", "Buttons", "FlatButtons"}
+            Case "DateTi" : stil = {"Long", "Short", "Time"}
+            Case "ComboB", "Button", "CheckB", "RadioB" : stil = {"Flat", "Popup", "Standart", "System"}
+            Case "Progre" : stil = {"Block", "Continuous", "Marquee"}
+            Case "Chart_" : stil = {"Standart Chart", "XY Chart"}
+        End Select
+        Dim gorunum As Object() = {}
+        If t = "ToolSt" Then gorunum = {"System", "Professional", "ManagerRenderMode"}
+        If t = "CheckB" Or t = "RadioB" Then gorunum = {"Normal", "Button"}
+        Dim ustAlt As Object() = {}
+        Select Case t
+            Case "ToolSt" : ustAlt = {"None", "Top", "Bottom", "Left", "Right"}
+            Case "Numeri" : ustAlt = {"Left", "Right"}
+            Case "Pictur" : ustAlt = {"Normal", "StretchImage", "AutoSize", "CenterImage", "Zoom"}
+            Case "ComboB" : ustAlt = {"Simple", "DropDown", "DropDownList"}
+            Case "CheckB", "RadioB" : ustAlt = Hizalar
+        End Select
+        Dim hiza As Object() = {}
+        If t = "Button" Or t = "CheckB" Or t = "RadioB" Or t = "Label_" Then hiza = Hizalar
+        If t = "TextBo" Or t = "Numeri" Then hiza = {"Left", "Center", "Right"}
+        For Each p As Object() In New Object()() {New Object() {StyleSeç, stil}, New Object() {ApranceSeç, gorunum}, New Object() {UpDownAlignSeç, ustAlt}, New Object() {TextAlignSeç, hiza}}
+            p(0).Items.Clear()
+            p(0).Items.AddRange(p(1))
+        Next
+        For Each cb As ComboBox In New ComboBox() {StyleSeç, ApranceSeç, UpDownAlignSeç, TextAlignSeç, DecimalPlaceSeç, ThousandSeparatorSec, MultiLineSeç,
+                ReadOnlySeç, EnableAddingSeç, EnableDeletingSeç, DashStyleSeç, LineWidthSeç, BackImageLayoutSeç}
+            cb.SelectedIndex = -1
+        Next
+        KomboDolum = False
+    End Sub
+
+    Private Function KomboSecim(ByVal cb As ComboBox) As Integer
+        If KomboDolum Or obje_satır < 0 Or obje Is Nothing Then Return -1
+        Return cb.SelectedIndex
+    End Function
+
+    Private Sub StyleSeç_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles StyleSeç.SelectedIndexChanged
+        Dim i As Integer = KomboSecim(StyleSeç)
+        If i > -1 Then HucreYaz(If(Tur() = "HScrol" Or Tur() = "VScrol", 11, 3), i)
+    End Sub
+
+    Private Sub ApranceSeç_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ApranceSeç.SelectedIndexChanged
+        Dim i As Integer = KomboSecim(ApranceSeç)
+        If i < 0 Then Exit Sub
+        If Tur() = "ToolSt" Then HucreYaz(2, i + 1) Else HucreYaz(11, i)
+    End Sub
+
+    Private Sub UpDownAlignSeç_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles UpDownAlignSeç.SelectedIndexChanged
+        Dim i As Integer = KomboSecim(UpDownAlignSeç)
+        If i < 0 Then Exit Sub
+        Select Case Tur()
+            Case "ToolSt" : HucreYaz(1, i)
+            Case "Numeri" : HucreYaz(12, i)
+            Case "CheckB", "RadioB" : HucreYaz(10, CInt([Enum].Parse(GetType(ContentAlignment), UpDownAlignSeç.SelectedItem)))
+            Case Else : HucreYaz(11, i)
+        End Select
+    End Sub
+
+    Private Sub TextAlignSeç_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TextAlignSeç.SelectedIndexChanged
+        If KomboSecim(TextAlignSeç) < 0 Then Exit Sub
+        Dim tip As Type = If(Tur() = "TextBo" Or Tur() = "Numeri", GetType(HorizontalAlignment), GetType(ContentAlignment))
+        HucreYaz(9, CInt([Enum].Parse(tip, TextAlignSeç.SelectedItem)))
+    End Sub
+
+    ' Text boxes and labels keep decimals and thousands in the value format of cell 16.
+    Private Sub DecimalPlaceSeç_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles DecimalPlaceSeç.SelectedIndexChanged
+        Dim i As Integer = KomboSecim(DecimalPlaceSeç)
+        If i < 0 Then Exit Sub
+        If Tur() = "Numeri" Then HucreYaz(10, i) Else FormatYaz(0, i)
+    End Sub
+
+    Private Sub ThousandSeparatorSec_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ThousandSeparatorSec.SelectedIndexChanged
+        Dim i As Integer = KomboSecim(ThousandSeparatorSec)
+        If i < 0 Then Exit Sub
+        If Tur() = "Numeri" Then HucreYaz(17, ThousandSeparatorSec.SelectedItem) Else FormatYaz(1, i)
+    End Sub
+
+    Private Sub MultiLineSeç_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles MultiLineSeç.SelectedIndexChanged
+        If KomboSecim(MultiLineSeç) > -1 Then HucreYaz(12, MultiLineSeç.SelectedItem)
+    End Sub
+
+    Private Sub ReadOnlySeç_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ReadOnlySeç.SelectedIndexChanged
+        Dim i As Integer = KomboSecim(ReadOnlySeç)
+        If i > -1 Then HucreYaz(10, CStr(i))
+    End Sub
+
+    Private Sub EnableAddingSeç_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles EnableAddingSeç.SelectedIndexChanged
+        If KomboSecim(EnableAddingSeç) > -1 Then HucreYaz(9, EnableAddingSeç.SelectedItem)
+    End Sub
+
+    Private Sub EnableDeletingSeç_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles EnableDeletingSeç.SelectedIndexChanged
+        If KomboSecim(EnableDeletingSeç) > -1 Then HucreYaz(10, EnableDeletingSeç.SelectedItem)
+    End Sub
+
+    ' Drawings: cell 1 the DashStyle, cell 2 the pen width less one.
+    Private Sub DashStyleSeç_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles DashStyleSeç.SelectedIndexChanged
+        Dim i As Integer = KomboSecim(DashStyleSeç)
+        If i > -1 Then HucreYaz(1, i)
+    End Sub
+
+    Private Sub LineWidthSeç_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles LineWidthSeç.SelectedIndexChanged
+        Dim i As Integer = KomboSecim(LineWidthSeç)
+        If i > -1 Then HucreYaz(2, i)
+    End Sub
+
+    Private Sub BackImageLayoutSeç_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles BackImageLayoutSeç.SelectedIndexChanged
+        Dim i As Integer = KomboSecim(BackImageLayoutSeç)
+        If i > -1 Then HucreYaz(17, i)
     End Sub
 
     ''' <summary>Combo index writers shared with ScreenDesigner (imported there).</summary>

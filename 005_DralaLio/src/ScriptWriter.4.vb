@@ -24,7 +24,16 @@ Partial Public Class ScriptWriter
     ''' <summary>
     ''' Parse_full uses this overload, because it passes IntPtr.Zero as lParam.
     ''' </summary>
-    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wParam As Integer, ByVal lParam As IntPtr) As IntPtr
+    Private Declare Function SendMessageUser32 Lib "user32" Alias "SendMessageA" (ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wParam As Integer, ByVal lParam As IntPtr) As IntPtr
+
+    ''' <summary>
+    ''' WM_SETREDRAW exists only on Windows: elsewhere (Mono's user32 emulation aborts on it) the
+    ''' box simply keeps repainting.
+    ''' </summary>
+    Private Function SendMessage(ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wParam As Integer, ByVal lParam As IntPtr) As IntPtr
+        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then Return IntPtr.Zero
+        Return SendMessageUser32(hWnd, msg, wParam, lParam)
+    End Function
 
 
     ''' <summary>

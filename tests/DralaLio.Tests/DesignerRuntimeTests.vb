@@ -67,9 +67,10 @@ Public Class DesignerRuntimeTests
     End Sub
 
     ' The drawn screen opened by the runtime, with a new database on the SQL Server stand-in.
-    Private Shared Function OpenRuntime() As RuntimeScreen
+    Private Shared Function OpenRuntime(Optional ByVal Gauge As Boolean = False) As RuntimeScreen
         Dim row As Integer = NewProjectScreen()
         DrawScreen(row)
+        If Gauge Then DrawGauge(row)
         Forms.AnaSayfa.NewScreen("")
         Forms.Tag_Creator.Connected = True
         Forms.AnaSayfa.RuntimeAcik = True
@@ -84,6 +85,65 @@ Public Class DesignerRuntimeTests
         rs.Show()
         Return rs
     End Function
+
+    ' A circular gauge whose pointer P1 shows Tag_2 (layout file in the stand-in's XML).
+    Private Shared Sub DrawGauge(ByVal row As Integer)
+        Dim s As New DralaLio.Screen
+        s.screen_satır_no = row
+        s.Show()
+        s.AddObject("Gauge", 300, 200)
+        Dim xml As String = IO.Path.Combine(IO.Path.GetDirectoryName(Forms.AnaSayfa.OpenFileDialog1.FileName), "Gauge_1.xml")
+        IO.File.WriteAllText(xml, "<GaugeContainer><CircularGauge Name=""G1"" X=""0"" Y=""0"" Width=""100"" Height=""100"" Minimum=""0"" Maximum=""100""><Pointer Name=""P1""/></CircularGauge></GaugeContainer>")
+        With s.DataGridView1.Rows(s.obje_satır)
+            .Cells(1).Value = xml
+            .Cells(2).Value = "Circular" & Chr(2)
+            .Cells(9).Value = "G1" & Chr(2)
+            .Cells(10).Value = "P1" & Chr(2)
+            .Cells(20).Value = "Tag_2" & Chr(2)
+        End With
+        s.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RuntimeGaugePointerShowsItsTagsValue()
+        Dim rs As RuntimeScreen = OpenRuntime(True)
+        Try
+            rs.val_gir(1, "37", "")
+            rs.refresh_sub()
+            Dim g As Dundas.Gauges.WinControl.GaugeContainer = rs.Controls.Find("Gauge_1", True)(0)
+            Assert.Equal(37.0, CDbl(g.CircularGauges("G1").Pointers("P1").Value))
+        Finally
+            CloseRuntime(rs)
+        End Try
+    End Sub
+
+    ' The web server lets a logged-in user see a runtime window only if the Control Panel's web
+    ' page list names the user for that screen.
+    <Fact>
+    Public Sub RuntimeWindowKnowsTheWebUsersListedForItsScreen()
+        Dim cp As ControlPanel = Forms.ControlPanel
+        Dim kullanicilar As List(Of Object()) = cp.DataGridView1.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value).ToArray).ToList
+        cp.DataGridView1.Rows.Clear()
+        cp.DataGridView1.Rows.Add("op1", "pw1")
+        cp.DataGridView1.Rows.Add("op2", "pw2")
+        cp.DataGridView9.Rows.Clear()
+        cp.DataGridView9.Rows.Add("Screen_1", "Home & Each Page", "op2,")
+        cp.CheckBox14.Checked = True
+        Dim rs As RuntimeScreen = OpenRuntime()
+        Try
+            Assert.Equal({"op2"}, rs.MyUsersListForWeb.Cast(Of String).ToArray)
+            Assert.True(RuntimeScreen.PasswordProtection)
+            Assert.Equal("pw2", RuntimeScreen.WebPassword(RuntimeScreen.WebUser.IndexOf("op2")))
+        Finally
+            CloseRuntime(rs)
+            cp.DataGridView9.Rows.Clear()
+            cp.DataGridView1.Rows.Clear()
+            For Each k As Object() In kullanicilar
+                cp.DataGridView1.Rows.Add(k)
+            Next
+            cp.CheckBox14.Checked = False
+        End Try
+    End Sub
 
     Private Shared Sub CloseRuntime(ByVal rs As RuntimeScreen)
         Forms.AnaSayfa.RuntimeAcik = False
@@ -130,14 +190,19 @@ Public Class DesignerRuntimeTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub MultipleDesignerMakesANewScreenAndSavesItAsACopy()
-        Dim row As Integer = NewProjectScreen()
+    ' The designer's new-screen command reads the screen list from the SQL Server stand-in.
+    Private Shared Sub SqlMaster()
         Dim cp As ControlPanel = Forms.ControlPanel
         cp.TextBox6.Text = If(Environment.GetEnvironmentVariable("DRALALIO_TEST_SQL"), "127.0.0.1,1433")
         cp.TextBox8.Text = "sa"
         cp.TextBox7.Text = "<sa-password>"
         cp.ComboBox10.Text = "master"
+    End Sub
+
+    <Fact>
+    Public Sub MultipleDesignerMakesANewScreenAndSavesItAsACopy()
+        Dim row As Integer = NewProjectScreen()
+        SqlMaster()
         Dim sd As ScreenDesigner = Forms.ScreenDesigner
         sd.Show()
         Try
@@ -152,6 +217,76 @@ Public Class DesignerRuntimeTests
                 If r.Cells(0).Value = "Screen_3" AndAlso r.Cells(1).Value = "Button_1" Then copies += 1
             Next
             Assert.Equal(1, copies)
+        Finally
+            sd.Close()
+        End Try
+    End Sub
+
+    Private Shared Sub Kapandi(ByVal f As Form, ByVal ad As String)
+        f.GetType().GetMethod(ad, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {f, EventArgs.Empty})
+    End Sub
+
+    ' A choice made in ScreenDesigner's property panel reaches the object's cell through the
+    ' screen's own editor, in the numbering the runtime casts to the control's enum.
+    <Fact>
+    Public Sub PropertyPanelChoicesAreStoredInTheObjectsCells()
+        Dim row As Integer = NewProjectScreen()
+        SqlMaster()
+        Dim sd As ScreenDesigner = Forms.ScreenDesigner
+        sd.Show()
+        Try
+            sd.NewButton.PerformClick()
+            Dim s As DralaLio.Screen = sd.ActiveMdiChild
+            s.Obje_Sec(s.AddObject("Button", 30, 40))
+            sd.TextGetir(s)
+            sd.TextAlign.SelectedItem = "TopRight"
+            Kapandi(sd, "TextAlign_DropDownClosed")
+            sd.StyleGetir(s)
+            sd.StyleCombo.SelectedItem = "Popup"
+            Kapandi(sd, "StyleCombo_DropDownClosed")
+            Assert.Equal(CInt(Drawing.ContentAlignment.TopRight), CInt(s.DataGridView1.Rows(s.obje_satır).Cells(9).Value))
+            Assert.Equal(CInt(FlatStyle.Popup), CInt(s.DataGridView1.Rows(s.obje_satır).Cells(3).Value))
+            s.Obje_Sec(s.AddObject("Text Box", 30, 90))
+            sd.TextGetir(s)
+            sd.TextAlign.SelectedItem = "Center"
+            Kapandi(sd, "TextAlign_DropDownClosed")
+            sd.ValueDecPlace.SelectedIndex = 2
+            Kapandi(sd, "ValueDecPlace_DropDownClosed")
+            Assert.Equal(CInt(HorizontalAlignment.Center), CInt(s.DataGridView1.Rows(s.obje_satır).Cells(9).Value))
+            Assert.StartsWith("2;", CStr(s.DataGridView1.Rows(s.obje_satır).Cells(16).Value))
+        Finally
+            sd.Close()
+        End Try
+    End Sub
+
+    ' Objects gathered with Ctrl+click are aligned, spaced and cut together from the designer's toolbar.
+    <Fact>
+    Public Sub GroupedObjectsAreAlignedSpacedAndCutTogether()
+        Dim row As Integer = NewProjectScreen()
+        SqlMaster()
+        Dim sd As ScreenDesigner = Forms.ScreenDesigner
+        sd.Show()
+        Try
+            sd.NewButton.PerformClick()
+            Dim s As DralaLio.Screen = sd.ActiveMdiChild
+            Dim a As Control = s.AddObject("Button", 20, 10)
+            Dim b As Control = s.AddObject("Label", 50, 60)
+            Dim c As Control = s.AddObject("Text Box", 300, 200)
+            s.Obje_Sec(a)
+            s.GrupEkle(b)
+            s.GrupEkle(c)
+            Assert.True(sd.LeftButton.Enabled)
+            sd.LeftButton.PerformClick()
+            sd.SpaceObjectVerticalEqual.PerformClick()
+            For Each ad As String In {"Button_1", "Label_1", "TextBox_1"}
+                Assert.Equal(20, CInt(s.DataGridView1.Rows(s.ObjeSatirBul(ad)).Cells(6).Value))
+            Next
+            Dim y As Integer = CInt(s.DataGridView1.Rows(s.ObjeSatirBul("Label_1")).Cells(7).Value)
+            Assert.Equal(y - (10 + 25), 200 - (y + 25))
+            sd.CutButton.PerformClick()
+            Assert.Equal(0, s.DataGridView1.RowCount)
+            s.Paste(False)
+            Assert.Equal(3, s.DataGridView1.RowCount)
         Finally
             sd.Close()
         End Try

@@ -50,23 +50,31 @@ Public Class OpcDialogTests
         Loop
     End Sub
 
-    ' The message boxes the program shows during a test: each is closed and its text kept.
-    Private Function MessageBoxes() As List(Of String)
-        Dim texts As New List(Of String)
-        Dim closer As New Windows.Forms.Timer With {.Interval = 100}
+    Private closer As Windows.Forms.Timer
+    Private ReadOnly boxes As New List(Of String)
+
+    ' From now on the message boxes the program shows are closed and their texts kept in boxes
+    ' (a box nobody answers would hold the test).
+    Private Sub CloseMessageBoxes()
+        closer = New Windows.Forms.Timer With {.Interval = 100}
         AddHandler closer.Tick, Sub()
                                     For Each f As Form In Application.OpenForms
                                         If f.GetType().Name = "MessageBoxForm" Then
                                             Dim text = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                            texts.Add(If(text Is Nothing, f.Text, CStr(text.GetValue(f))))
+                                            boxes.Add(If(text Is Nothing, f.Text, CStr(text.GetValue(f))))
                                             f.Close()
                                             Exit For
                                         End If
                                     Next
                                 End Sub
         closer.Start()
-        Return texts
-    End Function
+    End Sub
+
+    ' After each test: boxes no longer closed, every server disconnected.
+    Private Sub Finish()
+        closer.Dispose()
+        Forms.Tag_Creator.DisconnectAllServers()
+    End Sub
 
     Private Shared Function Find(Of T As Control)(ByVal parent As Control) As T
         For Each c As Control In parent.Controls
@@ -88,6 +96,7 @@ Public Class OpcDialogTests
 
     ' NewServerForm: pick the stand-in under the local machine and press OK.
     Private Function AddServer() As OPCServer
+        CloseMessageBoxes()
         Forms.Tag_Creator.DisconnectAllServers()
         Dim f As New NewServerForm
         f.Show()
@@ -166,7 +175,7 @@ Public Class OpcDialogTests
             Assert.Equal(StandIn & "'" & server.URL, node.Text)
             Assert.Same(server, node.Tag)
         Finally
-            Forms.Tag_Creator.DisconnectAllServers()
+            Finish()
         End Try
     End Sub
 
@@ -187,7 +196,7 @@ Public Class OpcDialogTests
             Assert.Equal(1, Forms.Tag_Creator.ServerView.Nodes(0).Nodes.Count)
             f.Close()
         Finally
-            Forms.Tag_Creator.DisconnectAllServers()
+            Finish()
         End Try
     End Sub
 
@@ -201,7 +210,7 @@ Public Class OpcDialogTests
             Assert.Equal(7, Forms.Tag_Creator.ItemView.Items.Count)
             Assert.Equal("Short", ItemRow("Simulation.Int16").SubItems(1).Text)
         Finally
-            Forms.Tag_Creator.DisconnectAllServers()
+            Finish()
         End Try
     End Sub
 
@@ -218,7 +227,7 @@ Public Class OpcDialogTests
             Assert.Equal(written, ItemRow("Simulation.Int32").SubItems(2).Text)
             Assert.Equal("OPC_QUALITY_GOOD", ItemRow("Simulation.Int32").SubItems(3).Text)
         Finally
-            Forms.Tag_Creator.DisconnectAllServers()
+            Finish()
         End Try
     End Sub
 
@@ -246,18 +255,22 @@ Public Class OpcDialogTests
             Assert.Equal(written, scalar.Value)
             Assert.Equal(New Short() {1, 2, written, 4}, arrayItem.Value)
         Finally
-            Forms.Tag_Creator.DisconnectAllServers()
+            Finish()
         End Try
     End Sub
 
     <Fact>
     Public Sub ConnectReportsAServerThatDoesNotAnswer()
-        Dim boxes As List(Of String) = MessageBoxes()
-        Dim server As New OPCServer("opcda://localhost/Fenvovo.Missing.1/{00000000-0000-0000-0000-000000000001}", "Fenvovo.Missing.1", 0)
-        Assert.False(server.Connect())
-        Assert.False(server.daServerMgt.IsConnected)
-        Assert.Single(boxes)
-        Assert.StartsWith("Handled Connect OPC exception", boxes(0))
+        CloseMessageBoxes()
+        Try
+            Dim server As New OPCServer("opcda://localhost/Fenvovo.Missing.1/{00000000-0000-0000-0000-000000000001}", "Fenvovo.Missing.1", 0)
+            Assert.False(server.Connect())
+            Assert.False(server.daServerMgt.IsConnected)
+            Assert.Single(boxes)
+            Assert.StartsWith("Handled Connect OPC exception", boxes(0))
+        Finally
+            Finish()
+        End Try
     End Sub
 
     <Fact>
@@ -282,7 +295,7 @@ Public Class OpcDialogTests
             ' The stand-in serves no rate below 10 ms.
             Assert.Equal(10, selSubscription.UpdateRate)
         Finally
-            Forms.Tag_Creator.DisconnectAllServers()
+            Finish()
         End Try
     End Sub
 
@@ -308,7 +321,7 @@ Public Class OpcDialogTests
             Assert.Equal(written, value.SubItems(2).Text)
             f.Close()
         Finally
-            Forms.Tag_Creator.DisconnectAllServers()
+            Finish()
         End Try
     End Sub
 
@@ -334,13 +347,14 @@ Public Class OpcDialogTests
             Assert.Equal(0, opcServerTable.Count)
             Assert.Equal(0, tc.ServerView.Nodes.Count)
         Finally
-            Forms.Tag_Creator.DisconnectAllServers()
+            Finish()
         End Try
     End Sub
 
     <Fact>
     Public Sub RuntimeTagFollowsItsOpcItem()
         Dim tc As Tag_Creator = Forms.Tag_Creator
+        CloseMessageBoxes()
         tc.DisconnectAllServers()
         tc.DataGridView1.Rows.Clear()
         tc.DataGridView1.Rows.Add("OPC / Group1/100/0", "Tag_1", "Signed int32", "0", "Not Historical", "", "", "")
@@ -358,7 +372,7 @@ Public Class OpcDialogTests
             Assert.Equal(written, CStr(tc.TagTableTagValue(0)))
         Finally
             Forms.AnaSayfa.RuntimeAcik = False
-            tc.DisconnectAllServers()
+            Finish()
             tc.OPC_TO_WIN_Grid.Rows.Clear()
         End Try
     End Sub

@@ -3,9 +3,12 @@ Imports System.Text
 Imports Xunit
 Imports DralaLio
 
+' The program keeps its tag tables, servers and settings in Shared fields: the test classes of this
+' project run one after another.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ' The main window's project and script jobs and the program's tag and Modbus servers, through the
 ' program's own forms (default instances, as the program reaches them).
-<Collection("DralaLio forms")>
 Public Class ShellTests
 
     ' The program's default form instances (My.Forms of the program, one set per thread).
@@ -22,6 +25,22 @@ Public Class ShellTests
         Next
         Forms.Tag_Creator.tag_say()
     End Sub
+
+    ' The SQL settings of ControlPanel pointed at the stand-in .ci/run starts (DRALALIO_TEST_SQL
+    ' overrides its address), and the project's database made there as Save As makes it.
+    Private Shared Function NewDatabase() As String
+        Dim cp = Forms.ControlPanel
+        cp.TextBox6.Text = If(Environment.GetEnvironmentVariable("DRALALIO_TEST_SQL"), "127.0.0.1,1433")
+        cp.TextBox8.Text = "sa"
+        cp.TextBox7.Text = "<sa-password>"
+        ' Fails at once when no server answers, instead of waiting on the program's error box.
+        Using cn As New Data.SqlClient.SqlConnection("Server=" & cp.TextBox6.Text & ";uid=sa;pwd=" & cp.TextBox7.Text & ";Connection Timeout=5")
+            cn.Open()
+        End Using
+        Dim ad As String = "shelltest_" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Assert.True(cp.CreateDataBase(ad))
+        Return ad
+    End Function
 
     Private Shared Function Ask(ByVal port As Integer, ByVal request As Byte()) As Byte()
         Using c As New TcpClient("127.0.0.1", port)
@@ -94,6 +113,8 @@ Public Class ShellTests
         Dim port As Integer = FreePort()
         Forms.ControlPanel.RedLocPortNm.Value = port
         Forms.ControlPanel.RedPartIpTxtB.Text = "127.0.0.1"
+        ' The partners' second addresses, as opening a project reads them.
+        Forms.AnaSayfa.IpListYap()
         ControlPanel.CommFromRedundant = False
         Forms.ControlPanel.EnableRedundant()
         Assert.Equal("Sendenim", Encoding.Default.GetString(Ask(port, Encoding.Default.GetBytes("Runtime" & Chr(2)))))
@@ -141,12 +162,10 @@ Public Class ShellTests
 
     <Fact>
     Public Sub ANewProjectIsSavedClosedAndOpenedAgainWithItsScreens()
-        Dim ad As String = "shelltest_" & Guid.NewGuid.ToString("N").Substring(0, 8)
-        Dim proje As String = IO.Path.Combine(IO.Path.GetTempPath(), ad & ".spr")
         Dim ana = Forms.AnaSayfa
         ana.new_()
-        ' The project's database, as Save As makes it.
-        Assert.True(Forms.ControlPanel.CreateDataBase(ad))
+        Dim ad As String = NewDatabase()
+        Dim proje As String = IO.Path.Combine(IO.Path.GetTempPath(), ad & ".spr")
         SixTags("3")
         ana.NewScreen("Main")
         Assert.True(ana.profil_kaydet(proje))
@@ -160,10 +179,9 @@ Public Class ShellTests
 
     <Fact>
     Public Sub RuntimeStartsFromDevelopmentOnTheStartUpScreen()
-        Dim ad As String = "shelltest_" & Guid.NewGuid.ToString("N").Substring(0, 8)
         Dim ana = Forms.AnaSayfa
         ana.new_()
-        Assert.True(Forms.ControlPanel.CreateDataBase(ad))
+        Dim ad As String = NewDatabase()
         SixTags("0")
         ana.NewScreen("Main")
         Assert.True(ana.profil_kaydet(IO.Path.Combine(IO.Path.GetTempPath(), ad & ".spr")))
