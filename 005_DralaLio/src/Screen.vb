@@ -196,6 +196,11 @@ Public Class Screen
         Next
     End Sub
 
+    ' The timer is no component of the form: it is stopped with it.
+    Private Sub Screen_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        DropTimer.Enabled = False
+    End Sub
+
     Private Sub Screen_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles MyBase.FormClosing
         On Error Resume Next
         ' A deleted screen (SaveAsFromMdiForm set by the delete command) is not written back.
@@ -256,6 +261,11 @@ Public Class Screen
                     .Cells(9).Value = 1
                     .Cells(10).Value = If(prefix = "NumericUpDown_", 0, 10)
                     .Cells(11).Value = 1
+                Case "Drawing_Line_", "Drawing_Circle_", "Drawing_Rectangle_"
+                    ' Drawing_yap: cell 1 DashStyle, cell 2 pen width less one, cell 9 the shape.
+                    .Cells(1).Value = 0
+                    .Cells(2).Value = 0
+                    .Cells(9).Value = Mid(prefix, 9).TrimEnd("_"c)
                 Case "ActiveX_"
                     .Cells(2).Value = AxProgId & "&" & AxPath & "&" & AxTypeName
                     .Cells(4).Value = 100
@@ -534,6 +544,7 @@ Public Class Screen
     ' A toolbox kind held in ScreenDesigner (ObjeTut) is dropped where the button is released
     ' over this screen.
     Private Sub DropTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles DropTimer.Tick
+        If IsDisposed Or Disposing Then DropTimer.Enabled = False : Exit Sub
         If Not TypeOf MdiParent Is ScreenDesigner Then Exit Sub
         Dim sd As ScreenDesigner = MdiParent
         Dim p As Point = PointToClient(Control.MousePosition)
@@ -875,22 +886,27 @@ Public Class Screen
         If e.KeyCode = Keys.Enter Then HucreYaz(2, OffText.Text)
     End Sub
 
-    ' Data grid objects keep their SQL source in the Tag of cell 1: server, database, table, user, password.
+    ' Charts keep their data source in cell 2 as the runtime (obje_yap, grafik_yenile) and
+    ' ScreenDesigner.ChartStyleGetir read it: "Local|Remote", server, database, user, password, table.
+    Private Sub KaynakYaz(ByVal alan As Integer, ByVal deger As String)
+        Dim v() As String = Split(DataGridView1.Rows(obje_satır).Cells(2).Value & Chr(2) & Chr(2) & Chr(2) & Chr(2) & Chr(2) & Chr(2), Chr(2))
+        v(alan) = deger
+        DataGridView1.Rows(obje_satır).Cells(2).Value = Join(v.Take(6).ToArray, Chr(2))
+    End Sub
+
     Private Sub SqlYaz(ByVal alan As Integer, ByVal t As TextBox, ByVal e As KeyEventArgs)
         If e.KeyCode <> Keys.Enter Or obje_satır < 0 Then Exit Sub
-        Dim v() As String = Split(DataGridView1.Rows(obje_satır).Cells(1).Tag & Chr(2) & Chr(2) & Chr(2) & Chr(2), Chr(2))
-        v(alan) = t.Text
-        DataGridView1.Rows(obje_satır).Cells(1).Tag = Join(v.Take(5).ToArray, Chr(2))
+        KaynakYaz(alan, t.Text)
     End Sub
 
     Friend Sub ServerAddressSeç_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles ServerAddressSeç.KeyDown
-        SqlYaz(0, ServerAddressSeç, e)
+        SqlYaz(1, ServerAddressSeç, e)
     End Sub
     Friend Sub ServerDatabaseSeç_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles ServerDatabaseSeç.KeyDown
-        SqlYaz(1, ServerDatabaseSeç, e)
+        SqlYaz(2, ServerDatabaseSeç, e)
     End Sub
     Friend Sub TableNameSec_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles TableNameSec.KeyDown
-        SqlYaz(2, TableNameSec, e)
+        SqlYaz(5, TableNameSec, e)
     End Sub
     Friend Sub UserNameSeç_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles UserNameSeç.KeyDown
         SqlYaz(3, UserNameSeç, e)
@@ -943,7 +959,7 @@ Public Class Screen
     End Function
 
     Friend Sub MasterSlaveSeç_DropDownClosed(ByVal sender As Object, ByVal e As EventArgs) Handles MasterSlaveSeç.DropDownClosed
-        If obje_satır > -1 Then DataGridView1.Rows(obje_satır).Cells(2).Tag = MasterSlaveSeç.SelectedItem
+        If obje_satır > -1 And MasterSlaveSeç.SelectedIndex > -1 Then KaynakYaz(0, MasterSlaveSeç.SelectedItem)
     End Sub
 
     ' ---- Colours, images, order ----

@@ -6,6 +6,13 @@ Imports DralaLio
 ' SQL Server stand-in that .ci/run starts (DRALALIO_TEST_SQL overrides its address).
 <Collection("DralaLio forms")>
 Public Class DesignerRuntimeTests
+    Implements IDisposable
+
+    ' Closing a drawn screen marks the project unsaved; the next test starts from a saved project
+    ' (AnaSayfa.new_ would otherwise wait on its "Project not saved!" box).
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Forms.AnaSayfa.kayıt_profil = False
+    End Sub
 
     Private Shared Function Forms() As DralaLio.My.MyProject.MyForms
         Return DralaLio.My.MyProject.Forms
@@ -86,7 +93,7 @@ Public Class DesignerRuntimeTests
         Return rs
     End Function
 
-    ' A circular gauge whose pointer P1 shows Tag_2 (layout file in the stand-in's XML).
+    ' A circular gauge whose pointer P1 shows Tag_2 (layout file in the stand-in's XML), and a rectangle.
     Private Shared Sub DrawGauge(ByVal row As Integer)
         Dim s As New DralaLio.Screen
         s.screen_satır_no = row
@@ -101,17 +108,20 @@ Public Class DesignerRuntimeTests
             .Cells(10).Value = "P1" & Chr(2)
             .Cells(20).Value = "Tag_2" & Chr(2)
         End With
+        s.AddObject("Rectangle", 10, 300)
         s.Close()
     End Sub
 
     <Fact>
-    Public Sub RuntimeGaugePointerShowsItsTagsValue()
+    Public Sub RuntimeGaugePointerShowsItsTagsValueAndDrawingsAreDrawn()
         Dim rs As RuntimeScreen = OpenRuntime(True)
         Try
             rs.val_gir(1, "37", "")
             rs.refresh_sub()
             Dim g As Dundas.Gauges.WinControl.GaugeContainer = rs.Controls.Find("Gauge_1", True)(0)
             Assert.Equal(37.0, CDbl(g.CircularGauges("G1").Pointers("P1").Value))
+            Dim r As PanelTransparent = rs.Controls.Find("Drawing_Rectangle_1", True)(0)
+            Assert.Equal(Drawing.Color.Black.ToArgb, CType(r.mimg, Drawing.Bitmap).GetPixel(0, 0).ToArgb)
         Finally
             CloseRuntime(rs)
         End Try
@@ -254,6 +264,13 @@ Public Class DesignerRuntimeTests
             Kapandi(sd, "ValueDecPlace_DropDownClosed")
             Assert.Equal(CInt(HorizontalAlignment.Center), CInt(s.DataGridView1.Rows(s.obje_satır).Cells(9).Value))
             Assert.StartsWith("2;", CStr(s.DataGridView1.Rows(s.obje_satır).Cells(16).Value))
+            s.Obje_Sec(s.AddObject("Chart", 200, 90))
+            sd.ChartStyleGetir(s)
+            sd.ChartStyleConType.SelectedItem = "Remote"
+            Kapandi(sd, "ChartStyleConType_DropDownClosed")
+            sd.ChartStyleSrvAddress.Text = "127.0.0.1,1433"
+            sd.GetType().GetMethod("ChartStyleSrvAddress_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(sd, New Object() {sd, New KeyEventArgs(Keys.Enter)})
+            Assert.Equal({"Remote", "127.0.0.1,1433"}, Split(CStr(s.DataGridView1.Rows(s.obje_satır).Cells(2).Value), Chr(2)).Take(2).ToArray)
         Finally
             sd.Close()
         End Try

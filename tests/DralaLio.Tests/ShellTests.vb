@@ -191,8 +191,9 @@ Public Class ShellTests
         Assert.True(ana.RuntimeAcik)
         Assert.True(Forms.RuntimeScreen.Visible)
         ' (Runtime_Click would show the main window, whose first showing runs the start-up.)
-        Forms.RuntimeScreen.Hide()
         ana.RuntimeAcik = False
+        Forms.Tag_Creator.Connected = False
+        Forms.RuntimeScreen.Close()
     End Sub
 
     <Fact>
