@@ -561,17 +561,7 @@ Partial Public Class ControlPanel
     ''' One row: the sum of each selected numeric column between the start and end rows.
     ''' </summary>
     Function TheSumOfColumnValues() As String
-        WhereSorgusuYap()
-        Dim temp As String = ""
-        For i = 0 To Me.Report_Taglist.RowCount - 1
-            If Me.Report_Taglist.Rows(i).Selected Or Me.Report_Taglist.Rows(i).Cells(0).Selected Then
-                If GetValueTypeEnb(Me.Report_Taglist.Rows(i).Cells(2).Value) = False Then
-                    temp = temp & "Sum([" & Me.Report_Taglist.Rows(i).Cells(0).Value & "]) " & Me.Report_Taglist.Rows(i).Cells(0).Value & ","
-                End If
-            End If
-        Next
-        If temp <> "" Then temp = Mid(temp, 1, temp.Length - 1)
-        Return "SELECT " & temp & " FROM " & Me.SelectTableCombo.Text & WhereSorgusu
+        Return NumericColumnsQuery("Sum([{0}])")
     End Function
 
     ''' <summary>
@@ -579,12 +569,20 @@ Partial Public Class ControlPanel
     ''' start and end rows.
     ''' </summary>
     Function DifferenceOfColumnValues() As String
+        Return NumericColumnsQuery("Max([{0}]) - Min([{0}])")
+    End Function
+
+    ''' <summary>
+    ''' One row over the start and end rows: the expression (column name as {0}) for each selected
+    ''' numeric column, named after the column.
+    ''' </summary>
+    Private Function NumericColumnsQuery(ByVal ifade As String) As String
         WhereSorgusuYap()
         Dim temp As String = ""
         For i = 0 To Me.Report_Taglist.RowCount - 1
             If Me.Report_Taglist.Rows(i).Selected Or Me.Report_Taglist.Rows(i).Cells(0).Selected Then
                 If GetValueTypeEnb(Me.Report_Taglist.Rows(i).Cells(2).Value) = False Then
-                    temp = temp & "Max([" & Me.Report_Taglist.Rows(i).Cells(0).Value & "]) - Min([" & Me.Report_Taglist.Rows(i).Cells(0).Value & "]) " & Me.Report_Taglist.Rows(i).Cells(0).Value & ","
+                    temp = temp & String.Format(ifade, Me.Report_Taglist.Rows(i).Cells(0).Value) & " " & Me.Report_Taglist.Rows(i).Cells(0).Value & ","
                 End If
             End If
         Next
