@@ -237,6 +237,11 @@ Partial Class AlarmView
 
             ' The default font size when the settings gave none.
             If FontSizeCombo.SelectedItem Is Nothing Then FontSizeCombo.SelectedItem = "8"
+            ' A view placed and saved before any of these was chosen stores them empty: it gets
+            ' the defaults of a shorter settings line, or its live query would ask for TOP ().
+            If MaxRowCntCombo.SelectedItem Is Nothing Then MaxRowCntCombo.SelectedItem = "1000"
+            If GroupCombo.SelectedIndex = -1 Then GroupCombo.SelectedItem = "All Group"
+            If PriorityCombo.SelectedIndex = -1 Then PriorityCombo.SelectedItem = "All Priority"
 
             ' The rename boxes show the headers now in force, whether loaded or default.
             Me.RenameAlarmNo.Text = Me.DataGridView1.Columns(0).HeaderText

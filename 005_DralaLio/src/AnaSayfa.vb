@@ -180,7 +180,8 @@ Partial Public Class AnaSayfa
     Friend ScriptZooom As Single
     Friend kayıt_profil As Boolean
     Friend password As Integer
-    Friend account_name As String
+    ' "" until a project is opened or a user logs in, as after a logoff (the reports write it).
+    Friend account_name As String = ""
     Friend password_dk As Integer
 
     Friend StTag_Alarm As Integer

@@ -488,6 +488,7 @@ Hata:
         On Error Resume Next
         Disableden = False
         DralaLioServer.Main()
+        Al_Timer.Enabled = True
     End Sub
 
     Friend Sub EnableRedundant()
@@ -618,12 +619,14 @@ Hata:
     End Sub
 
     ''' <summary>
-    ''' Adds the address typed in the combo to its permit list (DralaLio clients or Modbus TCP
-    ''' masters), once.
+    ''' Adds the address asked for (the combo is a drop-down list) to its permit list (DralaLio
+    ''' clients or Modbus TCP masters), once.
     ''' </summary>
     Private Sub IpEkle(ByVal combo As ComboBox)
         Dim ip As System.Net.IPAddress = Nothing
-        If Not System.Net.IPAddress.TryParse(combo.Text.Trim, ip) Then
+        Dim adres As String = InputBox("", "Ip Address", combo.Text, 100, 100).Trim
+        If adres = "" Then Exit Sub
+        If Not System.Net.IPAddress.TryParse(adres, ip) Then
             MsgBox("Invalid IP address!")
             Exit Sub
         End If

@@ -67,6 +67,17 @@ Hata1:
         prog_form.Visible = False
         prog_form.Close()
     End Sub
+    ' The writes clients sent to the DralaLio tag server (DralaLioProcessClass): tag name, index and
+    ' value, applied to the tags here, as RedAlTimer applies the redundant partner's.
+    Private Sub Al_Timer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Al_Timer.Tick
+        On Error Resume Next
+        If Tag_Creator.Connected = False Then Exit Sub
+        Do While WriteReceived_TNM.Count > 0
+            Dim i As Integer = WriteReceived_Index(0)
+            If Tag_Creator.TagTableTagName(i) = WriteReceived_TNM(0) Then RuntimeScreen.val_gir(i, CStr(WriteReceived_Value(0)), CStr(WriteReceived_IP(0)))
+            WriteReceived_TNM.RemoveAt(0) : WriteReceived_Index.RemoveAt(0) : WriteReceived_Value.RemoveAt(0) : WriteReceived_IP.RemoveAt(0)
+        Loop
+    End Sub
     Private Sub RedAlTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RedAlTimer.Tick
         On Error Resume Next
         Dim ival As Integer

@@ -343,7 +343,9 @@ Partial Public Class ControlPanel
                 DataGridView5(3, n).Style.BackColor = ctrl.BackColor
             ElseIf Mid(ctrl.Name, 1, 6) = "Barcod" Then
                 Dim bilgi() As String = Split(ctrl.Tag, Chr(2))
-                DataGridView5.Rows.Add(ad, ctrl.Name, bilgi(0), bilgi(1), bilgi(2), konum)
+                ' The project file keeps a font for every row (AnaSayfa.profil_kaydet).
+                Dim n As Integer = DataGridView5.Rows.Add(ad, ctrl.Name, bilgi(0), bilgi(1), bilgi(2), konum)
+                DataGridView5(3, n).Style.Font = ctrl.Font
             End If
         Next
     End Sub

@@ -249,7 +249,7 @@ Public Class ModbusProcessClass
                             AddNewValue(DataAdr, 1)
                         End If
                     Else
-                        byteMessage(7) = byteMessage(7) + &H80 : byteMessage(8) = 1
+                        byteMessage(7) = byteMessage(7) + &H80 : byteMessage(8) = 1 : byteMessage(5) = 3
                         clientStream.Write(byteMessage, 0, 9)
                         GoTo line2
                     End If
@@ -299,7 +299,7 @@ Public Class ModbusProcessClass
 
                         End Select
                     Else
-                        byteMessage(7) = byteMessage(7) + &H80 : byteMessage(8) = 1
+                        byteMessage(7) = byteMessage(7) + &H80 : byteMessage(8) = 1 : byteMessage(5) = 3
                         clientStream.Write(byteMessage, 0, 9)
                         GoTo line2
                     End If
@@ -322,7 +322,7 @@ Public Class ModbusProcessClass
                                 AddNewValue(i, 1)
                             End If
                         Else
-                            byteMessage(7) = byteMessage(7) + &H80 : byteMessage(8) = 1 : clientStream.Write(byteMessage, 0, 9) : GoTo line2
+                            byteMessage(7) = byteMessage(7) + &H80 : byteMessage(8) = 1 : byteMessage(5) = 3 : clientStream.Write(byteMessage, 0, 9) : GoTo line2
                         End If
                         k1 = k1 + 1 : If k1 >= 8 Then k1 = 0 : k0 = k0 + 1
                     Next
@@ -397,13 +397,13 @@ Public Class ModbusProcessClass
                             End Select
                             k0 = k0 + 2
                         Else
-                            byteMessage(7) = byteMessage(7) + &H80 : byteMessage(8) = 1 : clientStream.Write(byteMessage, 0, 9) : GoTo line2
+                            byteMessage(7) = byteMessage(7) + &H80 : byteMessage(8) = 1 : byteMessage(5) = 3 : clientStream.Write(byteMessage, 0, 9) : GoTo line2
                         End If
                     Next
                     byteMessage(5) = 6
                     clientStream.Write(byteMessage, 0, 12)
                 Case Else
-                    byteMessage(7) = byteMessage(7) + &H80 : byteMessage(8) = 1 : clientStream.Write(byteMessage, 0, 9)
+                    byteMessage(7) = byteMessage(7) + &H80 : byteMessage(8) = 1 : byteMessage(5) = 3 : clientStream.Write(byteMessage, 0, 9)
             End Select
 line2:
         End While

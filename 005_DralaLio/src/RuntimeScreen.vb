@@ -68,12 +68,16 @@ Public Class RuntimeScreen
             If Not r.IsNewRow AndAlso CStr(r.Cells(0).Value) <> "" Then WebUser.Add(r.Cells(0).Value) : WebPassword.Add(CStr(r.Cells(1).Value))
         Next
         PasswordProtection = ControlPanel.CheckBox14.Checked
+        ' The first screen of the web page list (DataGridView9) is the web server's home page.
+        HomePage = If(ControlPanel.DataGridView9.RowCount > 0, CStr(ControlPanel.DataGridView9.Rows(0).Cells(0).Value), "")
         MyBase.OnLoad(e)
     End Sub
 
     ' Closing the main runtime window goes back to development, as AnaSayfa's Runtime button does.
     Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
         MyBase.OnFormClosing(e)
+        ' The web screen timer is no component of the form: it would tick on after the window is gone.
+        WebScreenTimer.Enabled = False
         If AnaSayfa.RuntimeAcik Then AnaSayfa.Runtime.PerformClick()
     End Sub
 
@@ -90,6 +94,73 @@ Public Class RuntimeScreen
                 AlarmHelpText(i) = .Cells(19).Value
             End With
         Next
+    End Sub
+
+    ' The alarms (rows of Alarm.AlarmGrid, the row being the alarm's number) whose condition holds.
+    Private AlarmAktif() As Boolean = {}
+
+    ' The main runtime window checks the alarms on each refresh of its screen.
+    Private Sub AlarmTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles RefreshTimer.Tick
+        AlarmKontrol()
+    End Sub
+
+    ''' <summary>
+    ''' Compares each alarm's tag (cell 0, or one bit of it: cell 2) with its compare value or tag
+    ''' (cell 3) by its expression (cell 4), with the hysteresis (cell 7) while it holds, when its
+    ''' enable compare (cell 5) allows. An alarm that starts to hold gets a row in AlarmTable, one
+    ''' that stops gets its EndTime. StTag_Alarm counts those that hold.
+    ''' </summary>
+    Friend Sub AlarmKontrol()
+        If AnaSayfa.RuntimeAcik = False Then Exit Sub
+        Dim n As Integer = Alarm.AlarmGrid.RowCount
+        If AlarmAktif.Length <> n Then ReDim Preserve AlarmAktif(n - 1)
+        Dim sayi As Integer = 0
+        For i As Integer = 0 To n - 1
+            Dim r As DataGridViewRow = Alarm.AlarmGrid.Rows(i)
+            Dim deger As String = Tag_Creator.RWTagValue(CStr(r.Cells(0).Value))
+            If deger Is Nothing Then Continue For
+            Dim v As Double = Val(deger)
+            If r.Cells(1).Value = "Boolean" Then v = (CLng(v) >> CInt(Val(r.Cells(2).Value))) And 1
+            Dim sp As Double = If(IsNumeric(r.Cells(3).Value), Val(r.Cells(3).Value), Val(Tag_Creator.RWTagValue(CStr(r.Cells(3).Value))))
+            Dim h As Double = If(AlarmAktif(i), Val(r.Cells(7).Value), 0)
+            Dim tutar As Boolean
+            Select Case CStr(r.Cells(4).Value)
+                Case "=" : tutar = v = sp
+                Case "<>" : tutar = v <> sp
+                Case ">" : tutar = v > sp - h
+                Case ">=" : tutar = v >= sp - h
+                Case "<" : tutar = v < sp + h
+                Case "<=" : tutar = v <= sp + h
+                Case "Deviation" : tutar = Math.Abs(v - sp) > Val(r.Cells(7).Value)
+            End Select
+            If CStr(r.Cells(5).Value) <> "" Then
+                Dim c() As String = Split(CStr(r.Cells(5).Tag), Chr(2))
+                Dim kaynak As Double = Val(Tag_Creator.RWTagValue(CStr(r.Cells(5).Value)))
+                Dim hedef As Double = If(c(0) = "Tag", Val(Tag_Creator.RWTagValue(c(1))), Val(c(1)))
+                Dim izin() As Boolean = {kaynak = hedef, kaynak > hedef, kaynak >= hedef, kaynak < hedef, kaynak <= hedef, kaynak <> hedef}
+                tutar = tutar And izin(CInt(c(2)))
+            End If
+            If tutar Then sayi += 1
+            If tutar = AlarmAktif(i) Then Continue For
+            AlarmAktif(i) = tutar
+            Try
+                Using cn As New SqlClient.SqlConnection(SQL_Connection_Script)
+                    cn.Open()
+                    Dim co As New SqlClient.SqlCommand("UPDATE AlarmTable SET [EndTime]=@d WHERE [AlarmNo]=@n AND [EndTime] IS NULL", cn)
+                    If tutar Then co.CommandText = "INSERT INTO AlarmTable([DateTime],[AlarmNo],[Message],[Value],[SetValue],[GroupNo],[PriorityNo]) VALUES(@d,@n,@m,@v,@s,@g,@p)"
+                    co.Parameters.AddWithValue("@d", Now)
+                    co.Parameters.AddWithValue("@n", i)
+                    co.Parameters.AddWithValue("@m", CStr(r.Cells(6).Value))
+                    co.Parameters.AddWithValue("@v", v)
+                    co.Parameters.AddWithValue("@s", sp)
+                    co.Parameters.AddWithValue("@g", CInt(Val(r.Cells(13).Value)))
+                    co.Parameters.AddWithValue("@p", CInt(Val(r.Cells(14).Value)))
+                    co.ExecuteNonQuery()
+                End Using
+            Catch ex As Exception
+            End Try
+        Next
+        AnaSayfa.StTag_Alarm = sayi
     End Sub
 
     ''' <summary>
@@ -213,6 +284,36 @@ Public Class RuntimeScreen
 
     Private Sub WebScreenTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles WebScreenTimer.Tick
         If GetScreenForWeb <> "" Then WebScreenOpen()
+    End Sub
+
+    ' The SMS the Sms function queued in SmsList (recipient "number:…", text) go out one a tick,
+    ' through the SMS sender script or the GSM modem of the Control Panel's SMS setup; one that
+    ' fails raises SmsOrEmailFault.
+    Friend WithEvents SmsTimer As New Timer With {.Interval = 1000, .Enabled = True}
+
+    Private Sub SmsTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles SmsTimer.Tick
+        If SmsCnt = 0 Then Exit Sub
+        Dim numara As String = Split(SmsList(0, 0), ":")(0)
+        Dim mesaj As String = SmsList(1, 0)
+        For i As Integer = 1 To SmsCnt - 1
+            SmsList(0, i - 1) = SmsList(0, i) : SmsList(1, i - 1) = SmsList(1, i)
+        Next
+        SmsCnt -= 1
+        Dim gitti As Boolean
+        If ControlPanel.GsmScriptRadio.Checked Then
+            Try
+                ' SmsSenderScript.vbs, compiled when the script editor saved it.
+                Dim script As Object = Reflection.Assembly.Load(IO.File.ReadAllBytes(AnaSayfa.project_folder & "\SmsSenderScript.dll")).CreateInstance("DralaLio.MainClass")
+                script.SmsPhone = numara
+                script.SmsBody = mesaj
+                script.Load()
+                gitti = script.SmsResult
+            Catch ex As Exception
+            End Try
+        Else
+            gitti = ControlPanel.SmsGonder(numara, mesaj)
+        End If
+        If Not gitti Then AnaSayfa.SmsOrEmailFault = True
     End Sub
 
     Friend Sub PlcErrorList()

@@ -30,6 +30,7 @@ Partial Class RuntimeScreen_Client
         Web_CtrObjList = New ArrayList
         SymbolNameList = New ArrayList
         MyUsersListForWeb = New ArrayList
+        ScriptBlocked = New ArrayList
         ScriptTagId = New ArrayList
         ScriptName = New ArrayList
         RunScriptName = New ArrayList

@@ -273,6 +273,15 @@ Public Class Screen
                     .Cells(4).Value = 200
                     .Cells(5).Value = 400
                     If prefix <> "DataGridView_" Then .Cells(1).Value = AyarDosyasi(prefix)
+                    If prefix = "DataGridView_" Then
+                        ' A grid: rows may be added and deleted ("True"/"False" texts), and it keeps
+                        ' its rows in a file of the project folder (cell 12), which the runtime
+                        ' reads at start and writes back on closing.
+                        .Cells(9).Value = "True"
+                        .Cells(10).Value = "True"
+                        .Cells(12).Value = AyarDosyasi(prefix)
+                        If .Cells(12).Value <> "" Then IO.File.WriteAllText(.Cells(12).Value, "")
+                    End If
             End Select
         End With
         DataGridView1.Item(0, d).Style.Font = Font
@@ -575,14 +584,16 @@ Public Class Screen
         Next
     End Sub
 
-    ''' <summary>Fills the screen script editors with the project's scripts.</summary>
+    ''' <summary>Fills the screen script editors with the project's scripts, by name as script_run takes them.</summary>
     Friend Sub screen_script_doldur()
         On Error Resume Next
         Dim r As DataGridViewRow = AnaSayfa.DataGridView1.Rows(screen_satır_no)
         For Each cb As ComboBox In New ComboBox() {ScreenLoadingScriptSeç, ScreenRefreshScriptSeç, ScreenClosingScriptSeç}
             cb.Items.Clear()
             cb.Items.Add("NotSet")
-            cb.Items.AddRange(AnaSayfa.Script_Name_List)
+            For Each f As String In IO.Directory.GetFiles(AnaSayfa.project_folder)
+                If f.ToLower.EndsWith(".vbs") Or f.ToLower.EndsWith(".css") Then cb.Items.Add(IO.Path.GetFileNameWithoutExtension(f))
+            Next
         Next
         ScreenLoadingScriptSeç.SelectedItem = r.Cells(11).Value
         ScreenRefreshScriptSeç.SelectedItem = r.Cells(12).Value

@@ -454,6 +454,9 @@ err1:
             oylist1.Add(ControlPanel.NumericUpDown19.Value) '6
             CreateBackWorkServer(oylist1)
         Next
+        ' Polling: reads and writes take turns, so each is sent once per poll time (NumericUpDown7).
+        TcpTimer.Interval = ControlPanel.NumericUpDown7.Value / 2
+        TcpTimer.Enabled = True
 
         ControlPanel.ProgFormYap("Please wait while! Server connection and tag configuration verify.")
         ' ShowDialog blocks until the progress form closes; its result is ignored.

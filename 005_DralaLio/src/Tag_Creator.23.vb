@@ -308,24 +308,23 @@ Partial Public Class Tag_Creator
 
 
     ''' <summary>
-    ''' Sends one request of a task (server index, port, request text, kind, write ids, silent,
-    ''' timeout in ms) to the DralaLio server TcpIp_Query(0)(index) and reads the answer; the
-    ''' result is the task again with the answer in place of the port (empty on failure).
+    ''' Sends one request of a task (server index, time out in ms, request text, kind, write ids,
+    ''' silent, poke time in ms) to the DralaLio server TcpIp_Query(0)(index), "ip:port", and reads
+    ''' the answer, waiting the poke time between reads; the result is the task again with the
+    ''' answer in place of the time out (empty on failure).
     ''' </summary>
     Private Sub TcpBackWorker_DoWork(ByVal sender As Object, ByVal e As DoWorkEventArgs)
         Dim args As ArrayList = e.Argument
         Dim cevap As String = ""
         Try
             Dim adres() As String = Split(TcpIp_Query(0)(args(0)), ":")
-            Dim port As Integer = args(1)
-            If adres.Length > 1 Then port = adres(1)
             Using client As New System.Net.Sockets.TcpClient
-                Dim ar As IAsyncResult = client.BeginConnect(adres(0), port, Nothing, Nothing)
-                If ar.AsyncWaitHandle.WaitOne(CInt(args(6)), True) AndAlso client.Connected Then
+                Dim ar As IAsyncResult = client.BeginConnect(adres(0), CInt(adres(1)), Nothing, Nothing)
+                If ar.AsyncWaitHandle.WaitOne(CInt(args(1)), True) AndAlso client.Connected Then
                     client.EndConnect(ar)
                     Dim akis As System.Net.Sockets.NetworkStream = client.GetStream()
-                    akis.ReadTimeout = args(6)
-                    akis.WriteTimeout = args(6)
+                    akis.ReadTimeout = args(1)
+                    akis.WriteTimeout = args(1)
                     Dim gonder() As Byte = System.Text.Encoding.Default.GetBytes(args(2))
                     akis.Write(gonder, 0, gonder.Length)
                     Dim tampon(client.ReceiveBufferSize - 1) As Byte
@@ -334,6 +333,7 @@ Partial Public Class Tag_Creator
                     Do
                         n = akis.Read(tampon, 0, tampon.Length)
                         alinan.Append(System.Text.Encoding.Default.GetString(tampon, 0, n))
+                        System.Threading.Thread.Sleep(CInt(args(6)))
                     Loop While n > 0
                     cevap = alinan.ToString
                 End If

@@ -50,6 +50,10 @@ Public Class WebProcessClass
 
 
         Dim rootFolder = AnaSayfa.project_folder & "\WWWRoot\"
+        ' A project's web folder starts as a copy of the program's WWWRoot (login and error pages);
+        ' the runtime writes each web screen's page into it (make_html).
+        Dim shipped As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "WWWRoot")
+        If Not Directory.Exists(rootFolder) And Directory.Exists(shipped) Then My.Computer.FileSystem.CopyDirectory(shipped, rootFolder, True)
 
         methodstring = httpRequestLine.Trim.Split(" ")
         If RuntimeScreen.PasswordProtection = True Then

@@ -21,7 +21,7 @@ namespace SqlServerStandIn
                 {
                     case "--data": data = args[i + 1]; break;
                     case "--user": user = args[i + 1]; break;
-                    case "--password": password = args[i + 1]; break;
+                    case "--password": password = password == null ? args[i + 1] : password + "\n" + args[i + 1]; break; // may be given more than once
                     case "--instance": instance = args[i + 1]; break;
                     case "--port": port = int.Parse(args[i + 1]); break;
                     case "--browser-port": browserPort = int.Parse(args[i + 1]); break;
@@ -30,7 +30,7 @@ namespace SqlServerStandIn
             }
             if (password == null)
             {
-                Console.Error.WriteLine("usage: SqlServer --data <dir> --user <login> --password <password> [--instance DRALALIO] [--port 1433] [--browser-port 1434]");
+                Console.Error.WriteLine("usage: SqlServer --data <dir> --user <login> --password <password> [--password <another>] [--instance DRALALIO] [--port 1433] [--browser-port 1434]");
                 return 2;
             }
             var server = new Server(Path.GetFullPath(data), user, password);

@@ -160,7 +160,7 @@ namespace SqlServerStandIn
             string pwd = LoginString(m, 44, true);
             string db = LoginString(m, 68);
             var w = new TdsWriter();
-            if (Login != server.User || pwd != server.Password)
+            if (Login != server.User || Array.IndexOf(server.Password.Split('\n'), pwd) < 0)
             {
                 w.Error(18456, "Login failed for user '" + Login + "'.", 14, server);
                 w.Done(0xFD, 0x02, 0, 0);

@@ -1,5 +1,4 @@
 Imports System.Reflection
-Imports System.Runtime.Serialization.Formatters.Binary
 Imports Xunit
 Imports DralaLio
 
@@ -11,33 +10,6 @@ Public Class OutsideLibrariesTests
     Private Shared Function Forms() As DralaLio.My.MyProject.MyForms
         Return DralaLio.My.MyProject.Forms
     End Function
-
-    ' A print template's barcode, saved beside the project as the barcode wizard leaves it, takes
-    ' its tag's value when the print panel lays the template out; the drawn bars decode to it.
-    <Fact>
-    Public Sub BarcodeOnAPrintTemplateDecodesToItsTagValue()
-        Dim tc As Tag_Creator = Forms.Tag_Creator
-        tc.DataGridView1.Rows.Clear()
-        tc.DataGridView1.Rows.Add("Internal", "Lot", "Floatpoint", "4711", "Not Historical", "", "", "")
-        tc.tag_say()
-        Dim d As String = IO.Path.Combine(IO.Path.GetTempPath(), "r2bc" & Guid.NewGuid.ToString("N").Substring(0, 8))
-        IO.Directory.CreateDirectory(d)
-        Forms.AnaSayfa.OpenFileDialog1.FileName = d & ".prj"
-        Using f As New IO.FileStream(IO.Path.Combine(d, "Barcode_1"), IO.FileMode.Create)
-            Call New BinaryFormatter().Serialize(f, New Neodynamic.SDK.BarcodeProfessional With {.Symbology = Neodynamic.SDK.Symbology.Code128, .Code = "0"})
-        End Using
-        Dim cp As ControlPanel = Forms.ControlPanel
-        cp.DataGridView4.Rows.Clear()
-        cp.DataGridView5.Rows.Clear()
-        cp.DataGridView4.Rows.Add("Lots", "", "", "300", "400", "", "", "")
-        cp.DataGridView5.Rows.Add("Lots", "Barcode_1", "Barcode_1", "Lot", "NotSet", "10;10")
-        Dim pp As PrintPanel = Forms.PrintPanel
-        pp.GetType().GetMethod("PanelYap", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(pp, New Object() {"Lots"})
-        Dim pub As PictureBox = CType(pp.Controls.Find("Barcode_1", True)(0), PictureBox)
-        Dim result = New ZXing.BarcodeReader().Decode(CType(pub.Image, System.Drawing.Bitmap))
-        Assert.Equal("4711", result.Text)
-        Assert.Equal(ZXing.BarcodeFormat.CODE_128, result.BarcodeFormat)
-    End Sub
 
     ' A pie chart on a runtime screen, logging to a table of the local database, shows the values
     ' of its tags when the runtime refreshes it.

@@ -1,8 +1,10 @@
 Imports System.Net.Sockets
+Imports System.Reflection
 Imports Xunit
 Imports DralaLio
 
-' The Modbus TCP slave's writes, through the program's own forms (default instances).
+' The program's servers through its own forms (default instances): the Modbus TCP slave's writes,
+' the DralaLio tag client polling another tag server, and the web server of the runtime.
 Public Class ServersTests
 
     Private Shared Function Forms() As DralaLio.My.MyProject.MyForms
@@ -15,6 +17,42 @@ Public Class ServersTests
         Dim p As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
         l.Stop()
         Return p
+    End Function
+
+    ' Tag_1 .. Tag_6, internal Usigned int16 tags (Tag_1 = tag1), as the tag editor holds them.
+    Private Shared Sub SixTags(ByVal tag1 As String)
+        Dim g As DataGridView = Forms.Tag_Creator.DataGridView1
+        g.Rows.Clear()
+        For i As Integer = 1 To 6
+            g.Rows.Add("Internal", "Tag_" & i, "Usigned int16", If(i = 1, tag1, "0"), "Not Historical", "", "", "")
+        Next
+        Forms.Tag_Creator.tag_say()
+    End Sub
+
+    ' A handler of a form that is not shown, as its button or cell click would run it.
+    Private Shared Sub Press(ByVal form As Form, ByVal handler As String, ByVal e As EventArgs)
+        form.GetType().GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, New Object() {form, e})
+    End Sub
+
+    ' Keeps this (the UI) thread's timers going until the condition holds or 10 s have passed.
+    Private Shared Sub Until(ByVal condition As Func(Of Boolean))
+        Dim t As Date = Now.AddSeconds(10)
+        While Not condition() AndAlso Now < t
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+    End Sub
+
+    Private Shared Function Exchange(ByVal s As NetworkStream, ByVal q() As Byte, ByVal n As Integer) As Byte()
+        s.Write(q, 0, q.Length)
+        Dim buf(n - 1) As Byte
+        Dim got As Integer = 0
+        While got < n
+            Dim k As Integer = s.Read(buf, got, n - got)
+            If k = 0 Then Exit While
+            got += k
+        End While
+        Return buf
     End Function
 
     <Fact>
@@ -59,6 +97,228 @@ Public Class ServersTests
             ModbusTcpSession.tcpListener.Stop()
             Forms.Tag_Creator.Connected = False
             Threading.SynchronizationContext.SetSynchronizationContext(old)
+        End Try
+    End Sub
+
+    ' FC5 (coil 1 -> Tag_1), FC15 (coils 2-3 -> Tag_2, Tag_3) and FC16 (40001-40002 -> Tag_4,
+    ' Tag_5) on one connection, started by the Control Panel's "Enable Modbus TCP Slave"; a write to
+    ' an unmapped register gets exception 1 with its length.
+    <Fact>
+    Public Sub ModbusSlaveCoilAndMultipleWritesReachTheirTags()
+        SixTags("0")
+        For a As Integer = 1 To 3
+            Tag_Creator.TagTableModbus(a) = a
+        Next
+        Tag_Creator.TagTableModbus(40001) = 4 : Tag_Creator.TagTableModbusType(40001) = "Usigned int16"
+        Tag_Creator.TagTableModbus(40002) = 5 : Tag_Creator.TagTableModbusType(40002) = "Usigned int16"
+        Tag_Creator.TagTableModbus(40003) = 0
+        Dim cp As ControlPanel = Forms.ControlPanel
+        cp.NumericUpDown21.Value = FreePort()
+        cp.CheckBox20.Checked = True
+        Forms.Tag_Creator.Connected = True
+        Dim old = Threading.SynchronizationContext.Current
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        cp.CheckBox19.Checked = False
+        cp.CheckBox19.Checked = True
+        Try
+            Using c As New TcpClient("127.0.0.1", CInt(cp.NumericUpDown21.Value))
+                Dim s As NetworkStream = c.GetStream()
+                s.ReadTimeout = 5000
+                Dim q() As Byte = {0, 1, 0, 0, 0, 6, 1, 5, 0, 0, &HFF, 0}
+                Assert.Equal(q, Exchange(s, q, 12))
+                q = New Byte() {0, 2, 0, 0, 0, 8, 1, 15, 0, 1, 0, 2, 1, &H3}
+                Assert.Equal(New Byte() {0, 2, 0, 0, 0, 6, 1, 15, 0, 1, 0, 2}, Exchange(s, q, 12))
+                q = New Byte() {0, 3, 0, 0, 0, 11, 1, 16, 0, 0, 0, 2, 4, &H1, &H2, &H0, &H9}
+                Assert.Equal(New Byte() {0, 3, 0, 0, 0, 6, 1, 16, 0, 0, 0, 2}, Exchange(s, q, 12))
+                q = New Byte() {0, 4, 0, 0, 0, 9, 1, 16, 0, 2, 0, 1, 2, 0, 1}
+                Assert.Equal(New Byte() {0, 4, 0, 0, 0, 3, 1, &H90, 1}, Exchange(s, q, 9))
+            End Using
+            Until(Function() CStr(Tag_Creator.TagTableTagValue(4)) = "9")
+            Assert.Equal({"1", "1", "1", "258", "9"}, Enumerable.Range(0, 5).Select(Function(i) CStr(Tag_Creator.TagTableTagValue(i))).ToArray)
+        Finally
+            cp.CheckBox19.Checked = False
+            Forms.Tag_Creator.Connected = False
+            Threading.SynchronizationContext.SetSynchronizationContext(old)
+        End Try
+    End Sub
+
+    ' The server & client tab lists the tags of a DralaLio tag server (here the program's own,
+    ' started by EnableClient on a free port) and synchronises two of them with client tags; the
+    ' connection's tag check and TcpTimer's polling then bring the server tag's value to the
+    ' client tag, and a client tag's change to its server tag.
+    <Fact>
+    Public Sub ClientTagsFollowAnotherDralaLioServerAndWriteToIt()
+        SixTags("7")
+        Dim cp As ControlPanel = Forms.ControlPanel
+        Dim tc As Tag_Creator = Forms.Tag_Creator
+        Dim port As Integer = FreePort()
+        cp.NumericUpDown1.Value = port
+        cp.CheckBox3.Checked = True
+        For Each l As ArrayList In {ControlPanel.WriteReceived_TNM, ControlPanel.WriteReceived_Index, ControlPanel.WriteReceived_Value, ControlPanel.WriteReceived_IP}
+            l.Clear()
+        Next
+        ' The workers report to the UI thread's context, as the program's do.
+        Dim old = Threading.SynchronizationContext.Current
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        ' Closes the connection's progress dialog if the servers never answer.
+        Dim guard As New Timer With {.Interval = 10000}
+        AddHandler guard.Tick, Sub()
+                                   guard.Stop()
+                                   cp.prog_form.Close()
+                               End Sub
+        Try
+            cp.EnableClient()
+            cp.DataGridView3.Rows.Clear()
+            cp.TextBox2.Text = "127.0.0.1"
+            cp.NumericUpDown2.Value = port
+            Press(cp, "Button1_Click", EventArgs.Empty)
+            ' Server Tag_1 -> client Tag_2, server Tag_4 <- client Tag_3.
+            cp.DataGridView3(3, 0).Value = "Tag_2"
+            cp.DataGridView3(3, 3).Value = "Tag_3"
+            Press(cp, "Button8_Click", EventArgs.Empty)
+            guard.Start()
+            tc.connection_ac(False)
+            guard.Stop()
+            Until(Function() CStr(tc.DataGridView1.Rows(1).Cells(3).Value) = "7")
+            Assert.Equal("7", CStr(tc.DataGridView1.Rows(1).Cells(3).Value))
+            tc.ValueRead(2, "42")
+            Until(Function() CStr(tc.DataGridView1.Rows(3).Cells(3).Value) = "42")
+            Assert.Equal("42", CStr(tc.DataGridView1.Rows(3).Cells(3).Value))
+        Finally
+            guard.Dispose()
+            tc.TcpTimer.Enabled = False
+            cp.Al_Timer.Enabled = False
+            ControlPanel.Disableden = True
+            DralaLioSession.tcpListener.Stop()
+            tc.Connected = False
+            cp.DataGridView3.Rows.Clear()
+            For Each r As DataGridViewRow In tc.DataGridView1.Rows
+                r.Cells(6).Value = ""
+            Next
+            Threading.SynchronizationContext.SetSynchronizationContext(old)
+        End Try
+    End Sub
+
+    ' One HTTP request as a browser sends it (the page's address as Referer), on another thread
+    ' while this (the UI) thread keeps the runtime's timers going; Nothing when no answer came.
+    Private Shared Function Http(ByVal port As Integer, ByVal path As String, ByVal referer As String) As String
+        Dim answer As String = Nothing
+        Dim t As New Threading.Thread(Sub()
+                                          Try
+                                              Using c As New TcpClient("127.0.0.1", port)
+                                                  Dim s As NetworkStream = c.GetStream()
+                                                  s.ReadTimeout = 20000
+                                                  Dim q() As Byte = Text.Encoding.ASCII.GetBytes("GET " & path & " HTTP/1.1" & vbCrLf & "Host: 127.0.0.1:" & port & vbCrLf & "User-Agent: test" & vbCrLf & "Referer: " & referer & vbCrLf & vbCrLf)
+                                                  s.Write(q, 0, q.Length)
+                                                  Dim m As New IO.MemoryStream, buf(8191) As Byte, n As Integer
+                                                  Do
+                                                      n = s.Read(buf, 0, buf.Length)
+                                                      m.Write(buf, 0, n)
+                                                  Loop While n > 0
+                                                  answer = Text.Encoding.GetEncoding(28591).GetString(m.ToArray)
+                                              End Using
+                                          Catch ex As Exception
+                                          End Try
+                                      End Sub)
+        t.IsBackground = True
+        t.Start()
+        Dim deadline As Date = Now.AddSeconds(25)
+        While t.IsAlive AndAlso Now < deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Return answer
+    End Function
+
+    ' The web tab of the Control Panel serves screen Main to user op1 (picked in UserSelectForWeb)
+    ' with password protection; the runtime is started as the main window starts it. A wrong
+    ' password gets the login page again, the right one a session token; the page of Main is made
+    ' by the runtime's web window, its image served, and a set from the page writes Tag_1, which
+    ' the runtime shows.
+    <Fact>
+    Public Sub WebServerLogsInAUserServesTheScreenAndSetsTheTag()
+        Dim ana As AnaSayfa = Forms.AnaSayfa
+        Dim cp As ControlPanel = Forms.ControlPanel
+        Dim users As List(Of Object()) = cp.DataGridView1.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value).ToArray).ToList
+        Dim port As Integer = FreePort()
+        Dim pick As New Timer With {.Interval = 50}
+        AddHandler pick.Tick, Sub()
+                                  If Not Forms.UserSelectForWeb.Visible Then Return
+                                  pick.Stop()
+                                  Try
+                                      ' The chosen list starts with every user: both are deleted (Delete key), op1 added back.
+                                      Forms.UserSelectForWeb.DataGridView2.Rows.Clear()
+                                      Forms.UserSelectForWeb.DataGridView1.Rows(0).Cells(0).Selected = True
+                                      Press(Forms.UserSelectForWeb, "Button1_Click", EventArgs.Empty)
+                                  Finally
+                                      Forms.UserSelectForWeb.OK_Button.PerformClick()
+                                  End Try
+                              End Sub
+        Try
+            ' An earlier test's unsaved project would make new_ wait on its "Project not saved!" box.
+            ana.kayıt_profil = False
+            ana.new_()
+            cp.TextBox6.Text = If(Environment.GetEnvironmentVariable("DRALALIO_TEST_SQL"), "127.0.0.1,1433")
+            cp.TextBox8.Text = "sa"
+            cp.TextBox7.Text = "<sa-password>"
+            Dim ad As String = "webtest_" & Guid.NewGuid.ToString("N").Substring(0, 8)
+            Assert.True(cp.CreateDataBase(ad))
+            SixTags("0")
+            ana.NewScreen("Main")
+            Dim s As New DralaLio.Screen
+            s.screen_satır_no = ana.DataGridView1.RowCount - 1
+            s.Show()
+            s.AddObject("Label", 10, 10)
+            s.DataGridView1.Rows(s.obje_satır).Cells(20).Value = "Tag_1"
+            s.AddObject("Text Box", 10, 50)
+            s.DataGridView1.Rows(s.obje_satır).Cells(20).Value = "Tag_1"
+            s.Close()
+            Assert.True(ana.profil_kaydet(IO.Path.Combine(IO.Path.GetTempPath(), ad & ".spr")))
+            cp.DataGridView1.Rows.Clear()
+            cp.DataGridView1.Rows.Add("op1", "pw1", "5")
+            cp.DataGridView1.Rows.Add("op2", "pw2", "5")
+            cp.CheckBox12.Checked = False
+            cp.CheckBox14.Checked = True
+            cp.doldur(True)
+            cp.ComboBox18.SelectedItem = "Main"
+            Press(cp, "Button24_Click", EventArgs.Empty)
+            pick.Start()
+            Press(cp, "DataGridView9_CellClick", New DataGridViewCellEventArgs(2, 0))
+            Assert.Equal("op1", CStr(cp.DataGridView9(2, 0).Value))
+            cp.NumericUpDown12.Value = port
+            cp.CheckBox12.Checked = True
+            cp.ComboBox7.SelectedItem = "Main"
+            ana.Development.PerformClick()
+            Assert.True(ana.RuntimeAcik)
+
+            Dim wrong As String = Http(port, "/html_form_action.asp?user=op1&psw=pw2", "")
+            Assert.Contains("html_form_action.asp", wrong)
+            Dim ok As String = Http(port, "/html_form_action.asp?user=op1&psw=pw1", "")
+            Dim i As Integer = ok.IndexOf("url=Main.html?")
+            Assert.True(i > -1, ok)
+            Dim token As String = ok.Substring(i + 14, ok.IndexOf("'", i) - i - 14)
+            Dim page As String = "http://127.0.0.1:" & port & "/Main.html?" & token
+            Assert.Contains("images/Main.png", Http(port, "/Main.html?" & token, page))
+            Dim image As String = Http(port, "/images/Main.png?0.5?0?0?0", page)
+            Assert.Contains(vbCrLf & vbCrLf & ChrW(&H89) & "PNG", image)
+            Http(port, "/images/Main.png?0.6?2?TextBox_1?55", page)
+            Assert.Equal("55", CStr(Forms.Tag_Creator.DataGridView1.Rows(0).Cells(3).Value))
+            Assert.Equal("55", Forms.RuntimeScreen.Controls.Find("Label_1", True)(0).Text)
+        Finally
+            pick.Dispose()
+            cp.CheckBox12.Checked = False
+            RuntimeScreen.GetScreenForWeb = ""
+            Forms.WebMainForm.Close()
+            ana.RuntimeAcik = False
+            Forms.Tag_Creator.Connected = False
+            Forms.RuntimeScreen.Close()
+            Forms.ControlPanel.BarcodeReader_Close()
+            cp.CheckBox14.Checked = False
+            ana.kayıt_profil = False
+            cp.DataGridView1.Rows.Clear()
+            For Each k As Object() In users
+                cp.DataGridView1.Rows.Add(k)
+            Next
         End Try
     End Sub
 

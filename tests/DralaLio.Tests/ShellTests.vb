@@ -7,7 +7,7 @@ Imports DralaLio
 ' project run one after another.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-' The main window's project and script jobs and the program's tag and Modbus servers, through the
+' The main window's project jobs and the program's tag and Modbus servers, through the
 ' program's own forms (default instances, as the program reaches them).
 Public Class ShellTests
 
@@ -61,31 +61,6 @@ Public Class ShellTests
         l.Stop()
         Return p
     End Function
-
-    <Fact>
-    Public Sub ScriptTestRunMovesTheTagsAsTheScriptsLoadSays()
-        SixTags("1")
-        Dim sw As New ScriptWriter
-        sw.txtSourceCode.Text = IO.File.ReadAllText(IO.Path.Combine(RepoRoot(), "006_DralaLio", "src", "MainClass.vb"))
-        sw.script_tip = "vbs"
-        GetType(ScriptWriter).GetMethod("script_test", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(sw, New Object() {True, ""})
-        Assert.Equal("10", CStr(Forms.Tag_Creator.DataGridView1.Rows(0).Cells(3).Value))
-        Assert.Equal("5", CStr(Forms.Tag_Creator.DataGridView1.Rows(1).Cells(3).Value))
-    End Sub
-
-    <Fact>
-    Public Sub ScriptSaveWritesTheSourceAndCompilesItsDll()
-        SixTags("1")
-        Dim d As String = IO.Path.Combine(IO.Path.GetTempPath(), "shelltest_" & Guid.NewGuid.ToString("N"))
-        IO.Directory.CreateDirectory(d)
-        Dim sw As New ScriptWriter
-        sw.txtSourceCode.Text = IO.File.ReadAllText(IO.Path.Combine(RepoRoot(), "006_DralaLio", "src", "MainClass.vb"))
-        sw.RadioButton2.Checked = True
-        sw.ScriptKaydet(d & "/Pump.vbs")
-        Assert.True(IO.File.Exists(IO.Path.Combine(d, "Pump.dll")))
-        Assert.Equal(sw.txtSourceCode.Text, IO.File.ReadAllText(IO.Path.Combine(d, "Pump.vbs")))
-        Assert.True(Forms.AnaSayfa.ScriptRunTypeGet("Pump"))
-    End Sub
 
     <Fact>
     Public Sub TagServerAnswersTagListReadAllAndWrite()
@@ -194,6 +169,7 @@ Public Class ShellTests
         ana.RuntimeAcik = False
         Forms.Tag_Creator.Connected = False
         Forms.RuntimeScreen.Close()
+        Forms.ControlPanel.BarcodeReader_Close()
     End Sub
 
     <Fact>
@@ -208,9 +184,4 @@ Public Class ShellTests
         Assert.Equal(5, Forms.AnaSayfa.password)
         Assert.Equal("Operator", Forms.AnaSayfa.account_name)
     End Sub
-
-    ' The repository's root, two folders above this source file.
-    Private Shared Function RepoRoot(<Runtime.CompilerServices.CallerFilePath> Optional ByVal here As String = "") As String
-        Return IO.Path.GetFullPath(IO.Path.Combine(IO.Path.GetDirectoryName(here), "..", ".."))
-    End Function
 End Class

@@ -298,17 +298,23 @@ Public Class TagsControlPanelTests
         Return r
     End Function
 
+    ' A socat pseudo-terminal pair, linked as link & "a" (the program's side) and link & "b".
+    Private Shared Function PtyPair(ByVal link As String) As Process
+        Dim socat As Process = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & link & "a pty,raw,echo=0,link=" & link & "b") With {.UseShellExecute = False})
+        Dim t As Date = Now.AddSeconds(5)
+        While Not (IO.File.Exists(link & "a") And IO.File.Exists(link & "b")) And Now < t
+            Threading.Thread.Sleep(50)
+        End While
+        Return socat
+    End Function
+
     ' A GSM modem on the other end of a socat pseudo-terminal pair: answers AT commands as a modem
     ' does and keeps what AT+CMGS sent.
     <Fact>
     Public Sub SmsGoesToTheGsmModemAsAtCommands()
         Dim link As String = IO.Path.Combine(IO.Path.GetTempPath(), "gsm" & Guid.NewGuid.ToString("N").Substring(0, 6))
-        Dim socat As Process = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & link & "a pty,raw,echo=0,link=" & link & "b") With {.UseShellExecute = False})
+        Dim socat As Process = PtyPair(link)
         Try
-            Dim t As Date = Now.AddSeconds(5)
-            While Not (IO.File.Exists(link & "a") And IO.File.Exists(link & "b")) And Now < t
-                Threading.Thread.Sleep(50)
-            End While
             Dim modemSide As String = Readlink(link & "b")
             Dim received As New Text.StringBuilder
             Dim modem As New Threading.Thread(Sub()
@@ -454,5 +460,352 @@ Public Class TagsControlPanelTests
         Assert.Equal({"A", "A", "B"}, {g(0, 0).Value, g(0, 1).Value, g(0, 2).Value})
         Assert.Equal("Script/A" & Chr(2), CStr(g.Rows(1).Cells(4).Tag))
         Assert.Equal("cmpA", CStr(g.Rows(1).Cells(1).Tag))
+    End Sub
+
+    ' A barcode reader template made on the panel is saved with the project, read back when it is
+    ' opened, and at runtime start its reader takes a scan from the port up to the end character
+    ' into the template's tag.
+    <Fact>
+    Public Sub BarcodeReaderTemplateIsKeptWithTheProjectAndItsReaderWritesTheScanToTheTag()
+        Dim link As String = IO.Path.Combine(IO.Path.GetTempPath(), "bcr" & Guid.NewGuid.ToString("N").Substring(0, 6))
+        Dim socat As Process = PtyPair(link)
+        Dim ana As AnaSayfa = Forms.AnaSayfa
+        Dim cp As ControlPanel = Forms.ControlPanel
+        Dim tc As Tag_Creator = Forms.Tag_Creator
+        Dim professional As Boolean = ana.Professional
+        Try
+            ' As after the project was saved: new_ asks nothing.
+            ana.kayıt_profil = False
+            ana.new_()
+            Dim proje As String = IO.Path.Combine(IO.Path.GetTempPath(), NewDatabase() & ".spr")
+            tc.DataGridView1.Rows.Clear()
+            tc.DataGridView1.Rows.Add("Internal", "Code", "String", "", "Not Historical", "", "", "")
+            tc.tag_say()
+            ana.NewScreen("Main")
+            cp.doldur(True)
+            cp.ComboBox22.Text = Readlink(link & "a")
+            cp.ComboBox21.SelectedItem = "9600"
+            cp.ComboBox20.SelectedItem = "None"
+            cp.ComboBox19.SelectedItem = "None"
+            cp.ComboBox23.SelectedItem = "ASCII"
+            cp.NumericUpDown17.Value = 13
+            cp.CheckBox10.Checked = False
+            cp.BarcodeTag.SelectedItem = "Code"
+            ' Save As Template asks for the new template's name.
+            Answer(Function() Forms.Template_, Sub(f) Forms.Template_.TextBox1.Text = "Scanner", Sub() cp.ToolStripButton2.PerformClick())
+            Assert.Equal(1, cp.BarcodeReaderGrid.RowCount)
+            Assert.True(ana.profil_kaydet(proje))
+            ana.new_()
+            Assert.Equal(0, cp.BarcodeReaderGrid.RowCount)
+            ' As the main window's Open does.
+            ana.OpenFileDialog1.FileName = proje
+            GetType(AnaSayfa).GetMethod("profil_getir", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ana, New Object() {proje})
+            cp.NumericUpDown17.Value = 0
+            cp.BarcodeReaderTempCombo.SelectedItem = "Scanner"
+            Assert.Equal(Readlink(link & "a"), cp.ComboBox22.Text)
+            Assert.Equal(13, CInt(cp.NumericUpDown17.Value))
+            Assert.Equal("Code", cp.BarcodeTag.Text)
+            cp.doldur(True)
+            cp.ComboBox7.SelectedItem = "Main"
+            ' As AnaSayfa_Load leaves it without a dongle.
+            ana.Professional = True
+            ana.Development.PerformClick()
+            Using scanner As New IO.FileStream(Readlink(link & "b"), IO.FileMode.Open, IO.FileAccess.Write)
+                Dim scan() As Byte = Text.Encoding.ASCII.GetBytes("ABC123" & vbCr & "X")
+                scanner.Write(scan, 0, scan.Length)
+            End Using
+            Dim t As Date = Now.AddSeconds(5)
+            While CStr(tc.DataGridView1.Rows(0).Cells(3).Value) <> "ABC123" And Now < t
+                Threading.Thread.Sleep(20)
+                Application.DoEvents()
+            End While
+            Assert.Equal("ABC123", CStr(tc.DataGridView1.Rows(0).Cells(3).Value))
+        Finally
+            ana.RuntimeAcik = False
+            tc.Connected = False
+            Forms.RuntimeScreen.Close()
+            cp.BarcodeReader_Close()
+            ana.Professional = professional
+            socat.Kill()
+        End Try
+    End Sub
+
+    ' The report wizard lists the report database's tables, builds the query of the chosen column
+    ' and start row, puts the start tag's value in its place and runs it there.
+    <Fact>
+    Public Sub ReportWizardBuildsItsQueryFromColumnsAndBoundTagsAndRunsIt()
+        NewDatabase()
+        Dim cp As ControlPanel = Forms.ControlPanel
+        Assert.True(cp.CreateTable("Table1"))
+        Scalar("ALTER TABLE [Table1] ADD [Level] float")
+        For Each v As String In {"1.5", "2.5", "4"}
+            Scalar("INSERT INTO [Table1]([Level]) VALUES(" & v & ")")
+        Next
+        Dim tc As Tag_Creator = Forms.Tag_Creator
+        tc.DataGridView1.Rows.Clear()
+        tc.DataGridView1.Rows.Add("Internal", "From", "Floatpoint", "2", "Not Historical", "", "", "")
+        tc.tag_say()
+        cp.doldur(True)
+        cp.Report_ServerName.Text = cp.TextBox6.Text
+        cp.Report_Accunt.Text = "sa"
+        cp.Report_Password.Text = cp.TextBox7.Text
+        Press(cp, "Report_ListingDatabase_Click")
+        cp.Report_Databaselistesi.SelectedItem = cp.ComboBox10.Text
+        Assert.Equal(cp.ComboBox10.Text, cp.Report_Databaselistesi.Text)
+        Press(cp, "Button28_Click")
+        Assert.Contains("Table1", cp.SelectTableCombo.Items.Cast(Of Object).Select(Function(o) CStr(o)))
+        cp.SelectTableCombo.Text = "Table1"
+        Press(cp, "ButtonNext_Click")
+        Dim level As DataGridViewRow = cp.Report_Taglist.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value) = "Level")
+        cp.Report_Taglist.ClearSelection()
+        level.Selected = True
+        cp.ReportQueryTypeCombo.SelectedIndex = 1
+        cp.Report_StartTag.SelectedItem = "Level"
+        cp.Report_comp_start.SelectedItem = "From"
+        Press(cp, "ButtonNext_Click")
+        Assert.Equal("SELECT Sum([Level]) Level FROM Table1 WHERE [Level] >= 'From'", cp.Report_Query.Text)
+        Press(cp, "Button18_Click")
+        Press(cp, "Button19_Click")
+        Assert.Equal(1, cp.Report_Result.RowCount)
+        Assert.Equal(6.5, CDbl(cp.Report_Result(0, 0).Value))
+        cp.ButtonNewReport.PerformClick()
+    End Sub
+
+    ' The folder of this source file (tests/DralaLio.Tests of the repository).
+    Private Shared Function SourceFolder(<Runtime.CompilerServices.CallerFilePath> Optional ByVal here As String = "") As String
+        Return IO.Path.GetDirectoryName(here)
+    End Function
+
+    ' SMS by script: the SMS sender script, opened in the script editor as the SMS setup's script
+    ' button opens it (here the default one the program ships), test-runs with the panel's test
+    ' number and text; once saved in the project, the runtime's Sms function sends through it. The
+    ' default sender writes a line per message to its outbox.
+    <Fact>
+    Public Sub SmsScriptSendsThePanelsTestMessageAndTheRuntimesSms()
+        Dim ana As AnaSayfa = Forms.AnaSayfa
+        Dim cp As ControlPanel = Forms.ControlPanel
+        Dim tc As Tag_Creator = Forms.Tag_Creator
+        Dim outbox As String = IO.Path.Combine(Environment.CurrentDirectory, "SmsOutbox.txt")
+        IO.File.Delete(outbox)
+        Dim professional As Boolean = ana.Professional
+        Dim sw As New ScriptWriter
+        Try
+            ' As after the project was saved: new_ asks nothing.
+            ana.kayıt_profil = False
+            ana.new_()
+            Dim proje As String = IO.Path.Combine(IO.Path.GetTempPath(), NewDatabase() & ".spr")
+            tc.DataGridView1.Rows.Clear()
+            tc.DataGridView1.Rows.Add("Internal", "Level", "Floatpoint", "42", "Not Historical", "", "", "")
+            tc.tag_say()
+            ana.NewScreen("Main")
+            Assert.True(ana.profil_kaydet(proje))
+            Dim script As String = IO.Path.Combine(AnaSayfa.project_folder, "SmsSenderScript.vbs")
+            IO.File.Copy(IO.Path.Combine(SourceFolder(), "..", "..", "005_DralaLio", "src", "SmsDefault.vbs"), script, True)
+            cp.TextBox11.Text = "+905551112233"
+            cp.TextBox10.Text = "Level high"
+            sw.StartTip = 1
+            sw.OpenFileDialog1.FileName = script
+            sw.Show()
+            GetType(ScriptWriter).GetMethod("script_test", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(sw, New Object() {True, ""})
+            Assert.Equal("+905551112233" & vbTab & "Level high" & vbCrLf, IO.File.ReadAllText(outbox))
+            Assert.Equal("Sms sending result:True", cp.TextBox5.Text)
+            sw.ScriptKaydet(script)
+            cp.GsmScriptRadio.Checked = True
+            ' The runtime asks for the modem settings of the SMS setup whichever way it sends.
+            cp.ComboBox13.Text = "/dev/null" : cp.ComboBox12.Text = "9600" : cp.ComboBox11.Text = "None" : cp.ComboBox9.Text = "None"
+            cp.CheckBox4.Checked = False
+            cp.doldur(True)
+            cp.ComboBox7.SelectedItem = "Main"
+            ' As AnaSayfa_Load leaves it without a dongle.
+            ana.Professional = True
+            ana.Development.PerformClick()
+            ' An alarm's Sms function: the text gets Level, the message goes to the number.
+            Dim rs As RuntimeScreen = Forms.RuntimeScreen
+            GetType(RuntimeScreen_Client).GetMethod("fare_up", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(rs, New Object() {rs, "Sms/0\+905551112244:0" & Chr(2)})
+            Dim t As Date = Now.AddSeconds(5)
+            While IO.File.ReadAllLines(outbox).Length < 2 And Now < t
+                Threading.Thread.Sleep(20)
+                Application.DoEvents()
+            End While
+            Dim lines() As String = IO.File.ReadAllLines(outbox)
+            Assert.Equal(2, lines.Length)
+            Assert.StartsWith("+905551112244" & vbTab, lines(1))
+            Assert.EndsWith(" Level: 42 ", lines(1))
+        Finally
+            ana.RuntimeAcik = False
+            tc.Connected = False
+            Forms.RuntimeScreen.Close()
+            cp.GsmRadio.Checked = True
+            ana.Professional = professional
+            ana.kayıt_profil = False
+            sw.Close()
+            IO.File.Delete(outbox)
+        End Try
+    End Sub
+
+    ' Runs open, which shows a dialog modally, and once find gives it shown: answer and its OK.
+    Private Shared Sub Answer(ByVal find As Func(Of Form), ByVal answer As Action(Of Form), ByVal open As Action)
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               Dim dialog As Form = find()
+                               If dialog Is Nothing OrElse Not dialog.Visible Then Return
+                               t.Stop()
+                               answer(dialog)
+                               dialog.AcceptButton.PerformClick()
+                           End Sub
+        t.Start()
+        Try
+            open()
+        Finally
+            t.Dispose()
+        End Try
+    End Sub
+
+    ' A schedule line's time and date are edited in their dialogs, each opened on the cell's pattern.
+    <Fact>
+    Public Sub ScheduleTimeAndDateAreEditedInTheirDialogs()
+        Dim cp As ControlPanel = Forms.ControlPanel
+        Dim g As DataGridView = cp.ScheduleGrid
+        g.Rows.Clear()
+        g.Rows.Add("", "", "XX:30:5", "DayOfWeek:Friday", "")
+        For Each c As Integer In {0, 1, 4}
+            g.Rows(0).Cells(c).Tag = ""
+        Next
+        Dim click = Sub(col As Integer)
+                        g.CurrentCell = g.Rows(0).Cells(col)
+                        Dim e As New DataGridViewCellMouseEventArgs(col, 0, 0, 0, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                        GetType(ControlPanel).GetMethod("ScheduleGrid_CellMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(cp, New Object() {g, e})
+                    End Sub
+        Dim shown As String = ""
+        Dim td As ScheduleTimeDialog = Forms.ScheduleTimeDialog
+        Answer(Function() td, Sub(f)
+                       shown = td.RadioButton3.Checked & " " & td.NumericUpDown2.Value & " " & td.NumericUpDown3.Value
+                       td.NumericUpDown3.Value = 7
+                   End Sub, Sub() click(2))
+        Assert.Equal("True 30 5", shown)
+        Assert.Equal("XX:30:7", CStr(g(2, 0).Value))
+        Dim dd As ScheduleDateDialog = Forms.ScheduleDateDialog
+        Answer(Function() dd, Sub(f)
+                       shown = dd.RadioButton7.Checked & " " & CStr(dd.ComboBox1.SelectedItem)
+                       dd.RadioButton3.Checked = True
+                       dd.NumericUpDown1.Value = 15
+                       dd.NumericUpDown2.Value = 6
+                   End Sub, Sub() click(3))
+        Assert.Equal("True Friday", shown)
+        Assert.Equal("15.6.XXXX", CStr(g(3, 0).Value))
+    End Sub
+
+    ' The DralaLio tag server answers only the clients of the panel's permit list, once the list
+    ' has the client's address and the server is restarted from the panel.
+    <Fact>
+    Public Sub TagServerAnswersOnlyPermittedClients()
+        Dim tc As Tag_Creator = Forms.Tag_Creator
+        tc.DataGridView1.Rows.Clear()
+        tc.DataGridView1.Rows.Add("Internal", "Tag_1", "Usigned int16", "3", "Not Historical", "", "", "")
+        tc.tag_say()
+        Dim cp As ControlPanel = Forms.ControlPanel
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+        Dim ask = Function() As String
+                      Try
+                          Using c As New Net.Sockets.TcpClient("127.0.0.1", port)
+                              Dim st As Net.Sockets.NetworkStream = c.GetStream()
+                              st.ReadTimeout = 5000
+                              Dim q() As Byte = Text.Encoding.Default.GetBytes("Tag List" & Chr(2))
+                              st.Write(q, 0, q.Length)
+                              Dim buf(4095) As Byte
+                              Return Text.Encoding.Default.GetString(buf, 0, st.Read(buf, 0, buf.Length))
+                          End Using
+                      Catch ex As IO.IOException
+                          Return ""
+                      End Try
+                  End Function
+        cp.NumericUpDown1.Value = port
+        cp.CheckBox3.Checked = False
+        cp.IpComboBox.Items.Clear()
+        ' Add New asks for the address.
+        Dim add = Sub(ip As String) Answer(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Text = "Ip Address"),
+                                           Sub(f) f.Controls.OfType(Of TextBox).First().Text = ip, Sub() Press(cp, "Button30_Click"))
+        add("10.0.0.9")
+        cp.EnableClient()
+        Try
+            Assert.Equal("", ask())
+            add("127.0.0.1")
+            Assert.Equal({"10.0.0.9", "127.0.0.1"}, cp.IpComboBox.Items.Cast(Of Object).Select(Function(o) CStr(o)).ToArray())
+            Press(cp, "Button4_Click")
+            Assert.StartsWith("Tag List Answer", ask())
+        Finally
+            ControlPanel.Disableden = True
+            DralaLioSession.tcpListener.Stop()
+            cp.CheckBox3.Checked = True
+        End Try
+    End Sub
+
+    ' A barcode template made in the barcode wizard is saved beside the project and, chosen with a
+    ' tag for a print template's barcode, is kept with the project and is the one the print panel
+    ' draws with the tag's value.
+    <Fact>
+    Public Sub WizardBarcodeTemplateIsDrawnForThePrintTemplatesBarcode()
+        NewDatabase()
+        Dim tc As Tag_Creator = Forms.Tag_Creator
+        tc.DataGridView1.Rows.Clear()
+        tc.DataGridView1.Rows.Add("Internal", "Lot", "Floatpoint", "4711", "Not Historical", "", "", "")
+        tc.tag_say()
+        Dim d As String = IO.Path.Combine(IO.Path.GetTempPath(), "bct" & Guid.NewGuid.ToString("N").Substring(0, 8))
+        IO.Directory.CreateDirectory(d)
+        Forms.AnaSayfa.OpenFileDialog1.FileName = d & ".spr"
+        Using f As New IO.FileStream(IO.Path.Combine(d, "Default.Dat"), IO.FileMode.Create)
+            Call New Runtime.Serialization.Formatters.Binary.BinaryFormatter().Serialize(f, New Neodynamic.SDK.BarcodeProfessional With {.Symbology = Neodynamic.SDK.Symbology.Code128, .Code = "0"})
+        End Using
+        Dim cp As ControlPanel = Forms.ControlPanel
+        cp.doldur(True)
+        cp.DataGridView4.Rows.Clear()
+        cp.DataGridView5.Rows.Clear()
+        cp.TemplateCombo.Items.Clear()
+        cp.TemplateCombo.Items.Add("Lots")
+        cp.TemplateCombo.SelectedItem = "Lots"
+        cp.BarcodeAdd.PerformClick()
+        Dim bw As BarcodeWizard = Forms.BarcodeWizard
+        Answer(Function() bw, Sub(f)
+                                  bw.TextBox1.Text = "Qr"
+                                  bw.BarcodeBuilderUI1.Barcode.Symbology = Neodynamic.SDK.Symbology.QRCode
+                              End Sub, Sub() Press(cp, "AddTemplate_Click"))
+        Assert.True(IO.File.Exists(IO.Path.Combine(d, "Qr.Dat")))
+        cp.ValueTagSec.SelectedItem = "Lot"
+        cp.SaveTemplate.PerformClick()
+        Assert.Equal({"Qr.Dat", "Lot"}, {cp.DataGridView5(2, 0).Value, cp.DataGridView5(3, 0).Value})
+        ' Kept with the project.
+        Dim ana As AnaSayfa = Forms.AnaSayfa
+        Assert.True(ana.profil_kaydet(d & ".spr"))
+        ana.new_()
+        Assert.Equal(0, cp.DataGridView5.RowCount)
+        ana.OpenFileDialog1.FileName = d & ".spr"
+        GetType(AnaSayfa).GetMethod("profil_getir", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ana, New Object() {d & ".spr"})
+        Dim pp As PrintPanel = Forms.PrintPanel
+        pp.GetType().GetMethod("PanelYap", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(pp, New Object() {"Lots"})
+        Dim pic As PictureBox = CType(pp.Controls.Find(CStr(cp.DataGridView5(1, 0).Value), True)(0), PictureBox)
+        Dim result = New ZXing.BarcodeReader().Decode(CType(pic.Image, System.Drawing.Bitmap))
+        Assert.Equal(ZXing.BarcodeFormat.QR_CODE, result.BarcodeFormat)
+        Assert.Equal("4711", result.Text)
+        cp.DataGridView4.Rows.Clear()
+        cp.DataGridView5.Rows.Clear()
+    End Sub
+
+    ' The user list keeps the Administrator first (level 10, name and level fixed), gives a user
+    ' without a level the level 10 and marks a name that is there twice.
+    <Fact>
+    Public Sub UserListKeepsTheAdministratorAndMarksATwiceUsedName()
+        Dim g As DataGridView = Forms.ControlPanel.DataGridView1
+        g.Rows.Clear()
+        g.Rows.Add("Operator", "1234", "")
+        g.Rows.Add("Operator", "abcd", "5")
+        Press(Forms.ControlPanel, "Timer1_Tick")
+        Assert.Equal({"Administrator", "10"}, {CStr(g(0, 0).Value), CStr(g(2, 0).Value)})
+        Assert.True(g(0, 0).ReadOnly And g(2, 0).ReadOnly)
+        Assert.Equal("10", CStr(g(2, 1).Value))
+        Assert.Equal("User Tag name not possible!", g(0, 1).ErrorText)
+        g.Rows.Clear()
     End Sub
 End Class

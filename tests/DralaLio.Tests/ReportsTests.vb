@@ -1,0 +1,284 @@
+Imports System.Reflection
+Imports Xunit
+Imports DralaLio
+Imports PdfSharp.Pdf.Content
+Imports PdfSharp.Pdf.Content.Objects
+
+' Reports and exports through the program's own forms (default instances): a runtime report to
+' PDF from the SQL Server stand-in, the tag list's Excel export read back by its import, and the
+' runtime grid's export. The files are read back with PDFsharp's reader and EPPlus.
+<Collection("DralaLio forms")>
+Public Class ReportsTests
+
+    Private Shared Function Forms() As DralaLio.My.MyProject.MyForms
+        Return DralaLio.My.MyProject.Forms
+    End Function
+
+    Private Shared Function TempDir(ByVal prefix As String) As String
+        Dim d As String = IO.Path.Combine(IO.Path.GetTempPath(), prefix & Guid.NewGuid.ToString("N").Substring(0, 8))
+        IO.Directory.CreateDirectory(d)
+        Return d
+    End Function
+
+    ' Pumps this thread's messages (the workers' completions come back here) until done or 20 s.
+    Private Shared Sub Pump(ByVal done As Func(Of Boolean))
+        Dim until As Date = Now.AddSeconds(20)
+        While Not done() AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+    End Sub
+
+    Private Shared ReadOnly boxes As New List(Of String)
+
+    ' A timer that answers the program's modal boxes as a user would, one a tick, keeping their texts
+    ' in boxes: Yes to a Yes/No question, OK to a message, the given file typed into a file dialog
+    ' and opened, and the import's list of faults closed. Dispose it when done.
+    Private Shared Function Answerer(ByVal file As String) As Windows.Forms.Timer
+        boxes.Clear()
+        Dim answer As New Windows.Forms.Timer With {.Interval = 100}
+        Dim f As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        AddHandler answer.Tick, Sub()
+                                    For Each box As Form In Application.OpenForms
+                                        If box.GetType().Name = "MessageBoxForm" Then
+                                            boxes.Add(CStr(box.GetType().GetField("msgbox_text", f).GetValue(box)))
+                                            box.DialogResult = If(CType(box.GetType().GetField("msgbox_buttons", f).GetValue(box), MessageBoxButtons) = MessageBoxButtons.YesNo, DialogResult.Yes, DialogResult.OK)
+                                        ElseIf box.GetType().Name = "DialogForm" Then
+                                            Dim dialog As FileDialog = box.GetType().GetField("owner", f).GetValue(box)
+                                            CType(GetType(FileDialog).GetField("fileNameComboBox", f).GetValue(dialog), ComboBox).Text = file
+                                            CType(GetType(FileDialog).GetField("openSaveButton", f).GetValue(dialog), Button).PerformClick()
+                                        ElseIf box.Text = "Invalid Tag List Table." Then
+                                            boxes.Add(box.Controls(0).Text)
+                                            box.Close()
+                                        Else
+                                            Continue For
+                                        End If
+                                        Exit For
+                                    Next
+                                End Sub
+        answer.Start()
+        Return answer
+    End Function
+
+    ' Points the control panel at a new, empty database of its own on the SQL Server stand-in.
+    Private Shared Sub NewDatabase()
+        Dim cp As ControlPanel = Forms.ControlPanel
+        cp.TextBox6.Text = If(Environment.GetEnvironmentVariable("DRALALIO_TEST_SQL"), "127.0.0.1,1433")
+        cp.TextBox8.Text = "sa"
+        cp.TextBox7.Text = "<sa-password>"
+        cp.ComboBox10.Text = "report" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Assert.True(cp.CreateDataBase(cp.ComboBox10.Text))
+    End Sub
+
+    ' The tag list exported to Excel by the tag editor (a workbook the Excel stand-in leaves in the
+    ' documents folder when it shows it) is read back by the tag editor's import, the user
+    ' answering its boxes: the tags changed since the export are as they were exported. A new
+    ' project with a database of its own: the import saves the project and checks the database's
+    ' tag columns.
+    <Fact>
+    Public Sub TagListExportedToExcelIsReadBackByTheImport()
+        Forms.AnaSayfa.kayıt_profil = False
+        Forms.AnaSayfa.new_()
+        NewDatabase()
+        Dim tc As Tag_Creator = Forms.Tag_Creator
+        tc.DataGridView1.Rows.Clear()
+        tc.DataGridView1.Rows.Add("Internal", "Level", "Floatpoint", "12.5", "Not Historical", "", "", "")
+        tc.DataGridView1.Rows.Add("Internal", "Pump", "Boolean", "1", "Not Historical", "", "", "")
+        tc.DataGridView1.Rows.Add("Internal", "Batch", "Usigned int16", "7", "Not Historical", "", "", "")
+        tc.tag_say()
+        Dim tags = Function() tc.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells.Cast(Of DataGridViewCell).Take(8).Select(Function(c) CStr(c.Value)).ToArray).ToArray
+        Dim exported As String()() = tags()
+        Dim book As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "Book1.xlsx")
+        Dim start As Date = Now.AddSeconds(-1)
+        Forms.AnaSayfa.OpenFileDialog1.FileName = IO.Path.Combine(TempDir("exceltest_"), "Plant.prj")
+        Dim answer As Windows.Forms.Timer = Answerer(book)
+        Try
+            tc.ExportExcel.PerformClick()
+            Assert.True(IO.File.Exists(book) AndAlso IO.File.GetLastWriteTime(book) >= start)
+            tc.DataGridView1.Rows.RemoveAt(1)
+            tc.DataGridView1.Rows(0).Cells(3).Value = "99"
+            tc.ImportExcel.PerformClick()
+            Assert.Equal({"Must be saved before import. Do you want to save?", "Import Successful!"}, boxes.ToArray)
+            Assert.Equal(exported, tags())
+            Assert.Equal({"Level", "Pump", "Batch"}, tc.TagTableTagName)
+        Finally
+            answer.Dispose()
+            IO.File.Delete(book)
+            Forms.AnaSayfa.kayıt_profil = False
+        End Try
+    End Sub
+
+    ' Every text string drawn on the PDF's pages, as PDFsharp reads them back.
+    Private Shared Function PdfTexts(ByVal path As String) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim walk As Action(Of CObject) = Nothing
+        walk = Sub(o)
+                   If TypeOf o Is CString Then texts.Add(CType(o, CString).Value)
+                   If TypeOf o Is CSequence Then
+                       For Each x As CObject In CType(o, CSequence)
+                           walk(x)
+                       Next
+                   End If
+                   If TypeOf o Is COperator Then
+                       For Each x As CObject In CType(o, COperator).Operands
+                           walk(x)
+                       Next
+                   End If
+               End Sub
+        Using doc = PdfSharp.Pdf.IO.PdfReader.Open(path, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+            For Each p As PdfSharp.Pdf.PdfPage In doc.Pages
+                walk(ContentReader.ReadContent(p))
+            Next
+        End Using
+        Return texts
+    End Function
+
+    ' A project with one screen drawn by draw, a new database on the SQL Server stand-in, and the
+    ' runtime (professional licence, as the tests of the licensed drivers begin behind their gate)
+    ' ready to open it. Returns the screen's row; Finish puts everything back.
+    Private Shared Function NewScreen(ByVal draw As Action(Of DralaLio.Screen)) As Integer
+        Dim tc As Tag_Creator = Forms.Tag_Creator
+        tc.DataGridView1.Rows.Clear()
+        tc.DataGridView1.Rows.Add("Internal", "Tag_1", "Usigned int16", "0", "Not Historical", "", "", "")
+        tc.tag_say()
+        Forms.AnaSayfa.OpenFileDialog1.FileName = IO.Path.Combine(TempDir("reporttest_"), "Plant.prj")
+        Forms.AnaSayfa.DataGridView1.Rows.Clear()
+        Forms.AnaSayfa.DataGridView2.Rows.Clear()
+        Forms.AnaSayfa.NewScreen("")
+        Dim row As Integer = Forms.AnaSayfa.DataGridView1.RowCount - 1
+        Dim s As New DralaLio.Screen
+        s.screen_satır_no = row
+        s.Show()
+        draw(s)
+        s.Close()
+        NewDatabase()
+        professional = Forms.AnaSayfa.Professional
+        Forms.AnaSayfa.Professional = True
+        Forms.Tag_Creator.Connected = True
+        Forms.AnaSayfa.RuntimeAcik = True
+        Return row
+    End Function
+
+    Private Shared professional As Boolean
+
+    Private Shared Sub Finish(ByVal rs As RuntimeScreen, ByVal answer As Windows.Forms.Timer)
+        Forms.AnaSayfa.RuntimeAcik = False
+        Forms.Tag_Creator.Connected = False
+        rs.Close()
+        answer.Dispose()
+        Forms.AnaSayfa.Professional = professional
+        Forms.AnaSayfa.kayıt_profil = False
+    End Sub
+
+    ' A screen with a data grid and a button whose mouse-up runs the report Batches; the report
+    ' template (made with the control panel's report wizard) fills the grid from a query and writes
+    ' it to PDF and to Excel (without Excel: the EPPlus branch). Pressing the button in the runtime
+    ' writes both files, holding the rows the query returned.
+    <Fact>
+    Public Sub RuntimeReportButtonWritesPdfAndExcelWithTheQuerysRows()
+        Dim row As Integer = NewScreen(Sub(s)
+                                           s.AddObject("Data Grid View", 10, 10)
+                                           s.AddObject("Button", 10, 250)
+                                           s.DataGridView1.Rows(s.obje_satır).Cells(19).Value = "MouseUp" & Chr(2) & "CreateReport/Batches" & Chr(2)
+                                       End Sub)
+        Dim cp As ControlPanel = Forms.ControlPanel
+        Using cn As New SqlClient.SqlConnection("Server=" & cp.TextBox6.Text & ";uid=sa;pwd=" & cp.TextBox7.Text & ";database=" & cp.ComboBox10.Text)
+            cn.Open()
+            Call New SqlClient.SqlCommand("CREATE TABLE [Batches]([Product] nvarchar(20), [Amount] int)", cn).ExecuteNonQuery()
+            Call New SqlClient.SqlCommand("INSERT INTO [Batches] VALUES ('Flour', 120), ('Sugar', 45), ('Salt', 7)", cn).ExecuteNonQuery()
+        End Using
+
+        Dim pdfDir As String = TempDir("reportpdf_")
+        cp.ReportDatagrid.Rows.Clear()
+        cp.ReportTemplate.Items.Clear()
+        cp.ReportTemplate.Items.Add("Batches")
+        cp.ReportTemplate.SelectedItem = "Batches"
+        cp.Report_ServerName.Text = cp.TextBox6.Text
+        cp.Report_Accunt.Text = "sa"
+        cp.Report_Password.Text = cp.TextBox7.Text
+        cp.Report_Databaselistesi.Text = cp.ComboBox10.Text
+        cp.Report_Query.Text = "SELECT [Product], [Amount] FROM [Batches] WHERE [Amount] > 10"
+        cp.ReportSelectScreen.Items.Clear()
+        cp.ReportSelectScreen.Items.Add("Screen_1")
+        cp.ReportSelectScreen.SelectedItem = "Screen_1"
+        cp.ReportUseDatagrid.Checked = True
+        cp.ReportSelectDatagrid.SelectedItem = "DataGridView_1"
+        cp.UsePdf.Checked = True
+        cp.TextBox20.Text = pdfDir
+        Dim excelDir As String = TempDir("reportxlsx_")
+        cp.CheckBox8.Checked = True
+        cp.TextBox21.Text = excelDir
+        cp.ButtonSave.PerformClick()
+        Assert.Equal(1, cp.ReportDatagrid.RowCount)
+
+        Dim old = Threading.SynchronizationContext.Current
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        Dim rs As RuntimeScreen = Forms.RuntimeScreen
+        Dim closer As Windows.Forms.Timer = Answerer("")
+        Try
+            rs.screen_satır_no = row
+            rs.Show()
+            Dim bt As Button = rs.Controls.Find("Button_1", True)(0)
+            GetType(RuntimeScreen_Client).GetMethod("obje_MouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(rs, New Object() {bt, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+            Pump(Function() rs.RaporCnt = 0 AndAlso IO.Directory.GetFiles(pdfDir, "*.pdf").Length > 0 AndAlso IO.Directory.GetFiles(excelDir, "*.xlsx").Length > 0)
+            Assert.True(boxes.Count = 0, String.Join("|", boxes))
+            Dim pdfs() As String = IO.Directory.GetFiles(pdfDir, "*.pdf")
+            Assert.Single(pdfs)
+            Assert.StartsWith("Batches ", IO.Path.GetFileName(pdfs(0)))
+            Dim texts As List(Of String) = PdfTexts(pdfs(0))
+            Assert.Contains("Batches", texts)
+            Assert.Contains("Product", texts)
+            Assert.Contains("Amount", texts)
+            Assert.Contains("Flour", texts)
+            Assert.Contains("120", texts)
+            Assert.Contains("Sugar", texts)
+            Assert.Contains("45", texts)
+            Assert.DoesNotContain("Salt", texts)
+            Dim xlsx() As String = IO.Directory.GetFiles(excelDir, "*.xlsx")
+            Assert.Single(xlsx)
+            Using book As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(xlsx(0)))
+                Dim cells = book.Workbook.Worksheets(1).Cells
+                Assert.Equal({"Batches", "Product", "Amount", "Flour", "120", "Sugar", "45", Nothing}, {cells(1, 1).Value, cells(2, 1).Value, cells(2, 2).Value, cells(3, 1).Value, cells(3, 2).Value, cells(4, 1).Value, cells(4, 2).Value, cells(5, 1).Value})
+            End Using
+        Finally
+            Finish(rs, closer)
+            cp.ReportDatagrid.Rows.Clear()
+            Threading.SynchronizationContext.SetSynchronizationContext(old)
+        End Try
+    End Sub
+
+    ' A runtime data grid, its rows read from its file (as the runtime saved them when the screen
+    ' last closed), exported to Excel from its context menu: the workbook holds the grid's columns
+    ' and rows.
+    <Fact>
+    Public Sub RuntimeGridExportedToExcelHoldsItsRows()
+        Dim row As Integer = NewScreen(Sub(s)
+                                           s.AddObject("Data Grid View", 10, 10)
+                                           With s.DataGridView1.Rows(s.obje_satır)
+                                               .Cells(1).Value = "Product" & Chr(2) & "Amount" & Chr(2)
+                                               .Cells(2).Value = .Cells(1).Value
+                                               .Cells(11).Value = "0" & Chr(2) & "0" & Chr(2)
+                                               IO.File.WriteAllLines(CStr(.Cells(12).Value), {"Flour¶120¶0¶", "Sugar¶45¶0¶"})
+                                           End With
+                                       End Sub)
+        Dim xlsx As String = IO.Path.Combine(TempDir("gridexport_"), "grid.xlsx")
+        Dim rs As RuntimeScreen = Forms.RuntimeScreen
+        Dim answer As Windows.Forms.Timer = Answerer(xlsx)
+        Try
+            rs.screen_satır_no = row
+            rs.Show()
+            Dim grid As DataGridView = rs.Controls.Find("DataGridView_1", True)(0)
+            rs.obje_CellMouseDown(grid, New DataGridViewCellMouseEventArgs(0, 0, 5, 5, New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)))
+            rs.ExportExcel.PerformClick()
+            rs.TransferExcel.Close()
+            Assert.True(boxes.Count = 0, String.Join("|", boxes))
+            Using book As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(xlsx))
+                Dim cells = book.Workbook.Worksheets(1).Cells
+                Assert.Equal({"Product", "Amount", "Flour", "120", "Sugar", "45"}, {cells(1, 1).Value, cells(1, 2).Value, cells(2, 1).Value, cells(2, 2).Value, cells(3, 1).Value, cells(3, 2).Value})
+            End Using
+        Finally
+            Finish(rs, answer)
+        End Try
+    End Sub
+
+End Class
