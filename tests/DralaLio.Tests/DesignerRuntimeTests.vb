@@ -14,25 +14,10 @@ Public Class DesignerRuntimeTests
         Forms.AnaSayfa.kayıt_profil = False
     End Sub
 
-    Private Shared Function Forms() As DralaLio.My.MyProject.MyForms
-        Return DralaLio.My.MyProject.Forms
-    End Function
-
     ' Tag_1 .. Tag_3, internal Usigned int16 tags, and an empty project with one new screen.
     Private Shared Function NewProjectScreen() As Integer
-        Dim g As DataGridView = Forms.Tag_Creator.DataGridView1
-        g.Rows.Clear()
-        For i As Integer = 1 To 3
-            g.Rows.Add("Internal", "Tag_" & i, "Usigned int16", "0", "Not Historical", "", "", "")
-        Next
-        Forms.Tag_Creator.tag_say()
-        Dim d As String = IO.Path.Combine(IO.Path.GetTempPath(), "designertest_" & Guid.NewGuid.ToString("N"))
-        IO.Directory.CreateDirectory(d)
-        Forms.AnaSayfa.OpenFileDialog1.FileName = IO.Path.Combine(d, "Plant.prj")
-        Forms.AnaSayfa.DataGridView1.Rows.Clear()
-        Forms.AnaSayfa.DataGridView2.Rows.Clear()
-        Forms.AnaSayfa.NewScreen("")
-        Return Forms.AnaSayfa.DataGridView1.RowCount - 1
+        InternalTags(3)
+        Return NewScreenInNewProject("designertest_")
     End Function
 
     ' A label and a text box on Tag_1, a button that opens Screen_2 on mouse up, an alarm view.
@@ -79,18 +64,8 @@ Public Class DesignerRuntimeTests
         DrawScreen(row)
         If Gauge Then DrawGauge(row)
         Forms.AnaSayfa.NewScreen("")
-        Forms.Tag_Creator.Connected = True
-        Forms.AnaSayfa.RuntimeAcik = True
-        Dim cp As ControlPanel = Forms.ControlPanel
-        cp.TextBox6.Text = If(Environment.GetEnvironmentVariable("DRALALIO_TEST_SQL"), "127.0.0.1,1433")
-        cp.TextBox8.Text = "sa"
-        cp.TextBox7.Text = "<sa-password>"
-        cp.ComboBox10.Text = "screens" & Guid.NewGuid.ToString("N").Substring(0, 8)
-        Assert.True(cp.CreateDataBase(cp.ComboBox10.Text))
-        Dim rs As RuntimeScreen = Forms.RuntimeScreen
-        rs.screen_satır_no = row
-        rs.Show()
-        Return rs
+        NewDatabase()
+        Return ShowInRuntime(row)
     End Function
 
     ' A circular gauge whose pointer P1 shows Tag_2 (layout file in the stand-in's XML), and a rectangle.
@@ -155,19 +130,6 @@ Public Class DesignerRuntimeTests
         End Try
     End Sub
 
-    Private Shared Sub CloseRuntime(ByVal rs As RuntimeScreen)
-        Forms.AnaSayfa.RuntimeAcik = False
-        Forms.Tag_Creator.Connected = False
-        rs.Close()
-    End Sub
-
-    Private Shared Function Scalar(ByVal rs As RuntimeScreen, ByVal sql As String) As Object
-        Using cn As New SqlClient.SqlConnection(rs.SQL_Connection_Script)
-            cn.Open()
-            Return New SqlClient.SqlCommand(sql, cn).ExecuteScalar()
-        End Using
-    End Function
-
     <Fact>
     Public Sub RuntimeShowsTheScreenTypingWritesTheTagAndLogsItAndTheButtonOpensScreen2()
         Dim rs As RuntimeScreen = OpenRuntime()
@@ -202,11 +164,8 @@ Public Class DesignerRuntimeTests
 
     ' The designer's new-screen command reads the screen list from the SQL Server stand-in.
     Private Shared Sub SqlMaster()
-        Dim cp As ControlPanel = Forms.ControlPanel
-        cp.TextBox6.Text = If(Environment.GetEnvironmentVariable("DRALALIO_TEST_SQL"), "127.0.0.1,1433")
-        cp.TextBox8.Text = "sa"
-        cp.TextBox7.Text = "<sa-password>"
-        cp.ComboBox10.Text = "master"
+        PointSqlSettingsAtStandIn()
+        Forms.ControlPanel.ComboBox10.Text = "master"
     End Sub
 
     <Fact>

@@ -10,10 +10,6 @@ Public Class OpcDialogTests
 
     Private Const StandIn As String = "Fenvovo.OpcDaStandIn.1"
 
-    Private Shared Function Forms() As DralaLio.My.MyProject.MyForms
-        Return DralaLio.My.MyProject.Forms
-    End Function
-
     ' The UI thread's message loop for the OPC callbacks: DaServerMgt posts them to the context
     ' of the thread that connected, and Pump runs them here, on the test's thread.
     Private Class PostQueue

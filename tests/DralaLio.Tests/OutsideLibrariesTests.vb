@@ -7,20 +7,12 @@ Imports DralaLio
 <Collection("DralaLio forms")>
 Public Class OutsideLibrariesTests
 
-    Private Shared Function Forms() As DralaLio.My.MyProject.MyForms
-        Return DralaLio.My.MyProject.Forms
-    End Function
-
     ' A pie chart on a runtime screen, logging to a table of the local database, shows the values
     ' of its tags when the runtime refreshes it.
     <Fact>
     Public Sub RuntimePieChartShowsItsTagsValues()
         Dim cp As ControlPanel = Forms.ControlPanel
-        cp.TextBox6.Text = If(Environment.GetEnvironmentVariable("DRALALIO_TEST_SQL"), "127.0.0.1,1433")
-        cp.TextBox8.Text = "sa"
-        cp.TextBox7.Text = "<sa-password>"
-        cp.ComboBox10.Text = "chart" & Guid.NewGuid.ToString("N").Substring(0, 8)
-        Assert.True(cp.CreateDataBase(cp.ComboBox10.Text))
+        NewDatabase()
         Assert.True(cp.CreateTable("Table1"))
         Forms.RuntimeScreen.SQL_Connection_Script = "Server=" & cp.TextBox6.Text & ";uid=sa;pwd=" & cp.TextBox7.Text & ";database=" & cp.ComboBox10.Text
         Using cn As New SqlClient.SqlConnection(Forms.RuntimeScreen.SQL_Connection_Script)

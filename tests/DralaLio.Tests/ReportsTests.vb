@@ -10,25 +10,6 @@ Imports PdfSharp.Pdf.Content.Objects
 <Collection("DralaLio forms")>
 Public Class ReportsTests
 
-    Private Shared Function Forms() As DralaLio.My.MyProject.MyForms
-        Return DralaLio.My.MyProject.Forms
-    End Function
-
-    Private Shared Function TempDir(ByVal prefix As String) As String
-        Dim d As String = IO.Path.Combine(IO.Path.GetTempPath(), prefix & Guid.NewGuid.ToString("N").Substring(0, 8))
-        IO.Directory.CreateDirectory(d)
-        Return d
-    End Function
-
-    ' Pumps this thread's messages (the workers' completions come back here) until done or 20 s.
-    Private Shared Sub Pump(ByVal done As Func(Of Boolean))
-        Dim until As Date = Now.AddSeconds(20)
-        While Not done() AndAlso Now < until
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-    End Sub
-
     Private Shared ReadOnly boxes As New List(Of String)
 
     ' A timer that answers the program's modal boxes as a user would, one a tick, keeping their texts
@@ -60,16 +41,6 @@ Public Class ReportsTests
         Return answer
     End Function
 
-    ' Points the control panel at a new, empty database of its own on the SQL Server stand-in.
-    Private Shared Sub NewDatabase()
-        Dim cp As ControlPanel = Forms.ControlPanel
-        cp.TextBox6.Text = If(Environment.GetEnvironmentVariable("DRALALIO_TEST_SQL"), "127.0.0.1,1433")
-        cp.TextBox8.Text = "sa"
-        cp.TextBox7.Text = "<sa-password>"
-        cp.ComboBox10.Text = "report" & Guid.NewGuid.ToString("N").Substring(0, 8)
-        Assert.True(cp.CreateDataBase(cp.ComboBox10.Text))
-    End Sub
-
     ' The tag list exported to Excel by the tag editor (a workbook the Excel stand-in leaves in the
     ' documents folder when it shows it) is read back by the tag editor's import, the user
     ' answering its boxes: the tags changed since the export are as they were exported. A new
@@ -77,9 +48,7 @@ Public Class ReportsTests
     ' tag columns.
     <Fact>
     Public Sub TagListExportedToExcelIsReadBackByTheImport()
-        Forms.AnaSayfa.kayıt_profil = False
-        Forms.AnaSayfa.new_()
-        NewDatabase()
+        NewProjectWithDatabase()
         Dim tc As Tag_Creator = Forms.Tag_Creator
         tc.DataGridView1.Rows.Clear()
         tc.DataGridView1.Rows.Add("Internal", "Level", "Floatpoint", "12.5", "Not Historical", "", "", "")
@@ -137,15 +106,8 @@ Public Class ReportsTests
     ' runtime (professional licence, as the tests of the licensed drivers begin behind their gate)
     ' ready to open it. Returns the screen's row; Finish puts everything back.
     Private Shared Function NewScreen(ByVal draw As Action(Of DralaLio.Screen)) As Integer
-        Dim tc As Tag_Creator = Forms.Tag_Creator
-        tc.DataGridView1.Rows.Clear()
-        tc.DataGridView1.Rows.Add("Internal", "Tag_1", "Usigned int16", "0", "Not Historical", "", "", "")
-        tc.tag_say()
-        Forms.AnaSayfa.OpenFileDialog1.FileName = IO.Path.Combine(TempDir("reporttest_"), "Plant.prj")
-        Forms.AnaSayfa.DataGridView1.Rows.Clear()
-        Forms.AnaSayfa.DataGridView2.Rows.Clear()
-        Forms.AnaSayfa.NewScreen("")
-        Dim row As Integer = Forms.AnaSayfa.DataGridView1.RowCount - 1
+        InternalTags(1)
+        Dim row As Integer = NewScreenInNewProject("reporttest_")
         Dim s As New DralaLio.Screen
         s.screen_satır_no = row
         s.Show()
@@ -162,9 +124,7 @@ Public Class ReportsTests
     Private Shared professional As Boolean
 
     Private Shared Sub Finish(ByVal rs As RuntimeScreen, ByVal answer As Windows.Forms.Timer)
-        Forms.AnaSayfa.RuntimeAcik = False
-        Forms.Tag_Creator.Connected = False
-        rs.Close()
+        CloseRuntime(rs)
         answer.Dispose()
         Forms.AnaSayfa.Professional = professional
         Forms.AnaSayfa.kayıt_profil = False
@@ -220,7 +180,7 @@ Public Class ReportsTests
             rs.Show()
             Dim bt As Button = rs.Controls.Find("Button_1", True)(0)
             GetType(RuntimeScreen_Client).GetMethod("obje_MouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(rs, New Object() {bt, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
-            Pump(Function() rs.RaporCnt = 0 AndAlso IO.Directory.GetFiles(pdfDir, "*.pdf").Length > 0 AndAlso IO.Directory.GetFiles(excelDir, "*.xlsx").Length > 0)
+            PtyLine.WaitFor(Function() rs.RaporCnt = 0 AndAlso IO.Directory.GetFiles(pdfDir, "*.pdf").Length > 0 AndAlso IO.Directory.GetFiles(excelDir, "*.xlsx").Length > 0, 20000)
             Assert.True(boxes.Count = 0, String.Join("|", boxes))
             Dim pdfs() As String = IO.Directory.GetFiles(pdfDir, "*.pdf")
             Assert.Single(pdfs)

@@ -6,15 +6,6 @@ Imports DralaLio
 ' script code: ScriptWriter's test run, and the runtime's refresh script saved by ScriptWriter.
 Public Class ScriptsTests
 
-    Private Shared Function Forms() As DralaLio.My.MyProject.MyForms
-        Return DralaLio.My.MyProject.Forms
-    End Function
-
-    ' The repository's root, two folders above this source file.
-    Private Shared Function RepoRoot(<Runtime.CompilerServices.CallerFilePath> Optional ByVal here As String = "") As String
-        Return IO.Path.GetFullPath(IO.Path.Combine(IO.Path.GetDirectoryName(here), "..", ".."))
-    End Function
-
     Private Shared Function Sample(ByVal no As String) As String
         Return IO.File.ReadAllText(IO.Path.Combine(RepoRoot(), no & "_DralaLio", "src", "MainClass.vb"))
     End Function
@@ -72,6 +63,24 @@ Public Class ScriptsTests
         End Try
     End Sub
 
+    ' ScriptWriter's other language: C# chosen in ToolStripComboBox1 compiles through
+    ' CSharpCodeProvider (Mono's mcs); the fields laid out as AddTag_CSharp writes them, in the
+    ' namespace CreateInstance looks in. The runtime loads the saved DLL the same way for both.
+    <Fact>
+    Public Sub ScriptWriterTestRunsACSharpScript()
+        TagsOf("Public Tag_6 As Boolean" & vbLf & "Public Tag_1 As UInt16", "Tag_6=1;Tag_1=90")
+        Using sw As New ScriptWriter
+            sw.ToolStripComboBox1.SelectedIndex = 1
+            Assert.Equal("css", sw.script_tip)
+            sw.txtSourceCode.Text = String.Join(vbLf, "using System;", "namespace DralaLio", "{", "class MainClass", "{",
+                "    public Boolean Tag_6;", "    public UInt16 Tag_1;", "    public void Load()", "    {",
+                "        if (Tag_6) Tag_1 += 10;", "    }", "}", "}")
+            GetType(ScriptWriter).GetMethod("script_test", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(sw, New Object() {True, ""})
+            Assert.Equal(0, sw.lvwErrors.Items.Count)
+            Assert.Equal("100", TagValue("Tag_1"))
+        End Using
+    End Sub
+
     ' A statement on the SQL Server stand-in; mayFail: the database or table may already be there (or not).
     Private Shared Sub Sql(ByVal db As String, ByVal komut As String, Optional ByVal mayFail As Boolean = False)
         Dim server As String = If(Environment.GetEnvironmentVariable("DRALALIO_TEST_SQL"), "127.0.0.1,1433")
@@ -86,18 +95,6 @@ Public Class ScriptsTests
         End Using
     End Sub
 
-    ' The SQL settings of ControlPanel pointed at the stand-in .ci/run starts (DRALALIO_TEST_SQL
-    ' overrides its address), and the project's database made there as Save As makes it.
-    Private Shared Function NewDatabase() As String
-        Dim cp = Forms.ControlPanel
-        cp.TextBox6.Text = If(Environment.GetEnvironmentVariable("DRALALIO_TEST_SQL"), "127.0.0.1,1433")
-        cp.TextBox8.Text = "sa"
-        cp.TextBox7.Text = "<sa-password>"
-        Dim ad As String = "scripttest_" & Guid.NewGuid.ToString("N").Substring(0, 8)
-        Assert.True(cp.CreateDataBase(ad))
-        Return ad
-    End Function
-
     ' Sample 006 saved in ScriptWriter (with either run type) and chosen in the screen's editor as
     ' its refresh script: the runtime runs it on every refresh, Tag_1 climbing by 10 each time.
     <Theory>
@@ -105,13 +102,10 @@ Public Class ScriptsTests
     <InlineData(True)>
     Public Sub RuntimeRunsTheSavedRefreshScriptOnEveryRefresh(ByVal background As Boolean)
         Dim ana = Forms.AnaSayfa
-        ' An earlier test's unsaved project would make new_ wait on its "Project not saved!" box.
-        ana.kayıt_profil = False
-        ana.new_()
-        Dim ad As String = NewDatabase()
+        Dim proje As String = NewProjectWithDatabase()
         TagsOf(Sample("006"), "Tag_6=1")
         ana.NewScreen("Main")
-        Assert.True(ana.profil_kaydet(IO.Path.Combine(IO.Path.GetTempPath(), ad & ".spr")))
+        Assert.True(ana.profil_kaydet(proje))
         Using sw As New ScriptWriter
             sw.txtSourceCode.Text = Sample("006")
             sw.RadioButton2.Checked = background
@@ -124,24 +118,16 @@ Public Class ScriptsTests
         s.ScreenRefreshScriptSeç.SelectedItem = "Pump"
         s.RefreshTimeSeç.Text = "100"
         s.Close()
-        Forms.ControlPanel.doldur(True)
-        Forms.ControlPanel.ComboBox7.SelectedItem = "Main"
-        ana.Development.PerformClick()
+        StartRuntimeOnMain()
         Try
-            Dim son As Date = Now.AddSeconds(10)
-            Do While Val(TagValue("Tag_1")) < 30 AndAlso Now < son
-                Application.DoEvents()
-                Threading.Thread.Sleep(10)
-            Loop
+            PtyLine.WaitFor(Function() Val(TagValue("Tag_1")) >= 30, 10000)
             Dim t1 As Integer = Val(TagValue("Tag_1"))
             Assert.True(t1 >= 30, "Tag_1 = " & t1 & " after 10 s")
             Assert.Equal(CStr(t1 \ 2), TagValue("Tag_2"))
         Finally
             ' (The runtime leaves the project as edited; the next new_ would ask to save it.)
             ana.kayıt_profil = False
-            ana.RuntimeAcik = False
-            Forms.Tag_Creator.Connected = False
-            Forms.RuntimeScreen.Close()
+            CloseRuntime(Forms.RuntimeScreen)
             Forms.ControlPanel.BarcodeReader_Close()
         End Try
     End Sub
@@ -151,14 +137,9 @@ Public Class ScriptsTests
     <Fact>
     Public Sub FunctionListEditedInFonsiyonIsCarriedOutByTheRuntime()
         Dim ana = Forms.AnaSayfa
-        Dim d As String = IO.Path.Combine(IO.Path.GetTempPath(), "scripttest_" & Guid.NewGuid.ToString("N"))
-        IO.Directory.CreateDirectory(d)
-        ana.OpenFileDialog1.FileName = IO.Path.Combine(d, "Plant.prj")
-        ana.DataGridView1.Rows.Clear()
-        ana.DataGridView2.Rows.Clear()
         TagsOf(Sample("006"), "")
-        Forms.ControlPanel.ComboBox10.Text = NewDatabase()
-        ana.NewScreen("")
+        NewDatabase()
+        NewScreenInNewProject("scripttest_")
         Dim sd As ScreenDesigner = Forms.ScreenDesigner
         Dim rs As RuntimeScreen = Forms.RuntimeScreen
         ' Fonsiyon is modal: a timer on this thread fills it in once it shows (and cancels it at the deadline).
@@ -184,19 +165,14 @@ Public Class ScriptsTests
             t.Start()
             sd.FuncOpnButton.PerformClick()
             sd.Close()
-            Forms.Tag_Creator.Connected = True
-            ana.RuntimeAcik = True
-            rs.screen_satır_no = row
-            rs.Show()
+            ShowInRuntime(row)
             Dim bt As Button = rs.Controls.Find("Button_1", True)(0)
             GetType(RuntimeScreen_Client).GetMethod("obje_MouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(rs, New Object() {bt, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
             Assert.Equal("7", TagValue("Tag_2"))
         Finally
             t.Dispose()
             ana.kayıt_profil = False
-            ana.RuntimeAcik = False
-            Forms.Tag_Creator.Connected = False
-            rs.Close()
+            CloseRuntime(rs)
         End Try
     End Sub
 End Class

@@ -12,16 +12,12 @@ Public Class SerialDriversTests
     Private Shared ReadOnly S As String = ChrW(182)
     Private Shared basicWas As Boolean
 
-    Private Shared Function Forms() As DralaLio.My.MyProject.MyForms
-        Return DralaLio.My.MyProject.Forms
-    End Function
-
     ' An empty project at a new path: the tag grid gets these rows (network, name, type) and the
     ' network files go to the project folder that the *NetYap routines read.
     Private Shared Function NewProject(ByVal ParamArray rows()() As String) As String
         SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
         basicWas = Forms.AnaSayfa.Basic
-        Dim dir As String = Path.Combine(Path.GetTempPath, "serial" & Guid.NewGuid.ToString("N"))
+        Dim dir As String = TempDir("serial")
         Directory.CreateDirectory(Path.Combine(dir, "Plant"))
         Forms.AnaSayfa.OpenFileDialog1.FileName = Path.Combine(dir, "Plant.spr")
         Dim g As DataGridView = Forms.Tag_Creator.DataGridView1
@@ -70,16 +66,6 @@ Public Class SerialDriversTests
         Forms.AnaSayfa.Basic = basicWas
     End Sub
 
-    Private Shared Function Until(ByVal cond As Func(Of Boolean)) As Boolean
-        Dim t As Date = Now.AddSeconds(10)
-        Do Until cond()
-            If Now > t Then Return False
-            Application.DoEvents()
-            Thread.Sleep(5)
-        Loop
-        Return True
-    End Function
-
     Private Shared Function Value(ByVal name As String) As String
         Return Forms.Tag_Creator.TagTableTagValue(Array.IndexOf(Forms.Tag_Creator.TagTableTagName, name))
     End Function
@@ -99,12 +85,12 @@ Public Class SerialDriversTests
     Private Shared Function Ask(ByVal master As SerialPort, ByVal expected As Integer, ByVal ParamArray request() As Byte) As Byte()
         master.Write(WithCrc(request), 0, request.Length + 2)
         Dim got As New List(Of Byte)
-        Until(Function()
-                  Do While master.BytesToRead > 0
-                      got.Add(CByte(master.ReadByte()))
-                  Loop
-                  Return got.Count >= expected
-              End Function)
+        PtyLine.WaitFor(Function()
+                            Do While master.BytesToRead > 0
+                                got.Add(CByte(master.ReadByte()))
+                            Loop
+                            Return got.Count >= expected
+                        End Function, 10000)
         Return got.ToArray()
     End Function
 
@@ -121,7 +107,7 @@ Public Class SerialDriversTests
             Connect()
             master.Open()
             Assert.Equal(WithCrc(1, 6, 0, 0, 4, &HD2), Ask(master, 8, 1, 6, 0, 0, 4, &HD2))
-            Assert.True(Until(Function() Value("Speed") = "1234"))
+            Assert.True(PtyLine.WaitFor(Function() Value("Speed") = "1234", 10000))
             Dim tags As New TagAccess
             tags("Level") = "-300"
             Assert.Equal(WithCrc(1, 3, 4, 4, &HD2, &HFE, &HD4), Ask(master, 9, 1, 3, 0, 0, 0, 2))
@@ -146,10 +132,10 @@ Public Class SerialDriversTests
             MewtocolFile(folder, line.A, "DW 100|Level|Usigned int16", "DW 101|Setpoint|Signed int16")
             Forms.Tag_Creator.MewtocolNetYap()
             Connect()
-            Assert.True(Until(Function() Value("Level") = "1234"))
+            Assert.True(PtyLine.WaitFor(Function() Value("Level") = "1234", 10000))
             Dim tags As New TagAccess
             tags("Setpoint") = "-300"
-            Assert.True(Until(Function() plc.Registers("D101") = CUShort(65536 - 300)))
+            Assert.True(PtyLine.WaitFor(Function() plc.Registers("D101") = CUShort(65536 - 300), 10000))
         Finally
             CloseProject()
             line.Dispose()
@@ -170,10 +156,10 @@ Public Class SerialDriversTests
             PpiFile(folder, line.A, "VW 100|Flow|Usigned int16", "VW 102|Limit|Signed int16")
             Forms.Tag_Creator.PpiNetYap()
             Connect()
-            Assert.True(Until(Function() Value("Flow") = "1234"))
+            Assert.True(PtyLine.WaitFor(Function() Value("Flow") = "1234", 10000))
             Dim tags As New TagAccess
             tags("Limit") = "-300"
-            Assert.True(Until(Function() v(102) = &HFE AndAlso v(103) = &HD4))
+            Assert.True(PtyLine.WaitFor(Function() v(102) = &HFE AndAlso v(103) = &HD4, 10000))
         Finally
             CloseProject()
             line.Dispose()
@@ -192,7 +178,7 @@ Public Class SerialDriversTests
             Dim tc As Tag_Creator = Forms.Tag_Creator
             tc.PpiNetYap() : tc.MewtocolNetYap()
             Connect(False)
-            Assert.True(Until(Function() tc.TreeView4.Nodes(0).BackColor = Drawing.Color.Salmon And tc.TreeView8.Nodes(0).BackColor = Drawing.Color.Salmon))
+            Assert.True(PtyLine.WaitFor(Function() tc.TreeView4.Nodes(0).BackColor = Drawing.Color.Salmon And tc.TreeView8.Nodes(0).BackColor = Drawing.Color.Salmon, 10000))
         Finally
             CloseProject()
             line1.Dispose()
@@ -217,11 +203,7 @@ Public Class SerialDriversTests
                 d.PcBaudrate_ = 19200
             Next
             ' The project's database on the SQL Server stand-in, as Save As makes it.
-            Dim cp As ControlPanel = Forms.ControlPanel
-            cp.TextBox6.Text = If(Environment.GetEnvironmentVariable("DRALALIO_TEST_SQL"), "127.0.0.1,1433")
-            cp.TextBox8.Text = "sa"
-            cp.TextBox7.Text = "<sa-password>"
-            Assert.True(cp.CreateDataBase("serial" & Guid.NewGuid.ToString("N").Substring(0, 8)))
+            NewDatabase()
             Dim proje As String = Forms.AnaSayfa.OpenFileDialog1.FileName
             Assert.True(Forms.AnaSayfa.profil_kaydet(proje))
             CloseProject()

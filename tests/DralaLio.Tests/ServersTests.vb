@@ -7,40 +7,9 @@ Imports DralaLio
 ' the DralaLio tag client polling another tag server, and the web server of the runtime.
 Public Class ServersTests
 
-    Private Shared Function Forms() As DralaLio.My.MyProject.MyForms
-        Return DralaLio.My.MyProject.Forms
-    End Function
-
-    Private Shared Function FreePort() As Integer
-        Dim l As New TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        Dim p As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
-        Return p
-    End Function
-
-    ' Tag_1 .. Tag_6, internal Usigned int16 tags (Tag_1 = tag1), as the tag editor holds them.
-    Private Shared Sub SixTags(ByVal tag1 As String)
-        Dim g As DataGridView = Forms.Tag_Creator.DataGridView1
-        g.Rows.Clear()
-        For i As Integer = 1 To 6
-            g.Rows.Add("Internal", "Tag_" & i, "Usigned int16", If(i = 1, tag1, "0"), "Not Historical", "", "", "")
-        Next
-        Forms.Tag_Creator.tag_say()
-    End Sub
-
     ' A handler of a form that is not shown, as its button or cell click would run it.
     Private Shared Sub Press(ByVal form As Form, ByVal handler As String, ByVal e As EventArgs)
         form.GetType().GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, New Object() {form, e})
-    End Sub
-
-    ' Keeps this (the UI) thread's timers going until the condition holds or 10 s have passed.
-    Private Shared Sub Until(ByVal condition As Func(Of Boolean))
-        Dim t As Date = Now.AddSeconds(10)
-        While Not condition() AndAlso Now < t
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
     End Sub
 
     Private Shared Function Exchange(ByVal s As NetworkStream, ByVal q() As Byte, ByVal n As Integer) As Byte()
@@ -57,12 +26,7 @@ Public Class ServersTests
 
     <Fact>
     Public Sub ModbusSlaveWriteSingleRegisterReachesTheTag()
-        Dim g As DataGridView = Forms.Tag_Creator.DataGridView1
-        g.Rows.Clear()
-        For i As Integer = 1 To 6
-            g.Rows.Add("Internal", "Tag_" & i, "Usigned int16", "0", "Not Historical", "", "", "")
-        Next
-        Forms.Tag_Creator.tag_say()
+        InternalTags(6)
         Tag_Creator.TagTableModbus(40001) = 6
         Tag_Creator.TagTableModbusType(40001) = "Usigned int16"
         Forms.Tag_Creator.Connected = True
@@ -86,11 +50,7 @@ Public Class ServersTests
                 Assert.Equal(q, buf)
             End Using
             ' The slave's timer, on this thread, hands the value to the tag.
-            Dim t As Date = Now.AddSeconds(5)
-            While Tag_Creator.TagTableTagValue(5) <> "4660" AndAlso Now < t
-                Application.DoEvents()
-                Threading.Thread.Sleep(20)
-            End While
+            PtyLine.WaitFor(Function() Tag_Creator.TagTableTagValue(5) = "4660", 5000)
             Assert.Equal("4660", CStr(Tag_Creator.TagTableTagValue(5)))
         Finally
             ControlPanel.ModbusDisableden = True
@@ -105,7 +65,7 @@ Public Class ServersTests
     ' an unmapped register gets exception 1 with its length.
     <Fact>
     Public Sub ModbusSlaveCoilAndMultipleWritesReachTheirTags()
-        SixTags("0")
+        InternalTags(6)
         For a As Integer = 1 To 3
             Tag_Creator.TagTableModbus(a) = a
         Next
@@ -133,7 +93,7 @@ Public Class ServersTests
                 q = New Byte() {0, 4, 0, 0, 0, 9, 1, 16, 0, 2, 0, 1, 2, 0, 1}
                 Assert.Equal(New Byte() {0, 4, 0, 0, 0, 3, 1, &H90, 1}, Exchange(s, q, 9))
             End Using
-            Until(Function() CStr(Tag_Creator.TagTableTagValue(4)) = "9")
+            PtyLine.WaitFor(Function() CStr(Tag_Creator.TagTableTagValue(4)) = "9", 10000)
             Assert.Equal({"1", "1", "1", "258", "9"}, Enumerable.Range(0, 5).Select(Function(i) CStr(Tag_Creator.TagTableTagValue(i))).ToArray)
         Finally
             cp.CheckBox19.Checked = False
@@ -148,7 +108,7 @@ Public Class ServersTests
     ' client tag, and a client tag's change to its server tag.
     <Fact>
     Public Sub ClientTagsFollowAnotherDralaLioServerAndWriteToIt()
-        SixTags("7")
+        InternalTags(6, 1, "7")
         Dim cp As ControlPanel = Forms.ControlPanel
         Dim tc As Tag_Creator = Forms.Tag_Creator
         Dim port As Integer = FreePort()
@@ -179,10 +139,10 @@ Public Class ServersTests
             guard.Start()
             tc.connection_ac(False)
             guard.Stop()
-            Until(Function() CStr(tc.DataGridView1.Rows(1).Cells(3).Value) = "7")
+            PtyLine.WaitFor(Function() CStr(tc.DataGridView1.Rows(1).Cells(3).Value) = "7", 10000)
             Assert.Equal("7", CStr(tc.DataGridView1.Rows(1).Cells(3).Value))
             tc.ValueRead(2, "42")
-            Until(Function() CStr(tc.DataGridView1.Rows(3).Cells(3).Value) = "42")
+            PtyLine.WaitFor(Function() CStr(tc.DataGridView1.Rows(3).Cells(3).Value) = "42", 10000)
             Assert.Equal("42", CStr(tc.DataGridView1.Rows(3).Cells(3).Value))
         Finally
             guard.Dispose()
@@ -222,11 +182,7 @@ Public Class ServersTests
                                       End Sub)
         t.IsBackground = True
         t.Start()
-        Dim deadline As Date = Now.AddSeconds(25)
-        While t.IsAlive AndAlso Now < deadline
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
+        PtyLine.WaitFor(Function() Not t.IsAlive, 25000)
         Return answer
     End Function
 
@@ -255,15 +211,8 @@ Public Class ServersTests
                                   End Try
                               End Sub
         Try
-            ' An earlier test's unsaved project would make new_ wait on its "Project not saved!" box.
-            ana.kayıt_profil = False
-            ana.new_()
-            cp.TextBox6.Text = If(Environment.GetEnvironmentVariable("DRALALIO_TEST_SQL"), "127.0.0.1,1433")
-            cp.TextBox8.Text = "sa"
-            cp.TextBox7.Text = "<sa-password>"
-            Dim ad As String = "webtest_" & Guid.NewGuid.ToString("N").Substring(0, 8)
-            Assert.True(cp.CreateDataBase(ad))
-            SixTags("0")
+            Dim proje As String = NewProjectWithDatabase()
+            InternalTags(6)
             ana.NewScreen("Main")
             Dim s As New DralaLio.Screen
             s.screen_satır_no = ana.DataGridView1.RowCount - 1
@@ -273,7 +222,7 @@ Public Class ServersTests
             s.AddObject("Text Box", 10, 50)
             s.DataGridView1.Rows(s.obje_satır).Cells(20).Value = "Tag_1"
             s.Close()
-            Assert.True(ana.profil_kaydet(IO.Path.Combine(IO.Path.GetTempPath(), ad & ".spr")))
+            Assert.True(ana.profil_kaydet(proje))
             cp.DataGridView1.Rows.Clear()
             cp.DataGridView1.Rows.Add("op1", "pw1", "5")
             cp.DataGridView1.Rows.Add("op2", "pw2", "5")
@@ -309,9 +258,7 @@ Public Class ServersTests
             cp.CheckBox12.Checked = False
             RuntimeScreen.GetScreenForWeb = ""
             Forms.WebMainForm.Close()
-            ana.RuntimeAcik = False
-            Forms.Tag_Creator.Connected = False
-            Forms.RuntimeScreen.Close()
+            CloseRuntime(Forms.RuntimeScreen)
             Forms.ControlPanel.BarcodeReader_Close()
             cp.CheckBox14.Checked = False
             ana.kayıt_profil = False

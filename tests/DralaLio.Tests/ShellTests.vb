@@ -11,37 +11,6 @@ Imports DralaLio
 ' program's own forms (default instances, as the program reaches them).
 Public Class ShellTests
 
-    ' The program's default form instances (My.Forms of the program, one set per thread).
-    Private Shared Function Forms() As DralaLio.My.MyProject.MyForms
-        Return DralaLio.My.MyProject.Forms
-    End Function
-
-    ' Tag_1 .. Tag_6, internal Usigned int16 tags, as the tag editor holds them.
-    Private Shared Sub SixTags(ByVal tag6 As String)
-        Dim g As DataGridView = Forms.Tag_Creator.DataGridView1
-        g.Rows.Clear()
-        For i As Integer = 1 To 6
-            g.Rows.Add("Internal", "Tag_" & i, "Usigned int16", If(i = 6, tag6, "0"), "Not Historical", "", "", "")
-        Next
-        Forms.Tag_Creator.tag_say()
-    End Sub
-
-    ' The SQL settings of ControlPanel pointed at the stand-in .ci/run starts (DRALALIO_TEST_SQL
-    ' overrides its address), and the project's database made there as Save As makes it.
-    Private Shared Function NewDatabase() As String
-        Dim cp = Forms.ControlPanel
-        cp.TextBox6.Text = If(Environment.GetEnvironmentVariable("DRALALIO_TEST_SQL"), "127.0.0.1,1433")
-        cp.TextBox8.Text = "sa"
-        cp.TextBox7.Text = "<sa-password>"
-        ' Fails at once when no server answers, instead of waiting on the program's error box.
-        Using cn As New Data.SqlClient.SqlConnection("Server=" & cp.TextBox6.Text & ";uid=sa;pwd=" & cp.TextBox7.Text & ";Connection Timeout=5")
-            cn.Open()
-        End Using
-        Dim ad As String = "shelltest_" & Guid.NewGuid.ToString("N").Substring(0, 8)
-        Assert.True(cp.CreateDataBase(ad))
-        Return ad
-    End Function
-
     Private Shared Function Ask(ByVal port As Integer, ByVal request As Byte()) As Byte()
         Using c As New TcpClient("127.0.0.1", port)
             Dim s As NetworkStream = c.GetStream()
@@ -54,17 +23,9 @@ Public Class ShellTests
         End Using
     End Function
 
-    Private Shared Function FreePort() As Integer
-        Dim l As New TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        Dim p As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
-        Return p
-    End Function
-
     <Fact>
     Public Sub TagServerAnswersTagListReadAllAndWrite()
-        SixTags("7")
+        InternalTags(6, 6, "7")
         Dim port As Integer = FreePort()
         Forms.ControlPanel.NumericUpDown1.Value = port
         Forms.ControlPanel.CheckBox3.Checked = True
@@ -84,7 +45,7 @@ Public Class ShellTests
 
     <Fact>
     Public Sub RedundancyServerAnswersItsPartner()
-        SixTags("4")
+        InternalTags(6, 6, "4")
         Dim port As Integer = FreePort()
         Forms.ControlPanel.RedLocPortNm.Value = port
         Forms.ControlPanel.RedPartIpTxtB.Text = "127.0.0.1"
@@ -102,7 +63,7 @@ Public Class ShellTests
 
     <Fact>
     Public Sub ModbusSlaveReadsCoilsAndRejectsUnmappedAddresses()
-        SixTags("1")
+        InternalTags(6, 6, "1")
         For a As Integer = 1 To 8
             Tag_Creator.TagTableModbus(a) = 6
         Next
@@ -124,7 +85,7 @@ Public Class ShellTests
 
     <Fact>
     Public Sub FonsiyonShowsTheFunctionListItIsGiven()
-        SixTags("0")
+        InternalTags(6)
         Forms.Fonsiyon.Input = "ConsToTag/5\Tag_1" & Chr(2) & "Sms/Tag_1\Tag_2\Group1:0" & Chr(2) & "Script/Pump" & Chr(2)
         Forms.Fonsiyon.Show()
         Dim g As DataGridView = Forms.Fonsiyon.DataGridView1
@@ -138,10 +99,8 @@ Public Class ShellTests
     <Fact>
     Public Sub ANewProjectIsSavedClosedAndOpenedAgainWithItsScreens()
         Dim ana = Forms.AnaSayfa
-        ana.new_()
-        Dim ad As String = NewDatabase()
-        Dim proje As String = IO.Path.Combine(IO.Path.GetTempPath(), ad & ".spr")
-        SixTags("3")
+        Dim proje As String = NewProjectWithDatabase()
+        InternalTags(6, 6, "3")
         ana.NewScreen("Main")
         Assert.True(ana.profil_kaydet(proje))
         ana.new_()
@@ -155,20 +114,15 @@ Public Class ShellTests
     <Fact>
     Public Sub RuntimeStartsFromDevelopmentOnTheStartUpScreen()
         Dim ana = Forms.AnaSayfa
-        ana.new_()
-        Dim ad As String = NewDatabase()
-        SixTags("0")
+        Dim proje As String = NewProjectWithDatabase()
+        InternalTags(6)
         ana.NewScreen("Main")
-        Assert.True(ana.profil_kaydet(IO.Path.Combine(IO.Path.GetTempPath(), ad & ".spr")))
-        Forms.ControlPanel.doldur(True)
-        Forms.ControlPanel.ComboBox7.SelectedItem = "Main"
-        ana.Development.PerformClick()
+        Assert.True(ana.profil_kaydet(proje))
+        StartRuntimeOnMain()
         Assert.True(ana.RuntimeAcik)
         Assert.True(Forms.RuntimeScreen.Visible)
         ' (Runtime_Click would show the main window, whose first showing runs the start-up.)
-        ana.RuntimeAcik = False
-        Forms.Tag_Creator.Connected = False
-        Forms.RuntimeScreen.Close()
+        CloseRuntime(Forms.RuntimeScreen)
         Forms.ControlPanel.BarcodeReader_Close()
     End Sub
 

@@ -8,26 +8,6 @@ Imports DralaLio
 <Collection("DralaLio forms")>
 Public Class TagsControlPanelTests
 
-    Private Shared Function Forms() As DralaLio.My.MyProject.MyForms
-        Return DralaLio.My.MyProject.Forms
-    End Function
-
-    ' Points the control panel's SQL tab at the stand-in and makes a new database there.
-    Private Shared Function NewDatabase() As String
-        Dim cp As ControlPanel = Forms.ControlPanel
-        cp.TextBox6.Text = If(Environment.GetEnvironmentVariable("DRALALIO_TEST_SQL"), "127.0.0.1,1433")
-        cp.TextBox8.Text = "sa"
-        cp.TextBox7.Text = "<sa-password>"
-        ' Fails at once when no server answers, instead of waiting on the program's error box.
-        Using cn As New SqlClient.SqlConnection("Server=" & cp.TextBox6.Text & ";uid=sa;pwd=" & cp.TextBox7.Text & ";Connection Timeout=5")
-            cn.Open()
-        End Using
-        Dim name As String = "tags" & Guid.NewGuid.ToString("N").Substring(0, 8)
-        cp.ComboBox10.Text = name
-        Assert.True(cp.CreateDataBase(name))
-        Return name
-    End Function
-
     Private Shared Function Scalar(ByVal sql As String) As Object
         Dim cp As ControlPanel = Forms.ControlPanel
         Using cn As New SqlClient.SqlConnection("Server=" & cp.TextBox6.Text & ";uid=sa;pwd=" & cp.TextBox7.Text & ";database=" & cp.ComboBox10.Text)
@@ -89,11 +69,7 @@ Public Class TagsControlPanelTests
         Dim tick As MethodInfo = GetType(Tag_Creator).GetMethod("Cycle_Tick", BindingFlags.NonPublic Or BindingFlags.Instance)
         Dim rows = Function() As Integer
                        tick.Invoke(tc, New Object() {Nothing, EventArgs.Empty})
-                       Dim t As Date = Now.AddSeconds(10)
-                       While (Forms.RuntimeScreen.SQLBackWork.IsBusy Or Forms.RuntimeScreen.SQLSendQuery.Count > 0) And Now < t
-                           Threading.Thread.Sleep(20)
-                           Application.DoEvents()
-                       End While
+                       PtyLine.WaitFor(Function() Not (Forms.RuntimeScreen.SQLBackWork.IsBusy Or Forms.RuntimeScreen.SQLSendQuery.Count > 0), 10000)
                        Return CInt(Scalar("SELECT COUNT(*) FROM [Table1]"))
                    End Function
         Assert.Equal(1, rows())
@@ -133,10 +109,7 @@ Public Class TagsControlPanelTests
         tc.DataGridView1.Rows.Add("Internal", "Tag_2", "Floatpoint", "4.5", "Not Historical", "", "", "")
         tc.tag_say()
         Dim cp As ControlPanel = Forms.ControlPanel
-        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
+        Dim port As Integer = FreePort()
         cp.RedLocPortNm.Value = port
         cp.RedPartIpTxtB.Text = "127.0.0.1"
         ' No second addresses, as a project without ServerIpConfig.txt loads them.
@@ -180,10 +153,7 @@ Public Class TagsControlPanelTests
         tc.DataGridView1.Rows.Add("Internal", "Tag_2", "Floatpoint", "4.5", "Not Historical", "", "", "")
         tc.tag_say()
         Dim cp As ControlPanel = Forms.ControlPanel
-        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
+        Dim port As Integer = FreePort()
         cp.NumericUpDown1.Value = port
         cp.CheckBox3.Checked = True
         cp.EnableClient()
@@ -291,31 +261,13 @@ Public Class TagsControlPanelTests
         tc.Connected = False
     End Sub
 
-    Private Shared Function Readlink(ByVal path As String) As String
-        Dim p As Process = Process.Start(New ProcessStartInfo("readlink", "-f " & path) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim r As String = p.StandardOutput.ReadToEnd().Trim()
-        p.WaitForExit()
-        Return r
-    End Function
-
-    ' A socat pseudo-terminal pair, linked as link & "a" (the program's side) and link & "b".
-    Private Shared Function PtyPair(ByVal link As String) As Process
-        Dim socat As Process = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & link & "a pty,raw,echo=0,link=" & link & "b") With {.UseShellExecute = False})
-        Dim t As Date = Now.AddSeconds(5)
-        While Not (IO.File.Exists(link & "a") And IO.File.Exists(link & "b")) And Now < t
-            Threading.Thread.Sleep(50)
-        End While
-        Return socat
-    End Function
-
     ' A GSM modem on the other end of a socat pseudo-terminal pair: answers AT commands as a modem
     ' does and keeps what AT+CMGS sent.
     <Fact>
     Public Sub SmsGoesToTheGsmModemAsAtCommands()
-        Dim link As String = IO.Path.Combine(IO.Path.GetTempPath(), "gsm" & Guid.NewGuid.ToString("N").Substring(0, 6))
-        Dim socat As Process = PtyPair(link)
+        Dim pty As New PtyLine
         Try
-            Dim modemSide As String = Readlink(link & "b")
+            Dim modemSide As String = pty.B
             Dim received As New Text.StringBuilder
             Dim modem As New Threading.Thread(Sub()
                                                   Using f As New IO.FileStream(modemSide, IO.FileMode.Open, IO.FileAccess.ReadWrite)
@@ -346,7 +298,7 @@ Public Class TagsControlPanelTests
                                               End Sub) With {.IsBackground = True}
             modem.Start()
             Dim cp As ControlPanel = Forms.ControlPanel
-            cp.ComboBox13.Text = Readlink(link & "a")
+            cp.ComboBox13.Text = pty.A
             cp.ComboBox12.Text = "9600"
             cp.ComboBox11.Text = "None"
             ' No RTS line to set on a pseudo-terminal.
@@ -360,7 +312,7 @@ Public Class TagsControlPanelTests
             End SyncLock
             cp.SerialPort1.Close()
         Finally
-            socat.Kill()
+            pty.Dispose()
         End Try
     End Sub
 
@@ -467,23 +419,19 @@ Public Class TagsControlPanelTests
     ' into the template's tag.
     <Fact>
     Public Sub BarcodeReaderTemplateIsKeptWithTheProjectAndItsReaderWritesTheScanToTheTag()
-        Dim link As String = IO.Path.Combine(IO.Path.GetTempPath(), "bcr" & Guid.NewGuid.ToString("N").Substring(0, 6))
-        Dim socat As Process = PtyPair(link)
+        Dim pty As New PtyLine
         Dim ana As AnaSayfa = Forms.AnaSayfa
         Dim cp As ControlPanel = Forms.ControlPanel
         Dim tc As Tag_Creator = Forms.Tag_Creator
         Dim professional As Boolean = ana.Professional
         Try
-            ' As after the project was saved: new_ asks nothing.
-            ana.kayıt_profil = False
-            ana.new_()
-            Dim proje As String = IO.Path.Combine(IO.Path.GetTempPath(), NewDatabase() & ".spr")
+            Dim proje As String = NewProjectWithDatabase()
             tc.DataGridView1.Rows.Clear()
             tc.DataGridView1.Rows.Add("Internal", "Code", "String", "", "Not Historical", "", "", "")
             tc.tag_say()
             ana.NewScreen("Main")
             cp.doldur(True)
-            cp.ComboBox22.Text = Readlink(link & "a")
+            cp.ComboBox22.Text = pty.A
             cp.ComboBox21.SelectedItem = "9600"
             cp.ComboBox20.SelectedItem = "None"
             cp.ComboBox19.SelectedItem = "None"
@@ -502,31 +450,27 @@ Public Class TagsControlPanelTests
             GetType(AnaSayfa).GetMethod("profil_getir", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ana, New Object() {proje})
             cp.NumericUpDown17.Value = 0
             cp.BarcodeReaderTempCombo.SelectedItem = "Scanner"
-            Assert.Equal(Readlink(link & "a"), cp.ComboBox22.Text)
+            Assert.Equal(pty.A, cp.ComboBox22.Text)
             Assert.Equal(13, CInt(cp.NumericUpDown17.Value))
             Assert.Equal("Code", cp.BarcodeTag.Text)
-            cp.doldur(True)
-            cp.ComboBox7.SelectedItem = "Main"
             ' As AnaSayfa_Load leaves it without a dongle.
             ana.Professional = True
-            ana.Development.PerformClick()
-            Using scanner As New IO.FileStream(Readlink(link & "b"), IO.FileMode.Open, IO.FileAccess.Write)
+            StartRuntimeOnMain()
+            Using scanner As New IO.FileStream(pty.B, IO.FileMode.Open, IO.FileAccess.Write)
                 Dim scan() As Byte = Text.Encoding.ASCII.GetBytes("ABC123" & vbCr & "X")
                 scanner.Write(scan, 0, scan.Length)
             End Using
-            Dim t As Date = Now.AddSeconds(5)
-            While CStr(tc.DataGridView1.Rows(0).Cells(3).Value) <> "ABC123" And Now < t
-                Threading.Thread.Sleep(20)
-                Application.DoEvents()
-            End While
+            PtyLine.WaitFor(Function() CStr(tc.DataGridView1.Rows(0).Cells(3).Value) = "ABC123", 5000)
             Assert.Equal("ABC123", CStr(tc.DataGridView1.Rows(0).Cells(3).Value))
         Finally
-            ana.RuntimeAcik = False
-            tc.Connected = False
-            Forms.RuntimeScreen.Close()
-            cp.BarcodeReader_Close()
+            CloseRuntime(Forms.RuntimeScreen)
+            ' Each runtime start adds a reader box to the panel and BarcodeReader_Close disposes the
+            ' first: one left by an earlier start would keep its reader ticking on a closed line.
+            Do While cp.GroupBox21.Controls.ContainsKey("BarcodeGroupbox")
+                cp.BarcodeReader_Close()
+            Loop
             ana.Professional = professional
-            socat.Kill()
+            pty.Dispose()
         End Try
     End Sub
 
@@ -571,11 +515,6 @@ Public Class TagsControlPanelTests
         cp.ButtonNewReport.PerformClick()
     End Sub
 
-    ' The folder of this source file (tests/DralaLio.Tests of the repository).
-    Private Shared Function SourceFolder(<Runtime.CompilerServices.CallerFilePath> Optional ByVal here As String = "") As String
-        Return IO.Path.GetDirectoryName(here)
-    End Function
-
     ' SMS by script: the SMS sender script, opened in the script editor as the SMS setup's script
     ' button opens it (here the default one the program ships), test-runs with the panel's test
     ' number and text; once saved in the project, the runtime's Sms function sends through it. The
@@ -590,17 +529,14 @@ Public Class TagsControlPanelTests
         Dim professional As Boolean = ana.Professional
         Dim sw As New ScriptWriter
         Try
-            ' As after the project was saved: new_ asks nothing.
-            ana.kayıt_profil = False
-            ana.new_()
-            Dim proje As String = IO.Path.Combine(IO.Path.GetTempPath(), NewDatabase() & ".spr")
+            Dim proje As String = NewProjectWithDatabase()
             tc.DataGridView1.Rows.Clear()
             tc.DataGridView1.Rows.Add("Internal", "Level", "Floatpoint", "42", "Not Historical", "", "", "")
             tc.tag_say()
             ana.NewScreen("Main")
             Assert.True(ana.profil_kaydet(proje))
             Dim script As String = IO.Path.Combine(AnaSayfa.project_folder, "SmsSenderScript.vbs")
-            IO.File.Copy(IO.Path.Combine(SourceFolder(), "..", "..", "005_DralaLio", "src", "SmsDefault.vbs"), script, True)
+            IO.File.Copy(IO.Path.Combine(RepoRoot(), "005_DralaLio", "src", "SmsDefault.vbs"), script, True)
             cp.TextBox11.Text = "+905551112233"
             cp.TextBox10.Text = "Level high"
             sw.StartTip = 1
@@ -614,27 +550,19 @@ Public Class TagsControlPanelTests
             ' The runtime asks for the modem settings of the SMS setup whichever way it sends.
             cp.ComboBox13.Text = "/dev/null" : cp.ComboBox12.Text = "9600" : cp.ComboBox11.Text = "None" : cp.ComboBox9.Text = "None"
             cp.CheckBox4.Checked = False
-            cp.doldur(True)
-            cp.ComboBox7.SelectedItem = "Main"
             ' As AnaSayfa_Load leaves it without a dongle.
             ana.Professional = True
-            ana.Development.PerformClick()
+            StartRuntimeOnMain()
             ' An alarm's Sms function: the text gets Level, the message goes to the number.
             Dim rs As RuntimeScreen = Forms.RuntimeScreen
             GetType(RuntimeScreen_Client).GetMethod("fare_up", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(rs, New Object() {rs, "Sms/0\+905551112244:0" & Chr(2)})
-            Dim t As Date = Now.AddSeconds(5)
-            While IO.File.ReadAllLines(outbox).Length < 2 And Now < t
-                Threading.Thread.Sleep(20)
-                Application.DoEvents()
-            End While
+            PtyLine.WaitFor(Function() IO.File.ReadAllLines(outbox).Length >= 2, 5000)
             Dim lines() As String = IO.File.ReadAllLines(outbox)
             Assert.Equal(2, lines.Length)
             Assert.StartsWith("+905551112244" & vbTab, lines(1))
             Assert.EndsWith(" Level: 42 ", lines(1))
         Finally
-            ana.RuntimeAcik = False
-            tc.Connected = False
-            Forms.RuntimeScreen.Close()
+            CloseRuntime(Forms.RuntimeScreen)
             cp.GsmRadio.Checked = True
             ana.Professional = professional
             ana.kayıt_profil = False
@@ -704,10 +632,7 @@ Public Class TagsControlPanelTests
         tc.DataGridView1.Rows.Add("Internal", "Tag_1", "Usigned int16", "3", "Not Historical", "", "", "")
         tc.tag_say()
         Dim cp As ControlPanel = Forms.ControlPanel
-        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
+        Dim port As Integer = FreePort()
         Dim ask = Function() As String
                       Try
                           Using c As New Net.Sockets.TcpClient("127.0.0.1", port)
@@ -753,8 +678,7 @@ Public Class TagsControlPanelTests
         tc.DataGridView1.Rows.Clear()
         tc.DataGridView1.Rows.Add("Internal", "Lot", "Floatpoint", "4711", "Not Historical", "", "", "")
         tc.tag_say()
-        Dim d As String = IO.Path.Combine(IO.Path.GetTempPath(), "bct" & Guid.NewGuid.ToString("N").Substring(0, 8))
-        IO.Directory.CreateDirectory(d)
+        Dim d As String = TempDir("bct")
         Forms.AnaSayfa.OpenFileDialog1.FileName = d & ".spr"
         Using f As New IO.FileStream(IO.Path.Combine(d, "Default.Dat"), IO.FileMode.Create)
             Call New Runtime.Serialization.Formatters.Binary.BinaryFormatter().Serialize(f, New Neodynamic.SDK.BarcodeProfessional With {.Symbology = Neodynamic.SDK.Symbology.Code128, .Code = "0"})

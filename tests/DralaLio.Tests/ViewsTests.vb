@@ -2,9 +2,9 @@ Imports System.Reflection
 Imports Xunit
 Imports DralaLio
 
-' The views the runtime places on a screen (alarm, event and recipe views) and the barcode reader
-' that the runtime start creates, through the program's own forms against the SQL Server stand-in
-' that .ci/run starts (DRALALIO_TEST_SQL overrides its address) and a socat pseudo-terminal.
+' The views the runtime places on a screen (alarm, event and recipe views), through the program's
+' own forms against the SQL Server stand-in that .ci/run starts (DRALALIO_TEST_SQL overrides its
+' address). The barcode reader the runtime start creates: TagsControlPanelTests.
 <Collection("DralaLio forms")>
 Public Class ViewsTests
     Implements IDisposable
@@ -12,10 +12,6 @@ Public Class ViewsTests
     Public Sub Dispose() Implements IDisposable.Dispose
         Forms.AnaSayfa.kayıt_profil = False
     End Sub
-
-    Private Shared Function Forms() As DralaLio.My.MyProject.MyForms
-        Return DralaLio.My.MyProject.Forms
-    End Function
 
     ' A view's control, as its own toolbar button or grid (Friend in the view's library).
     Private Shared Function Part(ByVal view As Object, ByVal name As String) As Object
@@ -30,19 +26,8 @@ Public Class ViewsTests
     Private Shared Function OpenRuntime(ByVal view As String) As RuntimeScreen
         Eski = Threading.SynchronizationContext.Current
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
-        Dim g As DataGridView = Forms.Tag_Creator.DataGridView1
-        g.Rows.Clear()
-        For i As Integer = 1 To 3
-            g.Rows.Add("Internal", "Tag_" & i, "Usigned int16", "0", "Not Historical", "", "", "")
-        Next
-        Forms.Tag_Creator.tag_say()
-        Dim d As String = IO.Path.Combine(IO.Path.GetTempPath(), "viewstest_" & Guid.NewGuid.ToString("N"))
-        IO.Directory.CreateDirectory(d)
-        Forms.AnaSayfa.OpenFileDialog1.FileName = IO.Path.Combine(d, "Plant.prj")
-        Forms.AnaSayfa.DataGridView1.Rows.Clear()
-        Forms.AnaSayfa.DataGridView2.Rows.Clear()
-        Forms.AnaSayfa.NewScreen("")
-        Dim row As Integer = Forms.AnaSayfa.DataGridView1.RowCount - 1
+        InternalTags(3)
+        Dim row As Integer = NewScreenInNewProject("viewstest_")
         Dim s As New DralaLio.Screen
         s.screen_satır_no = row
         s.Show()
@@ -50,33 +35,14 @@ Public Class ViewsTests
         s.DataGridView1.Rows(s.obje_satır).Cells(20).Value = "Tag_1"
         s.AddObject(view, 10, 50)
         s.Close()
-        Forms.Tag_Creator.Connected = True
-        Forms.AnaSayfa.RuntimeAcik = True
-        Dim cp As ControlPanel = Forms.ControlPanel
-        cp.TextBox6.Text = If(Environment.GetEnvironmentVariable("DRALALIO_TEST_SQL"), "127.0.0.1,1433")
-        cp.TextBox8.Text = "sa"
-        cp.TextBox7.Text = "<sa-password>"
-        cp.ComboBox10.Text = "views" & Guid.NewGuid.ToString("N").Substring(0, 8)
-        Assert.True(cp.CreateDataBase(cp.ComboBox10.Text))
-        Dim rs As RuntimeScreen = Forms.RuntimeScreen
-        rs.screen_satır_no = row
-        rs.Show()
-        Return rs
+        NewDatabase()
+        Return ShowInRuntime(row)
     End Function
 
     Private Shared Sub CloseRuntime(ByVal rs As RuntimeScreen)
-        Forms.AnaSayfa.RuntimeAcik = False
-        Forms.Tag_Creator.Connected = False
-        rs.Close()
+        TestProgram.CloseRuntime(rs)
         Threading.SynchronizationContext.SetSynchronizationContext(Eski)
     End Sub
-
-    Private Shared Function Scalar(ByVal rs As RuntimeScreen, ByVal sql As String) As Object
-        Using cn As New SqlClient.SqlConnection(rs.SQL_Connection_Script)
-            cn.Open()
-            Return New SqlClient.SqlCommand(sql, cn).ExecuteScalar()
-        End Using
-    End Function
 
     ' Types into the runtime's text box as the operator does (the value is taken on Validated).
     Private Shared Sub Type(ByVal rs As RuntimeScreen, ByVal value As String)
@@ -173,60 +139,5 @@ Public Class ViewsTests
             If rs IsNot Nothing Then CloseRuntime(rs)
             Forms.AnaSayfa.Basic = basic
         End Try
-    End Sub
-
-    <Fact>
-    Public Sub BarcodeLineReachesItsTagThroughTheReaderTheRuntimeStarts()
-        Dim ana = Forms.AnaSayfa
-        Dim professional As Boolean = ana.Professional
-        Dim cp As ControlPanel = Forms.ControlPanel
-        Using pty As New PtyLine
-            Try
-                ana.new_()
-                Dim g As DataGridView = Forms.Tag_Creator.DataGridView1
-                g.Rows.Clear()
-                g.Rows.Add("Internal", "Code", "Usigned int16", "0", "Not Historical", "", "", "")
-                Forms.Tag_Creator.tag_say()
-                cp.TextBox6.Text = If(Environment.GetEnvironmentVariable("DRALALIO_TEST_SQL"), "127.0.0.1,1433")
-                cp.TextBox8.Text = "sa"
-                cp.TextBox7.Text = "<sa-password>"
-                Dim ad As String = "views" & Guid.NewGuid.ToString("N").Substring(0, 8)
-                Assert.True(cp.CreateDataBase(ad))
-                ana.NewScreen("Main")
-                ' The barcode tab: port, 9600 8N1, no handshake, ASCII, a line ends with CR (13).
-                cp.ComboBox22.Text = pty.A
-                cp.ComboBox21.SelectedItem = "9600"
-                cp.ComboBox20.SelectedItem = "None"
-                cp.ComboBox19.SelectedItem = "None"
-                cp.ComboBox23.SelectedItem = "ASCII"
-                cp.NumericUpDown17.Value = 13
-                cp.CheckBox10.Checked = False
-                cp.BarcodeTag.Text = "Code"
-                cp.BarcodeReaderTempSave("Scanner")
-                Assert.Equal(1, cp.BarcodeReaderGrid.RowCount)
-                Assert.True(ana.profil_kaydet(IO.Path.Combine(IO.Path.GetTempPath(), ad & ".spr")))
-                cp.doldur(True)
-                cp.ComboBox7.SelectedItem = "Main"
-                ana.Professional = True
-                ana.Development.PerformClick()
-                Assert.True(ana.RuntimeAcik)
-                Using f As New IO.FileStream(pty.B, IO.FileMode.Open, IO.FileAccess.Write)
-                    f.Write(Text.Encoding.ASCII.GetBytes("4711" & vbCr), 0, 5)
-                End Using
-                Assert.True(PtyLine.WaitFor(Function() Forms.Tag_Creator.TagTableTagValue(0) = "4711", 5000))
-            Finally
-                ' Each runtime start adds a reader box to the panel and BarcodeReader_Close disposes the
-                ' first: one left by an earlier start in this process would keep this reader ticking on
-                ' the closed line (and its error box would wait in the next test).
-                Do While cp.GroupBox21.Controls.ContainsKey("BarcodeGroupbox")
-                    cp.BarcodeReader_Close()
-                Loop
-                ana.Professional = professional
-                ana.RuntimeAcik = False
-                Forms.Tag_Creator.Connected = False
-                Forms.RuntimeScreen.Close()
-                cp.BarcodeReaderGrid.Rows.Clear()
-            End Try
-        End Using
     End Sub
 End Class
