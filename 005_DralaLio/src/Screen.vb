@@ -207,6 +207,15 @@ Public Class Screen
         If SaveAsFromMdiForm = False Then Kaydet_Screen()
     End Sub
 
+    ' The first free object name of a kind: prefix and the lowest number no object has.
+    Private Function BosAd(ByVal prefix As String) As String
+        Dim n As Integer = 1
+        Do While ObjeSatirBul(prefix & n) > -1
+            n += 1
+        Loop
+        Return prefix & n
+    End Function
+
     ''' <summary>Adds an object of a toolbox kind at a point with the defaults the runtime needs.</summary>
     Friend Function AddObject(ByVal ToolText As String, ByVal X As Integer, ByVal Y As Integer) As Control
         Dim prefix As String = ObjePrefix(ToolText)
@@ -216,16 +225,13 @@ Public Class Screen
             b.MyParentForm = Me
             If b.ShowDialog() <> DialogResult.OK Then Return Nothing
         End If
-        Dim n As Integer = 1
-        Do While ObjeSatirBul(prefix & n) > -1
-            n += 1
-        Loop
+        Dim ad As String = BosAd(prefix)
         DataGridView1.Rows.Add()
         Dim d As Integer = DataGridView1.RowCount - 1
         With DataGridView1.Rows(d)
-            .Cells(0).Value = prefix & n
+            .Cells(0).Value = ad
             .Cells(1).Value = ""
-            .Cells(2).Value = If(ToolText = "Label" Or ToolText = "Button" Or ToolText.EndsWith("Box") And ToolText <> "Text Box", prefix & n, "")
+            .Cells(2).Value = If(ToolText = "Label" Or ToolText = "Button" Or ToolText.EndsWith("Box") And ToolText <> "Text Box", ad, "")
             .Cells(3).Value = 0
             .Cells(4).Value = 25
             .Cells(5).Value = 100
@@ -688,17 +694,13 @@ Public Class Screen
     Friend Sub Paste(ByVal Grup As Boolean)
         For Each satir As Object() In Pano
             Dim ad As String = satir(0)
-            Dim prefix As String = ad.TrimEnd("0123456789".ToCharArray)
-            Dim n As Integer = 1
-            Do While ObjeSatirBul(prefix & n) > -1
-                n += 1
-            Loop
+            Dim yeni As String = BosAd(ad.TrimEnd("0123456789".ToCharArray))
             DataGridView1.Rows.Add()
             Dim d As Integer = DataGridView1.RowCount - 1
             For c As Integer = 0 To DataGridView1.ColumnCount - 1
                 DataGridView1.Rows(d).Cells(c).Value = satir(c)
             Next
-            DataGridView1.Rows(d).Cells(0).Value = prefix & n
+            DataGridView1.Rows(d).Cells(0).Value = yeni
             DataGridView1.Rows(d).Cells(6).Value = Val(satir(6)) + 10
             DataGridView1.Rows(d).Cells(7).Value = Val(satir(7)) + 10
             DataGridView1.Item(0, d).Style = satir(DataGridView1.ColumnCount).Clone
