@@ -143,8 +143,9 @@ hata:
 
             aktif_obje = sender.name
             If e.KeyCode <> Keys.Return Then Exit Sub
-            ' Return raises validation, which runs obje_Validated and writes the value.
-            Me.Validate()
+            ' Return writes a text box's value as leaving it does, through obje_Validated (Mono's
+            ' ContainerControl.Validate raises nothing); a NumericUpDown commits by validation.
+            If TypeOf sender Is TextBox Then obje_Validated(sender, EventArgs.Empty) Else Me.Validate()
         End If
 
     End Sub
@@ -226,9 +227,6 @@ hata:
 
         If DataGridView1.Rows(obje_row).Cells(20).Value = -1 Then Exit Sub
         item_value = DataGridView1.Rows(obje_row).Cells(20).Value
-
-        ' The last Tag_Creator row is never written from here.
-        If item_value = (Me.Tag_Creator.DataGridView1.RowCount - 1) Then Exit Sub
 
         If sender.name.ToString.StartsWith("TextBo") Then
             If Tag_Creator.DataGridView1.Rows(item_value).Cells(2).Value.ToString = "Boolean" Or Tag_Creator.DataGridView1.Rows(item_value).Cells(2).Value.ToString = "String" Or Tag_Creator.DataGridView1.Rows(item_value).Cells(2).Value.ToString = "Date Time" Then

@@ -131,10 +131,6 @@ hata:
         obje_satır_ = TS_obje_satır_bul(sender.name)
         If TSDatagrid.Rows(obje_satır_).Cells(20).Value <> -1 Then
             datagrid_row = TSDatagrid.Rows(obje_satır_).Cells(20).Value
-            ' The last row of the tag grid is never written from here.
-            If datagrid_row = (Tag_Creator.DataGridView1.RowCount - 1) Then
-                Exit Sub
-            End If
             If (datagrid_row = -1) Then
                 Exit Sub
             End If

@@ -288,6 +288,11 @@ Public Class Screen
                         .Cells(12).Value = AyarDosyasi(prefix)
                         If .Cells(12).Value <> "" Then IO.File.WriteAllText(.Cells(12).Value, "")
                     End If
+                Case "Gauge_", "SymbolFactory_", "Cutaway_"
+                    ' Save As and Paste copy the settings file of cell 1 (AnaSayfa.ayar_kopyala);
+                    ' the runtime loads it: an empty gauge container, no symbol settings yet.
+                    .Cells(1).Value = AyarDosyasi(prefix)
+                    If .Cells(1).Value <> "" Then IO.File.WriteAllText(.Cells(1).Value, If(prefix = "Gauge_", "<GaugeContainer />", ""))
             End Select
         End With
         DataGridView1.Item(0, d).Style.Font = Font

@@ -131,7 +131,8 @@ bas:
         ' Refuses a screen that the single Screen designer instance is already showing.
         If Screen.Text = OpenCombo.Text Then MsgBox("This screen open in single screen designer.") : Exit Sub
         ' Desktop redraw stays locked until LockWindowUpdate(0), so every path after this line
-        ' must reach that call.
+        ' must reach that call; where user32 is missing the lock is skipped and the screen opens.
+        On Error Resume Next
         LockWindowUpdate(GetDesktopWindow())
         Dim ff1 As New Screen
         ff1.screen_satır_no = i

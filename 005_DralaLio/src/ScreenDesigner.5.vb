@@ -178,6 +178,7 @@ Partial Public Class ScreenDesigner
         ScreenNameTextBox.Text = CType(frm, Form).Text
         ScreenNoNumeric.Value = CDec(frm.ScreenTagValueSeç.Text)
         frm.screen_script_doldur()
+        ScriptListeleriGetir(frm)
 
         RefreshScriptNumeric.Value = (frm.RefreshTimeSeç.Text)
         RefreshNumeric.Value = CDec(frm.RefreshTimeSeç.Text)

@@ -18,6 +18,21 @@ Partial Public Class ScreenDesigner
     Private Sub RefreshScriptListButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshScriptListButton.Click
         Dim dummy As Screen = ActiveMdiChild
         dummy.screen_script_doldur()
+        ScriptListeleriGetir(dummy)
+    End Sub
+
+    ' The load, refresh and close script lists copy the screen's own lists and choices, as the
+    ' background image layout list does.
+    Private Sub ScriptListeleriGetir(ByVal frm As Screen)
+        Dim kaynak() As ComboBox = {frm.ScreenLoadingScriptSeç, frm.ScreenRefreshScriptSeç, frm.ScreenClosingScriptSeç}
+        Dim hedef() As ComboBox = {LoadScriptComboBox, RefreshScriptComboBox, CloseScriptComboBox}
+        For k As Integer = 0 To 2
+            hedef(k).Items.Clear()
+            For Each item As Object In kaynak(k).Items
+                hedef(k).Items.Add(item)
+            Next
+            hedef(k).SelectedItem = kaynak(k).SelectedItem
+        Next
     End Sub
 
     Private Sub RefreshScriptNumeric_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshScriptNumeric.ValueChanged

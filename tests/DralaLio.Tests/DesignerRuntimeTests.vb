@@ -15,8 +15,8 @@ Public Class DesignerRuntimeTests
     End Sub
 
     ' Tag_1 .. Tag_3, internal Usigned int16 tags, and an empty project with one new screen.
-    Private Shared Function NewProjectScreen() As Integer
-        InternalTags(3)
+    Private Shared Function NewProjectScreen(Optional ByVal tags As Integer = 3) As Integer
+        InternalTags(tags)
         Return NewScreenInNewProject("designertest_")
     End Function
 
@@ -59,8 +59,8 @@ Public Class DesignerRuntimeTests
     End Sub
 
     ' The drawn screen opened by the runtime, with a new database on the SQL Server stand-in.
-    Private Shared Function OpenRuntime(Optional ByVal Gauge As Boolean = False) As RuntimeScreen
-        Dim row As Integer = NewProjectScreen()
+    Private Shared Function OpenRuntime(Optional ByVal Gauge As Boolean = False, Optional ByVal tags As Integer = 3) As RuntimeScreen
+        Dim row As Integer = NewProjectScreen(tags)
         DrawScreen(row)
         If Gauge Then DrawGauge(row)
         Forms.AnaSayfa.NewScreen("")
@@ -265,6 +265,100 @@ Public Class DesignerRuntimeTests
             Assert.Equal(3, s.DataGridView1.RowCount)
         Finally
             sd.Close()
+        End Try
+    End Sub
+
+    ' Enter in a runtime text box writes the tag, as leaving the field does.
+    <Fact>
+    Public Sub EnterInARuntimeTextBoxWritesTheTag()
+        Dim rs As RuntimeScreen = OpenRuntime()
+        Try
+            Dim tb As TextBox = rs.Controls.Find("TextBox_1", True)(0)
+            tb.Text = "42"
+            GetType(RuntimeScreen_Client).GetMethod("obje_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(rs, New Object() {tb, New KeyEventArgs(Keys.Enter)})
+            Assert.Equal("42", CStr(Forms.Tag_Creator.DataGridView1.Rows(0).Cells(3).Value))
+        Finally
+            CloseRuntime(rs)
+        End Try
+    End Sub
+
+    ' The tag grid has no new-row line: its last row is a tag that a text box writes like any other.
+    <Fact>
+    Public Sub RuntimeTextBoxWritesTheLastTag()
+        Dim rs As RuntimeScreen = OpenRuntime(tags:=1)
+        Try
+            Dim tb As TextBox = rs.Controls.Find("TextBox_1", True)(0)
+            tb.Text = "7"
+            GetType(RuntimeScreen_Client).GetMethod("obje_Validated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(rs, New Object() {tb, EventArgs.Empty})
+            Assert.Equal("7", CStr(Forms.Tag_Creator.DataGridView1.Rows(0).Cells(3).Value))
+        Finally
+            CloseRuntime(rs)
+        End Try
+    End Sub
+
+    ' The multiple designer's Open list opens the chosen screen as its child.
+    <Fact>
+    Public Sub MultipleDesignerOpensAScreenFromItsOpenList()
+        NewProjectScreen()
+        Dim sd As ScreenDesigner = Forms.ScreenDesigner
+        sd.Show()
+        Try
+            sd.OpenCombo.SelectedItem = "Screen_1"
+            Kapandi(sd, "OpenCombo_DropDownClosed")
+            Assert.Equal({"Screen_1"}, sd.MdiChildren.Select(Function(f) f.Text).ToArray)
+        Finally
+            sd.Close()
+        End Try
+    End Sub
+
+    ' Save As copies a gauge's and a symbol's settings files; the copy reopens with its objects.
+    <Fact>
+    Public Sub SaveAsOfAScreenWithAGaugeKeepsItsObjects()
+        NewProjectScreen()
+        SqlMaster()
+        Dim sd As ScreenDesigner = Forms.ScreenDesigner
+        sd.Show()
+        Try
+            sd.NewButton.PerformClick()
+            Dim s As DralaLio.Screen = sd.ActiveMdiChild
+            s.AddObject("Gauge", 30, 40)
+            s.AddObject("Symbol Factory", 200, 40)
+            sd.SaveAsButton.PerformClick()
+            s.Close()
+            Dim kopya As New DralaLio.Screen
+            kopya.screen_satır_no = Forms.AnaSayfa.DataGridView1.RowCount - 1
+            kopya.Show()
+            Assert.Equal("Screen_3", kopya.Text)
+            Assert.Equal({"Gauge_1", "SymbolFactory_1"}, kopya.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToArray)
+            Assert.True(IO.File.Exists(kopya.DataGridView1.Rows(0).Cells(1).Value))
+            kopya.Close()
+        Finally
+            sd.Close()
+        End Try
+    End Sub
+
+    ' A script of the project folder is listed in the designer's refresh script list, and the
+    ' choice is kept in the screen's row.
+    <Fact>
+    Public Sub RefreshScriptChosenInTheDesignerIsKeptForTheScreen()
+        Dim row As Integer = NewProjectScreen()
+        Dim klasor As String = AnaSayfa.project_folder
+        AnaSayfa.project_folder = IO.Path.GetDirectoryName(Forms.AnaSayfa.OpenFileDialog1.FileName)
+        IO.File.WriteAllText(IO.Path.Combine(AnaSayfa.project_folder, "Tazele.vbs"), "")
+        Dim sd As ScreenDesigner = Forms.ScreenDesigner
+        sd.Show()
+        Try
+            sd.OpenCombo.SelectedItem = "Screen_1"
+            Kapandi(sd, "OpenCombo_DropDownClosed")
+            Kapandi(sd, "Timer2_Tick")
+            Assert.Contains("Tazele", sd.RefreshScriptComboBox.Items.Cast(Of String))
+            sd.RefreshScriptComboBox.SelectedItem = "Tazele"
+            Kapandi(sd, "RefreshScriptComboBox_DropDownClosed")
+            sd.ActiveMdiChild.Close()
+            Assert.Equal("Tazele", Forms.AnaSayfa.DataGridView1.Rows(row).Cells(12).Value)
+        Finally
+            sd.Close()
+            AnaSayfa.project_folder = klasor
         End Try
     End Sub
 End Class
