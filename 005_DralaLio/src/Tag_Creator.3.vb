@@ -27,6 +27,7 @@ Partial Public Class Tag_Creator
         ' carried over.
         TagTableModbusSetIndex.Clear()
         TagTableModbusSetIndex.TrimToSize()
+        taglist_yap()
 
         j = 0
 

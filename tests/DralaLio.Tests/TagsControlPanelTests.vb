@@ -732,4 +732,108 @@ Public Class TagsControlPanelTests
         Assert.Equal("User Tag name not possible!", g(0, 1).ErrorText)
         g.Rows.Clear()
     End Sub
+
+    ' Closes the program's message boxes as their OK (or Yes) would and keeps their texts.
+    Private Shared Function CloseBoxes(ByVal texts As List(Of String)) As Timer
+        Dim f As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each box As Form In Application.OpenForms
+                                   If box.GetType().Name = "MessageBoxForm" Then
+                                       texts.Add(CStr(box.GetType().GetField("msgbox_text", f).GetValue(box)))
+                                       box.DialogResult = If(CType(box.GetType().GetField("msgbox_buttons", f).GetValue(box), MessageBoxButtons) = MessageBoxButtons.YesNo, DialogResult.Yes, DialogResult.OK)
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
+    ' Bit-in-tag: one OK adds a Boolean tag for each ticked bit of the chosen tag.
+    <Fact>
+    Public Sub BitInTagAddsATagForEachTickedBit()
+        Dim tc As Tag_Creator = Forms.Tag_Creator
+        tc.DataGridView1.Rows.Clear()
+        tc.DataGridView1.Rows.Add("Internal", "Word", "Usigned int16", "0", "Not Historical", "", "", "")
+        tc.tag_say()
+        tc.DataGridView1.CurrentCell = tc.DataGridView1.Rows(0).Cells(1)
+        Dim dlg As BitInTagDialog = Forms.BitInTagDialog
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               If Not dlg.Visible Then Return
+                               t.Stop()
+                               dlg.Bit0.Checked = True
+                               dlg.Bit3.Checked = True
+                               Try
+                                   dlg.OK_Button.PerformClick()
+                               Finally
+                                   If dlg.Visible Then dlg.DialogResult = DialogResult.Cancel
+                               End Try
+                           End Sub
+        t.Start()
+        Try
+            tc.AddBitInTag.PerformClick()
+        Finally
+            t.Dispose()
+        End Try
+        Assert.Equal({"Bit\Word\0", "Bit\Word\3"}, {CStr(tc.DataGridView1(0, 1).Value), CStr(tc.DataGridView1(0, 2).Value)})
+        Assert.Equal("Boolean", CStr(tc.DataGridView1(2, 2).Value))
+    End Sub
+
+    ' A tag name that another tag has, or an empty one, is marked by the edit that makes it.
+    <Fact>
+    Public Sub TagNameIsJudgedOnTheEditThatMakesItTwiceUsedOrEmpty()
+        InternalTags(2)
+        Dim tc As Tag_Creator = Forms.Tag_Creator
+        Dim endEdit = Sub() GetType(Tag_Creator).GetMethod("DataGridView1_CellEndEdit", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(tc, New Object() {Nothing, New DataGridViewCellEventArgs(1, 1)})
+        tc.DataGridView1(1, 1).Value = "Tag_1"
+        endEdit()
+        Assert.Equal("Same Tag name not possible!", tc.DataGridView1(1, 1).ErrorText)
+        tc.DataGridView1(1, 1).Value = ""
+        endEdit()
+        Assert.Equal("Tag name empty not possible!", tc.DataGridView1(1, 1).ErrorText)
+        Assert.Equal("", tc.DataGridView1(1, 0).ErrorText)
+    End Sub
+
+    ' SQL Tag Building adds the SQL input tags' columns to Table1 that the SQL tab made.
+    <Fact>
+    Public Sub SqlTagBuildingAddsSqlInputTagsToAnExistingTable()
+        NewDatabase()
+        Dim cp As ControlPanel = Forms.ControlPanel
+        Assert.True(cp.CreateTable("Table1"))
+        Dim tc As Tag_Creator = Forms.Tag_Creator
+        tc.DataGridView1.Rows.Clear()
+        tc.SQLInpTagAd.PerformClick()
+        tc.DataGridView1(1, 0).Value = "SqlIn0"
+        Dim texts As New List(Of String)
+        Dim closer As Timer = CloseBoxes(texts)
+        Try
+            tc.SQLTagBuilding.PerformClick()
+        Finally
+            closer.Dispose()
+        End Try
+        Assert.Empty(texts)
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME = 'Table1' AND COLUMN_NAME = 'SqlIn0'")))
+    End Sub
+
+    ' A saved project whose database holds its alarm and event tables opens without making them.
+    <Fact>
+    Public Sub SavedProjectOpensWithoutMakingItsAlarmTableAgain()
+        Dim ana As AnaSayfa = Forms.AnaSayfa
+        Dim proje As String = NewProjectWithDatabase()
+        Assert.True(Forms.ControlPanel.CreateTable("Table1"))
+        InternalTags(2)
+        Assert.True(ana.profil_kaydet(proje))
+        ana.new_()
+        Dim texts As New List(Of String)
+        Dim closer As Timer = CloseBoxes(texts)
+        Try
+            ana.OpenFileDialog1.FileName = proje
+            GetType(AnaSayfa).GetMethod("profil_getir", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ana, New Object() {proje})
+        Finally
+            closer.Dispose()
+        End Try
+        Assert.Empty(texts)
+    End Sub
 End Class
