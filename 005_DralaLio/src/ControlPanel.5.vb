@@ -139,6 +139,17 @@ Partial Public Class ControlPanel
 
     End Function
 
+    ''' <summary>
+    ''' The project's SQL settings, database and table list live in this form as long as the program:
+    ''' closing the panel only hides it.
+    ''' </summary>
+    Private Sub ControlPanel_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Hide()
+        End If
+    End Sub
+
     Friend Function sql_row_cnt_getir_table(ByVal TableName As String)
         ' Any failure, including a missing table, yields "0". ISNULL also gives 0 for an empty
         ' table.

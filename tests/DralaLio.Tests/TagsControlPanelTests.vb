@@ -796,12 +796,16 @@ Public Class TagsControlPanelTests
         Assert.Equal("", tc.DataGridView1(1, 0).ErrorText)
     End Sub
 
-    ' SQL Tag Building adds the SQL input tags' columns to Table1 that the SQL tab made.
+    ' SQL Tag Building adds the SQL input tags' columns to Table1 that the SQL tab made, also after
+    ' the panel was closed.
     <Fact>
     Public Sub SqlTagBuildingAddsSqlInputTagsToAnExistingTable()
-        NewDatabase()
+        Dim name As String = NewDatabase()
         Dim cp As ControlPanel = Forms.ControlPanel
         Assert.True(cp.CreateTable("Table1"))
+        ' Closed by its close box (the window the panel has in the main window).
+        Assert.NotEqual(IntPtr.Zero, cp.Handle)
+        cp.Close()
         Dim tc As Tag_Creator = Forms.Tag_Creator
         tc.DataGridView1.Rows.Clear()
         tc.SQLInpTagAd.PerformClick()
@@ -814,15 +818,17 @@ Public Class TagsControlPanelTests
             closer.Dispose()
         End Try
         Assert.Empty(texts)
-        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME = 'Table1' AND COLUMN_NAME = 'SqlIn0'")))
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM [" & name & "].INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME = 'Table1' AND COLUMN_NAME = 'SqlIn0'")))
     End Sub
 
-    ' A saved project whose database holds its alarm and event tables opens without making them.
+    ' A project saved after its panel was closed opens on its database and tables, without making
+    ' its AlarmTable again.
     <Fact>
     Public Sub SavedProjectOpensWithoutMakingItsAlarmTableAgain()
         Dim ana As AnaSayfa = Forms.AnaSayfa
         Dim proje As String = NewProjectWithDatabase()
-        Assert.True(Forms.ControlPanel.CreateTable("Table1"))
+        Assert.NotEqual(IntPtr.Zero, Forms.ControlPanel.Handle)
+        Forms.ControlPanel.Close()
         InternalTags(2)
         Assert.True(ana.profil_kaydet(proje))
         ana.new_()
@@ -835,5 +841,7 @@ Public Class TagsControlPanelTests
             closer.Dispose()
         End Try
         Assert.Empty(texts)
+        Assert.Equal(IO.Path.GetFileNameWithoutExtension(proje), Forms.ControlPanel.ComboBox10.Text)
+        Assert.Contains("AlarmTable", Forms.ControlPanel.SqlTableDataGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
     End Sub
 End Class
