@@ -497,9 +497,7 @@ Hata:
 
         Tag_Creator.RedArrayClear()
         RedundantServer.Main()
-        If Tag_Creator.Connected = True Then
-            RedAlTimer.Enabled = True
-        End If
+        RedAlTimer.Enabled = True
     End Sub
 
     Friend Sub DisableRedundant()
@@ -677,6 +675,7 @@ Hata:
 
     Private Sub CheckBox19_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox19.CheckedChanged
         On Error Resume Next
+        GroupBox5.Visible = CheckBox19.Checked
         If CheckBox19.Checked Then
             ModbusDisableden = False
             ModbusTcpSlave.Main()
@@ -684,6 +683,12 @@ Hata:
             ModbusDisableden = True
             ModbusTcpSession.tcpListener.Stop()
         End If
+    End Sub
+
+    ' The mode: a server shows its port and client permits, a client the servers it connects to.
+    Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged, RadioButton2.CheckedChanged, RadioButton3.CheckedChanged, RadioButton4.CheckedChanged
+        GroupBox4.Visible = RadioButton2.Checked Or RadioButton4.Checked
+        GroupBox6.Visible = RadioButton3.Checked Or RadioButton4.Checked
     End Sub
 
     Private Sub CheckBox20_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox20.CheckedChanged

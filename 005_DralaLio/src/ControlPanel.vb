@@ -453,7 +453,7 @@ Partial Public Class ControlPanel
     ''' Friend, so other code in the assembly can set it. Holding the reference keeps that form
     ''' object reachable until the field is cleared, even after the form is closed.
     ''' </summary>
-    Friend prog_form As System.Windows.Forms.Form
+    Friend prog_form As New System.Windows.Forms.Form
     ''' <summary>
     ''' Friend Shared, so any code in this assembly can write it, and the last writer wins. It
     ''' starts as Nothing, so calling a String method on it before the first assignment throws

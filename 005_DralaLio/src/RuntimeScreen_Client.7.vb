@@ -162,8 +162,14 @@ Scrub:
         Dim font As New Font("Arial", 10)
         Dim brush As New SolidBrush(System.Drawing.Color.Red)
 
-        img = New Bitmap(Width, Height)
-        DrawToBitmap(img, Bounds)
+        img = New Bitmap(Panelim.Width, Panelim.Height)
+        Panelim.DrawToBitmap(img, Panelim.ClientRectangle)
+        ' Mono draws the panel alone: each object is drawn in its place, as GetFormCoor gives it.
+        For Each c As Control In Web_CtrObjList
+            Dim p As Point = GetParentLocation(c)
+            p.Offset(c.Location)
+            If c.Visible Then c.DrawToBitmap(img, New Rectangle(p, c.Size))
+        Next
 
         Dim g As Graphics = Graphics.FromImage(img)
 

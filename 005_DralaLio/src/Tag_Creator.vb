@@ -71,8 +71,8 @@ Partial Public Class Tag_Creator
     Friend WithEvents Column3 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Column6 As System.Windows.Forms.DataGridViewTextBoxColumn
 
-    Public ServerIpArray() As String
-    Public ServerIp2Array() As String
+    Public ServerIpArray(-1) As String
+    Public ServerIp2Array(-1) As String
     Public ServerIpSira As Boolean
     Public RedanduntIpSira As Boolean
     Dim acıldı As Boolean

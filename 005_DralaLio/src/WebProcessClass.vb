@@ -253,6 +253,24 @@ ForwardError:
 ForwardError:
     End Sub
 
+    ''' <summary>
+    ''' The index of the screen's web window (Tag "Web") in RemoteScreen_Arr; a screen without one
+    ''' gets it opened and waited for (10 s), so that its users are checked. -1 when none opens.
+    ''' </summary>
+    Private Function WebScreenNo(ByVal screen_adr As String) As Integer
+        For bekle As Integer = 0 To 100
+            For i As Integer = 0 To RuntimeScreen.RemoteScreenName_Arr.Count - 1
+                If RuntimeScreen.RemoteScreenName_Arr(i) = screen_adr AndAlso RuntimeScreen.RemoteScreen_Arr(i).Tag = "Web" Then Return i
+            Next
+            If bekle = 0 Then
+                RuntimeScreen.GetScreenForWeb = screen_adr
+                DralaLio.RuntimeScreen.WebRefresh()
+            End If
+            Thread.Sleep(100)
+        Next
+        Return -1
+    End Function
+
     Private Sub UnAutorizedScreenResponse(ByVal httpRequest As String, ByVal networkStream As NetworkStream)
         On Error GoTo ForwardError
         Dim writeBuffer As Object
@@ -399,14 +417,10 @@ HTML_Error_1:
                     Dim adr As String() = Split(httpRequest, "\")
                     Dim screen_adr As String = adr(adr.Length - 1)
                     screen_adr = Mid(screen_adr, 1, screen_adr.Length - 5)
-                    Dim src_no As Integer = RuntimeScreen.RemoteScreenName_Arr.IndexOf(screen_adr)
+                    Dim src_no As Integer = WebScreenNo(screen_adr)
                     If src_no = -1 Then
-
-                        RuntimeScreen.GetScreenForWeb = screen_adr
-
-
-                        filebytes = ConvertImageFiletoBytes(httpRequest)
-
+                        UnAutorizedScreenResponse(httpRequest, networkStream)
+                        Exit Sub
                     Else
                         'check screen of user
 

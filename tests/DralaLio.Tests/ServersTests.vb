@@ -186,17 +186,13 @@ Public Class ServersTests
         Return answer
     End Function
 
-    ' The web tab of the Control Panel serves screen Main to user op1 (picked in UserSelectForWeb)
-    ' with password protection; the runtime is started as the main window starts it. A wrong
-    ' password gets the login page again, the right one a session token; the page of Main is made
-    ' by the runtime's web window, its image served, and a set from the page writes Tag_1, which
-    ' the runtime shows.
-    <Fact>
-    Public Sub WebServerLogsInAUserServesTheScreenAndSetsTheTag()
+    ' The web tab of the Control Panel serves screen Main (Label_1 and TextBox_1 on Tag_1) to user
+    ' op1 (picked in UserSelectForWeb) of op1 and op2, with password protection, on the given port;
+    ' the runtime is started as the main window starts it. Returns the users it replaced.
+    Private Shared Function StartWebRuntimeForOp1(ByVal port As Integer) As List(Of Object())
         Dim ana As AnaSayfa = Forms.AnaSayfa
         Dim cp As ControlPanel = Forms.ControlPanel
         Dim users As List(Of Object()) = cp.DataGridView1.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value).ToArray).ToList
-        Dim port As Integer = FreePort()
         Dim pick As New Timer With {.Interval = 50}
         AddHandler pick.Tick, Sub()
                                   If Not Forms.UserSelectForWeb.Visible Then Return
@@ -239,13 +235,49 @@ Public Class ServersTests
             cp.ComboBox7.SelectedItem = "Main"
             ana.Development.PerformClick()
             Assert.True(ana.RuntimeAcik)
+        Finally
+            pick.Dispose()
+        End Try
+        Return users
+    End Function
 
+    Private Shared Sub StopWebRuntime(ByVal users As List(Of Object()))
+        Dim cp As ControlPanel = Forms.ControlPanel
+        cp.CheckBox12.Checked = False
+        RuntimeScreen.GetScreenForWeb = ""
+        Forms.WebMainForm.Close()
+        CloseRuntime(Forms.RuntimeScreen)
+        Forms.ControlPanel.BarcodeReader_Close()
+        cp.CheckBox14.Checked = False
+        Forms.AnaSayfa.kayıt_profil = False
+        If users Is Nothing Then Return
+        cp.DataGridView1.Rows.Clear()
+        For Each k As Object() In users
+            cp.DataGridView1.Rows.Add(k)
+        Next
+    End Sub
+
+    ' The session token the login of user:password gets, Nothing when refused.
+    Private Shared Function Login(ByVal port As Integer, ByVal user As String, ByVal password As String) As String
+        Dim ok As String = Http(port, "/html_form_action.asp?user=" & user & "&psw=" & password, "")
+        Dim i As Integer = ok.IndexOf("url=Main.html?")
+        If i < 0 Then Return Nothing
+        Return ok.Substring(i + 14, ok.IndexOf("'", i) - i - 14)
+    End Function
+
+    ' A wrong password gets the login page again, the right one a session token; the page of Main
+    ' is made by the runtime's web window, its image served, and a set from the page writes Tag_1,
+    ' which the runtime shows.
+    <Fact>
+    Public Sub WebServerLogsInAUserServesTheScreenAndSetsTheTag()
+        Dim port As Integer = FreePort()
+        Dim users As List(Of Object()) = Nothing
+        Try
+            users = StartWebRuntimeForOp1(port)
             Dim wrong As String = Http(port, "/html_form_action.asp?user=op1&psw=pw2", "")
             Assert.Contains("html_form_action.asp", wrong)
-            Dim ok As String = Http(port, "/html_form_action.asp?user=op1&psw=pw1", "")
-            Dim i As Integer = ok.IndexOf("url=Main.html?")
-            Assert.True(i > -1, ok)
-            Dim token As String = ok.Substring(i + 14, ok.IndexOf("'", i) - i - 14)
+            Dim token As String = Login(port, "op1", "pw1")
+            Assert.NotNull(token)
             Dim page As String = "http://127.0.0.1:" & port & "/Main.html?" & token
             Assert.Contains("images/Main.png", Http(port, "/Main.html?" & token, page))
             Dim image As String = Http(port, "/images/Main.png?0.5?0?0?0", page)
@@ -254,18 +286,150 @@ Public Class ServersTests
             Assert.Equal("55", CStr(Forms.Tag_Creator.DataGridView1.Rows(0).Cells(3).Value))
             Assert.Equal("55", Forms.RuntimeScreen.Controls.Find("Label_1", True)(0).Text)
         Finally
-            pick.Dispose()
-            cp.CheckBox12.Checked = False
-            RuntimeScreen.GetScreenForWeb = ""
-            Forms.WebMainForm.Close()
+            StopWebRuntime(users)
+        End Try
+    End Sub
+
+    ' The first request for Main, whose web window is not open yet, checks its users as later
+    ' requests do: op2 is refused, op1 then gets the page.
+    <Fact>
+    Public Sub WebScreenOfOneUserIsRefusedToAnotherOnTheFirstRequest()
+        Dim port As Integer = FreePort()
+        Dim users As List(Of Object()) = Nothing
+        Try
+            users = StartWebRuntimeForOp1(port)
+            Dim token As String = Login(port, "op2", "pw2")
+            Dim first As String = Http(port, "/Main.html?" & token, "http://127.0.0.1:" & port & "/Main.html?" & token)
+            Assert.Contains("not authorized", first)
+            Assert.DoesNotContain("images/Main.png", first)
+            token = Login(port, "op1", "pw1")
+            Assert.Contains("images/Main.png", Http(port, "/Main.html?" & token, "http://127.0.0.1:" & port & "/Main.html?" & token))
+        Finally
+            StopWebRuntime(users)
+        End Try
+    End Sub
+
+    ' The served image of the screen shows its objects: pixels of TextBox_1 differ from the
+    ' panel's background beside it.
+    <Fact>
+    Public Sub WebScreenImageShowsItsObjects()
+        Dim port As Integer = FreePort()
+        Dim users As List(Of Object()) = Nothing
+        Try
+            users = StartWebRuntimeForOp1(port)
+            Dim token As String = Login(port, "op1", "pw1")
+            Dim page As String = "http://127.0.0.1:" & port & "/Main.html?" & token
+            Http(port, "/Main.html?" & token, page)
+            Dim answer As String = Http(port, "/images/Main.png?0.5?0?0?0", page)
+            Dim png() As Byte = Text.Encoding.GetEncoding(28591).GetBytes(answer.Substring(answer.IndexOf(vbCrLf & vbCrLf) + 4))
+            Dim web As RuntimeScreen_Client = CType(RuntimeScreen.RemoteScreen_Arr(RuntimeScreen.RemoteScreenName_Arr.IndexOf("Main")), RuntimeScreen_Client)
+            Dim box As Control = web.Controls.Find("TextBox_1", True)(0)
+            Dim at As Drawing.Point = CType(web.GetParentLocation(box), Drawing.Point) + New Drawing.Size(box.Location)
+            Using img As New Drawing.Bitmap(New IO.MemoryStream(png))
+                Dim beside As Drawing.Color = img.GetPixel(at.X + box.Width + 5, at.Y + box.Height \ 2)
+                Assert.NotEqual(beside.ToArgb, img.GetPixel(at.X + box.Width \ 2, at.Y + box.Height \ 2).ToArgb)
+            End Using
+        Finally
+            StopWebRuntime(users)
+        End Try
+    End Sub
+
+    ' The mode buttons of the Server & Client tab show the tag server's panel (Server), the
+    ' client's servers (Client), both, or neither (Local); enabling the Modbus slave shows its panel.
+    <Fact>
+    Public Sub ServerAndClientPanelsShowForTheirModes()
+        Dim cp As ControlPanel = Forms.ControlPanel
+        cp.NumericUpDown21.Value = FreePort()
+        cp.Show()
+        cp.MdiParent = Nothing
+        Try
+            cp.TabControl1.SelectedTab = cp.TabPage2
+            Dim shown = Function() New Boolean() {cp.GroupBox4.Visible, cp.GroupBox6.Visible, cp.GroupBox5.Visible}
+            cp.RadioButton2.Checked = True
+            Assert.Equal({True, False, False}, shown())
+            cp.RadioButton3.Checked = True
+            Assert.Equal({False, True, False}, shown())
+            cp.RadioButton4.Checked = True
+            cp.CheckBox19.Checked = True
+            Assert.Equal({True, True, True}, shown())
+            cp.RadioButton1.Checked = True
+            cp.CheckBox19.Checked = False
+            Assert.Equal({False, False, False}, shown())
+        Finally
+            cp.RadioButton1.Checked = True
+            cp.CheckBox19.Checked = False
+            cp.Hide()
+            cp.MdiParent = Forms.AnaSayfa
+        End Try
+    End Sub
+
+    ' The redundancy server, started as the runtime start starts it (EnableRedundant, before the
+    ' tags connect) on a station whose project was never reopened, answers its partner's write of
+    ' Tag_1 = 50, and the partner's write reaches the tag once the tags are connected.
+    <Fact>
+    Public Sub RedundantPartnerWriteReachesTheTag()
+        InternalTags(3)
+        Dim cp As ControlPanel = Forms.ControlPanel
+        cp.RedLocPortNm.Value = FreePort()
+        cp.RedPartIpTxtB.Text = "127.0.0.1"
+        ControlPanel.RedundantWrite.Clear()
+        Try
+            cp.EnableRedundant()
+            Forms.Tag_Creator.Connected = True
+            Using c As New TcpClient("127.0.0.1", CInt(cp.RedLocPortNm.Value))
+                Dim s As NetworkStream = c.GetStream()
+                s.ReadTimeout = 5000
+                Dim q() As Byte = Text.Encoding.Default.GetBytes("Redundant" & Chr(2) & "Tag" & Chr(2) & "0" & Chr(2) & "Tag_1" & Chr(2) & "50" & Chr(2))
+                Assert.Equal("OK", Text.Encoding.Default.GetString(Exchange(s, q, 2)))
+            End Using
+            PtyLine.WaitFor(Function() CStr(Forms.Tag_Creator.DataGridView1.Rows(0).Cells(3).Value) = "50", 5000)
+            Assert.Equal("50", CStr(Forms.Tag_Creator.DataGridView1.Rows(0).Cells(3).Value))
+        Finally
+            cp.DisableRedundant()
+            Forms.Tag_Creator.Connected = False
+        End Try
+    End Sub
+
+    ' The runtime starts with redundancy on separate databases: the start verifies the partner's
+    ' database against this one behind its "Please wait" window, then opens the runtime.
+    <Fact>
+    Public Sub RuntimeStartsWithTwoRedundancyDatabases()
+        Dim ana As AnaSayfa = Forms.AnaSayfa
+        Dim cp As ControlPanel = Forms.ControlPanel
+        Dim ultimate As Boolean = ana.Ultimate
+        Dim guard As New Timer With {.Interval = 30000}
+        AddHandler guard.Tick, Sub()
+                                   guard.Stop()
+                                   cp.prog_form.Close()
+                               End Sub
+        Try
+            Dim partner As String = NewDatabase()
+            Dim proje As String = NewProjectWithDatabase()
+            InternalTags(2)
+            ana.NewScreen("Main")
+            Assert.True(ana.profil_kaydet(proje))
+            ana.Ultimate = True
+            cp.RedLocPortNm.Value = FreePort()
+            cp.RedPartPortNm.Value = cp.RedLocPortNm.Value
+            cp.RedPartIpTxtB.Text = "127.0.0.1"
+            cp.RedPartDtSrvName.Text = cp.TextBox6.Text
+            cp.RedPartDtSrvUser.Text = cp.TextBox8.Text
+            cp.RedPartDtSrvPass.Text = cp.TextBox7.Text
+            cp.RedPartDtName.Text = partner
+            cp.EnbRedCheckBox.Checked = True
+            cp.RedSpDtRdBt.Checked = True
+            guard.Start()
+            StartRuntimeOnMain()
+            guard.Stop()
+            Assert.True(ana.RuntimeAcik)
+            Assert.False(cp.prog_form.Visible)
+        Finally
+            guard.Dispose()
+            cp.EnbRedCheckBox.Checked = False
+            cp.RedComDtRdBt.Checked = True
             CloseRuntime(Forms.RuntimeScreen)
-            Forms.ControlPanel.BarcodeReader_Close()
-            cp.CheckBox14.Checked = False
+            ana.Ultimate = ultimate
             ana.kayıt_profil = False
-            cp.DataGridView1.Rows.Clear()
-            For Each k As Object() In users
-                cp.DataGridView1.Rows.Add(k)
-            Next
         End Try
     End Sub
 
