@@ -490,7 +490,7 @@ Partial Public Class AnaSayfa
                 ' at the root, and top-level files under the project-name folder.
                 For Each dir As String In My.Computer.FileSystem.GetDirectories(project_folder)
 
-                    yeni_selected = Split(dir, "\")
+                    yeni_selected = Split(dir, IO.Path.DirectorySeparatorChar)
 
                     If yeni_selected(yeni_selected.Length - 1).StartsWith("ActiveX_") Then
 
@@ -503,7 +503,7 @@ Partial Public Class AnaSayfa
                 Dim fileEntries As String() = System.IO.Directory.GetFiles(project_folder)
 
                 zip.AddFile(OpenFileDialog1.FileName, "")
-                Dim yeni_selected_ As String() = Split(OpenFileDialog1.FileName, "\")
+                Dim yeni_selected_ As String() = Split(OpenFileDialog1.FileName, IO.Path.DirectorySeparatorChar)
                 yeni_selected_(0) = yeni_selected_(yeni_selected_.Length - 1)
                 yeni_selected_(0) = Mid$(yeni_selected_(0), 1, yeni_selected_(0).Length - 4)
 
@@ -571,7 +571,7 @@ err_:
             ' RemoteRuntime, are left out, so earlier backups never end up inside a new one.
             For Each dir As String In My.Computer.FileSystem.GetDirectories(project_folder)
 
-                yeni_selected = Split(dir, "\")
+                yeni_selected = Split(dir, IO.Path.DirectorySeparatorChar)
 
                 If yeni_selected(yeni_selected.Length - 1).StartsWith("ActiveX_") Then
 
@@ -587,7 +587,7 @@ err_:
             ' The project file goes to the archive root, and every other top-level file goes into
             ' a folder named after the project file.
             zip.AddFile(OpenFileDialog1.FileName, "")
-            Dim yeni_selected_ As String() = Split(OpenFileDialog1.FileName, "\")
+            Dim yeni_selected_ As String() = Split(OpenFileDialog1.FileName, IO.Path.DirectorySeparatorChar)
             yeni_selected_(0) = yeni_selected_(yeni_selected_.Length - 1)
             ' This cuts the last four characters, so "Plant.wtr" becomes "Plant". An extension
             ' that is not three letters long gives a different folder name.

@@ -57,7 +57,7 @@ Partial Public Class ControlPanel
 
                 Dim dosya_adi, kayıt_yeri As String
                 dosya_adi = DateAndTime.Now.Year & "_" & DateAndTime.Now.Month & "_" & DateAndTime.Now.Day & "_" & DateAndTime.Now.Hour & "_" & DateAndTime.Now.Minute & "_" & DateAndTime.Now.Second & "_" & DateAndTime.Now.Millisecond
-                kayıt_yeri = CalıstırılanDosyaYolu & "\" & dosya_adi & ".bmp"
+                kayıt_yeri = IO.Path.Combine(CalıstırılanDosyaYolu, dosya_adi & ".bmp")
                 Dim icerik As Integer
 
                 While True
@@ -66,7 +66,7 @@ Partial Public Class ControlPanel
                         Exit While
                     Else
                         icerik = icerik + 1
-                        kayıt_yeri = CalıstırılanDosyaYolu & "\" & dosya_adi & "_" & icerik & ".bmp"
+                        kayıt_yeri = IO.Path.Combine(CalıstırılanDosyaYolu, dosya_adi & "_" & icerik & ".bmp")
                     End If
                 End While
             Else

@@ -76,8 +76,7 @@ Partial Public Class ControlPanel
             path = Mid(AnaSayfa.OpenFileDialog1.FileName, 1, AnaSayfa.OpenFileDialog1.FileName.Length - 4)
             path = path & "\" & "Default.Dat"
             If Not My.Computer.FileSystem.FileExists(path) Then
-                name = Application.ExecutablePath
-                name = Mid(name, 1, name.Length - 9) & "Default.Dat"
+                name = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Default.Dat")
                 Try
                     FileCopy(name, path)
                     SelectTemplate.Items.Add("Default")

@@ -29,7 +29,7 @@ Public Class CreateShortcutDialog
 
     Private Sub CreateShortcutDialog_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ShortCutPath = ""
-        Dim b() As String = Split(AnaSayfa.OpenFileDialog1.FileName, "\")
+        Dim b() As String = Split(AnaSayfa.OpenFileDialog1.FileName, IO.Path.DirectorySeparatorChar)
         TextBox1.Text = Mid(b(b.Length - 1), 1, Math.Max(b(b.Length - 1).Length - 4, 0))
     End Sub
 

@@ -105,7 +105,7 @@ Public Class PrintPanel
                 If My.Computer.FileSystem.DirectoryExists(path) Then
                     Dim file_name As String
                     file_name = Date.Now.Year & "_" & Date.Now.Month & "_" & Date.Now.Day & "_" & Date.Now.Hour & "_" & Date.Now.Minute & "_" & Date.Now.Second & "_" & Date.Now.Millisecond
-                    Dim filename As String = path & "\" & file_name & ".bmp"
+                    Dim filename As String = IO.Path.Combine(path, file_name & ".bmp")
                     Dim k As Integer
                     Do
                         If My.Computer.FileSystem.FileExists(filename) = False Then
@@ -113,7 +113,7 @@ Public Class PrintPanel
                             Exit Do
                         Else
                             k = k + 1
-                            filename = path & "\" & file_name & "_" & k & ".bmp"
+                            filename = IO.Path.Combine(path, file_name & "_" & k & ".bmp")
                         End If
                     Loop
                 Else

@@ -52,4 +52,106 @@ Public Class OutsideLibrariesTests
         Assert.Equal({30.0, 12.0}, {pts(0).YValues(0), pts(1).YValues(0)})
         Assert.Equal("Flow", pts(1).AxisLabel)
     End Sub
+
+    ' The dated backup zip of Save holds the project file at its root, the project folder's files
+    ' under <project>/ and its ActiveX_ folders under <project>/ActiveX_n/.
+    <Fact>
+    Public Sub SaveBackupZipHoldsTheProjectFolderAndItsActiveXFolders()
+        Dim d As String = IO.Path.Combine(TempDir("zip"), "Plant")
+        IO.Directory.CreateDirectory(IO.Path.Combine(d, "ActiveX_1"))
+        IO.File.WriteAllText(d & ".spr", "")
+        IO.File.WriteAllText(IO.Path.Combine(d, "Main.syf"), "")
+        IO.File.WriteAllText(IO.Path.Combine(d, "ActiveX_1", "Gauge.axf"), "")
+        Dim ana As AnaSayfa = Forms.AnaSayfa
+        ana.OpenFileDialog1.FileName = d & ".spr"
+        AnaSayfa.project_folder = d
+        ana.ziple()
+        Using zip = Ionic.Zip.ZipFile.Read(IO.Directory.GetFiles(IO.Path.Combine(d, "Backup"))(0))
+            Assert.Equal({"Plant.spr", "Plant/ActiveX_1/Gauge.axf", "Plant/Main.syf"}, zip.EntryFileNames.Where(Function(n) Not n.EndsWith("/")).OrderBy(Function(n) n, StringComparer.Ordinal).ToArray())
+        End Using
+    End Sub
+
+    ' Create shortcut proposes the project's name.
+    <Fact>
+    Public Sub CreateShortcutProposesTheProjectsName()
+        Forms.AnaSayfa.OpenFileDialog1.FileName = IO.Path.Combine(IO.Path.GetTempPath(), "Plant.spr")
+        Using f As New CreateShortcutDialog
+            f.Show()
+            Assert.Equal("Plant", f.TextBox1.Text)
+        End Using
+    End Sub
+
+    ' Add Barcode on a print template takes the Default.Dat shipped beside the program into the
+    ' project and shows its barcode.
+    <Fact>
+    Public Sub AddBarcodeTakesTheShippedDefaultDat()
+        Dim d As String = TempDir("dat")
+        Forms.AnaSayfa.OpenFileDialog1.FileName = d & ".spr"
+        Dim cp As ControlPanel = Forms.ControlPanel
+        cp.BarcodeAdd.PerformClick()
+        Assert.True(IO.File.Exists(IO.Path.Combine(d, "Default.Dat")))
+        Dim pic As PictureBox = cp.Panel2.Controls.OfType(Of PictureBox).Single(Function(p) CStr(p.Tag).StartsWith("Default.Dat"))
+        Assert.NotNull(New ZXing.BarcodeReader().Decode(CType(pic.Image, Drawing.Bitmap)))
+        cp.Panel2.Controls.Clear()
+    End Sub
+
+    ' A template's background image, copied into the project, is shown again when the template is
+    ' opened and is drawn under the runtime's print to an image file.
+    <Fact>
+    Public Sub TemplateBackgroundImageReopensAndPrints()
+        Dim d As String = TempDir("bg"), png As String = IO.Path.Combine(TempDir("png"), "back.png")
+        Using b As New Drawing.Bitmap(40, 30)
+            Drawing.Graphics.FromImage(b).Clear(Drawing.Color.Red)
+            b.Save(png, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Forms.AnaSayfa.OpenFileDialog1.FileName = d & ".spr"
+        Dim cp As ControlPanel = Forms.ControlPanel
+        cp.DataGridView4.Rows.Clear()
+        cp.DataGridView4.Rows.Add("Bg", "Print Image File", cp.pic_kopyala(png), "100", "100", d, "96", "Portrait")
+        cp.TemplateCombo.Items.Clear()
+        cp.TemplateCombo.Items.Add("Bg")
+        cp.TemplateCombo.SelectedItem = "Bg"
+        cp.panel2refresh()
+        Assert.NotNull(cp.Panel2.BackgroundImage)
+        Forms.PrintPanel.PanelYazdır("Bg")
+        Using bmp As New Drawing.Bitmap(IO.Directory.GetFiles(d, "*.bmp").Single())
+            Assert.Equal(Drawing.Color.Red.ToArgb(), bmp.GetPixel(5, 5).ToArgb())
+        End Using
+        cp.DataGridView4.Rows.Clear()
+        cp.TemplateCombo.Items.Clear()
+        cp.panel2refresh()
+    End Sub
+
+    ' Print to "Print Image File" writes the template, with its tag's value in the barcode, inside
+    ' the chosen folder.
+    <Fact>
+    Public Sub PrintImageFileWritesInsideTheChosenFolder()
+        Dim tc As Tag_Creator = Forms.Tag_Creator
+        tc.DataGridView1.Rows.Clear()
+        tc.DataGridView1.Rows.Add("Internal", "Lot", "Floatpoint", "4711", "Not Historical", "", "", "")
+        tc.tag_say()
+        Dim d As String = TempDir("prt"), folder As String = TempDir("printed")
+        Forms.AnaSayfa.OpenFileDialog1.FileName = d & ".spr"
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Default.Dat"), IO.Path.Combine(d, "Default.Dat"))
+        Dim cp As ControlPanel = Forms.ControlPanel
+        cp.DataGridView4.Rows.Clear()
+        cp.DataGridView5.Rows.Clear()
+        cp.DataGridView4.Rows.Add("Lots", "Print Image File", "", "200", "400", folder, "96", "Portrait")
+        cp.DataGridView5.Rows.Add("Lots", "Barcode_0", "Default.Dat", "Lot", "NotSet", "10;10")
+        cp.TemplateCombo.Items.Clear()
+        cp.TemplateCombo.Items.Add("Lots")
+        cp.TemplateCombo.SelectedItem = "Lots"
+        cp.panel2refresh()
+        cp.PrinterCombo.Items.Add("Print Image File")
+        cp.PrinterCombo.SelectedItem = "Print Image File"
+        cp.Print.PerformClick()
+        Using bmp As New Drawing.Bitmap(IO.Directory.GetFiles(folder, "*.bmp").Single())
+            Assert.Equal("4711", New ZXing.BarcodeReader().Decode(bmp).Text)
+        End Using
+        cp.PrinterCombo.Items.Remove("Print Image File")
+        cp.DataGridView4.Rows.Clear()
+        cp.DataGridView5.Rows.Clear()
+        cp.TemplateCombo.Items.Clear()
+        cp.panel2refresh()
+    End Sub
 End Class
