@@ -59,15 +59,14 @@ Public Class OutsideLibrariesTests
     Public Sub SaveBackupZipHoldsTheProjectFolderAndItsActiveXFolders()
         Dim d As String = IO.Path.Combine(TempDir("zip"), "Plant")
         IO.Directory.CreateDirectory(IO.Path.Combine(d, "ActiveX_1"))
-        IO.File.WriteAllText(d & ".spr", "")
-        IO.File.WriteAllText(IO.Path.Combine(d, "Main.syf"), "")
         IO.File.WriteAllText(IO.Path.Combine(d, "ActiveX_1", "Gauge.axf"), "")
         Dim ana As AnaSayfa = Forms.AnaSayfa
         ana.OpenFileDialog1.FileName = d & ".spr"
-        AnaSayfa.project_folder = d
-        ana.ziple()
+        Assert.True(ana.ToolStripButton3Click(False))
         Using zip = Ionic.Zip.ZipFile.Read(IO.Directory.GetFiles(IO.Path.Combine(d, "Backup"))(0))
-            Assert.Equal({"Plant.spr", "Plant/ActiveX_1/Gauge.axf", "Plant/Main.syf"}, zip.EntryFileNames.Where(Function(n) Not n.EndsWith("/")).OrderBy(Function(n) n, StringComparer.Ordinal).ToArray())
+            Assert.Contains("Plant/ActiveX_1/Gauge.axf", zip.EntryFileNames)
+            Assert.Contains("Plant/CtrlP.ctr", zip.EntryFileNames)
+            Assert.All(zip.EntryFileNames, Sub(n) Assert.True(n = "Plant.spr" OrElse n.StartsWith("Plant/"), n))
         End Using
     End Sub
 
