@@ -985,7 +985,7 @@ Partial Class AnaSayfa
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.AutoSize = True
+        Me.AutoSize = False
         Me.ClientSize = New System.Drawing.Size(968, 566)
         Me.Controls.Add(Me.TSDatagrid)
         Me.Controls.Add(Me.DataGridView2)

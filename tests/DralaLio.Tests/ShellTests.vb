@@ -138,4 +138,36 @@ Public Class ShellTests
         Assert.Equal(5, Forms.AnaSayfa.password)
         Assert.Equal("Operator", Forms.AnaSayfa.account_name)
     End Sub
+
+    <Fact>
+    Public Sub TagEditorOpensInTheMainWindowsWholeClientArea()
+        Dim ana = Forms.AnaSayfa
+        ana.OpenFileDialog1.FileName = NewProjectWithDatabase()
+        ana.TagCreatorToolStripMenuItem.PerformClick()
+        Dim mdi As MdiClient = ana.Controls.OfType(Of MdiClient)().Single()
+        Assert.Same(ana, Forms.Tag_Creator.MdiParent)
+        ' The MDI client area fills the window below the toolbar (an auto-sized container got 1 x 1).
+        Assert.Equal(ana.ClientSize.Width, mdi.Width)
+        Assert.Equal(ana.ClientSize.Height - ana.ToolStrip1.Height, mdi.Height)
+        Forms.Tag_Creator.Hide()
+        Forms.Tag_Creator.MdiParent = Nothing
+        ana.kayıt_profil = False
+    End Sub
+
+    <Fact>
+    Public Sub SqlServerSavedAsDefaultOnANewUsersSettingsIsReadBackAtTheNextStart()
+        Dim ana = Forms.AnaSayfa
+        Dim cp As ControlPanel = Forms.ControlPanel
+        Dim before As String = ana.GetMySettings("Ayarlar")
+        ' A new user's settings, as the program starts with them; then SQL tab's "save as default" (Button32).
+        ana.MySettingsSave("Ayarlar", CStr(DralaLio.My.MySettings.Default.Properties("Ayarlar").DefaultValue))
+        cp.TextBox6.Text = "127.0.0.1,1433"
+        cp.SetDefaultSettings()
+        cp.TextBox6.Text = ""
+        DralaLio.My.MySettings.Default.Reload()
+        cp.SQL_Conn_Param_get()
+        Assert.Equal("127.0.0.1,1433", cp.TextBox6.Text)
+        ana.MySettingsSave("Ayarlar", before)
+        PointSqlSettingsAtStandIn()
+    End Sub
 End Class

@@ -1,5 +1,5 @@
 ' The program's user settings (My.Settings): "Ayarlar" (last project, mode, help language, script zoom,
-' SQL server, dongle serial, version; fields joined by ¶) and "TagCount".
+' SQL server, dongle serial, version; ten fields joined by ¶, all empty at first) and "TagCount".
 Namespace My
 
     Partial Friend NotInheritable Class MySettings
@@ -13,7 +13,7 @@ Namespace My
             End Get
         End Property
 
-        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("")> _
+        <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("¶¶¶¶¶¶¶¶¶")> _
         Public Property Ayarlar() As String
             Get
                 Return CType(Me("Ayarlar"), String)
