@@ -98,6 +98,7 @@ Public Class RuntimeScreen
 
     ' The alarms (rows of Alarm.AlarmGrid, the row being the alarm's number) whose condition holds.
     Private AlarmAktif() As Boolean = {}
+    Private BeepZamani As Date
 
     ' The main runtime window checks the alarms on each refresh of its screen.
     Private Sub AlarmTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles RefreshTimer.Tick
@@ -108,7 +109,8 @@ Public Class RuntimeScreen
     ''' Compares each alarm's tag (cell 0, or one bit of it: cell 2) with its compare value or tag
     ''' (cell 3) by its expression (cell 4), with the hysteresis (cell 7) while it holds, when its
     ''' enable compare (cell 5) allows. An alarm that starts to hold gets a row in AlarmTable, one
-    ''' that stops gets its EndTime. StTag_Alarm counts those that hold.
+    ''' that stops gets its EndTime; each runs its Activated or Deactivated function list.
+    ''' StTag_Alarm counts those that hold.
     ''' </summary>
     Friend Sub AlarmKontrol()
         If AnaSayfa.RuntimeAcik = False Then Exit Sub
@@ -141,6 +143,8 @@ Public Class RuntimeScreen
                 tutar = tutar And izin(CInt(c(2)))
             End If
             If tutar Then sayi += 1
+            ' Beep On (cell 8): a beep a second while such an alarm holds.
+            If tutar AndAlso CStr(r.Cells(8).Value) = "True" AndAlso Now >= BeepZamani Then BeepZamani = Now.AddSeconds(1) : My.Computer.Audio.PlaySystemSound(Media.SystemSounds.Beep)
             If tutar = AlarmAktif(i) Then Continue For
             AlarmAktif(i) = tutar
             Try
@@ -151,14 +155,19 @@ Public Class RuntimeScreen
                     co.Parameters.AddWithValue("@d", Now)
                     co.Parameters.AddWithValue("@n", i)
                     co.Parameters.AddWithValue("@m", CStr(r.Cells(6).Value))
-                    co.Parameters.AddWithValue("@v", v)
-                    co.Parameters.AddWithValue("@s", sp)
+                    ' The Displayed Value Tag and Displayed Set Tag (cells 20, 21), where set, give the values shown.
+                    Dim dv As String = Tag_Creator.RWTagValue(CStr(r.Cells(20).Value))
+                    Dim ds As String = Tag_Creator.RWTagValue(CStr(r.Cells(21).Value))
+                    co.Parameters.AddWithValue("@v", If(dv Is Nothing, v, Val(dv)))
+                    co.Parameters.AddWithValue("@s", If(ds Is Nothing, sp, Val(ds)))
                     co.Parameters.AddWithValue("@g", CInt(Val(r.Cells(13).Value)))
                     co.Parameters.AddWithValue("@p", CInt(Val(r.Cells(14).Value)))
                     co.ExecuteNonQuery()
                 End Using
             Catch ex As Exception
             End Try
+            ' The Activated (cell 10) or Deactivated (cell 12) function list, run as a screen object's.
+            fare_up(Me, grup_tag(CStr(r.Cells(If(tutar, 10, 12)).Value), True, 0, 0, -1))
         Next
         AnaSayfa.StTag_Alarm = sayi
     End Sub

@@ -13,7 +13,7 @@ Partial Public Class RuntimeScreen_Client
 
     Friend WithEvents PrintDocument2 As System.Drawing.Printing.PrintDocument
 
-    Private Sub fare_up(ByVal sender As Object, ByVal fonksiyon As String)
+    Friend Sub fare_up(ByVal sender As Object, ByVal fonksiyon As String)
         ' Any error not caught below jumps to hata and ends the whole loop, so the remaining
         ' actions in the list do not run; the user only sees the error text.
         On Error GoTo hata

@@ -70,11 +70,13 @@ Partial Public Class RuntimeScreen_Client
     ''' <summary>
     ''' Resolves a tag name to its row in Tag_Creator.DataGridView1 and registers
     ''' "objRow/tsRow/cell\" in this screen's RefreshList column, so val_geldi refreshes that cell
-    ''' when the tag changes. -1 when the tag does not exist.
+    ''' when the tag changes (not for ObjeCell -1). -1 when the tag does not exist.
     ''' </summary>
     Friend Function tag_satır_ilk(ByVal TagName As String, ByVal ObjeIndex As Integer, ByVal TsObjeIndex As Integer, ByVal ObjeCell As Integer) As Integer
         Dim a As Integer = Array.IndexOf(Tag_Creator.TagTableTagName, TagName)
         If a = -1 Then Return -1
+        ' A function list's tags (grup_tag's ObjeCell -1) are only looked up: no cell shows them.
+        If ObjeCell = -1 Then Return a
         With Tag_Creator.DataGridView1.Rows(a).Cells(me_remote_screen_no)
             .Value = .Value & (ObjeIndex & "/" & TsObjeIndex & "/" & ObjeCell & "\")
         End With

@@ -51,9 +51,8 @@ Public Class ViewsTests
         GetType(RuntimeScreen_Client).GetMethod("obje_Validated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(rs, New Object() {tb, EventArgs.Empty})
     End Sub
 
-    <Fact>
-    Public Sub TagOverItsLimitRaisesAnAlarmThatTheAlarmViewShowsAndAcknowledges()
-        ' Tag_1 > 80, as the alarm manager stores a row.
+    ' The one alarm Tag_1 > 80, as the alarm manager stores a row.
+    Private Shared Function AlarmOverEighty() As DataGridView
         Dim a As DataGridView = Forms.Alarm.AlarmGrid
         a.Rows.Clear()
         a.Rows.Add()
@@ -63,6 +62,12 @@ Public Class ViewsTests
             a(cells(i), 0).Value = values(i)
         Next
         a(5, 0).Tag = ""
+        Return a
+    End Function
+
+    <Fact>
+    Public Sub TagOverItsLimitRaisesAnAlarmThatTheAlarmViewShowsAndAcknowledges()
+        Dim a As DataGridView = AlarmOverEighty()
         Dim rs As RuntimeScreen = OpenRuntime("Alarm View")
         Try
             Dim av As AlarmView.AlarmView = rs.Controls.Find("AlarmView_1", True)(0)
@@ -75,6 +80,69 @@ Public Class ViewsTests
             grid.Rows(0).Selected = True
             CType(Part(av, "Acknowledge"), ToolStripItem).PerformClick()
             Assert.Equal(1, CInt(Scalar(rs, "SELECT COUNT(*) FROM AlarmTable WHERE [AlarmNo]=0 AND [Acknowledge] IS NOT NULL")))
+        Finally
+            CloseRuntime(rs)
+            a.Rows.Clear()
+        End Try
+    End Sub
+
+    ' The Activated list (as Fonsiyon stores it: Tag_2 = 1, Tag_1 copied to Tag_3) runs when the
+    ' alarm starts, the Deactivated one (Tag_2 = 7) when it ends, each logged as an alarm's function.
+    <Fact>
+    Public Sub AlarmRunsItsActivatedListWhenItStartsAndItsDeactivatedListWhenItEnds()
+        Dim a As DataGridView = AlarmOverEighty()
+        a(10, 0).Value = "ConsToTag/1\Tag_2" & Chr(2) & "TagToTag/Tag_1\Tag_3" & Chr(2)
+        a(12, 0).Value = "ConsToTag/7\Tag_2" & Chr(2)
+        Dim rs As RuntimeScreen = OpenRuntime("Alarm View")
+        Dim tc As Tag_Creator = Forms.Tag_Creator
+        Try
+            Type(rs, "90")
+            Assert.True(PtyLine.WaitFor(Function() tc.TagTableTagValue(2) = "90", 10000))
+            Assert.Equal("1", tc.TagTableTagValue(1))
+            Type(rs, "60")
+            Assert.True(PtyLine.WaitFor(Function() tc.TagTableTagValue(1) = "7", 10000))
+            Assert.Equal(3, CInt(Scalar(rs, "SELECT COUNT(*) FROM EventTable WHERE [Child]='AlarmView' AND [Info]='Function'")))
+        Finally
+            CloseRuntime(rs)
+            a.Rows.Clear()
+        End Try
+    End Sub
+
+    ' An alarm with Beep On beeps while it holds: the beep reaches the sound device, here ALSA's
+    ' default device pointed at a file.
+    <Fact>
+    Public Sub AlarmWithBeepOnBeeps()
+        Dim d As String = TempDir("beep_")
+        Dim conf As String = IO.Path.Combine(d, "asound.conf")
+        IO.File.WriteAllText(conf, "pcm.!default { type file; slave { pcm { type null } } file """ & IO.Path.Combine(d, "beep.raw") & """ format ""raw"" }")
+        Dim alsa As String = Environment.GetEnvironmentVariable("ALSA_CONFIG_PATH")
+        Environment.SetEnvironmentVariable("ALSA_CONFIG_PATH", conf)
+        Dim a As DataGridView = AlarmOverEighty()
+        a(8, 0).Value = True
+        Dim rs As RuntimeScreen = OpenRuntime("Alarm View")
+        Try
+            Type(rs, "90")
+            Assert.True(PtyLine.WaitFor(Function() IO.File.Exists(IO.Path.Combine(d, "beep.raw")), 10000))
+        Finally
+            CloseRuntime(rs)
+            a.Rows.Clear()
+            Environment.SetEnvironmentVariable("ALSA_CONFIG_PATH", alsa)
+        End Try
+    End Sub
+
+    ' The Displayed Value Tag (Tag_2) gives the alarm's logged value; with no Displayed Set Tag
+    ' the set value is the compare value.
+    <Fact>
+    Public Sub AlarmLogsItsDisplayedValueTag()
+        Dim a As DataGridView = AlarmOverEighty()
+        a(20, 0).Value = "Tag_2"
+        a(21, 0).Value = ""
+        Dim rs As RuntimeScreen = OpenRuntime("Alarm View")
+        Try
+            rs.val_gir(1, "33", "")
+            Type(rs, "90")
+            Assert.True(PtyLine.WaitFor(Function() CInt(Scalar(rs, "SELECT COUNT(*) FROM AlarmTable")) = 1, 10000))
+            Assert.Equal({33.0, 80.0}, {CDbl(Scalar(rs, "SELECT [Value] FROM AlarmTable")), CDbl(Scalar(rs, "SELECT [SetValue] FROM AlarmTable"))})
         Finally
             CloseRuntime(rs)
             a.Rows.Clear()
