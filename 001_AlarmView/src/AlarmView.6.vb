@@ -130,9 +130,8 @@ Partial Public Class AlarmView
         Acknowledgesource.TrimToSize()
 
         Dim rowloop1, startrow, endrow As Integer
-        ' Styling runs only while this handler is attached. In between, the loop writes the
-        ' current time into column 12 of each visible row.
-        AddHandler DataGridView1.CellFormatting, New DataGridViewCellFormattingEventHandler(AddressOf Me.DataGridView1_CellFormatting)
+        ' The loop writes the current time into column 12 of each visible row, so those rows are
+        ' formatted again.
         startrow = DataGridView1.FirstDisplayedScrollingRowIndex
         If startrow > -1 Then
             endrow = GetDisplayedRowsEndIndex()
@@ -140,9 +139,6 @@ Partial Public Class AlarmView
                 DataGridView1.Rows(rowloop1).Cells(12).Value = Now
             Next
         End If
-        ' A new delegate over the same method and instance compares equal, so this detaches the
-        ' one added above.
-        RemoveHandler DataGridView1.CellFormatting, New DataGridViewCellFormattingEventHandler(AddressOf Me.DataGridView1_CellFormatting)
 
     End Sub
 
@@ -167,13 +163,11 @@ Partial Public Class AlarmView
         ' Horizontal scrolling leaves the visible row range unchanged, so nothing is redone.
         If e.ScrollOrientation = System.Windows.Forms.ScrollOrientation.HorizontalScroll Then Exit Sub
         Dim rowloop1, startrow, endrow As Integer
-        AddHandler DataGridView1.CellFormatting, New DataGridViewCellFormattingEventHandler(AddressOf Me.DataGridView1_CellFormatting)
         startrow = DataGridView1.FirstDisplayedScrollingRowIndex
         endrow = GetDisplayedRowsEndIndex()
         For rowloop1 = startrow To endrow
             DataGridView1.Rows(rowloop1).Cells(12).Value = Now
         Next
-        RemoveHandler DataGridView1.CellFormatting, New DataGridViewCellFormattingEventHandler(AddressOf Me.DataGridView1_CellFormatting)
     End Sub
 
     ''' <summary>
@@ -182,13 +176,11 @@ Partial Public Class AlarmView
     Private Sub DataGridView1_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.SizeChanged
         If DataGridView1.FirstDisplayedScrollingRowIndex = -1 Then Exit Sub
         Dim rowloop1, startrow, endrow As Integer
-        AddHandler DataGridView1.CellFormatting, New DataGridViewCellFormattingEventHandler(AddressOf Me.DataGridView1_CellFormatting)
         startrow = DataGridView1.FirstDisplayedScrollingRowIndex
         endrow = GetDisplayedRowsEndIndex()
         For rowloop1 = startrow To endrow
             DataGridView1.Rows(rowloop1).Cells(12).Value = Now
         Next
-        RemoveHandler DataGridView1.CellFormatting, New DataGridViewCellFormattingEventHandler(AddressOf Me.DataGridView1_CellFormatting)
     End Sub
 
     ''' <summary>
@@ -196,7 +188,7 @@ Partial Public Class AlarmView
     ''' the row when checking whether a style already matches, so repeated formatting passes don't
     ''' rewrite unchanged styles.
     ''' </summary>
-    Private Sub DataGridView1_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs)
+    Private Sub DataGridView1_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles DataGridView1.CellFormatting
 
         Dim ToopTipText As String
         ' Fonts change only while Active is disabled: Label2's font for rows with an empty column

@@ -151,16 +151,12 @@ last:
         AllResults.Clear()
         AllResults.TrimToSize()
 
-        AddHandler DataGridView1.CellFormatting, AddressOf DataGridView1_CellFormatting
-
         i = DataGridView1.FirstDisplayedScrollingRowIndex
         If i > -1 Then
             For s = i To GetDisplayedRowsEndIndex()
                 DataGridView1.Rows(s).Cells(12).Value = Now
             Next s
         End If
-
-        RemoveHandler DataGridView1.CellFormatting, AddressOf DataGridView1_CellFormatting
 
     End Sub
 #End Region

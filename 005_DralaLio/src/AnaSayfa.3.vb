@@ -659,6 +659,9 @@ err:
         Tag_Creator.RtuDisconnect()
         Tag_Creator.PpiDisconnect()
         Tag_Creator.RtuSlvDisconnect()
+        Tag_Creator.ProfinetDisconnect()
+        Tag_Creator.HostlinkDisconnect()
+        Tag_Creator.MewtocolDisconnect()
         Connect_kp_Timer.Enabled = True
     End Sub
 

@@ -1365,19 +1365,20 @@ namespace Fenvovo.ClientAce.DraleLin
 			// Initialize items
 			ItemIdentifier[] items = new ItemIdentifier[4];
 			
-			items[0] = new ItemIdentifier();
-			items[0].ItemName	= ChannelName + NetworkAdapter;
+			items[1] = new ItemIdentifier();
+			items[1].ItemName	= ChannelName + NetworkAdapter;
 			// The ClientHandle holds the target control itself, so CallbackMethod can route each
 			// value by the type of that handle.
-			items[0].ClientHandle = comboBoxNetworkAdapter;
-			items[0].DataType = typeof(string);
+			items[1].ClientHandle = comboBoxNetworkAdapter;
+			items[1].DataType = typeof(string);
 
-			items[1] = new ItemIdentifier();
-			items[1].ItemName	= ChannelName + AvailableNetworkAdapters;
+			// The adapter list comes first, so the adapter that follows it can be selected.
+			items[0] = new ItemIdentifier();
+			items[0].ItemName	= ChannelName + AvailableNetworkAdapters;
 			// A string handle marks the adapter list, because it has no control of its own and has
 			// to be parsed before it is shown.
-			items[1].ClientHandle = AvailableNetworkAdapters;
-			items[1].DataType = typeof(string[]);
+			items[0].ClientHandle = AvailableNetworkAdapters;
+			items[0].DataType = typeof(string[]);
 
 			items[2] = new ItemIdentifier();
 			items[2].ItemName	= ChannelName + DutyCycle;
@@ -1904,7 +1905,7 @@ namespace Fenvovo.ClientAce.DraleLin
 					ArrayList tempTabPages = new ArrayList();
 					
 					// Copy current tab pages to array
-					foreach (TabPage tabPage in tabControl.TabPages)
+					foreach (TabPage tabPage in new ArrayList(tabControl.TabPages))
 					{
 						// Channel Settings is left in place so the Diagnostics page ends up
 						// second. Every other page, device tabs included, is taken out and put

@@ -107,6 +107,8 @@ Partial Public Class PpiServer
     Private YazVar(0) As Boolean
     Private YazRowNo(0) As Integer
     Private YazSıra As Integer
+    ''' <summary>True while the frame on the line is the write of slot YazSıra, False for a read.</summary>
+    Private YazGitti As Boolean
     Private NotAvaTagName(0) As String
     Private ReadValueBlok(0) As Boolean
 

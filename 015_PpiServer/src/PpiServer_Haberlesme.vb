@@ -241,7 +241,8 @@ L1:
         If Step_ = 0 Then
             If PollSyc_ < PollTime Then Exit Sub
             ' A queued write goes before the next read.
-            If YazVar(YazSıra) Then
+            YazGitti = YazVar(YazSıra)
+            If YazGitti Then
                 YazValue()
             Else
                 SerialPort1.Write(CStr(DataGridView2.Rows(RowNo_).Cells(14).Value))
@@ -291,7 +292,7 @@ L1:
         Else
             ClearCounter()
         End If
-        If YazVar(YazSıra) Then
+        If YazGitti Then
             YazBitti()
         Else
             ReadValue()
@@ -300,7 +301,7 @@ L1:
 Yanlis:
         ' A wrong answer: the read or write is given up and the next frame goes out after the
         ' poll time.
-        If YazVar(YazSıra) Then
+        If YazGitti Then
             RaiseEvent SetErr_(Me, YazRowNo(YazSıra))
             YazBitti()
         Else
@@ -312,7 +313,7 @@ Yanlis:
 
     ' The row whose frame is on the line: the queued write, or the first row of the read block.
     Private Function IslenenSatir() As Integer
-        If YazVar(YazSıra) Then Return YazRowNo(YazSıra)
+        If YazGitti Then Return YazRowNo(YazSıra)
         Return RowNo_
     End Function
 
@@ -324,7 +325,7 @@ Yanlis:
         For i As Integer = 0 To TreeView1.Nodes(0).Nodes.Count - 1
             If TreeView1.Nodes(0).Nodes(i).Text = DataGridView2.Rows(IslenenSatir).Cells(0).Value Then TreeView1.Nodes(0).Nodes(i).BackColor = Color.Salmon
         Next
-        If YazVar(YazSıra) Then
+        If YazGitti Then
             RaiseEvent SetErr_(Me, YazRowNo(YazSıra))
             YazBitti()
         Else

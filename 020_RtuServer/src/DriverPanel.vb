@@ -387,9 +387,6 @@ Public MustInherit Class DriverPanel
         ReDim LastGoodValueTime(Tags.Length - 1)
         SyncLock Failed
             Failed.Clear()
-            For Each t As TagDef In Tags
-                Failed(t.Station) = False
-            Next
         End SyncLock
         SyncLock Writes
             Writes.Clear()
@@ -522,7 +519,7 @@ Public MustInherit Class DriverPanel
 
     Private Sub StationState(ByVal station As String, ByVal fail As Boolean)
         SyncLock Failed
-            If Failed(station) = fail Then Exit Sub
+            If Failed.ContainsKey(station) AndAlso Failed(station) = fail Then Exit Sub
             Failed(station) = fail
         End SyncLock
         If fail Then Post(Sub() RaiseTimeOut(station)) Else Post(Sub() RaiseConnected(True))

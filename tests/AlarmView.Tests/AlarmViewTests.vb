@@ -201,4 +201,27 @@ Public Class AlarmViewTests
         Assert.Equal("valve replaced", Scalar(db, "SELECT [OperatorMessage] FROM AlarmTable WHERE [AlarmNo] = 1"))
         Assert.Equal("1:valve replaced", forPartner)
     End Sub
+    ' Shown on a screen, an active alarm's row takes the alarm colours of its number and an
+    ' acknowledged one the acknowledge colours.
+    <Fact>
+    Public Sub RowsShowTheAlarmAndAcknowledgeColours()
+        Dim db As String = Nothing
+        Dim view As Global.AlarmView.AlarmView = RuntimeView(db)
+        view.AlarmBColor = {Drawing.Color.Salmon, Drawing.Color.Salmon}
+        view.AckBColor = {Drawing.Color.LightGreen, Drawing.Color.LightGreen}
+        Scalar(db, "UPDATE AlarmTable SET [Acknowledge] = GETDATE(), [AckUserName] = 'op1' WHERE [AlarmNo] = 1")
+        Using screen As New Form With {.Width = 800, .Height = 400}
+            view.Dock = DockStyle.Fill
+            screen.Controls.Add(view)
+            screen.Show()
+            view.RefreshFromScada()
+            Dim grid As DataGridView = WaitForRows(view, 2)
+            Dim colours = Function() {grid.Rows(0).Cells(1).Value, grid.Rows(0).Cells(5).Style.BackColor, grid.Rows(1).Cells(1).Value, grid.Rows(1).Cells(5).Style.BackColor}
+            Dim until As Date = Now.AddSeconds(10)
+            While grid.Rows(1).Cells(5).Style.BackColor <> Drawing.Color.Salmon And Now < until
+                Application.DoEvents()
+            End While
+            Assert.Equal(New Object() {"Pump fault", Drawing.Color.LightGreen, "Tank high", Drawing.Color.Salmon}, colours())
+        End Using
+    End Sub
 End Class

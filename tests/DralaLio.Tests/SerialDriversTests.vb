@@ -222,4 +222,34 @@ Public Class SerialDriversTests
             CloseProject()
         End Try
     End Sub
+
+    ''' <summary>The editor's Disconnect stops the Mewtocol network too, so a station address
+    ''' corrected then is the one that Connect polls.</summary>
+    <Fact>
+    Public Sub DisconnectThenConnectPollsACorrectedMewtocolStation()
+        Dim line As New PtyLine
+        Dim onWas As Boolean = Forms.AnaSayfa.Connection_On.Available, offWas As Boolean = Forms.AnaSayfa.Connection_Off.Available, offEnabled As Boolean = Forms.AnaSayfa.Connection_Off.Enabled
+        Try
+            Dim plc As New MewtocolDevice.MewtocolPlc With {.Station = 5}
+            plc.Registers("D100") = 1234
+            plc.Start(line.B)
+            Dim folder As String = NewProject({"Mewtocol / 1", "Level", "Usigned int16"})
+            ' No parity: Mono cannot open a pseudo-terminal a second time with odd parity.
+            NetworkFile(folder & "Mewtocol_1.mwt", {"A|Mewtocol'" & line.A & ",9600,None,1,8,None,50,300", "B|Station 1'1,2", "C|Group 1'Cycle 1"}, {"Tag|Station 1'1,2|Group 1|Cycle 1|DW 100|Level|Usigned int16|0|"})
+            Forms.Tag_Creator.MewtocolNetYap()
+            Connect(False)
+            Forms.AnaSayfa.Connection_On.PerformClick()
+            Dim station As Object = Forms.Tag_Creator.SplitContainer10.Panel2.Controls(0)
+            station.StationAdress_("Station 1") = 5
+            Connect(False)
+            Assert.True(PtyLine.WaitFor(Function() Value("Level") = "1234", 10000))
+        Finally
+            CloseProject()
+            line.Dispose()
+            Forms.AnaSayfa.Connection_On.Visible = onWas
+            Forms.AnaSayfa.Connection_Off.Visible = offWas
+            Forms.AnaSayfa.Connect_kp_Timer.Enabled = False
+            Forms.AnaSayfa.Connection_Off.Enabled = offEnabled
+        End Try
+    End Sub
 End Class

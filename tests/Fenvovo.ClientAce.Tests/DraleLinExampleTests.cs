@@ -1,3 +1,5 @@
+using System.Collections.Generic;
+using System.Linq;
 using System.Windows.Forms;
 using Fenvovo.ClientAce.OpcDaClient;
 using Xunit;
@@ -36,6 +38,45 @@ namespace Fenvovo.ClientAce.Tests
                     DaServerMgtTests.PumpUntil(() => Text(form, "textBoxBaudRate") == "19200");
                     Assert.Equal("19200", Text(form, "textBoxBaudRate"));
                     mgt.Disconnect();
+                    form.Close();
+                }
+            });
+        }
+
+        // The Network Adapter box shows the adapter that the server names for the channel.
+        [Fact]
+        public void NetworkAdapterBoxShowsTheServersAdapter()
+        {
+            DaServerMgtTests.OnUiThread(() =>
+            {
+                using (DraleLinExample.ExampleForm form = new DraleLinExample.ExampleForm())
+                {
+                    form.Show();
+                    DaServerMgtTests.PumpUntil(() => Text(form, "comboBoxNetworkAdapter") == "Default");
+                    Assert.Equal("Default", Text(form, "comboBoxNetworkAdapter"));
+                    form.Close();
+                }
+            });
+        }
+
+        // Diagnostics switched off and on again comes back as the second page, the others behind
+        // it in their order.
+        [Fact]
+        public void DiagnosticsPageReturnsSecondWithTheOtherPagesInOrder()
+        {
+            DaServerMgtTests.OnUiThread(() =>
+            {
+                using (DraleLinExample.ExampleForm form = new DraleLinExample.ExampleForm())
+                {
+                    form.Show();
+                    TabControl tabs = (TabControl)form.Controls.Find("tabControl", true)[0];
+                    CheckBox diagnostics = (CheckBox)form.Controls.Find("checkBoxEnableDiagnostics", true)[0];
+                    DaServerMgtTests.PumpUntil(() => Text(form, "textBoxBaudRate") == "9600" && diagnostics.Checked);
+                    diagnostics.Checked = false;
+                    List<string> pages = tabs.TabPages.Cast<TabPage>().Select(p => p.Text).ToList();
+                    diagnostics.Checked = true;
+                    pages.Insert(1, "Diagnostics");
+                    Assert.Equal(pages, tabs.TabPages.Cast<TabPage>().Select(p => p.Text));
                     form.Close();
                 }
             });

@@ -80,4 +80,21 @@ Public Class PpiServerTests
         Dim tags = CType(second.TagList_(), String(,))
         Assert.Equal({"V 104.3", "Tag_3", "Boolean"}, {tags(3, 2), tags(4, 2), tags(5, 2)})
     End Sub
+
+    ' A write queued while a read's frame is on the line goes out after that read's answer.
+    <Fact>
+    Public Sub WriteQueuedDuringAReadReachesThePlc()
+        Using line As New PtyLine
+            Dim plc As New PpiPlc
+            Dim v() As Byte = plc.Area(132)
+            plc.Start(line.B)
+            Dim values As New Dictionary(Of UInteger, String)
+            Dim m = Driver(line.A, values)
+            Dim stepField = GetType(Global.PpiServer.PpiServer).GetField("Step_", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Assert.True(PtyLine.WaitFor(Function() values.Count = 3 AndAlso CInt(stepField.GetValue(m)) <> 0), "no read on the line")
+            m.Value_(1) = "77"
+            Assert.True(PtyLine.WaitFor(Function() v(102) = 0 AndAlso v(103) = 77), "write frame not sent")
+            m.Connect_ = False
+        End Using
+    End Sub
 End Class

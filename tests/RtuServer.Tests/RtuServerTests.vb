@@ -49,4 +49,36 @@ Public Class RtuServerTests
             line.Dispose()
         End Try
     End Sub
+
+    ''' <summary>The status strip says "Connected" (and Connected_ is raised) once the slave
+    ''' answers, and the station's time-out on a silent line.</summary>
+    <Fact>
+    Public Sub StatusShowsConnectedOnAHealthyLinkAndTimeOutOnASilentOne()
+        SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+        Dim line As New PtyLine, silentLine As New PtyLine
+        Dim slave As New RtuSlave.RtuSlave
+        Dim drv As New RtuServer.RtuServer_, silent As New RtuServer.RtuServer_
+        Try
+            Dim slaveFile As String = Path.GetTempFileName
+            File.WriteAllLines(slaveFile, {"D" & S & "1" & S & "1" & S & "1" & S & "1" & S & "1" & S & "1" & S, "A" & S & "Station 1'" & line.B & ",9600,None,1,None,1,FH", "B" & S & "T1",
+                "Tag" & S & "T1" & S & "40001" & S & "Speed" & S & "Signed int16" & S & "1234" & S & S & S & S})
+            slave.LoadSettings_ = slaveFile
+            slave.Connect_ = True
+            drv.LoadSettings_ = Settings(line.A & ",9600,8,None,One", "40001|Speed|Signed int16|0")
+            silent.LoadSettings_ = Settings(silentLine.A & ",9600,8,None,One", "40001|Speed|Signed int16|0")
+            Dim connected As Boolean
+            AddHandler drv.Connected_, Sub(o, st) connected = st
+            drv.MainTagIndex = {0} : silent.MainTagIndex = {0}
+            drv.Connect_ = True : silent.Connect_ = True
+            Dim status = Function(d As Control) d.Controls.OfType(Of StatusStrip).First.Items(0).Text
+            Assert.True(PtyLine.WaitFor(Function() connected AndAlso status(drv) = "Connected"), status(drv))
+            Assert.True(PtyLine.WaitFor(Function() status(silent) = "1 Time Out"), status(silent))
+        Finally
+            drv.Connect_ = False
+            silent.Connect_ = False
+            slave.Connect_ = False
+            line.Dispose()
+            silentLine.Dispose()
+        End Try
+    End Sub
 End Class
