@@ -87,8 +87,6 @@ Partial Public Class AnaSayfa
 
         StTag_Alarm = 0
 
-        kayıt_profil = False
-
 
         If Connection_On.Visible = True Then
 
@@ -113,6 +111,10 @@ Partial Public Class AnaSayfa
             ScreenDesigner.Close()
 
         End If
+
+        ' Cleared after the designers are closed: their closing writes the screen back and marks the
+        ' project unsaved.
+        kayıt_profil = False
 
         Tag_Creator.Visible = False
         ControlPanel.Visible = False
@@ -628,7 +630,7 @@ err_:
         End If
 
         Dim runFilePath As String
-        Dim runArray() As String
+        Dim runName As String
 
         ' Top-level files are copied with overwrite. An error ends the copy without a message, and
         ' files already copied stay in place.
@@ -643,13 +645,13 @@ err_:
 
         For Each dir As String In My.Computer.FileSystem.GetDirectories(project_folder)
 
-            runArray = Split(dir, "\")
+            runName = System.IO.Path.GetFileName(dir)
 
             ' Whole ActiveX_ folders are copied over any earlier copy. RemoteRuntime is never
             ' copied into itself because it lacks the prefix.
-            If runArray(runArray.Length - 1).StartsWith("ActiveX_") Then
+            If runName.StartsWith("ActiveX_") Then
 
-                My.Computer.FileSystem.CopyDirectory(dir, project_folder + "\RemoteRuntime\" + runArray(runArray.Length - 1), True)
+                My.Computer.FileSystem.CopyDirectory(dir, System.IO.Path.Combine(project_folder + "\RemoteRuntime", runName), True)
 
             End If
 

@@ -221,14 +221,11 @@ Partial Public Class AnaSayfa
 
 
     Friend Function RemoteRuntimeIsRun()
-        ' Any error, e.g. reading Id of a process that was never started, ends in False.
+        ' Any error, e.g. asking a process that was never started, ends in False.
         On Error GoTo err
-        If IsNumeric(oProcess.Id) = False Then Return False
-        Dim para As Process
-        ' A match needs both the process name "DralaLio" and the same Id as oProcess.
-        For Each para In Process.GetProcessesByName("DralaLio")
-            If para.Id = oProcess.Id Then Return True
-        Next
+        ' The started process itself is asked: under Mono another program's process is named after
+        ' the runtime, not "DralaLio".
+        Return Not oProcess.HasExited
 err:
         Return False
     End Function
@@ -264,20 +261,18 @@ FarkliSürümde:
 
     Private Sub Development_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Development.Click
         Try
-            If IsNumeric(oProcess.Id) Then
-                For Each para In Process.GetProcessesByName("DralaLio")
-                    If para.Id = oProcess.Id Then
-                        If MsgBox("This project already runing! Are you want to continue", MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
-                            oProcess.CloseMainWindow()
-                            ' Closing the main window asks the running runtime to quit, and the
-                            ' wait is bounded at 20 seconds.
-                            oProcess.WaitForExit(20000)
-                        Else
-                            Exit Sub
-                        End If
-
-                    End If
-                Next
+            ' Only the "already running" check needs the process of "Runtime (Development Continue)";
+            ' what follows runs at every runtime start.
+            If RemoteRuntimeIsRun() Then
+                If MsgBox("This project already runing! Are you want to continue", MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
+                    oProcess.CloseMainWindow()
+                    ' Closing the main window asks the running runtime to quit, and the
+                    ' wait is bounded at 20 seconds.
+                    oProcess.WaitForExit(20000)
+                Else
+                    Exit Sub
+                End If
+            End If
 
                 Dim sira, index As Integer
                 If My.Computer.FileSystem.FileExists(project_folder & "\" & "Communication.rnt") Then
@@ -329,7 +324,6 @@ FarkliSürümde:
 
                 ' This releases the handle only; it does not stop the process.
                 oProcess.Close()
-            End If
         Catch ex As Exception
 
         End Try

@@ -7,6 +7,11 @@ Partial Public Class AnaSayfa
 
 
     Private Sub AnaSayfa_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Mono raises Load again each time the window's handle is made anew (ShowInTaskbar and Visible
+        ' in Runtime_Click): the start-up runs once.
+        Static basladi As Boolean
+        If basladi Then Exit Sub
+        basladi = True
         SplashForm.Show()
 
         Try
