@@ -534,10 +534,11 @@ x:
                 RuntimeAcik = True
                 RuntimeScreen.Show()
                 RuntimeScreen.BringToFront()
-                ' The main window is hidden, not closed. err reverses these same three settings.
-                Me.Visible = False
+                ' The main window is hidden, not closed. err reverses these same three settings. Hidden
+                ' last: under Mono ShowInTaskbar makes the window anew, which shows it again.
                 Me.Opacity = 0
                 Me.ShowInTaskbar = False
+                Me.Visible = False
                 Exit Sub
             End If
         Next

@@ -54,6 +54,9 @@ Public Class RuntimeSwitchTests
             For i As Integer = 1 To 5
                 StartRuntimeOnMain()
                 Assert.True(ana.RuntimeAcik)
+                ' The main window is hidden on the screen while the runtime shows.
+                Application.DoEvents()
+                Assert.Equal("", Windows("^DralaLio "))
                 ana.Runtime.PerformClick()
                 Application.DoEvents()
                 Assert.False(ana.RuntimeAcik)
@@ -108,9 +111,9 @@ Public Class RuntimeSwitchTests
         End Try
     End Sub
 
-    ' What xdotool answers to a search of the windows named like the pattern, and then the rest.
+    ' What xdotool answers to a search of the shown windows named like the pattern, and then the rest.
     Private Shared Function Windows(ByVal pattern As String, Optional ByVal rest As String = "") As String
-        Dim p As New Diagnostics.ProcessStartInfo("xdotool", "search --name """ & pattern & """ " & rest) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Dim p As New Diagnostics.ProcessStartInfo("xdotool", "search --onlyvisible --name """ & pattern & """ " & rest) With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using x As Diagnostics.Process = Diagnostics.Process.Start(p)
             Dim o As String = x.StandardOutput.ReadToEnd()
             x.WaitForExit()
