@@ -30,7 +30,6 @@ Public Class RuntimeSwitchTests
     ' exception answered OK), on an empty settings string; the settings are put back.
     Private Shared Sub MainWindowShown()
         Dim ana = Forms.AnaSayfa
-        If ana.Visible Then Return
         Dim ayarlar As String = ana.GetMySettings("Ayarlar")
         ana.MySettingsSave("Ayarlar", "")
         ana.kayıt_profil = False
@@ -63,6 +62,7 @@ Public Class RuntimeSwitchTests
             Next
         End Using
         Forms.ControlPanel.BarcodeReader_Close()
+        ana.Visible = False
         Assert.Empty(seen)
         Assert.False(ana.kayıt_profil)
     End Sub
