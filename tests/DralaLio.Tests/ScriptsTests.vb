@@ -120,10 +120,14 @@ Public Class ScriptsTests
         s.Close()
         StartRuntimeOnMain()
         Try
-            PtyLine.WaitFor(Function() Val(TagValue("Tag_1")) >= 30, 10000)
-            Dim t1 As Integer = Val(TagValue("Tag_1"))
+            ' Both read in one go: a background run may be between its two writes.
+            Dim t1 As Integer, t2 As String = ""
+            PtyLine.WaitFor(Function()
+                                t1 = Val(TagValue("Tag_1")) : t2 = TagValue("Tag_2")
+                                Return t1 >= 30 AndAlso t2 = CStr(t1 \ 2)
+                            End Function, 10000)
             Assert.True(t1 >= 30, "Tag_1 = " & t1 & " after 10 s")
-            Assert.Equal(CStr(t1 \ 2), TagValue("Tag_2"))
+            Assert.Equal(CStr(t1 \ 2), t2)
         Finally
             ' (The runtime leaves the project as edited; the next new_ would ask to save it.)
             ana.kayıt_profil = False
