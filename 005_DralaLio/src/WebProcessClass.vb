@@ -422,26 +422,7 @@ HTML_Error_1:
                         UnAutorizedScreenResponse(httpRequest, networkStream)
                         Exit Sub
                     Else
-                        'check screen of user
-
-Byz_Source:
-                        If RuntimeScreen.RemoteScreen_Arr(src_no).Tag <> "Web" Then
-
-                            If src_no < RuntimeScreen.RemoteScreenName_Arr.Count - 1 Then
-                                src_no = RuntimeScreen.RemoteScreenName_Arr.IndexOf(screen_adr, src_no + 1)
-                                If src_no > -1 Then
-                                    GoTo Byz_Source
-                                Else
-                                    RuntimeScreen.GetScreenForWeb = screen_adr
-                                    filebytes = ConvertImageFiletoBytes(httpRequest)
-                                End If
-                            Else
-                                RuntimeScreen.GetScreenForWeb = screen_adr
-
-                                filebytes = ConvertImageFiletoBytes(httpRequest)
-                            End If
-
-                        Else
+                        'check screen of user (WebScreenNo gives the screen's web window)
                             Dim chk As Integer = 0
                             Dim RS As RuntimeScreen_Client = CType(RuntimeScreen.RemoteScreen_Arr(src_no), RuntimeScreen_Client)
 Byz:
@@ -462,7 +443,6 @@ Byz:
 
                             End If
                             filebytes = ConvertImageFiletoBytes(httpRequest)
-                        End If
 
 
                     End If
