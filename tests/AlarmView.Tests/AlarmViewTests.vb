@@ -21,7 +21,7 @@ Public Class AlarmViewTests
         db = "alarmview" & Guid.NewGuid().ToString("N").Substring(0, 8)
         Scalar("master", "CREATE DATABASE " & db)
         Scalar(db, "CREATE TABLE AlarmTable([LastValue] bigint Identity(1, 1) PRIMARY KEY , [DateTime] datetime, [NotSet] smallint, [AlarmNo] int, [Message] varchar(256), [Value] float, [SetValue] float, [EndTime] datetime, [Acknowledge] datetime, [GroupNo] smallint, [PriorityNo] smallint, [OperatorMessage] varchar(256), [AckUserName] varchar(256))")
-        Scalar(db, "INSERT INTO AlarmTable([DateTime],[AlarmNo],[Message],[Value],[SetValue],[GroupNo],[PriorityNo]) VALUES (GETDATE(), 0, 'Tank high', 95, 90, 1, 1)")
+        Scalar(db, "INSERT INTO AlarmTable([DateTime],[AlarmNo],[Message],[Value],[SetValue],[GroupNo],[PriorityNo]) VALUES (DATEADD(second, -1, GETDATE()), 0, 'Tank high', 95, 90, 1, 1)")
         Scalar(db, "INSERT INTO AlarmTable([DateTime],[AlarmNo],[Message],[Value],[SetValue],[GroupNo],[PriorityNo]) VALUES (GETDATE(), 1, 'Pump fault', 1, 1, 1, 1)")
 
         Dim settings As String = Path.GetTempFileName()

@@ -28,7 +28,7 @@ Public Class RuntimeSwitchTests
 
     ' The main window shown as the program starts it (its start-up once: the dongle check's
     ' exception answered OK), on an empty settings string; the settings are put back.
-    Private Shared Sub MainWindowShown()
+    Friend Shared Sub MainWindowShown()
         Dim ana = Forms.AnaSayfa
         Dim ayarlar As String = ana.GetMySettings("Ayarlar")
         ana.MySettingsSave("Ayarlar", "")

@@ -340,8 +340,9 @@ Public Class ServersTests
     Public Sub ServerAndClientPanelsShowForTheirModes()
         Dim cp As ControlPanel = Forms.ControlPanel
         cp.NumericUpDown21.Value = FreePort()
+        ' Opened from the main window, as its child (a runtime test may have left the main window hidden).
+        RuntimeSwitchTests.MainWindowShown()
         cp.Show()
-        cp.MdiParent = Nothing
         Try
             cp.TabControl1.SelectedTab = cp.TabPage2
             Dim shown = Function() New Boolean() {cp.GroupBox4.Visible, cp.GroupBox6.Visible, cp.GroupBox5.Visible}
@@ -359,7 +360,6 @@ Public Class ServersTests
             cp.RadioButton1.Checked = True
             cp.CheckBox19.Checked = False
             cp.Hide()
-            cp.MdiParent = Forms.AnaSayfa
         End Try
     End Sub
 

@@ -39,6 +39,10 @@ Public Class ShellTests
         Assert.Equal("Read Answer" & Chr(2) & "5¶7¶Tag_6" & Chr(2), read)
         Assert.Equal("Write Answer", Encoding.Default.GetString(Ask(port, Encoding.Default.GetBytes("Write" & Chr(2) & "Tag_2¶1¶42" & Chr(2)))))
         Assert.Equal("42", ControlPanel.WriteReceived_Value(ControlPanel.WriteReceived_TNM.IndexOf("Tag_2")))
+        ' The write is not carried out here: left queued, it would reach a later test's second tag.
+        For Each l As ArrayList In {ControlPanel.WriteReceived_TNM, ControlPanel.WriteReceived_Index, ControlPanel.WriteReceived_Value, ControlPanel.WriteReceived_IP}
+            l.Clear()
+        Next
         ControlPanel.Disableden = True
         DralaLioSession.tcpListener.Stop()
     End Sub
@@ -57,6 +61,7 @@ Public Class ShellTests
         ControlPanel.RedundantWrite.Clear()
         Assert.Equal("OK", Encoding.Default.GetString(Ask(port, Encoding.Default.GetBytes("Redundant" & Chr(2) & "Tag" & Chr(2) & "1" & Chr(2) & "Tag_2" & Chr(2) & "42" & Chr(2)))))
         Assert.Equal("1" & Chr(2) & "42", ControlPanel.RedundantWrite(0))
+        ControlPanel.RedundantWrite.Clear()
         ControlPanel.Red_Disableden = True
         RedundantSession.tcpListener.Stop()
     End Sub

@@ -196,6 +196,8 @@ Public Class TagsControlPanelTests
         Assert.Equal("80", CStr(g(3, 0).Value))
         Assert.Equal("Level high", CStr(g(6, 0).Value))
         Assert.Equal("Level", CStr(g(0, 0).Value))
+        ' The bare row added here lacks what the editor's own rows hold (a Save would stop on it).
+        g.Rows.Clear()
     End Sub
 
     <Fact>
