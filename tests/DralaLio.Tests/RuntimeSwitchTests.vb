@@ -150,6 +150,7 @@ Public Class RuntimeSwitchTests
         IO.File.WriteAllText(IO.Path.Combine(ayar, "user.config"), "<?xml version=""1.0"" encoding=""utf-8""?><configuration><configSections><sectionGroup name=""userSettings"" type=""System.Configuration.UserSettingsGroup, System, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089""><section name=""DralaLio.My.MySettings"" type=""System.Configuration.ClientSettingsSection, System, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089"" /></sectionGroup></configSections><userSettings><DralaLio.My.MySettings><setting name=""Ayarlar"" serializeAs=""String""><value>" & New String("¶"c, 9) & "</value></setting></DralaLio.My.MySettings></userSettings></configuration>")
         Dim si As New Diagnostics.ProcessStartInfo("mono", """" & exe & """ " & args) With {.UseShellExecute = False}
         si.EnvironmentVariables("HOME") = home
+        si.EnvironmentVariables("XDG_DATA_HOME") = IO.Path.Combine(home, ".local", "share")
         ana.oProcess = Diagnostics.Process.Start(si)
         Dim ikinci As Diagnostics.Process = Diagnostics.Process.GetProcessById(ana.oProcess.Id)
         Try
