@@ -776,6 +776,11 @@ namespace Fenvovo.ClientAce.BrowseControls{
                                                 }
                                                 catch (System.Exception ex)
                                                 {
+                                                                if(server == null)
+                                                                {
+                                                                                m_Servers.Remove(serverString);
+                                                                                throw;
+                                                                }
                                                                 // create server status
                                                                 OpcUrl url = new OpcUrl(serverString);
                                                                 server.ImageIndex = GetIconIndex(url.Type, ServerIcon.ERROR);
