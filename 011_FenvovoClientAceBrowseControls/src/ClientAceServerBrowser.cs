@@ -460,8 +460,8 @@ namespace Fenvovo.ClientAce.BrowseControls
             // The exact type is compared, so subclasses of COMServer get no extra menu items here.
             if (e.Node.Tag.GetType() == typeof(COMServer))
             {
-                if (this.m_AdditionalMenuItems[OpcType.DA] != null ||
-                    m_AdditionalMenuItems[OpcType.DA] != null && ((COMServer)e.Node.Tag).API.GetType() == typeof(DAServerAPI))
+                if (this.m_AdditionalMenuItems[OpcType.DA] != null &&
+                    ((COMServer)e.Node.Tag).API.GetType() == typeof(DAServerAPI))
                 {
                     this.contextMenu.MenuItems.AddRange(((MenuItems)this.m_AdditionalMenuItems[OpcType.DA]).ToArray());
                 }
@@ -529,7 +529,7 @@ namespace Fenvovo.ClientAce.BrowseControls
                 }
                 else if (e.Node.Tag.GetType() == typeof(string))
                 {
-                    if ((string)(e.Node.Tag) == "<Select to add webservice (press F2 to edit)>")
+                    if ((string)(e.Node.Tag) == "Add Webservice" || (string)(e.Node.Tag) == WebservicesAPI.AddWebserviceText)
                     {
                         m_WebservicesAPI.AddWebservice(e.Label);
                         e.CancelEdit = true;
