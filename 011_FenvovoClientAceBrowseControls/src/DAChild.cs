@@ -28,12 +28,12 @@ namespace Fenvovo.ClientAce.BrowseControls
 		{
 			set
 			{
-				Name = value;
+				base.Name = value;
 				Item.Name = value;
 			}
 			get
 			{
-				return Name;
+				return base.Name;
 			}
 		}
 		#region IDABrowser Members
