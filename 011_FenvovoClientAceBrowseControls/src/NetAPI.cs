@@ -61,7 +61,7 @@ namespace Fenvovo.ClientAce.BrowseControls
 				GetChildrenDelegate caller = GetChildrenAsync;
 
 				// call the method asyncronously
-				caller.BeginInvoke((GenericNode)parent, new AsyncCallback(AsyncCallbackFunction), caller);
+				caller.BeginInvoke((GenericNode)parent, new AsyncCallback(AsyncCallbackFunction), new object[] { caller, parent });
 			}
 		}
 		#endregion
@@ -89,12 +89,13 @@ namespace Fenvovo.ClientAce.BrowseControls
 		/// <param name="ar"></param>
 		private void AsyncCallbackFunction(IAsyncResult ar)
 		{ 
-			// Exceptions are swallowed; on failure, the node keeps the Connecting icon and the
-			// ";;browsing" suffix.
+			// On failure, the exception is traced and the node gets back its icons and text.
+			object[] state = (object[])ar.AsyncState;
+			GenericNode browsed = (GenericNode)state[1];
 			try
 			{
 				// Retrieve the delegate. 
-				GetChildrenDelegate caller = (GetChildrenDelegate)ar.AsyncState;
+				GetChildrenDelegate caller = (GetChildrenDelegate)state[0];
 			
 				// Call EndInvoke to retrieve output parameters. 
 				TreeNodeBase parent = caller.EndInvoke(ar);
@@ -103,9 +104,26 @@ namespace Fenvovo.ClientAce.BrowseControls
 				CallbackDelegate callback = new CallbackDelegate(OnCreateChildNodes);
 				parent.TreeNode.TreeView.BeginInvoke(callback, new object[] {parent});
 			} 
-			catch (Exception)
+			catch (Exception ex)
 			{
+				System.Diagnostics.Trace.WriteLine(ex.Message);
+				try
+				{
+					browsed.TreeNode.TreeView.BeginInvoke(new CallbackDelegate(OnBrowseFailed), new object[] { browsed });
+				}
+				catch (Exception)
+				{
+				}
 			}
+		}
+
+
+		private void OnBrowseFailed(GenericNode parent)
+		{
+			parent.TreeNode.ImageIndex         = m_IndexStorage;
+			parent.TreeNode.SelectedImageIndex = m_IndexSelectedStorage;
+			parent.TreeNode.Text               = parent.TreeNode.Text.Replace(";;browsing", "");
+			parent.ResetRebrowsable();
 		}
 
 
