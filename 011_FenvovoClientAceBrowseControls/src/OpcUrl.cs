@@ -137,6 +137,7 @@ namespace Fenvovo.ClientAce.BrowseControls
                         m_IsValid = false;
                         return;
                     }
+                    m_IsValid = true;
                 }
                 else
                 {
