@@ -60,9 +60,13 @@ namespace Fenvovo.ClientAce.BrowseControls
 					node.RemoveAll();
                     if (m_Parent != null)
                     {
+                        foreach (TreeNodeBase child in m_Parent.Children)
+                        {
+                            child.TreeNode.Remove();
+                        }
                         m_Parent.Children.RemoveRange(0, m_Parent.Children.Count);
-                        m_Parent.TreeNode.Nodes.Clear();
                     }
+                    m_CurrentNodeCount = 0;
 				}
                 
 				foreach (string tempStr in value)
@@ -214,11 +218,14 @@ namespace Fenvovo.ClientAce.BrowseControls
 			}
 
 			// Now try to reflect the change on the host
-			HostNodeEx hostNode = new HostNodeEx(m_Parent, nodeName, (int)NodeImage.Headnode, true, true, APIManager.HostNodeAPI, m_Specs);
-			// Inserted at index 0 to match the XML order, where the newest entry is first.
-			m_Parent.AddChild(hostNode, 0);
-			hostNode.NodeRemoved += new HostNodeEx.RemovedNode(hostNode_NodeRemoved);
-			hostNode.TreeNode.Tag = hostNode;
+			if (m_Parent != null)
+			{
+				HostNodeEx hostNode = new HostNodeEx(m_Parent, nodeName, (int)NodeImage.Headnode, true, true, APIManager.HostNodeAPI, m_Specs);
+				// Inserted at index 0 to match the XML order, where the newest entry is first.
+				m_Parent.AddChild(hostNode, 0);
+				hostNode.NodeRemoved += new HostNodeEx.RemovedNode(hostNode_NodeRemoved);
+				hostNode.TreeNode.Tag = hostNode;
+			}
 			
 			// We need to save the document
 			if (m_SaveChanges)
@@ -226,14 +233,17 @@ namespace Fenvovo.ClientAce.BrowseControls
 				m_Document.Save(m_FileName);
 			}
 
-			m_CurrentNodeCount++;
-
-			// Remove the last node from the list if we have too many attributes
-			if (m_CurrentNodeCount > m_RecentlyUsedNodesCount)
+			if (m_Parent != null)
 			{
-				m_Parent.TreeNode.Nodes.RemoveAt(m_CurrentNodeCount - 1);
-				m_Parent.Children.RemoveAt(m_CurrentNodeCount - 1);
-				m_CurrentNodeCount--;
+				m_CurrentNodeCount++;
+
+				// Remove the last node from the list if we have too many attributes
+				if (m_CurrentNodeCount > m_RecentlyUsedNodesCount)
+				{
+					m_Parent.TreeNode.Nodes.RemoveAt(m_CurrentNodeCount - 1);
+					m_Parent.Children.RemoveAt(m_CurrentNodeCount - 1);
+					m_CurrentNodeCount--;
+				}
 			}
 
 			return true;
