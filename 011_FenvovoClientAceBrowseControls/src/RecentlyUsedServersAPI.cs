@@ -81,6 +81,7 @@ namespace Fenvovo.ClientAce.BrowseControls
                     // RemoveAll drops the attributes of the container as well as its server
                     // elements.
                     currServersNode.RemoveAll();
+                    m_CurrentServerCount = 0;
 
 					if(m_Parent != null)
 					{
@@ -179,7 +180,7 @@ namespace Fenvovo.ClientAce.BrowseControls
                 COMServerEx newServer = null;
 
                 // Only DA and DX entries get a node; any other type leaves newServer null and the
-                // next line throws.
+                // entry is skipped.
                 if(opcUrl.Type == OpcType.DA)
                 {
                     DAServerAPI apiDA = new DAServerAPI(opcUrl.Url);
@@ -190,6 +191,11 @@ namespace Fenvovo.ClientAce.BrowseControls
                 {
                     DAServerAPI apiDX = new DAServerAPI(opcUrl.Url);
                     newServer = new COMServerEx(parent, name, 22, m_BrowseChildren, m_BrowseStatus, m_BrowseCapabilities, false, apiDX);                     
+                }
+
+                if (newServer == null)
+                {
+                    continue;
                 }
 
                 // The tag points back to the wrapper so tree events can find the server object.
@@ -314,6 +320,11 @@ namespace Fenvovo.ClientAce.BrowseControls
                         // name of the server
                         string newName = GetName(newOpcUrl);
 
+                        if (m_Parent == null)
+                        {
+                            continue;
+                        }
+
                         COMServerEx newServerNode = null;
 
                         if(newOpcUrl.Type == OpcType.DA)
@@ -325,6 +336,12 @@ namespace Fenvovo.ClientAce.BrowseControls
                         {
                             DAServerAPI apiDX = new DAServerAPI(url);
                             newServerNode = new COMServerEx(m_Parent, newName, 22, m_BrowseChildren, m_BrowseStatus, m_BrowseCapabilities, false, apiDX);
+                        }
+
+                        // Only DA and DX urls get a node; the others stay in the file only.
+                        if (newServerNode == null)
+                        {
+                            continue;
                         }
 
                         newServerNode.TreeNode.Tag = newServerNode; //Tag of the TreeNode
