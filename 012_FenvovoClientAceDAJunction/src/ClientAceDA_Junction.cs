@@ -45,13 +45,12 @@ namespace Fenvovo.ClientAce.DA_Junction
       {
         if (m_ParentControls == null && m_Parent != null)
         {
-          // Only a Form, a direct Form subclass, or a direct UserControl subclass is recognised.
-          // Deeper subclasses leave ParentControls null.
-          if (m_Parent.GetType() == typeof(Form) || m_Parent.GetType().BaseType == typeof(Form))
+          // A Form or a UserControl, including any subclass of either, is recognised.
+          if (m_Parent is Form)
           {
             m_ParentControls = ((Form)m_Parent).Controls;
           }
-          else if (m_Parent.GetType().BaseType == typeof(UserControl))
+          else if (m_Parent is UserControl)
           {
             m_ParentControls = ((UserControl)m_Parent).Controls;
           }
@@ -175,11 +174,11 @@ namespace Fenvovo.ClientAce.DA_Junction
           if (m_Connected || m_Parent == null)
             return;
 
-          if (m_Parent.GetType() == typeof(Form) || m_Parent.GetType().BaseType == typeof(Form))
+          if (m_Parent is Form)
           {
-            ((Form)Parent).Closing += new System.ComponentModel.CancelEventHandler(Connector_Closing);
+            ((Form)Parent).Closed += new EventHandler(DAConnector_Disposed);
           }
-          else if (m_Parent.GetType().BaseType == typeof(UserControl))
+          else if (m_Parent is UserControl)
           {
             ((UserControl)Parent).Disposed += new EventHandler(DAConnector_Disposed);
           }
@@ -676,12 +675,12 @@ namespace Fenvovo.ClientAce.DA_Junction
     /// <param name="args">See EventArgs.</param>
     private void OnKeyEvent(object sender, KeyEventArgs args)
     {
-      Connections cons = GetWriteConnections((Control)sender);
+      Connections cons = GetConnectionsForTrigger((Control)sender);
       foreach (Connection con in cons)
       {
         foreach (Trigger trigger in con.Triggers)
         {
-          if (trigger.Condition != null)
+          if (trigger.Control == sender && trigger.Condition != null)
           {
             // "<All Keys>" matches any key. Otherwise the condition must be a Keys value equal to
             // the full KeyData, modifiers included.
@@ -714,7 +713,7 @@ namespace Fenvovo.ClientAce.DA_Junction
     /// <param name="args">See EventArgs.</param>
     private void HandleWriteEvent(object sender, EventArgs args)
     {
-      Connections cons = GetWriteConnections((Control)sender);
+      Connections cons = GetConnectionsForTrigger((Control)sender);
 
       ItemIdentifier[] itemIDs = null;
       ItemValue[] itemValues = null;
@@ -723,6 +722,8 @@ namespace Fenvovo.ClientAce.DA_Junction
       {
         // Unlike OnTriggerEvent, this writes each connection separately, one item per Write call.
         server = (DaServerMgt)m_Servers[con.Server];
+        if (server == null)
+          continue;
         if (!server.IsConnected)
         {
           ConnectInfo connectInfo = new ConnectInfo();
@@ -776,14 +777,10 @@ namespace Fenvovo.ClientAce.DA_Junction
     {
       try
       {
-        // Touching Handle forces the parent's window handle to be created, because BeginInvoke
-        // needs a handle to marshal onto the UI thread. The loop yields until the handle exists.
-        while (!((Control)this.m_Parent).IsHandleCreated)
-        {
-          IntPtr tmp = ((Control)this.m_Parent).Handle;
-          tmp.ToInt32();
-          System.Threading.Thread.Sleep(0);
-        }
+        // BeginInvoke needs the parent's window handle to marshal onto the UI thread. That handle
+        // must be created by the UI thread, so data changes arriving before it exists are skipped.
+        if (!((Control)this.m_Parent).IsHandleCreated)
+          return;
 
         // Data changes arrive on a server thread. The async results are queued here and drained on
         // the UI thread in CallbackMethod, so both sides lock the same SyncRoot.

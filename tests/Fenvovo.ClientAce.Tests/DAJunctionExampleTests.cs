@@ -1,3 +1,5 @@
+using System.Reflection;
+using System.Windows.Forms;
 using Fenvovo.ClientAce.OpcDaClient;
 using Xunit;
 
@@ -33,6 +35,36 @@ namespace Fenvovo.ClientAce.Tests
                     form.Close();
                 }
             });
+        }
+
+        // A form of the program's own base form (here the example form) still connects, and a
+        // mouse trigger on the button writes the text box, whose connection is bound elsewhere.
+        [Fact]
+        public void DerivedFormConnectsAndMouseTriggerOnAnotherControlWrites()
+        {
+            DaServerMgtTests.OnUiThread(() =>
+            {
+                using (DerivedForm form = new DerivedForm())
+                {
+                    form.Show();
+                    DaServerMgtTests.PumpUntil(() => form.labelValue.Text.Length > 0);
+                    Assert.NotEqual("", form.labelValue.Text);
+
+                    form.junction.DisconnectAllServers();
+                    form.junction.Config = form.junction.Config.Replace("<Event>Click</Event>", "<Event>MouseDown</Event>");
+                    form.junction.ReconnectAllServers();
+                    form.textBoxSetpoint.Text = "4711";
+                    typeof(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic | BindingFlags.Instance)
+                        .Invoke(form.buttonWrite, new object[] { new MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0) });
+                    DaServerMgtTests.PumpUntil(() => form.labelValue.Text == "4711");
+                    Assert.Equal("4711", form.labelValue.Text);
+                    form.Close();
+                }
+            });
+        }
+
+        private class DerivedForm : DAJunctionExample.ExampleForm
+        {
         }
     }
 }
