@@ -311,6 +311,7 @@ namespace Fenvovo.ClientAce.DA_Junction
 		{
 			if( disposing )
 			{
+				SystemEvents.DisplaySettingsChanged -= new EventHandler(SystemEvents_DisplaySettingsChanged);
 				if (components != null) 
 				{
 					components.Dispose();
@@ -1219,6 +1220,7 @@ namespace Fenvovo.ClientAce.DA_Junction
 				{
 					for(int i = 0; i < items.Length; i++)
 					{
+						connection = m_Connections[pointedRowIndex];
 						connection.ItemName = items[i].ItemName;
 						connection.ItemPath =items[i].ItemPath;
 						connection.Server = items[i].ServerUrl; 
@@ -1747,6 +1749,7 @@ namespace Fenvovo.ClientAce.DA_Junction
 
 		private void CreateNewPersistentFile(String file)
 		{
+			m_PersistentDoc.RemoveAll();
 			XmlElement connectorNode = m_PersistentDoc.CreateElement(m_XmlNodeConnector);
 			m_PersistentDoc.AppendChild(connectorNode);
 
