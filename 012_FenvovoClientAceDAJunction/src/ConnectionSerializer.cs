@@ -106,10 +106,11 @@ namespace Fenvovo.ClientAce.DA_Junction
 			}
 			catch(Exception)
 			{
+				throw;
 			}
 
-			// If any connection throws, the exception is swallowed and the XML built up to that
-			// point is returned, so later connections are lost.
+			// If any connection throws, the exception goes to the caller and no partial XML is
+			// returned.
 			return m_XmlDoc.InnerXml;
 		}
 		//-------------------------------------------------
