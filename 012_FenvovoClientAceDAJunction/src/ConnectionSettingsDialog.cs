@@ -43,16 +43,15 @@ namespace Fenvovo.ClientAce.DA_Junction
 		{
 			get
 			{
-				// Built once and cached. Only a Form, a direct Form subclass or an exact
-				// UserControl yields a collection; for other parent types this stays null.
+				// Built once and cached. Only a Form or a UserControl, including their
+				// subclasses, yields a collection; for other parent types this stays null.
 				if( m_ParentControls == null && m_Parent != null )
 				{
-					if( m_Parent.GetType() == typeof( System.Windows.Forms.Form ) ||
-						m_Parent.GetType().BaseType == typeof( System.Windows.Forms.Form ) )
+					if( m_Parent is System.Windows.Forms.Form )
 					{
 						m_ParentControls = ( (System.Windows.Forms.Form)m_Parent ).Controls;
 					}
-					else if( m_Parent.GetType() == typeof( System.Windows.Forms.UserControl ) )
+					else if( m_Parent is System.Windows.Forms.UserControl )
 					{
 						m_ParentControls = ( (System.Windows.Forms.UserControl)m_Parent ).Controls;
 					}
@@ -526,6 +525,7 @@ namespace Fenvovo.ClientAce.DA_Junction
 		}
 		private void buttonCancel_Click(object sender, System.EventArgs e)
 		{
+			m_Triggers.RemoveAt(m_Triggers.Count-1);
 			this.DialogResult = DialogResult.Cancel;
 			this.Close();
 		}
@@ -868,7 +868,9 @@ namespace Fenvovo.ClientAce.DA_Junction
 				EventInfo eventInfo = (EventInfo)node.Tag;
 
 				m_Triggers[dataGridTrigger.CurrentRowIndex].Control = control;
-				m_Triggers[dataGridTrigger.CurrentRowIndex].ControlName = control.Name;
+				string name = null;
+				GetUniqueControlName(out name, control);
+				m_Triggers[dataGridTrigger.CurrentRowIndex].ControlName = name.Substring(0, name.Length - 1);
 				m_Triggers[dataGridTrigger.CurrentRowIndex].EventInfo = eventInfo;
 				m_Triggers[dataGridTrigger.CurrentRowIndex].Event = eventInfo.Name;
 				// Key events start with Enter as their condition.
