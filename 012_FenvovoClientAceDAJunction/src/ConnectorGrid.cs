@@ -104,6 +104,11 @@ namespace Fenvovo.ClientAce.DA_Junction
 
 		protected override void OnMouseDown(MouseEventArgs e)
 		{
+			if(m_CurrentHitPoint == null)
+			{
+				m_CurrentHitPoint = HitTest(new Point(e.X, e.Y));
+			}
+
 			//This code is called because '+' sign doesn't invoke the "expand" method.
 			if(m_CurrentHitPoint.Type == DataGrid.HitTestType.RowHeader)
 			{
@@ -115,8 +120,8 @@ namespace Fenvovo.ClientAce.DA_Junction
 				PostMessage(this.Handle, WM_LBUTTONUP, 0, lParam);
 			}
 
-			// m_CurrentHitPoint is set only in OnMouseMove, so a button press that comes before
-			// any mouse move finds it null here.
+			// m_CurrentHitPoint is normally set in OnMouseMove; a button press that comes before
+			// any mouse move hit-tests the press point above instead.
 			if(m_CurrentHitPoint.Type == DataGrid.HitTestType.RowHeader && 
 				e.Button == MouseButtons.Right && m_CurrentHitPoint.Row >= 0)
 			{
