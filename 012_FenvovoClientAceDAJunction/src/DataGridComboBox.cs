@@ -81,9 +81,9 @@ namespace Fenvovo.ClientAce.DA_Junction
 
 				SelectedIndex = index;
 
-				// Any exception, such as a null SelectedValue, is swallowed and string.Empty is
-				// returned; the old selection may then not be restored.
-				val = SelectedValue.ToString();
+				// Without a value member the item itself is its value. Any exception is swallowed
+				// and string.Empty is returned; the old selection may then not be restored.
+				val = (SelectedValue != null ? SelectedValue : SelectedItem).ToString();
 
 				SelectedIndex = currIdx;
 			}
@@ -179,13 +179,11 @@ namespace Fenvovo.ClientAce.DA_Junction
 
 				currIdx = SelectedIndex;
 
-				// Selection changes here also raise SelectedIndexChanged on the control, and any
-				// handler attached to it runs for every item.
+				// Items are read directly, so the selection does not change and no
+				// SelectedIndexChanged handler runs while the texts are gathered.
 				for(int i=0; i<Items.Count; i++)
 				{
-					SelectedIndex = i;
-
-					textVals[i] = SelectedItem.ToString();
+					textVals[i] = Items[i].ToString();
 				}
 
 				SelectedIndex = currIdx;
