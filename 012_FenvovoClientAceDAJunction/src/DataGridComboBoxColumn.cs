@@ -134,6 +134,14 @@ namespace Fenvovo.ClientAce.DA_Junction
 			if(bounds.Width < m_MinWidth) bounds.Width = m_MinWidth;
 			combobox.Bounds = bounds;
 
+			// An item added by an earlier Edit is taken out so it cannot stay in the list.
+			object oldValue = m_ToRemove;
+			m_ToRemove = null;
+			if(oldValue != null)
+			{
+				comboBox.Items.Remove(oldValue);
+			}
+
 			object theValue = GetColumnValueAtRow(source, rowNum);
 			// PropertyData items are matched by PropertyName, so an equal name selects the list's
 			// own item instead of adding a duplicate.
