@@ -214,7 +214,7 @@ namespace Fenvovo.ClientAce.DA_Junction
 		}
 		/// <summary>
 		/// override paint just to see if its the last row, in which case the base
-		/// column paints it; other cells are left blank here.
+		/// column paints it; other cells are drawn here.
 		/// </summary>
 		/// <param name="g"></param>
 		/// <param name="bounds"></param>
@@ -227,8 +227,8 @@ namespace Fenvovo.ClientAce.DA_Junction
 			int rowNum, 
 			bool alignToRight)
 		{			
-			// Only the last row is painted by the base column; for other rows the brushes and
-			// format are set up but no text or background is drawn.
+			// Only the last row is painted by the base column; other rows are drawn here with
+			// the brushes and format set up below.
 			if(source.Count == rowNum + 1)
 			{
 				base.Paint(g, bounds, source, rowNum);
@@ -262,6 +262,14 @@ namespace Fenvovo.ClientAce.DA_Junction
 					format.Alignment = StringAlignment.Far;
 					break;
 			}
+
+			g.FillRectangle(backBrush, bounds);
+			object cellValue = GetColumnValueAtRow(source, rowNum);
+			string cellText = (cellValue == null || cellValue is DBNull) ? NullText : cellValue.ToString();
+			g.DrawString(cellText, this.DataGridTableStyle.DataGrid.Font, foreBrush, bounds, format);
+			backBrush.Dispose();
+			foreBrush.Dispose();
+			format.Dispose();
 		}
 
 		#endregion
