@@ -361,7 +361,7 @@ namespace Fenvovo.ClientAce.DraleLin
                 {
                     // Every item was requested with DataType string, so ToString only passes the
                     // server's text through.
-                    textControl.Text = result.Value.ToString();
+                    textControl.Text = System.Convert.ToString(result.Value);
                 }
 
             }
