@@ -531,11 +531,12 @@ namespace Fenvovo.ClientAce.OpcDaClient
         public void Dispose()
         {
             // Disconnect runs only while connected, so repeated calls skip it. This matters
-            // because the finalizer calls Dispose again after an explicit Dispose. Internal
+            // because the finalizer calls Dispose again if an explicit Dispose threw. Internal
             // OPCExceptions from here are not converted to the public type, unlike in
             // Disconnect().
             if (m_DaServerMgt.IsConnected)
                 m_DaServerMgt.Disconnect();
+            GC.SuppressFinalize(this);
         }
         /// <summary>
         /// An instance that is still connected when collected is disconnected from the finalizer
@@ -543,7 +544,13 @@ namespace Fenvovo.ClientAce.OpcDaClient
         /// </summary>
         ~DaServerMgt()
         {
-            Dispose();
+            try
+            {
+                Dispose();
+            }
+            catch (Exception)
+            {
+            }
         }
         #endregion
     }
