@@ -54,11 +54,12 @@ namespace Fenvovo.ClientAce.OpcDaClient
 			{
 				return m_ItemProperties;
 			}
-			// Does not clear m_RequestedItemProperties, so a list already built keeps showing the
-			// previous internal set.
+			// Clears m_RequestedItemProperties, so the list is built again from the new
+			// internal set.
 			set
 			{
 				m_ItemProperties=value;
+				m_RequestedItemProperties=null;
 			}
 		}
 	}//public class ItemProperties
