@@ -121,7 +121,7 @@ namespace Fenvovo.ClientAce.OpcDaClient
 
 		public override int GetHashCode()
 		{
-			return base.GetHashCode();
+			return this.Code.GetHashCode();
 		}
 
 	}
