@@ -70,16 +70,15 @@ namespace Fenvovo.ClientAce.DA_Junction
 			{
 				if(m_ParentControls == null && m_Parent != null)
 				{
-					// Only a Form, a direct Form subclass or a plain UserControl is accepted; any
+					// A Form or a UserControl, including their subclasses, is accepted; any
 					// other parent leaves the collection null and it is retried on the next
 					// access.
-					if(m_Parent.GetType() == typeof(Form) || 
-						m_Parent.GetType().BaseType == typeof(Form))
+					if(m_Parent is Form)
 					{
 						((Form)m_Parent).CreateControl();
 						m_ParentControls = ((Form)m_Parent).Controls;
 					}
-					else if(m_Parent.GetType() == typeof(UserControl))
+					else if(m_Parent is UserControl)
 					{
 						((UserControl)m_Parent).CreateControl();
 						m_ParentControls = ((UserControl)m_Parent).Controls;
