@@ -83,9 +83,9 @@ namespace Fenvovo.ClientAce.DA_Junction
 			object parent = null;
 			foreach (Component c in connector.Container.Components)
 			{
-				// Exact type comparison, so subclasses of Form or UserControl are not matched. A
-				// Form is preferred; otherwise the last UserControl found is used.
-				if (c.GetType() == typeof(Form))
+				// A Form, including a subclass, is preferred; otherwise the last plain UserControl
+				// found is used.
+				if (c is Form)
 				{
 					parent = c;
 					break;
