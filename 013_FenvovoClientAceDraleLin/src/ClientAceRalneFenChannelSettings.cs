@@ -1805,9 +1805,9 @@ namespace Fenvovo.ClientAce.DraleLin
 				  if (textBox != null)
 					{
 						// Counters and serial settings are shown as text whatever their declared
-						// DataType, including the bool ReportComErrors item. A null Value throws
-						// here, and the catch below then skips every later item in the same batch.
-						textBox.Text = item.Value.ToString();
+						// DataType, including the bool ReportComErrors item. A null Value (bad
+						// quality or an item error) shows as empty text.
+						textBox.Text = System.Convert.ToString(item.Value);
 					}
 					else
 					{
