@@ -393,7 +393,7 @@ namespace Fenvovo.ClientAce.OpcDaClient
             out bool moreElements)
         {
             // List up the result from the internal func.
-            OpcDaClientInternal.BrowseElement[] internalBrowseElemeents = null;
+            OpcDaClientInternal.BrowseElement[] internalBrowseElements = null;
             OpcDaClientInternal.ReturnCode rc;
             try 
             {   
@@ -401,7 +401,7 @@ namespace Fenvovo.ClientAce.OpcDaClient
                 // is what the caller sends back to fetch the next page while moreElements is true.
                 rc = m_DaServerMgt.Browse(itemName, itemPath, ref continuationPoint, maxElementsReturned,
                 (OpcDaClientInternal.BrowseFilter)browseFilter, propertyIDs, returnAllProperties, returnPropertyValues,
-                out internalBrowseElemeents, out moreElements);
+                out internalBrowseElements, out moreElements);
             }
             catch (OpcDaClientInternal.OPCException ex)
             {
@@ -410,13 +410,13 @@ namespace Fenvovo.ClientAce.OpcDaClient
 
 
             // Convert internal structure to public available structure.
-            browseElements = new BrowseElement[internalBrowseElemeents.Length];
+            browseElements = new BrowseElement[internalBrowseElements.Length];
             // The internal Browse must assign an array, even an empty one. A null result throws
             // here after rc has been obtained.
-            for (int i = 0; i < internalBrowseElemeents.Length; i++)
+            for (int i = 0; i < internalBrowseElements.Length; i++)
             {
                 browseElements[i] = new BrowseElement();
-                browseElements[i].InternalBrowseElement = internalBrowseElemeents[i];
+                browseElements[i].InternalBrowseElement = internalBrowseElements[i];
             }
 
             return (ReturnCode)rc;
