@@ -114,7 +114,7 @@ namespace Fenvovo.ClientAce.OpcDaClient
 			ResultID rs = obj as ResultID;
 			// This goes through the overloaded ==, which returns true for a null operand, so a
 			// null or non-ResultID argument gives false.
-			if (rs == (ResultID)null)
+			if (rs == null)
 				return false;
 			return this.Code == rs.Code;
 		}
