@@ -41,7 +41,7 @@ namespace Fenvovo.ClientAce.BrowseControls
                     serverUrls[i] = ((XmlElement)serverNodes[i]).GetAttribute(UrlAttribute);
                 }
 
-                return (string[])serverUrls;
+                return serverUrls;
             }
             // A null value throws at the foreach after the old entries are already gone.
             set
