@@ -69,7 +69,7 @@ namespace Fenvovo.ClientAce.BrowseControls
                     serverUrls[i] = ((XmlElement)serverNodes[i]).GetAttribute(UrlAttribute);
                 }
 
-                return (string[])serverUrls;
+                return serverUrls;
             }
             set
             {
