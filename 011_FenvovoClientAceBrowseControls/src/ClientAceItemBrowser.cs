@@ -1446,7 +1446,7 @@ namespace Fenvovo.ClientAce.BrowseControls{
                                                                                                 // A leaf item with no children lists itself.
                                                                                                 if(e.Node.Tag.GetType() == typeof(DAChild))
                                                                                                 {
-                                                                                                                if(((DAChild)((TreeNodeBase)e.Node.Tag)).IsItem)
+                                                                                                                if(((DAChild)e.Node.Tag).IsItem)
                                                                                                                 {
                                                                                                                                 CreateItemList((DAChild)e.Node.Tag, false);
                                                                                                                 }
