@@ -163,9 +163,6 @@ namespace Fenvovo.ClientAce.BrowseControls
                 // check if webservice already exists                    
             foreach (XmlElement tmpNode in currWebservicesNode.ChildNodes)
             {
-			    // webservice url
-                string tmpServer = tmpNode.GetAttribute(UrlAttribute);
-
                 // Matching is exact and case-sensitive; the loop keeps scanning after a match but
                 // the result is the same.
                 if (url == tmpNode.GetAttribute(UrlAttribute))
