@@ -269,9 +269,6 @@ namespace Fenvovo.ClientAce.BrowseControls
                     // check if server already exists                    
                     foreach (XmlElement tmp in currServersNode)
                     {
-                        // server url
-                        string tmpUrl = tmp.GetAttribute(UrlAttribute);
-
                         // Matching is an exact, case-sensitive string comparison of the url.
                         if (url == tmp.GetAttribute(UrlAttribute))
                         {
