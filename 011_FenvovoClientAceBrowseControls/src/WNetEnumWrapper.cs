@@ -256,8 +256,6 @@ namespace Fenvovo.ClientAce.BrowseControls
                         // Entries are packed one after another, so the next one starts one struct
                         // size further on.
                         lpItemPtr = lpItemPtr + Marshal.SizeOf(netResource);
-
-                        string msgString = String.Format(" {0} : LocalName='{1}' RemoteName='{2}'",netResource.dwDisplayType.ToString(), netResource.lpLocalName, netResource.lpRemoteName);
                     }
                }
 
@@ -266,9 +264,8 @@ namespace Fenvovo.ClientAce.BrowseControls
             
 				retVal = WNetCloseEnum(handle);
 			}
-			catch(Exception ex) 
+			catch(Exception) 
 			{
-				string error = ex.Message;
 			}
 		}		
     }
