@@ -321,8 +321,7 @@ namespace Fenvovo.ClientAce.BrowseControls
             if (this.m_ShowLocalMachine == false)
                 return;
 
-            // The number 4 is the node image index, ICON_NODE in Resources.
-            HostNode host = new HostNode(null, m_Localhost, 4, true, true, APIManager.HostNodeAPI, m_ServerCategories);
+            HostNode host = new HostNode(null, m_Localhost, Resources.ICON_NODE, true, true, APIManager.HostNodeAPI, m_ServerCategories);
             // Category changes raised through OnSpecChanged reach only the local host node.
             this.SpecChanged += new SpecificationChanged(host.ServerBrowserSpecChanged);
 
@@ -344,7 +343,7 @@ namespace Fenvovo.ClientAce.BrowseControls
             // NetAPI must be set up before the network node is built on top of it.
             APIManager.InitializeNetAPI(this.m_ServerCategories);            
 
-            GenericNode network = new GenericNode(null, m_RemoteMachine, 0, true, true, APIManager.NetAPI);
+            GenericNode network = new GenericNode(null, m_RemoteMachine, Resources.ICON_NETWORKROOT, true, true, APIManager.NetAPI);
             treeView.Nodes.Add(network.TreeNode);
 
 
@@ -357,7 +356,7 @@ namespace Fenvovo.ClientAce.BrowseControls
 
             if (m_ShowCustomRemoteMachine)
             {
-                GenericNode mruNodes = new GenericNode(null, m_CustomRemoteMachines, 31, true, false, m_RecentlyUsedNodesAPI);
+                GenericNode mruNodes = new GenericNode(null, m_CustomRemoteMachines, Resources.ICON_CUSTOMMACHINE, true, false, m_RecentlyUsedNodesAPI);
                 m_RecentlyUsedNodesAPI.SetParent(mruNodes);
                 treeView.Nodes.Add(mruNodes.TreeNode);
             }
@@ -379,7 +378,7 @@ namespace Fenvovo.ClientAce.BrowseControls
             m_WebservicesAPI.SetParent(wsNode);
 
             // dummy to make connection...
-            TreeNode addWS = new TreeNode("<Select to add webservice (press F2 to edit)>", 27, 15);
+            TreeNode addWS = new TreeNode("<Select to add webservice (press F2 to edit)>", Resources.ICON_NEW_XMLSERVER, Resources.ICON_NEW_SERVER);
             // This string tag marks the placeholder: AfterSelect and F2 allow label editing on
             // string tags, and AfterLabelEdit compares it to known placeholder texts.
             addWS.Tag = "Add Webservice";
@@ -403,7 +402,7 @@ namespace Fenvovo.ClientAce.BrowseControls
                 m_RecentlyUsedServersAPI = new RecentlyUsedServersAPI(m_PersistentDoc, m_PersistentFile,
                     m_SaveIsPossible, m_RecentlyUsedServerCount, false, m_BrowseStatus, false);
 
-            GenericNode mru = new GenericNode(null, "Recently Used Servers", 8, true, false, m_RecentlyUsedServersAPI);
+            GenericNode mru = new GenericNode(null, "Recently Used Servers", Resources.ICON_RECENTLY, true, false, m_RecentlyUsedServersAPI);
             
             m_RecentlyUsedServersAPI.SetParent(mru);
 
