@@ -230,7 +230,7 @@ namespace Fenvovo.ClientAce.BrowseControls
                         {
                             // Network and domain nodes browse further through the net api; image 2
                             // is used for networks and 3 for domains.
-                            GenericNode netNode = new GenericNode(parent, serverName, 2, true, true, APIManager.NetAPI);
+                            GenericNode netNode = new GenericNode(parent, serverName, Resources.ICON_NET, true, true, APIManager.NetAPI);
                             netNode.Tag = netResource;
 
 							// Children are not shown yet; a later call to SetChildrenVisible shows
@@ -239,7 +239,7 @@ namespace Fenvovo.ClientAce.BrowseControls
                         }
                         else if (netResource.dwDisplayType == WNetEnumWrapper.ResourceDisplayType.RESOURCEDISPLAYTYPE_DOMAIN)
                         {
-                            GenericNode netNode = new GenericNode(parent, serverName, 3, true, true, APIManager.NetAPI);
+                            GenericNode netNode = new GenericNode(parent, serverName, Resources.ICON_DOMAIN, true, true, APIManager.NetAPI);
                             netNode.Tag = netResource;
 
 							parent.AddChild(netNode, false);                            
@@ -248,7 +248,7 @@ namespace Fenvovo.ClientAce.BrowseControls
                         {
                             // Host nodes get the server categories so their own browse can list
                             // servers by category.
-                            HostNode hostNode = new HostNode(parent, serverName, 4, true, true, APIManager.HostNodeAPI, categories);
+                            HostNode hostNode = new HostNode(parent, serverName, Resources.ICON_NODE, true, true, APIManager.HostNodeAPI, categories);
 
 							parent.AddChild(hostNode, false);
                         }
