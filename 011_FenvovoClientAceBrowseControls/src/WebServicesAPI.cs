@@ -114,7 +114,7 @@ namespace Fenvovo.ClientAce.BrowseControls
                     
                 // Image 25 marks a web service; the name is the url, which RemoveWebservice relies
                 // on to find the node.
-                XMLDAServer newServer = new XMLDAServer( parent, url, 25, false, true, false, true, true, new DAServerAPI(url));
+                XMLDAServer newServer = new XMLDAServer( parent, url, Resources.ICON_XMLSERVER, false, true, false, true, true, new DAServerAPI(url));
                 parent.AddChild(newServer, true);
 
                 // Removing the node from the tree also removes its entry from the file through
@@ -126,7 +126,7 @@ namespace Fenvovo.ClientAce.BrowseControls
 
             {
                 // add nodes that is only there for adding nodes
-                TreeNode addWebserviceNode = new TreeNode(AddWebserviceText, 27, 27);
+                TreeNode addWebserviceNode = new TreeNode(AddWebserviceText, Resources.ICON_NEW_XMLSERVER, Resources.ICON_NEW_XMLSERVER);
                 // The tag is the text, not a TreeNodeBase, which lets tree handlers tell this
                 // entry apart from real servers.
                 addWebserviceNode.Tag = AddWebserviceText;
@@ -179,7 +179,7 @@ namespace Fenvovo.ClientAce.BrowseControls
 
                 newWebserviceNode.SetAttribute(UrlAttribute, url);
                     
-                XMLDAServer newServer = new XMLDAServer(m_Parent, url, 25, false, true, false, true, true, new DAServerAPI(url));
+                XMLDAServer newServer = new XMLDAServer(m_Parent, url, Resources.ICON_XMLSERVER, false, true, false, true, true, new DAServerAPI(url));
 			    // Inserted at the child count, which puts it just before the add-entry node.
 			    m_Parent.AddChild(newServer, m_Parent.Children.Count);
                 newServer.ServerRemoved += new XMLDAServer.RemovedServer(xmlNode_ServerRemoved);
