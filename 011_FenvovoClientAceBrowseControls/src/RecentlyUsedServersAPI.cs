@@ -185,12 +185,12 @@ namespace Fenvovo.ClientAce.BrowseControls
                 {
                     DAServerAPI apiDA = new DAServerAPI(opcUrl.Url);
                     // Image 16 marks a DA server and image 22 a DX server.
-                    newServer = new COMServerEx(parent, name, 16, m_BrowseChildren, m_BrowseStatus, m_BrowseCapabilities, false, apiDA);
+                    newServer = new COMServerEx(parent, name, Resources.ICON_DASERVER, m_BrowseChildren, m_BrowseStatus, m_BrowseCapabilities, false, apiDA);
                 }
                 else if(opcUrl.Type == OpcType.DX)
                 {
                     DAServerAPI apiDX = new DAServerAPI(opcUrl.Url);
-                    newServer = new COMServerEx(parent, name, 22, m_BrowseChildren, m_BrowseStatus, m_BrowseCapabilities, false, apiDX);                     
+                    newServer = new COMServerEx(parent, name, Resources.ICON_DXSERVER, m_BrowseChildren, m_BrowseStatus, m_BrowseCapabilities, false, apiDX);                     
                 }
 
                 if (newServer == null)
@@ -327,12 +327,12 @@ namespace Fenvovo.ClientAce.BrowseControls
                         if(newOpcUrl.Type == OpcType.DA)
                         {
                             DAServerAPI apiDA = new DAServerAPI(url);
-                            newServerNode = new COMServerEx(m_Parent, newName, 16, m_BrowseChildren, m_BrowseStatus, m_BrowseCapabilities, false, apiDA);
+                            newServerNode = new COMServerEx(m_Parent, newName, Resources.ICON_DASERVER, m_BrowseChildren, m_BrowseStatus, m_BrowseCapabilities, false, apiDA);
                         }
                         else if(newOpcUrl.Type == OpcType.DX)
                         {
                             DAServerAPI apiDX = new DAServerAPI(url);
-                            newServerNode = new COMServerEx(m_Parent, newName, 22, m_BrowseChildren, m_BrowseStatus, m_BrowseCapabilities, false, apiDX);
+                            newServerNode = new COMServerEx(m_Parent, newName, Resources.ICON_DXSERVER, m_BrowseChildren, m_BrowseStatus, m_BrowseCapabilities, false, apiDX);
                         }
 
                         // Only DA and DX urls get a node; the others stay in the file only.
