@@ -651,7 +651,7 @@ namespace Fenvovo.ClientAce.BrowseControls{
                                                 if(m_ServerBrowserNode == null)
                                                 {
                                                                 // m_ServerBrowserNode will be initialized here
-                                                                m_ServerBrowserNode = new System.Windows.Forms.TreeNode(m_InternalServerBrowserTextAdd, 15, 15);
+                                                                m_ServerBrowserNode = new System.Windows.Forms.TreeNode(m_InternalServerBrowserTextAdd, Resources.ICON_NEW_SERVER, Resources.ICON_NEW_SERVER);
                                                                 m_ServerBrowserNode.ForeColor = System.Drawing.Color.Blue;
                                                                 m_ServerBrowserNode.Tag = InternalServerBrowser;
                                                 }
@@ -1275,7 +1275,7 @@ namespace Fenvovo.ClientAce.BrowseControls{
                                                 COMServer server = e.Node.Tag as COMServer;
                                                 if(server != null && m_AdditionalMenuItems[NodeType.Server] != null)
                                                 {
-                                                                if(server.TreeNode.ImageIndex == 16)
+                                                                if(server.TreeNode.ImageIndex == Resources.ICON_DASERVER)
                                                                 {
                                                                                 m_MenuItemConnect.Enabled = false;
                                                                                 m_MenuItemDisconnect.Enabled = true;
@@ -1525,11 +1525,11 @@ namespace Fenvovo.ClientAce.BrowseControls{
 
                                                 if(isHint)
                                                 {
-                                                                listItem.ImageIndex = 9;
+                                                                listItem.ImageIndex = Resources.ICON_HINT;
                                                 }
                                                 else
                                                 {
-                                                                listItem.ImageIndex = 13;
+                                                                listItem.ImageIndex = Resources.ICON_ITEM;
                                                                 if(child.Item.AccessRights == AccessRights.READWRITE)
                                                                 {
                                                                                 listItem.SubItems.Add(m_ReadWrite);
@@ -1598,7 +1598,7 @@ namespace Fenvovo.ClientAce.BrowseControls{
                                                 foreach(string key in keys)
                                                 {
                                                                 System.Windows.Forms.ListViewItem listItem = propertyList.Items.Add(key);
-                                                                listItem.ImageIndex = 14;
+                                                                listItem.ImageIndex = Resources.ICON_PROPERTY;
                                                                 if(properties[key] != null)
                                                                 {
                                                                                 object value = properties[key];
@@ -1777,38 +1777,38 @@ namespace Fenvovo.ClientAce.BrowseControls{
                                                 // disconnected DA, 17 error DA, 25 XML-DA or UA in
                                                 // either state, and 26 XML-DA or UA error. An
                                                 // unmatched icon falls back to 16.
-                                                int iconIndex = 16;
+                                                int iconIndex = Resources.ICON_DASERVER;
 
                                                 switch(serverIcon)
                                                 {
                                                                 case ServerIcon.CONNECTED:
                                                                                 if(type == OpcType.XMLDA || type == OpcType.UA)
                                                                                 {
-                                                                                                iconIndex = 25;
+                                                                                                iconIndex = Resources.ICON_XMLSERVER;
                                                                                 }
                                                                                 else
                                                                                 {
-                                                                                                iconIndex = 16;
+                                                                                                iconIndex = Resources.ICON_DASERVER;
                                                                                 }
                                                                                 break;
                                                                 case ServerIcon.DISCONNECTED:
                                                                                 if(type == OpcType.XMLDA || type == OpcType.UA)
                                                                                 {
-                                                                                                iconIndex = 25;
+                                                                                                iconIndex = Resources.ICON_XMLSERVER;
                                                                                 }
                                                                                 else
                                                                                 {
-                                                                                                iconIndex = 18;
+                                                                                                iconIndex = Resources.ICON_DASERVERDISCONNECTED;
                                                                                 }
                                                                                 break;
                                                                 case ServerIcon.ERROR:
                                                                                 if(type == OpcType.XMLDA || type == OpcType.UA)
                                                                                 {
-                                                                                                iconIndex = 26;
+                                                                                                iconIndex = Resources.ICON_XMLSERVERERROR;
                                                                                 }
                                                                                 else
                                                                                 {
-                                                                                                iconIndex = 17;
+                                                                                                iconIndex = Resources.ICON_DASERVERERROR;
                                                                                 }
                                                                                 break;
                                                 }
@@ -1943,8 +1943,8 @@ namespace Fenvovo.ClientAce.BrowseControls{
                                                                                 // treeView_BeforeSelect reads this same index to
                                                                                 // decide which of Connect and Disconnect to enable,
                                                                                 // so the two numbers must stay in step.
-                                                                                node.ImageIndex = 16;
-                                                                                node.SelectedImageIndex = 16;
+                                                                                node.ImageIndex = Resources.ICON_DASERVER;
+                                                                                node.SelectedImageIndex = Resources.ICON_DASERVER;
 
                                                                                 m_MenuItemConnect.Enabled = false;
                                                                                 m_MenuItemDisconnect.Enabled = true;
@@ -1956,8 +1956,8 @@ namespace Fenvovo.ClientAce.BrowseControls{
                                                                                 // is also treated as a lost connection: the manager
                                                                                 // is disconnected if it still reports a connection,
                                                                                 // and the browsed children are dropped.
-                                                                                node.ImageIndex = 18;
-                                                                                node.SelectedImageIndex = 18;
+                                                                                node.ImageIndex = Resources.ICON_DASERVERDISCONNECTED;
+                                                                                node.SelectedImageIndex = Resources.ICON_DASERVERDISCONNECTED;
 
                                                                                 m_MenuItemConnect.Enabled = true;
                                                                                 m_MenuItemDisconnect.Enabled = false;
