@@ -1,9 +1,9 @@
 namespace Fenvovo.ClientAce.BrowseControls
 {
     /// <summary>
-    /// Indexes into the browsers' image lists for the node kinds the browse APIs set. The literal
-    /// indexes in the files (2 network, 3 domain, 4 local host, 8 folder, 9 item, 11 status, 13
-    /// item with properties, 15/27 add, 16/18 server connected/disconnected) stand beside these.
+    /// Indexes into the browsers' image lists for the node kinds the browse APIs set. The Resources
+    /// constants (network, domain, host, add and server icons) and a few literal indexes in the
+    /// files (8 folder, 9 item, 11 status, 13 item with properties) stand beside these.
     /// </summary>
     internal enum NodeImage
     {
