@@ -229,8 +229,8 @@ namespace Fenvovo.ClientAce.BrowseControls
 				// and index 1 as the access rights, so reordering these IDs breaks both.
 				int[] requestedProperties = new int[]
 				{           
-					1,	// data type
-					5	// access rights
+					(int)Fenvovo.ClientAce.OpcDaClient.PropertyID.DATATYPE,	// data type
+					(int)Fenvovo.ClientAce.OpcDaClient.PropertyID.ACCESSRIGHTS	// access rights
 				};
 
 				// initial browse (might also be last browse if server does not take advantage of resume browse)
@@ -507,7 +507,7 @@ namespace Fenvovo.ClientAce.BrowseControls
 						}
 
 						// cast AccessRights properties into human readable
-						else if (itemProp.PropertyID == 5)
+						else if (itemProp.PropertyID == (int)Fenvovo.ClientAce.OpcDaClient.PropertyID.ACCESSRIGHTS)
 						{
 							string	read = itemProp.Value.ToString();
 							if (read == "1")
@@ -534,15 +534,15 @@ namespace Fenvovo.ClientAce.BrowseControls
 					{
 						if (desc.Length == 0)
 						{
-							if (itemProp.PropertyID == 2)
+							if (itemProp.PropertyID == (int)Fenvovo.ClientAce.OpcDaClient.PropertyID.VALUE)
 							{
 								desc = "Item Value";
 							}
-							else if (itemProp.PropertyID == 3)
+							else if (itemProp.PropertyID == (int)Fenvovo.ClientAce.OpcDaClient.PropertyID.QUALITY)
 							{
 								desc = "Item Quality";
 							}
-							else if (itemProp.PropertyID == 4)
+							else if (itemProp.PropertyID == (int)Fenvovo.ClientAce.OpcDaClient.PropertyID.TIMESTAMP)
 							{
 								desc = "Item Timestamp";
 							}
