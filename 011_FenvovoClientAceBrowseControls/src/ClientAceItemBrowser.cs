@@ -699,7 +699,7 @@ namespace Fenvovo.ClientAce.BrowseControls{
                                                                 // The API receives the current handle before the
                                                                 // counter is incremented below. The same number
                                                                 // becomes the key in m_ServerNodes and the value in
-                                                                // m_ClientHandles, which is how RemoveChildren finds
+                                                                // m_ClientHandles, which is how ShowServerState finds
                                                                 // the node for a state callback.
                                                                 api.ClientHandle = m_ClientHandle;
 
@@ -1915,14 +1915,14 @@ namespace Fenvovo.ClientAce.BrowseControls{
 
                                 private delegate void CallbackDelegate(int clientHandle, Fenvovo.ClientAce.OpcDaClientInternal.ServerState state);
                                 /// <summary>
-                                /// This handler only queues RemoveChildren on the tree's thread
+                                /// This handler only queues ShowServerState on the tree's thread
                                 /// with BeginInvoke and returns without waiting. All tree and menu
                                 /// changes for a state change therefore run on the thread that owns
                                 /// the controls. The handle and state are passed through unchanged.
                                 /// </summary>
                                 private void server_ServerStateChanged(int clientHandle, Fenvovo.ClientAce.OpcDaClientInternal.ServerState state)
                                 {
-                                                CallbackDelegate callback = new CallbackDelegate(this.RemoveChildren);
+                                                CallbackDelegate callback = new CallbackDelegate(this.ShowServerState);
                                                 this.treeView.BeginInvoke(callback, new object[]{clientHandle, state});
                                 }
 
@@ -1932,7 +1932,7 @@ namespace Fenvovo.ClientAce.BrowseControls{
                                 /// longer there, for example after the server was removed or the
                                 /// browser was reset, nothing happens.
                                 /// </summary>
-                                private void RemoveChildren(int clientHandle, Fenvovo.ClientAce.OpcDaClientInternal.ServerState state)
+                                private void ShowServerState(int clientHandle, Fenvovo.ClientAce.OpcDaClientInternal.ServerState state)
                                 {
                                                 System.Windows.Forms.TreeNode node = this.m_ServerNodes[clientHandle] as System.Windows.Forms.TreeNode;
                                                 if(node != null)
