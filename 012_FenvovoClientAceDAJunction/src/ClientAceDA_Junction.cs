@@ -612,7 +612,7 @@ namespace Fenvovo.ClientAce.DA_Junction
 
       for (int i = 0; i < connections.Count; i++)
       {
-        Connection con = (Connection)connections[i];
+        Connection con = connections[i];
 
         foreach (Trigger trigger in con.Triggers)
         {
