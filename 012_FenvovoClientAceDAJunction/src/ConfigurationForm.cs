@@ -919,12 +919,12 @@ namespace Fenvovo.ClientAce.DA_Junction
 			{
 				m_CurrentGridHitPoint = this.dataGrid.HitTest(new Point(e.X, e.Y));
 				// The type is appended only when the pointer enters a new cell, so staying in one
-				// cell does not append it again. Columns 5 and 2 are COLPROPERTY and COLITEMID.
+				// cell does not append it again.
 				if(m_CurrentGridHitPoint.Row != m_HitRow || m_CurrentGridHitPoint.Column != m_HitCol)
 				{
 					m_HitRow = m_CurrentGridHitPoint.Row;
 					m_HitCol = m_CurrentGridHitPoint.Column;
-					if(m_CurrentGridHitPoint.Type == DataGrid.HitTestType.Cell && m_HitCol == 5 && dataGrid[m_HitRow, m_HitCol] != null)
+					if(m_CurrentGridHitPoint.Type == DataGrid.HitTestType.Cell && m_HitCol == COLPROPERTY && dataGrid[m_HitRow, m_HitCol] != null)
 					{				
 						if(m_Connections[m_HitRow].PropertyInfo != null)
 						{
@@ -932,7 +932,7 @@ namespace Fenvovo.ClientAce.DA_Junction
 							existingToolTip = existingToolTip + " (" + m_Connections[m_HitRow].PropertyInfo.PropertyType.ToString() + ")";
 							dataGrid.ToolTip.SetToolTip(this.dataGrid, existingToolTip);
 						}
-					} else if(m_CurrentGridHitPoint.Type == DataGrid.HitTestType.Cell && m_HitCol == 2 && dataGrid[m_HitRow, m_HitCol] != null)
+					} else if(m_CurrentGridHitPoint.Type == DataGrid.HitTestType.Cell && m_HitCol == COLITEMID && dataGrid[m_HitRow, m_HitCol] != null)
 					{				
 						if(m_Connections[m_HitRow].ItemType != null)
 						{
