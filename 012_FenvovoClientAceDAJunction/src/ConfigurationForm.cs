@@ -817,7 +817,7 @@ namespace Fenvovo.ClientAce.DA_Junction
 		{
 			// m_CurrentGridHitPoint is set in MouseMove, so this handler relies on a move over the
 			// grid having been seen first. A right click on a row header selects the whole row.
-			if(m_CurrentGridHitPoint.Type == DataGrid.HitTestType.RowHeader && (int)e.Button == (int)MouseButtons.Right)
+			if(m_CurrentGridHitPoint.Type == DataGrid.HitTestType.RowHeader && e.Button == MouseButtons.Right)
 			{
 				this.dataGrid.Select(m_CurrentGridHitPoint.Row);
             
