@@ -1112,21 +1112,21 @@ namespace Fenvovo.ClientAce.DA_Junction
 			}
 
 			OpcDaItem item = items[0];
-			Connection className = this.NewConnection();
-			SetConnectionDefaults(className);
+			Connection newConnection = this.NewConnection();
+			SetConnectionDefaults(newConnection);
 			string controlName = null;
 			controlsTreeView.GetUniqueControlName(out controlName, control);
 			// The last character of the name from GetUniqueControlName is cut off before it is
 			// stored. The grid drop handler does the same, so both paths store names in one form.
-			className.ControlName = controlName.Substring(0, controlName.Length-1);
-			className.Property = prop;
-			className.ItemName = item.ItemName;
-			className.ItemPath = item.ItemPath;
-			className.Server = item.ServerUrl;
-			className.ItemType = item.DataType;
-			className.ItemAccessRights = item.AccessRights;
-			className.Direction = Direction.READ;
-			m_Connections.Insert(m_Connections.Count - 1, className);
+			newConnection.ControlName = controlName.Substring(0, controlName.Length-1);
+			newConnection.Property = prop;
+			newConnection.ItemName = item.ItemName;
+			newConnection.ItemPath = item.ItemPath;
+			newConnection.Server = item.ServerUrl;
+			newConnection.ItemType = item.DataType;
+			newConnection.ItemAccessRights = item.AccessRights;
+			newConnection.Direction = Direction.READ;
+			m_Connections.Insert(m_Connections.Count - 1, newConnection);
 			RefreshDataGrid();
 			dataGrid.ScrollToRow(m_Connections.Count -1);
 		}
