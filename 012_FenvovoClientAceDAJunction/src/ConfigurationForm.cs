@@ -1198,7 +1198,7 @@ namespace Fenvovo.ClientAce.DA_Junction
 				
 				if(ch.PropertyData != null)
 				{
-					connection.Property = ch.PropertyData as PropertyData;
+					connection.Property = ch.PropertyData;
 				} else
 				{
 					PropertyDescriptor def = TypeDescriptor.GetDefaultProperty(connection.Control);
