@@ -86,7 +86,7 @@ namespace Fenvovo.ClientAce.DA_Junction
 			connection.PropertyName.Length == 0 ||
 			connection.ItemName.Length == 0 ||
 			connection.Server.Length == 0 ||
-			connection.Direction == 0)
+			connection.Direction == Direction.NOTDEFINED)
 			{
 				return false;
 			}
@@ -245,7 +245,7 @@ namespace Fenvovo.ClientAce.DA_Junction
 		//-------------------------------------------------
 		private void CheckDirection()
 		{
-			if(m_Connection.Direction == 0)
+			if(m_Connection.Direction == Direction.NOTDEFINED)
 			{
 				m_Builder.Append(m_DirectionNotSet);
 				m_Builder.Append(Environment.NewLine);
