@@ -90,8 +90,7 @@ namespace Fenvovo.ClientAce.DA_Junction
 		{
 			// Returns whatever row lies under the stored point, so it is only meaningful while
 			// that point falls on a data row.
-			int temp = HitTest(m_FirstVisibleRowX, m_FirstVisibleRowY).Row;
-			return temp;
+			return HitTest(m_FirstVisibleRowX, m_FirstVisibleRowY).Row;
 		}
 
 		//Scrolls the grid so that the row indicated appears at the top of the visible part of the grid.
