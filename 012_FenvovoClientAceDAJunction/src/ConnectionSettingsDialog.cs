@@ -310,8 +310,8 @@ namespace Fenvovo.ClientAce.DA_Junction
 
 			((System.ComponentModel.ISupportInitialize)(this.numericUpDownUpdateRate)).BeginInit();
 			InitializeComponent();
-			((System.Windows.Forms.Control)this.tabPageGeneral).Controls.Add(this.numericUpDownUpdateRate);
-			((System.Windows.Forms.Control)this.tabPageGeneral).Controls.Add(this.labelUpdateRate);
+			this.tabPageGeneral.Controls.Add(this.numericUpDownUpdateRate);
+			this.tabPageGeneral.Controls.Add(this.labelUpdateRate);
 
 			((System.ComponentModel.ISupportInitialize)(this.numericUpDownUpdateRate)).EndInit();
 
