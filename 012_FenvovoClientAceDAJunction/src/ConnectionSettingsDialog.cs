@@ -318,16 +318,16 @@ namespace Fenvovo.ClientAce.DA_Junction
 
 			this.treeViewTrigger.ItemHeight = this.treeViewTrigger.ItemHeight = this.treeViewTrigger.ItemHeight + 1;
 			
-			ArrayList controlEvents = new ArrayList();
+			ArrayList allKeys = new ArrayList();
 			ArrayList keys = new ArrayList();
 			// Enum.GetValues lists aliased Keys members that share a value. Boxed enums compare by
 			// value, so the loop below keeps one entry per distinct key.
-			controlEvents.AddRange(Enum.GetValues(typeof(Keys)));
+			allKeys.AddRange(Enum.GetValues(typeof(Keys)));
 
-			foreach(object eventControl in controlEvents)
+			foreach(object key in allKeys)
 			{
-				if(!keys.Contains(eventControl))
-					keys.Add(eventControl);
+				if(!keys.Contains(key))
+					keys.Add(key);
 			}
 
 			m_Keys = new object[keys.Count];
