@@ -539,7 +539,6 @@ namespace Fenvovo.ClientAce.DA_Junction
 						TreeNode node = null;
 						if(tmp[x].PropertyInfo.PropertyType == type)
 						{
-							string str = tmp[x].PropertyName;
 							int index = Resources.ICON_OBJECT;
 							if(type == typeof(string))
 							{
