@@ -305,7 +305,7 @@ namespace Fenvovo.ClientAce.DA_Junction
 			int iterationDepth, int currentDepth)
 		{
 			// list holding all properties
-			ArrayList tmp = new ArrayList();
+			ArrayList properties = new ArrayList();
 
 			// error checking to avoid crash
 			if(type != null)
@@ -333,7 +333,7 @@ namespace Fenvovo.ClientAce.DA_Junction
 							pd.PropertyName = piArray[i].Name;
 						}
 
-						tmp.Add(pd);
+						properties.Add(pd);
 
 						// iteratively obtain properties of child property objects
 						if(currentDepth < iterationDepth)
@@ -343,14 +343,14 @@ namespace Fenvovo.ClientAce.DA_Junction
 		
 							foreach(PropertyData p in iterativeProperties)
 							{
-								tmp.Add(p);
+								properties.Add(p);
 							}
 						}
 					}
 				}				
 			}
 
-			return tmp.ToArray(typeof(PropertyData)) as PropertyData[];
+			return properties.ToArray(typeof(PropertyData)) as PropertyData[];
 		}
 		
 		private bool ExcludePropertyInfo(PropertyInfo pi)
@@ -523,7 +523,7 @@ namespace Fenvovo.ClientAce.DA_Junction
 		private void GetTypeProperties(TreeNode parent, Type givenType, Type[] types)
 		{
 			// get existing properties of this type
-			PropertyData[] tmp = GetTypeProperties(givenType, string.Empty, m_IterationDepth, 1);
+			PropertyData[] properties = GetTypeProperties(givenType, string.Empty, m_IterationDepth, 1);
 
 			// The filter is read from m_Types, while the types argument is what gets iterated;
 			// callers pass m_Types, so both are the same.
@@ -534,10 +534,10 @@ namespace Fenvovo.ClientAce.DA_Junction
 				foreach(Type type in types)
 				{
 					propertyNames = new ArrayList();
-					for(int x=0; x<tmp.Length; x++)
+					for(int x=0; x<properties.Length; x++)
 					{
 						TreeNode node = null;
-						if(tmp[x].PropertyInfo.PropertyType == type)
+						if(properties[x].PropertyInfo.PropertyType == type)
 						{
 							int index = Resources.ICON_OBJECT;
 							if(type == typeof(string))
@@ -583,11 +583,11 @@ namespace Fenvovo.ClientAce.DA_Junction
                             
 							// The same path can come from several filter types. This check keeps
 							// one node per path.
-							if(!propertyNames.Contains(tmp[x].PropertyName))
+							if(!propertyNames.Contains(properties[x].PropertyName))
 							{
-								propertyNames.Add(tmp[x].PropertyName);
-								node = new TreeNode(tmp[x].PropertyName, index, index);
-								node.Tag = tmp[x];
+								propertyNames.Add(properties[x].PropertyName);
+								node = new TreeNode(properties[x].PropertyName, index, index);
+								node.Tag = properties[x];
 								parent.Nodes.Add(node);
 							}
 						}
@@ -599,11 +599,11 @@ namespace Fenvovo.ClientAce.DA_Junction
 				ArrayList propertyNames = new ArrayList();
 
                 // no type was defined, take all
-                for (int x = 0; x < tmp.Length; x++)
+                for (int x = 0; x < properties.Length; x++)
                 {
                     TreeNode node = null;
                     int index = Resources.ICON_OBJECT;
-                    Type type = tmp[x].PropertyInfo.PropertyType;
+                    Type type = properties[x].PropertyInfo.PropertyType;
 
                     if (type == typeof(string)) { index = Resources.ICON_STRING; }
                     else if (type == typeof(bool)) { index = Resources.ICON_BOOL; }
@@ -616,12 +616,12 @@ namespace Fenvovo.ClientAce.DA_Junction
                     else if (type == typeof(float)) { index = Resources.ICON_DOUBLE; }
                     else { index = Resources.ICON_OBJECT; }
                     
-                    if (!propertyNames.Contains(tmp[x].PropertyName))
+                    if (!propertyNames.Contains(properties[x].PropertyName))
                     {
-                        propertyNames.Add(tmp[x].PropertyName);
+                        propertyNames.Add(properties[x].PropertyName);
 
-                        node = new TreeNode(tmp[x].PropertyName, index, index);
-                        node.Tag = tmp[x];
+                        node = new TreeNode(properties[x].PropertyName, index, index);
+                        node.Tag = properties[x];
                         parent.Nodes.Add(node);
                     }
                 }
