@@ -38,16 +38,16 @@ namespace Fenvovo.ClientAce.DA_Junction
 			m_toolTipCount++;
 			if(m_toolTipCount > 1)
 			{
-				string[] tempValue = m_nameList;
-				string[] tempValue2 = m_valueList;
+				string[] oldNames = m_nameList;
+				string[] oldValues = m_valueList;
 
 				m_nameList = new string[m_toolTipCount];
 				m_valueList = new string[m_toolTipCount];
 				
 				for( int i = 0; i < m_toolTipCount - 1; i++ )
 				{
-					m_nameList[i] = tempValue[i];
-					m_valueList[i] = tempValue2[i];
+					m_nameList[i] = oldNames[i];
+					m_valueList[i] = oldValues[i];
 				}
 				// A ": " separator is added to each name here, so callers pass the bare name.
 				m_nameList[m_toolTipCount - 1] = name + ": ";
