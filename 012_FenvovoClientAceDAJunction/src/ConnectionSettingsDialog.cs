@@ -392,21 +392,21 @@ namespace Fenvovo.ClientAce.DA_Junction
 		}
 		private string GetRealNameOfControl(Control control)
 		{
-			string temp = control.ToString();
+			string typeAndID = control.ToString();
 			
 			// Text before a "[" found after the first character is used. Otherwise the control's
 			// Name is used. Spaces are removed either way.
-			int find = temp.IndexOf("[", 0, temp.Length);
+			int find = typeAndID.IndexOf("[", 0, typeAndID.Length);
 			if(find>0)
 			{
-				temp = temp.Substring(0, find);
+				typeAndID = typeAndID.Substring(0, find);
 			}
 			else
 			{
-				temp = control.Name;
+				typeAndID = control.Name;
 			}
-			temp = temp.Replace(" ", "");
-			return temp;
+			typeAndID = typeAndID.Replace(" ", "");
+			return typeAndID;
 		}
 		/// <param name="control"></param>
 		private void GetSubControls(Control control)
