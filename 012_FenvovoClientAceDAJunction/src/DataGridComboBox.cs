@@ -37,10 +37,8 @@ namespace Fenvovo.ClientAce.DA_Junction
 
 		protected override void WndProc(ref Message message)
 		{
-			int msg = message.Msg;
-
 			// Key-up messages are dropped before the base combo box sees them.
-			if (msg == WM_KEYUP)
+			if (message.Msg == WM_KEYUP)
 				return;
 			else
 			{
