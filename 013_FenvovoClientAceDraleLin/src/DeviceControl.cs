@@ -110,7 +110,7 @@ namespace Fenvovo.ClientAce.DraleLin
 			items[0].ItemName = this.Praefix + m_Praefix_AutoCreateTagDatabase;
 			// The text box is passed as the client handle so that data-change callbacks can find
 			// the control to update; each handle must stay unique within the subscription.
-			items[0].ClientHandle = (object) this.textBoxAutoCreateTagDatabase;		
+			items[0].ClientHandle = this.textBoxAutoCreateTagDatabase;		
 			// Unlike the other optional items this one is requested as Boolean, matching the
 			// required items in Init.
 			items[0].DataType = typeof(System.Boolean);
@@ -119,70 +119,70 @@ namespace Fenvovo.ClientAce.DraleLin
 			items = new ItemIdentifier[2];
 			items[0] = new ItemIdentifier();
 			items[0].ItemName = this.Praefix + m_Praefix_RequestTimeout;
-			items[0].ClientHandle = (object) this.textBoxRequestTimeout;		
+			items[0].ClientHandle = this.textBoxRequestTimeout;		
 			items[0].DataType = typeof(System.String);
 			items[1] = new ItemIdentifier();
 			items[1].ItemName = this.Praefix + m_Praefix_RequestAttempts;
-			items[1].ClientHandle = (object) this.textBoxRequestAttempts;		
+			items[1].ClientHandle = this.textBoxRequestAttempts;		
 			items[1].DataType = typeof(System.String);
 			this.AddItemsIfExist(items);
 
 			items = new ItemIdentifier[1];
 			items[0] = new ItemIdentifier();
 			items[0].ItemName = this.Praefix + m_Praefix_ConnectTimeout;
-			items[0].ClientHandle = (object) this.textBoxConnectTimeout;		
+			items[0].ClientHandle = this.textBoxConnectTimeout;		
 			items[0].DataType = typeof(System.String);
 			this.AddItemsIfExist(items);
 
 			items = new ItemIdentifier[1];
 			items[0] = new ItemIdentifier();
 			items[0].ItemName = this.Praefix + m_Praefix_InterRequestDelayMS;
-			items[0].ClientHandle = (object) this.textBoxInterRequestDelayMS;		
+			items[0].ClientHandle = this.textBoxInterRequestDelayMS;		
 			items[0].DataType = typeof(System.String);
 			this.AddItemsIfExist(items);
 
 			items = new ItemIdentifier[1];
 			items[0] = new ItemIdentifier();
 			items[0].ItemName = this.Praefix + m_Praefix_DeviceId;
-			items[0].ClientHandle = (object) this.textBoxDeviceId;		
+			items[0].ClientHandle = this.textBoxDeviceId;		
 			items[0].DataType = typeof(System.String);
 			this.AddItemsIfExist(items);
 
 			items = new ItemIdentifier[3];
 			items[0] = new ItemIdentifier();
 			items[0].ItemName = this.Praefix + m_Praefix_EncapsulationIp;
-			items[0].ClientHandle = (object) this.textBoxEncapsulationIp;		
+			items[0].ClientHandle = this.textBoxEncapsulationIp;		
 			items[0].DataType = typeof(System.String);
 			items[1] = new ItemIdentifier();
 			items[1].ItemName = this.Praefix + m_Praefix_EncapsulationPort;
-			items[1].ClientHandle = (object) this.textBoxEncapsulationPort;		
+			items[1].ClientHandle = this.textBoxEncapsulationPort;		
 			items[1].DataType = typeof(System.String);
 			items[2] = new ItemIdentifier();
 			items[2].ItemName = this.Praefix + m_Praefix_EncapsulationProtocol;
-			items[2].ClientHandle = (object) this.textBoxEncapsulationProtocol;		
+			items[2].ClientHandle = this.textBoxEncapsulationProtocol;		
 			items[2].DataType = typeof(System.String);
 			this.AddItemsIfExist(items);
 
 			items = new ItemIdentifier[5];
 			items[0] = new ItemIdentifier();
 			items[0].ItemName = this.Praefix + m_Praefix_AutoDemotionEnabled;
-			items[0].ClientHandle = (object) this.textBoxAutoDemotionEnabled;		
+			items[0].ClientHandle = this.textBoxAutoDemotionEnabled;		
 			items[0].DataType = typeof(System.String);
 			items[1] = new ItemIdentifier();
 			items[1].ItemName = this.Praefix + m_Praefix_AutoDemotionCount;
-			items[1].ClientHandle = (object) this.textBoxAutoDemotionCount;		
+			items[1].ClientHandle = this.textBoxAutoDemotionCount;		
 			items[1].DataType = typeof(System.String);
 			items[2] = new ItemIdentifier();
 			items[2].ItemName = this.Praefix + m_Praefix_AutoDemotionIntervalMS;
-			items[2].ClientHandle = (object) this.textBoxAutoDemotionIntervalMS;		
+			items[2].ClientHandle = this.textBoxAutoDemotionIntervalMS;		
 			items[2].DataType = typeof(System.String);
 			items[3] = new ItemIdentifier();
 			items[3].ItemName = this.Praefix + m_Praefix_AutoDemotionDiscardWrites;
-			items[3].ClientHandle = (object) this.textBoxAutoDemotionDiscardWrites;		
+			items[3].ClientHandle = this.textBoxAutoDemotionDiscardWrites;		
 			items[3].DataType = typeof(System.String);
 			items[4] = new ItemIdentifier();
 			items[4].ItemName = this.Praefix + m_Praefix_AutoDemoted;
-			items[4].ClientHandle = (object) this.textBoxAutoDemoted;		
+			items[4].ClientHandle = this.textBoxAutoDemoted;		
 			items[4].DataType = typeof(System.String);
 			this.AddItemsIfExist(items);
 		}
@@ -590,15 +590,15 @@ namespace Fenvovo.ClientAce.DraleLin
 			items = new ItemIdentifier[3];
 			items[0] = new ItemIdentifier();
 			items[0].ItemName = this.Praefix + m_Praefix_Error;
-			items[0].ClientHandle = (object) this.textBoxError;		
+			items[0].ClientHandle = this.textBoxError;		
 			items[0].DataType = typeof(System.Boolean);
 			items[1] = new ItemIdentifier();
 			items[1].ItemName = this.Praefix + m_Praefix_Enabled;
-			items[1].ClientHandle = (object) this.textBoxEnabled;		
+			items[1].ClientHandle = this.textBoxEnabled;		
 			items[1].DataType = typeof(System.Boolean);
 			items[2] = new ItemIdentifier();
 			items[2].ItemName = this.Praefix + m_Praefix_Simulated;
-			items[2].ClientHandle = (object) this.textBoxSimulated;		
+			items[2].ClientHandle = this.textBoxSimulated;		
 			items[2].DataType = typeof(System.Boolean);
 			// The return code is not checked, so an item that the server rejects simply leaves its
 			// text box empty.
