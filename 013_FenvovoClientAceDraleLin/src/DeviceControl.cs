@@ -624,7 +624,7 @@ namespace Fenvovo.ClientAce.DraleLin
 				// A group is subscribed only when GetProperties returns 0 for the whole array, so
 				// one missing optional item keeps every item in that group off the subscription;
 				// items are grouped so that they stand or fall together.
-				if( returnCode == 0 )
+				if( returnCode == ReturnCode.Succeeded )
 					returnCode = this.m_DaServerMgt.SubscriptionAddItems(this.m_ServerSubscription, ref items);
 			}
 			catch(Exception)
