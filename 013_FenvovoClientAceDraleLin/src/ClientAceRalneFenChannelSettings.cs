@@ -1979,8 +1979,7 @@ namespace Fenvovo.ClientAce.DraleLin
 		private void comboBoxNetworkAdapter_SelectedIndexChanged(object sender, System.EventArgs e)
 		{
 			// Text is used instead of SelectedItem. In a DropDownList both hold the chosen entry.
-			string val = comboBoxNetworkAdapter.Text; 
-			WriteItem(ChannelName + NetworkAdapter, val);
+			WriteItem(ChannelName + NetworkAdapter, comboBoxNetworkAdapter.Text);
 		}
 
 		/***************************************************************************************//***
