@@ -144,7 +144,7 @@ Partial Public Class PpiServer
     End Sub
 
     Private Sub CycleSec_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CycleSec.KeyDown
-        Dim westdep() As String
+        Dim GroupParts() As String
 
         If e.KeyData <> Keys.Enter Then Exit Sub
 
@@ -156,13 +156,13 @@ Partial Public Class PpiServer
             CycleSec.BackColor = Color.LightGreen
         End If
         GroupCycChange()
-        westdep = Split(TreeView1.SelectedNode.Text, "'")
-        TreeView1.SelectedNode.Text = westdep(0) & "'" & "Cycle " & CycleSec.Text
+        GroupParts = Split(TreeView1.SelectedNode.Text, "'")
+        TreeView1.SelectedNode.Text = GroupParts(0) & "'" & "Cycle " & CycleSec.Text
         NodeOld_ = TreeView1.SelectedNode.Text
     End Sub
 
     Private Sub CycleSec_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles CycleSec.Validated
-        Dim westdep() As String
+        Dim GroupParts() As String
 
         ' Leaving the box accepts cycles from 1 to 100.
         If integer_kontrol("Usigned int16", CycleSec.Text) = False OrElse (CycleSec.Text < 1 Or CycleSec.Text > 100) Then
@@ -172,8 +172,8 @@ Partial Public Class PpiServer
             CycleSec.BackColor = Color.LightGreen
         End If
         GroupCycChange()
-        westdep = Split(TreeView1.SelectedNode.Text, "'")
-        TreeView1.SelectedNode.Text = westdep(0) & "'" & "Cycle " & CycleSec.Text
+        GroupParts = Split(TreeView1.SelectedNode.Text, "'")
+        TreeView1.SelectedNode.Text = GroupParts(0) & "'" & "Cycle " & CycleSec.Text
         NodeOld_ = TreeView1.SelectedNode.Text
     End Sub
 
@@ -193,7 +193,7 @@ Partial Public Class PpiServer
     End Sub
 
     Private Sub NameSec_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles NameSec.KeyDown
-        Dim westdep() As String
+        Dim GroupParts() As String
 
         If e.KeyData <> Keys.Enter Then Exit Sub
         If karekter(NameSec.Text) = False Then
@@ -207,15 +207,15 @@ Partial Public Class PpiServer
                 ' The grid rows are found by the old group name held in NodeOld_, so they must be
                 ' renamed before NodeOld_ is overwritten below.
                 GroupNameChange()
-                westdep = Split(TreeView1.SelectedNode.Text, "'")
-                TreeView1.SelectedNode.Text = NameSec.Text & "'" & westdep(1)
+                GroupParts = Split(TreeView1.SelectedNode.Text, "'")
+                TreeView1.SelectedNode.Text = NameSec.Text & "'" & GroupParts(1)
                 NodeOld_ = TreeView1.SelectedNode.Text
             End If
         End If
     End Sub
 
     Private Sub NameSec_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles NameSec.Validated
-        Dim westdep() As String
+        Dim GroupParts() As String
 
         If karekter(NameSec.Text) = False Then
             NameSec.BackColor = Color.Salmon
@@ -226,8 +226,8 @@ Partial Public Class PpiServer
             Else
                 NameSec.BackColor = Color.LightGreen
                 GroupNameChange()
-                westdep = Split(TreeView1.SelectedNode.Text, "'")
-                TreeView1.SelectedNode.Text = NameSec.Text & "'" & westdep(1)
+                GroupParts = Split(TreeView1.SelectedNode.Text, "'")
+                TreeView1.SelectedNode.Text = NameSec.Text & "'" & GroupParts(1)
                 NodeOld_ = TreeView1.SelectedNode.Text
             End If
         End If
