@@ -236,15 +236,15 @@ Partial Public Class PpiServer
 
             Byt_(27) = DataGridView2.Rows(Sira_).Cells(10).Value
             If Byt_(27) = 30 Or Byt_(27) = 31 Then
-                Dim Dbq() As Byte
+                Dim DbBytes() As Byte
                 Dim db As UShort
                 ' Timer and counter numbers go high byte first. For example, 300 = 0x012C gives 29
                 ' = 1 and 30 = 0x2C.
                 db = DataGridView2.Rows(Sira_).Cells(11).Value
-                Dbq = BitConverter.GetBytes(db)
+                DbBytes = BitConverter.GetBytes(db)
                 Byt_(28) = 0
-                Byt_(29) = Dbq(1)
-                Byt_(30) = Dbq(0)
+                Byt_(29) = DbBytes(1)
+                Byt_(30) = DbBytes(0)
             Else
                 Dim b() As Byte
                 Dim q As UInteger
