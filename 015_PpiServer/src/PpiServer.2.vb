@@ -258,8 +258,8 @@ Partial Public Class PpiServer
                 Byt_(30) = b(0)
             End If
 
-            Dim Adrok As Integer
-            Adrok = DataBoyHesapla((Sira_))
+            Dim MergedRows As Integer
+            MergedRows = DataBoyHesapla((Sira_))
 
             Byt_(24) = DataGridView2.Rows(Sira_).Cells(15).Value
             ' Keeps the entered length before cell 15 is rewritten below.
@@ -282,7 +282,7 @@ Partial Public Class PpiServer
             Next
             ' Skips the rows counted by DataBoyHesapla, which get no frame of their own. The For
             ' step then adds one more.
-            Sira_ = Sira_ + Adrok
+            Sira_ = Sira_ + MergedRows
         Next
     End Sub
 End Class
