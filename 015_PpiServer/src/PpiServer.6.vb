@@ -91,8 +91,8 @@ Partial Public Class PpiServer
         On Error GoTo ErrorHere
 
         TagCount.Text = DataGridView2.RowCount
-        Dim abc As String() = Split(TreeView1.SelectedNode.Text, "'")
-        Dim condition1 As String = abc(0)
+        Dim NodeParts As String() = Split(TreeView1.SelectedNode.Text, "'")
+        Dim condition1 As String = NodeParts(0)
 
         If (Connect.Enabled = True) Then
 
