@@ -68,8 +68,8 @@ Partial Public Class Mewtocol_
         ' The text after the apostrophe is split into the eight fields in the order AddNet writes
         ' them. With On Error Resume Next, a line that fails is skipped and the dialog still
         ' opens.
-        Dim NetStrri() As String = Split(TreeView1.SelectedNode.Text, "'")
-        Dim selection() As String = Split(NetStrri(1), ",")
+        Dim NetParts() As String = Split(TreeView1.SelectedNode.Text, "'")
+        Dim selection() As String = Split(NetParts(1), ",")
         NetProperties.ComboBox1.Items.Clear()
         For Each Port As String In SerialPort.GetPortNames
             Dim portequal As String = Port
