@@ -272,16 +272,16 @@ Partial Public Class Mewtocol_
     End Sub
 
     Function StationNameKontrol(ByVal isim As String)
-        Dim Stationstri() As String = Split(TreeView1.SelectedNode.Text, "'")
+        Dim StationParts() As String = Split(TreeView1.SelectedNode.Text, "'")
         ' Keeping the selected node's own name passes, so a station can be edited without renaming
         ' it.
-        If isim = Stationstri(0) Then
+        If isim = StationParts(0) Then
             Return True
         End If
         For ii = 0 To TreeView1.Nodes.Count - 1
             For jj = 0 To TreeView1.Nodes.Item(ii).Nodes.Count - 1
-                Stationstri = Split(TreeView1.Nodes.Item(ii).Nodes.Item(jj).Text, "'")
-                If isim = Stationstri(0) Then
+                StationParts = Split(TreeView1.Nodes.Item(ii).Nodes.Item(jj).Text, "'")
+                If isim = StationParts(0) Then
                     Return False
                 End If
             Next
