@@ -299,7 +299,7 @@ Errr:
     ''' list row or NotAvaTagName entry uses. With "Motor" and "Motor1" taken, it returns "Motor2".
     ''' </summary>
     Public Function CopyTagNameKontrol(ByVal Orj_name As String)
-        Dim ZZZ As String
+        Dim NewName As String
         Dim ayni1 As Integer
         Dim TmpArr As New ArrayList
         Dim TmpArr2 As New ArrayList
@@ -312,14 +312,14 @@ Errr:
             TmpArr2.Add(DataGridView2.Rows(Ii1).Cells(4).Value)
         Next
 
-        ZZZ = Orj_name
+        NewName = Orj_name
         ' NotAvaTagName must be assigned before this runs, because Array.IndexOf throws on a null
         ' array.
-        While ((TmpArr.IndexOf(ZZZ) <> -1) OrElse (TmpArr2.IndexOf(ZZZ) <> -1) OrElse (Array.IndexOf(NotAvaTagName, ZZZ) <> -1))
+        While ((TmpArr.IndexOf(NewName) <> -1) OrElse (TmpArr2.IndexOf(NewName) <> -1) OrElse (Array.IndexOf(NotAvaTagName, NewName) <> -1))
             ayni1 += 1
-            ZZZ = Orj_name & ayni1
+            NewName = Orj_name & ayni1
         End While
-        Return ZZZ
+        Return NewName
     End Function
     Private Sub DeleteToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeleteToolStripMenuItem.Click
         Dim Ii, Sayii As Integer
