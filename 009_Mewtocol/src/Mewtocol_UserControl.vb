@@ -269,7 +269,7 @@ Partial Public Class Mewtocol_
     Private Sub PasteToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PasteToolStripMenuItem.Click
         On Error GoTo Errr
         Dim Cut As String = Clipboard.GetData("Mewt_Row")
-        Dim Kii1 As Integer = DataGridView1.CurrentCellAddress.Y
+        Dim InsertRow As Integer = DataGridView1.CurrentCellAddress.Y
         Dim Sirt() As String = Split(Cut, "¶")
         If Sirt(0) <> "CopyRow_DralaLio" Then Exit Sub
         ' Split yields the marker, the records, and one empty part after the final "¶". For two
@@ -277,17 +277,17 @@ Partial Public Class Mewtocol_
         For Iy1 = 1 To Sirt.Length - 2
             ' Each record goes in at the next index, so pasted rows keep their copied order above
             ' the current row.
-            DataGridView1.Rows.Insert(Kii1)
+            DataGridView1.Rows.Insert(InsertRow)
             Dim Sirt2() As String = Split(Sirt(Iy1), Chr(2))
 
-            DataGridView1.Rows(Kii1).Cells(0).Value = Sirt2(0)
+            DataGridView1.Rows(InsertRow).Cells(0).Value = Sirt2(0)
             ' The new row's name cell is still empty here, while rows pasted earlier in this loop
             ' already count, so names within one paste also come out distinct.
-            DataGridView1.Rows(Kii1).Cells(1).Value = CopyTagNameKontrol(Sirt2(1))
-            DataGridView1.Rows(Kii1).Cells(2).Value = Sirt2(2)
-            DataGridView1.Rows(Kii1).Cells(3).Value = Sirt2(3)
-            DataGridView1.Rows(Kii1).Cells(4).Value = Sirt2(4)
-            Kii1 = Kii1 + 1
+            DataGridView1.Rows(InsertRow).Cells(1).Value = CopyTagNameKontrol(Sirt2(1))
+            DataGridView1.Rows(InsertRow).Cells(2).Value = Sirt2(2)
+            DataGridView1.Rows(InsertRow).Cells(3).Value = Sirt2(3)
+            DataGridView1.Rows(InsertRow).Cells(4).Value = Sirt2(4)
+            InsertRow = InsertRow + 1
         Next
 ' Reached on an error and also on normal completion, so validation runs after every paste, even a
 ' partial one.
