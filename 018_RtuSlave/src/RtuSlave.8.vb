@@ -126,11 +126,11 @@ Partial Public Class RtuSlave
     Private Sub degistir(ByVal index As Integer, ByVal value As String)
         If TreeView1.Nodes.Count = 0 Then Exit Sub
         Dim Net() As String = Split(TreeView1.Nodes(0).Text, "'")
-        Dim nett() As String = Split(Net(1), ",")
-        nett(index) = value
+        Dim NetFields() As String = Split(Net(1), ",")
+        NetFields(index) = value
         ' For example, "Net'COM1,9600,N,1,None,1,True" with index 1 and 19200 becomes
         ' "Net'COM1,19200,N,1,None,1,True".
-        Dim newnet As String = Net(0) + "'" + nett(0) + "," + nett(1) + "," + nett(2) + "," + nett(3) + "," + nett(4) + "," + nett(5) + "," + nett(6)
+        Dim newnet As String = Net(0) + "'" + NetFields(0) + "," + NetFields(1) + "," + NetFields(2) + "," + NetFields(3) + "," + NetFields(4) + "," + NetFields(5) + "," + NetFields(6)
         TreeView1.Nodes(0).Text = newnet
     End Sub
 
