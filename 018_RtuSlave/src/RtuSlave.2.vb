@@ -196,7 +196,7 @@ L1:     RaiseEvent GenericErr_(Me, errMsg)
     Private Sub ReadValue()
         Dim tBit As Boolean
         Dim strField As String
-        Dim Byd(1) As Byte
+        Dim WordBytes(1) As Byte
         Dim ilk, boy, prosCevap As UInt16
         Try
             If (BytCnt_ < 8) Then
@@ -207,9 +207,9 @@ L1:     RaiseEvent GenericErr_(Me, errMsg)
             ' The last two bytes are the received CRC, low byte first, compared with CRC_16 over
             ' everything before them.
             Do
-                Byd(0) = Byt_(BytCnt_ - 2)
-                Byd(1) = Byt_(BytCnt_ - 1)
-                ilk = System.BitConverter.ToUInt16(Byd, 0)
+                WordBytes(0) = Byt_(BytCnt_ - 2)
+                WordBytes(1) = Byt_(BytCnt_ - 1)
+                ilk = System.BitConverter.ToUInt16(WordBytes, 0)
                 prosCevap = CRC_16(BytCnt_ - 2)
                 If Not ilk = prosCevap Then
                     If tBit = True Then
@@ -240,13 +240,13 @@ L0:         If Connection_ = False Then
                 Connection_ = True
             End If
             Select Case Byt_(1)
-                ' Start and count arrive high byte first. Swapping them into Byd makes the
+                ' Start and count arrive high byte first. Swapping them into WordBytes makes the
                 ' little-endian BitConverter read 00 0A as 10.
                 Case 1
-                    Byd(1) = Byt_(2) : Byd(0) = Byt_(3)
-                    ilk = System.BitConverter.ToUInt16(Byd, 0)
-                    Byd(1) = Byt_(4) : Byd(0) = Byt_(5)
-                    boy = System.BitConverter.ToUInt16(Byd, 0)
+                    WordBytes(1) = Byt_(2) : WordBytes(0) = Byt_(3)
+                    ilk = System.BitConverter.ToUInt16(WordBytes, 0)
+                    WordBytes(1) = Byt_(4) : WordBytes(0) = Byt_(5)
+                    boy = System.BitConverter.ToUInt16(WordBytes, 0)
                     ' The offset turns the zero-based wire address into the tag table's numbering,
                     ' so coil address 0 looks up tag 1.
                     If Discrete_oku(ilk, boy, 1) = False Then GoTo L1
@@ -259,10 +259,10 @@ L0:         If Connection_ = False Then
                     GoodSay()
 
                 Case 2
-                    Byd(1) = Byt_(2) : Byd(0) = Byt_(3)
-                    ilk = System.BitConverter.ToUInt16(Byd, 0)
-                    Byd(1) = Byt_(4) : Byd(0) = Byt_(5)
-                    boy = System.BitConverter.ToUInt16(Byd, 0)
+                    WordBytes(1) = Byt_(2) : WordBytes(0) = Byt_(3)
+                    ilk = System.BitConverter.ToUInt16(WordBytes, 0)
+                    WordBytes(1) = Byt_(4) : WordBytes(0) = Byt_(5)
+                    boy = System.BitConverter.ToUInt16(WordBytes, 0)
                     If Discrete_oku(ilk, boy, 10001) = False Then GoTo L1
                     For Index = 0 To BytCnt_ + 4
                         strField = strField & Chr(Byt_(Index))
@@ -271,10 +271,10 @@ L0:         If Connection_ = False Then
                     GoodSay()
 
                 Case 3
-                    Byd(1) = Byt_(2) : Byd(0) = Byt_(3)
-                    ilk = System.BitConverter.ToUInt16(Byd, 0)
-                    Byd(1) = Byt_(4) : Byd(0) = Byt_(5)
-                    boy = System.BitConverter.ToUInt16(Byd, 0)
+                    WordBytes(1) = Byt_(2) : WordBytes(0) = Byt_(3)
+                    ilk = System.BitConverter.ToUInt16(WordBytes, 0)
+                    WordBytes(1) = Byt_(4) : WordBytes(0) = Byt_(5)
+                    boy = System.BitConverter.ToUInt16(WordBytes, 0)
                     If Analog_oku(ilk, boy, 40001) = False Then GoTo L1
                     For Index = 0 To BytCnt_ + 4
                         strField = strField & Chr(Byt_(Index))
@@ -283,10 +283,10 @@ L0:         If Connection_ = False Then
                     GoodSay()
 
                 Case 4
-                    Byd(1) = Byt_(2) : Byd(0) = Byt_(3)
-                    ilk = System.BitConverter.ToUInt16(Byd, 0)
-                    Byd(1) = Byt_(4) : Byd(0) = Byt_(5)
-                    boy = System.BitConverter.ToUInt16(Byd, 0)
+                    WordBytes(1) = Byt_(2) : WordBytes(0) = Byt_(3)
+                    ilk = System.BitConverter.ToUInt16(WordBytes, 0)
+                    WordBytes(1) = Byt_(4) : WordBytes(0) = Byt_(5)
+                    boy = System.BitConverter.ToUInt16(WordBytes, 0)
                     If Analog_oku(ilk, boy, 30001) = False Then GoTo L1
                     For Index = 0 To BytCnt_ + 4
                         strField = strField & Chr(Byt_(Index))
@@ -297,8 +297,8 @@ L0:         If Connection_ = False Then
                 Case 5
                     ' The reply to a single write is the request echoed unchanged, so its CRC is
                     ' already right.
-                    Byd(1) = Byt_(2) : Byd(0) = Byt_(3)
-                    ilk = System.BitConverter.ToUInt16(Byd, 0)
+                    WordBytes(1) = Byt_(2) : WordBytes(0) = Byt_(3)
+                    ilk = System.BitConverter.ToUInt16(WordBytes, 0)
                     If Dicret_Yaz_5(ilk) = False Then GoTo L1
                     For Index = 0 To 7
                         strField = strField & Chr(Byt_(Index))
@@ -313,8 +313,8 @@ L0:         If Connection_ = False Then
                     GoodSay()
 
                 Case 6
-                    Byd(1) = Byt_(2) : Byd(0) = Byt_(3)
-                    ilk = System.BitConverter.ToUInt16(Byd, 0)
+                    WordBytes(1) = Byt_(2) : WordBytes(0) = Byt_(3)
+                    ilk = System.BitConverter.ToUInt16(WordBytes, 0)
                     LastCnt = 0
                     If Analog_Yaz_6(ilk) = False Then GoTo L1
                     For Index = 0 To 7
@@ -326,17 +326,17 @@ L0:         If Connection_ = False Then
                     GoodSay()
 
                 Case 15
-                    Byd(1) = Byt_(2) : Byd(0) = Byt_(3)
-                    ilk = System.BitConverter.ToUInt16(Byd, 0)
-                    Byd(1) = Byt_(4) : Byd(0) = Byt_(5)
-                    boy = System.BitConverter.ToUInt16(Byd, 0)
+                    WordBytes(1) = Byt_(2) : WordBytes(0) = Byt_(3)
+                    ilk = System.BitConverter.ToUInt16(WordBytes, 0)
+                    WordBytes(1) = Byt_(4) : WordBytes(0) = Byt_(5)
+                    boy = System.BitConverter.ToUInt16(WordBytes, 0)
                     LastCnt = 0
                     If Discrete_Yaz_15(ilk, boy) = False Then GoTo L1
                     ' The reply keeps the first 6 request bytes (address, code, start, count) and
                     ' gets a new CRC at bytes 6 and 7.
                     ilk = CRC_16(6)
-                    Byd = BitConverter.GetBytes(ilk)
-                    Byt_(6) = Byd(0) : Byt_(7) = Byd(1)
+                    WordBytes = BitConverter.GetBytes(ilk)
+                    Byt_(6) = WordBytes(0) : Byt_(7) = WordBytes(1)
                     For Index = 0 To 7
                         strField = strField & Chr(Byt_(Index))
                     Next Index
@@ -354,15 +354,15 @@ L0:         If Connection_ = False Then
                     GoodSay()
 
                 Case 16
-                    Byd(1) = Byt_(2) : Byd(0) = Byt_(3)
-                    ilk = System.BitConverter.ToUInt16(Byd, 0)
-                    Byd(1) = Byt_(4) : Byd(0) = Byt_(5)
-                    boy = System.BitConverter.ToUInt16(Byd, 0)
+                    WordBytes(1) = Byt_(2) : WordBytes(0) = Byt_(3)
+                    ilk = System.BitConverter.ToUInt16(WordBytes, 0)
+                    WordBytes(1) = Byt_(4) : WordBytes(0) = Byt_(5)
+                    boy = System.BitConverter.ToUInt16(WordBytes, 0)
                     LastCnt = 0
                     If Analog_Yaz_16(ilk, boy) = False Then GoTo L1
                     ilk = CRC_16(6)
-                    Byd = BitConverter.GetBytes(ilk)
-                    Byt_(6) = Byd(0) : Byt_(7) = Byd(1)
+                    WordBytes = BitConverter.GetBytes(ilk)
+                    Byt_(6) = WordBytes(0) : Byt_(7) = WordBytes(1)
                     For Index = 0 To 7
                         strField = strField & Chr(Byt_(Index))
                     Next Index
@@ -420,7 +420,7 @@ L1:     BytCnt_ = 0
     Public Function Discrete_oku(ByVal adres As UInt16, ByVal boy As UInt16, ByVal Ofset As UInt16)
         Dim indis As Integer
         Dim cnt, ilk As UInt16
-        Dim Byd(1) As Byte
+        Dim WordBytes(1) As Byte
         Dim byConvert(7) As Byte
         ' Rejects ranges past 9999 and replies that would not fit Byt_ or a one-byte count. 10
         ' points need (10+7)\8 = 2 data bytes.
@@ -462,8 +462,8 @@ L1:     BytCnt_ = 0
         ' Fits in one byte because the check above caps the count at 255.
         Byt_(2) = BytCnt_
         ilk = CRC_16(Byt_(2) + 3)
-        Byd = BitConverter.GetBytes(ilk)
-        Byt_(Byt_(2) + 3) = Byd(0) : Byt_(Byt_(2) + 4) = Byd(1)
+        WordBytes = BitConverter.GetBytes(ilk)
+        Byt_(Byt_(2) + 3) = WordBytes(0) : Byt_(Byt_(2) + 4) = WordBytes(1)
         RceiveQuery_Reg.Text = "Read from " & Ofset + adres & " to " & (Ofset + adres) + boy - 1
         Return True
     End Function
