@@ -10,8 +10,7 @@ Partial Public Class Mewtocol_
         Me.Validate()
         NetProperties.ComboBox1.Items.Clear()
         For Each Port As String In SerialPort.GetPortNames
-            Dim portequal As String = Port
-            NetProperties.ComboBox1.Items.Add(portequal.ToString)
+            NetProperties.ComboBox1.Items.Add(Port)
         Next
         If NetProperties.ComboBox1.Items.Count > 0 Then
             NetProperties.ComboBox1.SelectedIndex = 0
@@ -72,8 +71,7 @@ Partial Public Class Mewtocol_
         Dim selection() As String = Split(NetParts(1), ",")
         NetProperties.ComboBox1.Items.Clear()
         For Each Port As String In SerialPort.GetPortNames
-            Dim portequal As String = Port
-            NetProperties.ComboBox1.Items.Add(portequal.ToString)
+            NetProperties.ComboBox1.Items.Add(Port)
         Next
         If NetProperties.ComboBox1.Items.Count > 0 Then
             ' Selecting an item that is not in the list leaves the combo without that value, for
