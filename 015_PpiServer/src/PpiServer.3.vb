@@ -272,7 +272,7 @@ NoReadData:
         Validate()
         NetProperties.ComboBox1.Items.Clear()
         For Each Itm As String In SerialPort.GetPortNames()
-            NetProperties.ComboBox1.Items.Add(Itm.ToString())
+            NetProperties.ComboBox1.Items.Add(Itm)
         Next
         NetProperties.ComboBox2.SelectedIndex = 1
         If NetProperties.ComboBox1.Items.Count > 0 Then NetProperties.ComboBox1.SelectedIndex = 0
@@ -311,7 +311,7 @@ NoReadData:
         Kare1 = Split(Kare(1), ",")
         NetProperties.ComboBox1.Items.Clear()
         For Each Itm As String In SerialPort.GetPortNames()
-            NetProperties.ComboBox1.Items.Add(Itm.ToString())
+            NetProperties.ComboBox1.Items.Add(Itm)
         Next
         If NetProperties.ComboBox1.Items.Count > 0 Then NetProperties.ComboBox1.SelectedItem = Kare1(0)
         NetProperties.ComboBox2.SelectedItem = Kare1(1)
