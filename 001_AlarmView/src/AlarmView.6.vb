@@ -190,7 +190,7 @@ Partial Public Class AlarmView
     ''' </summary>
     Private Sub DataGridView1_CellFormatting(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellFormattingEventArgs) Handles DataGridView1.CellFormatting
 
-        Dim ToopTipText As String
+        Dim RowTipText As String
         ' Fonts change only while Active is disabled: Label2's font for rows with an empty column
         ' 5, Label1's otherwise.
         If Active.Enabled = False Then
@@ -322,23 +322,23 @@ Partial Public Class AlarmView
         End If
         ' A non-empty column 10 adds its value to the help text as who acknowledged.
         If DataGridView1.Rows(e.RowIndex).Cells(10).Value.ToString <> "" Then
-            ToopTipText = AlarmHelpText(DataGridView1.Rows(e.RowIndex).Cells(0).Value) & vbCrLf & "Acknowledge from " & DataGridView1.Rows(e.RowIndex).Cells(10).Value & "."
+            RowTipText = AlarmHelpText(DataGridView1.Rows(e.RowIndex).Cells(0).Value) & vbCrLf & "Acknowledge from " & DataGridView1.Rows(e.RowIndex).Cells(10).Value & "."
         Else
-            ToopTipText = AlarmHelpText(DataGridView1.Rows(e.RowIndex).Cells(0).Value)
+            RowTipText = AlarmHelpText(DataGridView1.Rows(e.RowIndex).Cells(0).Value)
         End If
         ' Only cells 0 to 9 get the tooltip, and cell 0 decides whether it changed.
-        If DataGridView1.Rows(e.RowIndex).Cells(0).ToolTipText <> ToopTipText Then
+        If DataGridView1.Rows(e.RowIndex).Cells(0).ToolTipText <> RowTipText Then
             With DataGridView1.Rows(e.RowIndex)
-                .Cells(0).ToolTipText = ToopTipText
-                .Cells(1).ToolTipText = ToopTipText
-                .Cells(2).ToolTipText = ToopTipText
-                .Cells(3).ToolTipText = ToopTipText
-                .Cells(4).ToolTipText = ToopTipText
-                .Cells(5).ToolTipText = ToopTipText
-                .Cells(6).ToolTipText = ToopTipText
-                .Cells(7).ToolTipText = ToopTipText
-                .Cells(8).ToolTipText = ToopTipText
-                .Cells(9).ToolTipText = ToopTipText
+                .Cells(0).ToolTipText = RowTipText
+                .Cells(1).ToolTipText = RowTipText
+                .Cells(2).ToolTipText = RowTipText
+                .Cells(3).ToolTipText = RowTipText
+                .Cells(4).ToolTipText = RowTipText
+                .Cells(5).ToolTipText = RowTipText
+                .Cells(6).ToolTipText = RowTipText
+                .Cells(7).ToolTipText = RowTipText
+                .Cells(8).ToolTipText = RowTipText
+                .Cells(9).ToolTipText = RowTipText
             End With
 
         End If
