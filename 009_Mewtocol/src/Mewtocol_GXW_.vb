@@ -270,7 +270,7 @@ Partial Public Class Mewtocol_
             ' GroupEnable. After one full pass with no pick, x drops the GroupEnable condition.
             ' Every skipped group's counter still grows, so the loop ends once some counter
             ' catches up.
-            If GroupCycle(GroupCycCnt) >= CStr(Mid(CmpName, 7, CmpName.Length - 6)) And (Not GroupEnable(GroupCycCnt) Or x) Then
+            If GroupCycle(GroupCycCnt) >= Mid(CmpName, 7, CmpName.Length - 6) And (Not GroupEnable(GroupCycCnt) Or x) Then
                 ' The chosen group restarts its count at 1 and polling jumps to its first row.
                 GroupCycle(GroupCycCnt) = 1
                 RowNo_ = GroupFirstRow(GroupCycCnt)
