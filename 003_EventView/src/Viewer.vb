@@ -404,7 +404,7 @@ l0:
         On Error GoTo l0
         Dim ReturnList As New ArrayList
         Dim InList As New ArrayList
-        Dim testForm As New Form
+        Dim WaitForm As New Form
         Dim ProgBar As ProgressBar
         Dim SqlStr As String
         If FilterStr.Length > 0 Then
@@ -445,12 +445,12 @@ l0:
         End If
         ProgBar = New ProgressBar
         ProgBar.Dock = DockStyle.Fill
-        testForm.Height = 100
-        testForm.Width = 300
-        testForm.StartPosition = FormStartPosition.CenterParent
-        testForm.Controls.Add(ProgBar)
-        testForm.Text = "Please wait while!"
-        If Count > 5000 Then testForm.Show()
+        WaitForm.Height = 100
+        WaitForm.Width = 300
+        WaitForm.StartPosition = FormStartPosition.CenterParent
+        WaitForm.Controls.Add(ProgBar)
+        WaitForm.Text = "Please wait while!"
+        If Count > 5000 Then WaitForm.Show()
         ProgBar.Value = 0
         ProgBar.Maximum = Count
         If FilterStr.Length > 0 Then
@@ -478,8 +478,8 @@ l0:
         dataReader.Close()
         SQLCon.Close()
 l0:
-        testForm.Close()
-        testForm.Dispose()
+        WaitForm.Close()
+        WaitForm.Dispose()
         ReturnList.Add(InList)
         e.Result = ReturnList
     End Sub
@@ -523,18 +523,18 @@ l0:
 
     Private Sub BackgroundWorker2_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker2.DoWork
         ' Do a time-consuming operation on a separate thread.
-        Dim testForm As New Form
+        Dim WaitForm As New Form
         Try
             Dim pck As New ExcelPackage()
             Dim ws As ExcelWorksheet = pck.Workbook.Worksheets.Add("Sheet 1")
             Dim ProgBar As New ProgressBar
             ProgBar.Dock = DockStyle.Fill
-            testForm.Height = 100
-            testForm.Width = 300
-            testForm.StartPosition = FormStartPosition.CenterParent
-            testForm.Controls.Add(ProgBar)
-            testForm.Text = "Please wait while!"
-            testForm.Show()
+            WaitForm.Height = 100
+            WaitForm.Width = 300
+            WaitForm.StartPosition = FormStartPosition.CenterParent
+            WaitForm.Controls.Add(ProgBar)
+            WaitForm.Text = "Please wait while!"
+            WaitForm.Show()
             ProgBar.Value = 0
             ProgBar.Maximum = DataGridView1.RowCount - 1
             For i As Integer = 0 To DataGridView1.Columns.Count - 1
@@ -546,14 +546,14 @@ l0:
                 Next
                 ProgBar.Value = i
             Next
-            testForm.Close()
-            testForm.Dispose()
+            WaitForm.Close()
+            WaitForm.Dispose()
             Dim fi As FileInfo = New FileInfo(File_Name)
             pck.SaveAs(fi)
         Catch ex As Exception
             Try
-                testForm.Close()
-                testForm.Dispose()
+                WaitForm.Close()
+                WaitForm.Dispose()
             Catch
             End Try
             MsgBox(ex.ToString)
