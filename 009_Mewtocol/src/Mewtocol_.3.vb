@@ -27,7 +27,7 @@ Partial Public Class Mewtocol_
         ' The port uses the same code page as Chr and Asc, so bytes map one to one between frames
         ' and strings.
         SerialPort1.Encoding = System.Text.Encoding.Default
-        Ayrac = CChar(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator.ToString())
+        Ayrac = CChar(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
         AyracTime = CChar(System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.TimeSeparator)
         DataGridView1.RowHeadersWidth = 50
     End Sub
