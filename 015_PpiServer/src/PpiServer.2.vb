@@ -31,7 +31,7 @@ Partial Public Class PpiServer
         ' Must match the encoding used by Chr, or the frame strings in cells 13 and 14 would not
         ' go out as the same bytes.
         SerialPort1.Encoding = System.Text.Encoding.GetEncoding(28591)
-        Ayrac = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator.ToString
+        Ayrac = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
         DataGridView1.RowHeadersWidth = 50
     End Sub
     ''' <summary>
