@@ -196,7 +196,7 @@ devam:
         If tip = "Floatpoint" Then
 
             Dim separatorr As String
-            separatorr = CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator.ToString
+            separatorr = CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
 
             If textt = "" Then Return False
             If Mid(textt, textt.Length, 1) = " " Then Return False
