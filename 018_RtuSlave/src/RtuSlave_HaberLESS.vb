@@ -27,7 +27,7 @@ Partial Public Class RtuSlave
         ' the line map one-to-one onto the bytes those helpers produce.
         SerialPort1.Encoding = System.Text.Encoding.GetEncoding(28591)
         ' The separators are read once here, so a culture change after this call is not picked up.
-        Ayrac = CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator.ToString
+        Ayrac = CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
         AyracTime = CultureInfo.CurrentCulture.DateTimeFormat.TimeSeparator
     End Sub
     Private Sub Connect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Connect.Click
