@@ -79,7 +79,7 @@ Subscriptions_control:
         Next
 
         For item = 0 To Secili_items_collection.Count - 1
-            variable_type = value_typ_conv(CType(Secili_items(item).ItemIdentifier.DataType, Type).ToString)
+            variable_type = value_typ_conv(Secili_items(item).ItemIdentifier.DataType.ToString)
             ' An unsupported data type gives an empty string; the item is reported and skipped.
             If variable_type = "" Then
                 MsgBox("Value type is wrong.")
@@ -92,7 +92,7 @@ Subscriptions_control:
                     ' When integer_kontrol fails, DateTime items get the current time and all
                     ' others 0 as the stored value.
                     If integer_kontrol(variable_type, Secili_items(item).Value.ToString) = False Then
-                        If CType(Secili_items(item).ItemIdentifier.DataType, Type).ToString = "DateTime" Then
+                        If Secili_items(item).ItemIdentifier.DataType.ToString = "DateTime" Then
                             OPC_TO_WIN_Grid.Rows.Item(Satir_no).Cells(5).Value = Now
                         Else
                             OPC_TO_WIN_Grid.Rows.Item(Satir_no).Cells(5).Value = 0
@@ -167,7 +167,7 @@ Listeye_yaz:
 
                     item_sayilist.Add(Secili_items(item).ItemIdentifier.ItemName)
                     If integer_kontrol(variable_type, Secili_items(item).Value.ToString) = False Then
-                        If CType(Secili_items(item).ItemIdentifier.DataType, Type).ToString = "DateTime" Then
+                        If Secili_items(item).ItemIdentifier.DataType.ToString = "DateTime" Then
                             OPC_TO_WIN_Grid.Rows.Item(Satir_no1).Cells(5).Value = Now
                         Else
                             OPC_TO_WIN_Grid.Rows.Item(Satir_no1).Cells(5).Value = 0
