@@ -7,7 +7,7 @@ Public Class Historical_Settings
     Friend CurrentRowIndex As Integer
 
     Private Sub Historical_Settings_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
-        Dim st() As String = Split(CStr(Tag_Creator.selected_histori_type), ",")
+        Dim st() As String = Split(Tag_Creator.selected_histori_type, ",")
         ComboBox1.Items.Clear()
         For Each tablo As String In AnaSayfa.LastValueTableName
             If tablo <> "AlarmTable" And tablo <> "EventTable" Then ComboBox1.Items.Add(tablo)
