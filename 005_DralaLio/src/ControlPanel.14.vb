@@ -89,7 +89,7 @@ Hata1:
                 splitexit = Split(RedundantWrite(ival), Chr(2))
                 If splitexit(0) < Tag_Creator.DataGridView1.RowCount Then
                     If Tag_Creator.DataGridView1.Rows(splitexit(0)).Cells(3).Value <> splitexit(1) Then
-                        RuntimeScreen.val_gir(CInt(splitexit(0)), CStr(splitexit(1)), "Redundant")
+                        RuntimeScreen.val_gir(CInt(splitexit(0)), splitexit(1), "Redundant")
                     End If
                 End If
             Next
