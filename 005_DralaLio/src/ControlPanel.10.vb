@@ -438,7 +438,7 @@ Partial Public Class ControlPanel
             If Me.Report_Taglist.Rows(i).Selected Or Me.Report_Taglist.Rows(i).Cells(0).Selected Then
                 ' Tags for which GetValueTypeEnb is True pass through unchanged. All others become
                 ' the difference from the previous row.
-                If CBool(GetValueTypeEnb(Me.Report_Taglist.Rows(i).Cells(2).Value)) Then
+                If GetValueTypeEnb(Me.Report_Taglist.Rows(i).Cells(2).Value) Then
                     q = q & "CTE.[" & Me.Report_Taglist.Rows(i).Cells(0).Value & "],"
                 Else
                     q = q & "CTE.[" & Me.Report_Taglist.Rows(i).Cells(0).Value & "] - PREV.[" & Me.Report_Taglist.Rows(i).Cells(0).Value & "] " & Me.Report_Taglist.Rows(i).Cells(0).Value & ","
