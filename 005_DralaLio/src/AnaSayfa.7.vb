@@ -8,7 +8,7 @@ Partial Public Class AnaSayfa
   ''' input was rejected.
   ''' </summary>
   Public Function GetVer(ByVal str_sp() As String) As Object
-    Dim _sp11, _sp12, _sp13 As String
+    Dim major, minor, patch As String
     ' IsNumeric returns False for Nothing and for text such as "1a", so those parts give -1. It
     ' does accept decimals such as "1.0", which pass here but then match none of the exact strings
     ' below.
@@ -24,43 +24,43 @@ Partial Public Class AnaSayfa
 
     ' Every comparison below is plain string equality, not numeric, so "01" is not "1". A numeric
     ' part written with leading zeros, spaces or a sign falls into the Else branches.
-    _sp11 = str_sp(0)
-    If _sp11 = "1" Then
-      _sp12 = str_sp(1)
-      If _sp12 = "1" Then
-        _sp13 = str_sp(2)
-        If _sp13 = "1" Then
+    major = str_sp(0)
+    If major = "1" Then
+      minor = str_sp(1)
+      If minor = "1" Then
+        patch = str_sp(2)
+        If patch = "1" Then
           Return 1
-        ElseIf _sp13 = "2" Then
+        ElseIf patch = "2" Then
           Return 2
-        ElseIf _sp13 = "3" Then
+        ElseIf patch = "3" Then
           Return 3
-        ElseIf _sp13 = "4" Then
+        ElseIf patch = "4" Then
           Return 4
-        ElseIf _sp13 = "5" Then
+        ElseIf patch = "5" Then
           Return 5
-        ElseIf _sp13 = "6" Then
+        ElseIf patch = "6" Then
           Return 6
         Else
           ' Any patch not listed, including numbers above 6, takes the last index of its minor.
           ' For example, "1.1.9" gives 7, the same as every other unlisted 1.1 patch.
           Return 7
         End If
-      ElseIf _sp12 = "2" Then
-        _sp13 = str_sp(2)
-        If _sp13 = "0" Then
+      ElseIf minor = "2" Then
+        patch = str_sp(2)
+        If patch = "0" Then
           Return 8
-        ElseIf _sp13 = "1" Then
+        ElseIf patch = "1" Then
           Return 9
-        ElseIf _sp13 = "2" Then
+        ElseIf patch = "2" Then
           Return 10
-        ElseIf _sp13 = "3" Then
+        ElseIf patch = "3" Then
           Return 11
-        ElseIf _sp13 = "4" Then
+        ElseIf patch = "4" Then
           Return 12
-        ElseIf _sp13 = "5" Then
+        ElseIf patch = "5" Then
           Return 13
-        ElseIf _sp13 = "6" Then
+        ElseIf patch = "6" Then
           Return 14
         Else
           Return 15
@@ -70,102 +70,102 @@ Partial Public Class AnaSayfa
         ' orders after every 1.2 release.
         Return 16
       End If
-    ElseIf _sp11 = "2" Then
-      _sp12 = str_sp(1)
+    ElseIf major = "2" Then
+      minor = str_sp(1)
 
-      If _sp12 = "0" Then
-        _sp13 = str_sp(2)
-        If _sp13 = "0" Then
+      If minor = "0" Then
+        patch = str_sp(2)
+        If patch = "0" Then
           Return 17
-        ElseIf _sp13 = "1" Then
+        ElseIf patch = "1" Then
           Return 18
-        ElseIf _sp13 = "2" Then
+        ElseIf patch = "2" Then
           Return 19
-        ElseIf _sp13 = "3" Then
+        ElseIf patch = "3" Then
           Return 20
-        ElseIf _sp13 = "4" Then
+        ElseIf patch = "4" Then
           Return 21
-        ElseIf _sp13 = "5" Then
+        ElseIf patch = "5" Then
           Return 22
-        ElseIf _sp13 = "6" Then
+        ElseIf patch = "6" Then
           Return 23
         Else
           Return 24
         End If
-      ElseIf _sp12 = "1" Then
-        _sp13 = str_sp(2)
-        If _sp13 = "0" Then
+      ElseIf minor = "1" Then
+        patch = str_sp(2)
+        If patch = "0" Then
           Return 25
-        ElseIf _sp13 = "1" Then
+        ElseIf patch = "1" Then
           Return 26
-        ElseIf _sp13 = "2" Then
+        ElseIf patch = "2" Then
           Return 27
-        ElseIf _sp13 = "3" Then
+        ElseIf patch = "3" Then
           Return 28
-        ElseIf _sp13 = "4" Then
+        ElseIf patch = "4" Then
           Return 29
-        ElseIf _sp13 = "5" Then
+        ElseIf patch = "5" Then
           Return 30
-        ElseIf _sp13 = "6" Then
+        ElseIf patch = "6" Then
           Return 31
         Else
           Return 32
         End If
-      ElseIf _sp12 = "2" Then
-        _sp13 = str_sp(2)
-        If _sp13 = "0" Then
+      ElseIf minor = "2" Then
+        patch = str_sp(2)
+        If patch = "0" Then
           Return 33
-        ElseIf _sp13 = "1" Then
+        ElseIf patch = "1" Then
           Return 34
-        ElseIf _sp13 = "2" Then
+        ElseIf patch = "2" Then
           Return 35
-        ElseIf _sp13 = "3" Then
+        ElseIf patch = "3" Then
           Return 36
-        ElseIf _sp13 = "4" Then
+        ElseIf patch = "4" Then
           Return 37
-        ElseIf _sp13 = "5" Then
+        ElseIf patch = "5" Then
           Return 38
-        ElseIf _sp13 = "6" Then
+        ElseIf patch = "6" Then
           Return 39
         Else
           Return 40
         End If
-      ElseIf _sp12 = "3" Then
+      ElseIf minor = "3" Then
         ' Each block here starts at its patch-0 index and adds one per patch. For example, "2.3.5"
         ' gives 41 + 5 = 46.
-        _sp13 = str_sp(2)
-        If _sp13 = "0" Then
+        patch = str_sp(2)
+        If patch = "0" Then
           Return 41
-        ElseIf _sp13 = "1" Then
+        ElseIf patch = "1" Then
           Return 42
-        ElseIf _sp13 = "2" Then
+        ElseIf patch = "2" Then
           Return 43
-        ElseIf _sp13 = "3" Then
+        ElseIf patch = "3" Then
           Return 44
-        ElseIf _sp13 = "4" Then
+        ElseIf patch = "4" Then
           Return 45
-        ElseIf _sp13 = "5" Then
+        ElseIf patch = "5" Then
           Return 46
-        ElseIf _sp13 = "6" Then
+        ElseIf patch = "6" Then
           Return 47
         Else
           Return 48
         End If
-      ElseIf _sp12 = "4" Then
-        _sp13 = str_sp(2)
-        If _sp13 = "0" Then
+      ElseIf minor = "4" Then
+        patch = str_sp(2)
+        If patch = "0" Then
           Return 49
-        ElseIf _sp13 = "1" Then
+        ElseIf patch = "1" Then
           Return 50
-        ElseIf _sp13 = "2" Then
+        ElseIf patch = "2" Then
           Return 51
-        ElseIf _sp13 = "3" Then
+        ElseIf patch = "3" Then
           Return 52
-        ElseIf _sp13 = "4" Then
+        ElseIf patch = "4" Then
           Return 53
-        ElseIf _sp13 = "5" Then
+        ElseIf patch = "5" Then
           Return 54
-        ElseIf _sp13 = "6" Then
+        ElseIf patch = "6" Then
           Return 55
         Else
           Return 56
@@ -173,12 +173,12 @@ Partial Public Class AnaSayfa
       Else
         ' Every minor of major 2 not matched above shares this block, so "2.5.0" and "2.9.0" both
         ' give 57.
-        _sp13 = str_sp(2)
-        If _sp13 = "0" Then
+        patch = str_sp(2)
+        If patch = "0" Then
           Return 57
-        ElseIf _sp13 = "1" Then
+        ElseIf patch = "1" Then
           Return 58
-        ElseIf _sp13 = "2" Then
+        ElseIf patch = "2" Then
           Return 59
         Else
           Return 59
@@ -186,141 +186,141 @@ Partial Public Class AnaSayfa
 
       End If
 
-    ElseIf _sp11 = "3" Then
-      _sp12 = str_sp(1)
-      If _sp12 = "0" Then
-        _sp13 = str_sp(2)
-        If _sp13 = "0" Then
+    ElseIf major = "3" Then
+      minor = str_sp(1)
+      If minor = "0" Then
+        patch = str_sp(2)
+        If patch = "0" Then
           Return 60
-        ElseIf _sp13 = "1" Then
+        ElseIf patch = "1" Then
           Return 61
-        ElseIf _sp13 = "2" Then
+        ElseIf patch = "2" Then
           Return 62
-        ElseIf _sp13 = "3" Then
+        ElseIf patch = "3" Then
           Return 63
-        ElseIf _sp13 = "4" Then
+        ElseIf patch = "4" Then
           Return 64
-        ElseIf _sp13 = "5" Then
+        ElseIf patch = "5" Then
           Return 65
-        ElseIf _sp13 = "6" Then
+        ElseIf patch = "6" Then
           Return 66
         Else
           Return 67
         End If
-      ElseIf _sp12 = "1" Then
-        _sp13 = str_sp(2)
-        If _sp13 = "0" Then
+      ElseIf minor = "1" Then
+        patch = str_sp(2)
+        If patch = "0" Then
           Return 68
-        ElseIf _sp13 = "1" Then
+        ElseIf patch = "1" Then
           Return 69
-        ElseIf _sp13 = "2" Then
+        ElseIf patch = "2" Then
           Return 70
-        ElseIf _sp13 = "3" Then
+        ElseIf patch = "3" Then
           Return 71
-        ElseIf _sp13 = "4" Then
+        ElseIf patch = "4" Then
           Return 72
-        ElseIf _sp13 = "5" Then
+        ElseIf patch = "5" Then
           Return 73
-        ElseIf _sp13 = "6" Then
+        ElseIf patch = "6" Then
           Return 74
         Else
           Return 75
         End If
-      ElseIf _sp12 = "2" Then
-        _sp13 = str_sp(2)
-        If _sp13 = "0" Then
+      ElseIf minor = "2" Then
+        patch = str_sp(2)
+        If patch = "0" Then
           Return 76
-        ElseIf _sp13 = "1" Then
+        ElseIf patch = "1" Then
           Return 77
-        ElseIf _sp13 = "2" Then
+        ElseIf patch = "2" Then
           Return 78
-        ElseIf _sp13 = "3" Then
+        ElseIf patch = "3" Then
           Return 79
         Else
           Return 80
         End If
-      ElseIf _sp12 = "3" Then
-        _sp13 = str_sp(2)
-        If _sp13 = "0" Then
+      ElseIf minor = "3" Then
+        patch = str_sp(2)
+        If patch = "0" Then
           Return 81
-        ElseIf _sp13 = "1" Then
+        ElseIf patch = "1" Then
           Return 82
-        ElseIf _sp13 = "2" Then
+        ElseIf patch = "2" Then
           Return 83
-        ElseIf _sp13 = "3" Then
+        ElseIf patch = "3" Then
           Return 84
-        ElseIf _sp13 = "4" Then
+        ElseIf patch = "4" Then
           Return 85
-        ElseIf _sp13 = "5" Then
+        ElseIf patch = "5" Then
           Return 86
-        ElseIf _sp13 = "6" Then
+        ElseIf patch = "6" Then
           Return 87
         Else
           Return 88
         End If
       Else
-        _sp13 = str_sp(2)
-        If _sp13 = "0" Then
+        patch = str_sp(2)
+        If patch = "0" Then
           Return 89
-        ElseIf _sp13 = "1" Then
+        ElseIf patch = "1" Then
           Return 90
         End If
       End If
-    ElseIf _sp11 = "4" Then
-      _sp12 = str_sp(1)
-      If _sp12 = "0" Then
-        _sp13 = str_sp(2)
-        If _sp13 = "0" Then
+    ElseIf major = "4" Then
+      minor = str_sp(1)
+      If minor = "0" Then
+        patch = str_sp(2)
+        If patch = "0" Then
           Return 91
-        ElseIf _sp13 = "1" Then
+        ElseIf patch = "1" Then
           Return 92
-        ElseIf _sp13 = "2" Then
+        ElseIf patch = "2" Then
           Return 93
-        ElseIf _sp13 = "3" Then
+        ElseIf patch = "3" Then
           Return 94
-        ElseIf _sp13 = "4" Then
+        ElseIf patch = "4" Then
           Return 95
-        ElseIf _sp13 = "5" Then
+        ElseIf patch = "5" Then
           Return 96
-        ElseIf _sp13 = "6" Then
+        ElseIf patch = "6" Then
           Return 97
         Else
           Return 98
         End If
-      ElseIf _sp12 = "1" Then
-        _sp13 = str_sp(2)
-        If _sp13 = "0" Then
+      ElseIf minor = "1" Then
+        patch = str_sp(2)
+        If patch = "0" Then
           Return 99
-        ElseIf _sp13 = "1" Then
+        ElseIf patch = "1" Then
           Return 100
-        ElseIf _sp13 = "2" Then
+        ElseIf patch = "2" Then
           Return 101
-        ElseIf _sp13 = "3" Then
+        ElseIf patch = "3" Then
           Return 102
-        ElseIf _sp13 = "4" Then
+        ElseIf patch = "4" Then
           Return 103
-        ElseIf _sp13 = "5" Then
+        ElseIf patch = "5" Then
           Return 104
-        ElseIf _sp13 = "6" Then
+        ElseIf patch = "6" Then
           Return 105
         Else
           Return 106
         End If
-      ElseIf _sp12 = "2" Then
-        _sp13 = str_sp(2)
-        If _sp13 = "0" Then
+      ElseIf minor = "2" Then
+        patch = str_sp(2)
+        If patch = "0" Then
           Return 107
-        ElseIf _sp13 = "1" Then
+        ElseIf patch = "1" Then
           Return 108
-        ElseIf _sp13 = "2" Then
+        ElseIf patch = "2" Then
           Return 109
-        ElseIf _sp13 = "3" Then
+        ElseIf patch = "3" Then
           Return 110
-        ElseIf _sp13 = "4" Then
+        ElseIf patch = "4" Then
           Return 111
-        ElseIf _sp13 = "5" Then
+        ElseIf patch = "5" Then
           Return 112
-        ElseIf _sp13 = "6" Then
+        ElseIf patch = "6" Then
           Return 113
         Else
           Return 114
@@ -333,132 +333,132 @@ Partial Public Class AnaSayfa
 
       End If
 
-    ElseIf _sp11 = "5" Then
-      _sp12 = str_sp(1)
-      If _sp12 = "0" Then
-        _sp13 = str_sp(2)
-        If _sp13 = "0" Then
+    ElseIf major = "5" Then
+      minor = str_sp(1)
+      If minor = "0" Then
+        patch = str_sp(2)
+        If patch = "0" Then
           Return 116
-        ElseIf _sp13 = "1" Then
+        ElseIf patch = "1" Then
           Return 117
-        ElseIf _sp13 = "2" Then
+        ElseIf patch = "2" Then
           Return 118
-        ElseIf _sp13 = "3" Then
+        ElseIf patch = "3" Then
           Return 119
-        ElseIf _sp13 = "4" Then
+        ElseIf patch = "4" Then
           Return 120
-        ElseIf _sp13 = "5" Then
+        ElseIf patch = "5" Then
           Return 121
-        ElseIf _sp13 = "6" Then
+        ElseIf patch = "6" Then
           Return 122
         Else
           Return 123
         End If
-      ElseIf _sp12 = "1" Then
-        _sp13 = str_sp(2)
-        If _sp13 = "0" Then
+      ElseIf minor = "1" Then
+        patch = str_sp(2)
+        If patch = "0" Then
           Return 124
-        ElseIf _sp13 = "1" Then
+        ElseIf patch = "1" Then
           Return 125
-        ElseIf _sp13 = "2" Then
+        ElseIf patch = "2" Then
           Return 126
-        ElseIf _sp13 = "3" Then
+        ElseIf patch = "3" Then
           Return 127
-        ElseIf _sp13 = "4" Then
+        ElseIf patch = "4" Then
           Return 128
-        ElseIf _sp13 = "5" Then
+        ElseIf patch = "5" Then
           Return 129
-        ElseIf _sp13 = "6" Then
+        ElseIf patch = "6" Then
           Return 130
         Else
           Return 131
         End If
-      ElseIf _sp12 = "2" Then
-        _sp13 = str_sp(2)
-        If _sp13 = "0" Then
+      ElseIf minor = "2" Then
+        patch = str_sp(2)
+        If patch = "0" Then
           Return 132
-        ElseIf _sp13 = "1" Then
+        ElseIf patch = "1" Then
           Return 132
-        ElseIf _sp13 = "2" Then
+        ElseIf patch = "2" Then
           Return 133
-        ElseIf _sp13 = "3" Then
+        ElseIf patch = "3" Then
           Return 134
-        ElseIf _sp13 = "4" Then
+        ElseIf patch = "4" Then
           Return 135
-        ElseIf _sp13 = "5" Then
+        ElseIf patch = "5" Then
           Return 136
-        ElseIf _sp13 = "6" Then
+        ElseIf patch = "6" Then
           Return 137
         Else
           Return 138
         End If
-      ElseIf _sp12 = "3" Then
-        _sp13 = str_sp(2)
-        If _sp13 = "0" Then
+      ElseIf minor = "3" Then
+        patch = str_sp(2)
+        If patch = "0" Then
           Return 139
-        ElseIf _sp13 = "1" Then
+        ElseIf patch = "1" Then
           Return 140
-        ElseIf _sp13 = "2" Then
+        ElseIf patch = "2" Then
           Return 141
-        ElseIf _sp13 = "3" Then
+        ElseIf patch = "3" Then
           Return 142
-        ElseIf _sp13 = "4" Then
+        ElseIf patch = "4" Then
           Return 143
-        ElseIf _sp13 = "5" Then
+        ElseIf patch = "5" Then
           Return 144
-        ElseIf _sp13 = "6" Then
+        ElseIf patch = "6" Then
           Return 145
         Else
           Return 146
         End If
-      ElseIf _sp12 = "4" Then
-        _sp13 = str_sp(2)
-        If _sp13 = "0" Then
+      ElseIf minor = "4" Then
+        patch = str_sp(2)
+        If patch = "0" Then
           Return 147
-        ElseIf _sp13 = "1" Then
+        ElseIf patch = "1" Then
           Return 147
-        ElseIf _sp13 = "2" Then
+        ElseIf patch = "2" Then
           Return 147
-        ElseIf _sp13 = "3" Then
+        ElseIf patch = "3" Then
           Return 148
-        ElseIf _sp13 = "4" Then
+        ElseIf patch = "4" Then
           Return 149
-        ElseIf _sp13 = "5" Then
+        ElseIf patch = "5" Then
           Return 150
-        ElseIf _sp13 = "6" Then
+        ElseIf patch = "6" Then
           Return 151
         Else
           Return 152
         End If
 
-      ElseIf _sp12 = "5" Then
-        _sp13 = str_sp(2)
-        If _sp13 = "0" Then
+      ElseIf minor = "5" Then
+        patch = str_sp(2)
+        If patch = "0" Then
           Return 153
-        ElseIf _sp13 = "1" Then
+        ElseIf patch = "1" Then
           Return 154
-        ElseIf _sp13 = "2" Then
+        ElseIf patch = "2" Then
           Return 155
-        ElseIf _sp13 = "3" Then
+        ElseIf patch = "3" Then
           Return 155
-        ElseIf _sp13 = "4" Then
+        ElseIf patch = "4" Then
           Return 155
-        ElseIf _sp13 = "5" Then
+        ElseIf patch = "5" Then
           Return 155
-        ElseIf _sp13 = "6" Then
+        ElseIf patch = "6" Then
           Return 156
         Else
           Return 156
         End If
 
-      ElseIf _sp12 = "6" Then
+      ElseIf minor = "6" Then
       ' Every 5.6 release gives 157, the highest index returned, whatever its patch number.
-      _sp13 = str_sp(2)
-      If _sp13 = "0" Then
+      patch = str_sp(2)
+      If patch = "0" Then
         Return 157
-      ElseIf _sp13 = "1" Then
+      ElseIf patch = "1" Then
         Return 157
-      ElseIf _sp13 = "2" Then
+      ElseIf patch = "2" Then
         Return 157
       Else
           Return 157
