@@ -314,40 +314,28 @@ Public Class PlcCommunication
 
 
             Case "Mewto" ' mewtocol
-                Dim obje
-                obje = Tag_Creator.SplitContainer10.Panel2.Controls(Name)
-                Return obje
+                Return Tag_Creator.SplitContainer10.Panel2.Controls(Name)
 
 
             Case "Hostl" ' hostlink
-                Dim obje
-                obje = Tag_Creator.SplitContainer9.Panel2.Controls(Name)
-                Return obje
+                Return Tag_Creator.SplitContainer9.Panel2.Controls(Name)
 
             Case "Ppi N" ' ppiNet
-                Dim obje = Tag_Creator.SplitContainer1.Panel2.Controls(Name)
-                Return obje
+                Return Tag_Creator.SplitContainer1.Panel2.Controls(Name)
 
             Case "Mpi N" ' MpiNet
-                Dim obje = Tag_Creator.SplitContainer5.Panel2.Controls(Name)
-                Return obje
+                Return Tag_Creator.SplitContainer5.Panel2.Controls(Name)
 
 
             Case "Rtu N" ' RtuNet
-                Dim obje
-                obje = Tag_Creator.SplitContainer6.Panel2.Controls(Name)
-                Return obje
+                Return Tag_Creator.SplitContainer6.Panel2.Controls(Name)
 
             Case "Rtu S" ' RtuSlave
-                Dim obje
-                obje = Tag_Creator.SplitContainer7.Panel2.Controls(Name)
-                Return obje
+                Return Tag_Creator.SplitContainer7.Panel2.Controls(Name)
 
 
             Case "Profi" 'profibus
-                Dim obje
-                obje = Tag_Creator.SplitContainer8.Panel2.Controls(Name)
-                Return obje
+                Return Tag_Creator.SplitContainer8.Panel2.Controls(Name)
             Case Else
                 Return Nothing
 
