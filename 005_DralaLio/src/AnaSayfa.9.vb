@@ -8,7 +8,6 @@ Partial Public Class AnaSayfa
         Dim sG As String 'Green
         Dim sR As String 'Red
         Dim sHexColor As String
-        Dim RgbColor As String
 
         ' Hex drops leading zeros, and the pairs are then read from the left. For example &HFF8000
         ' gives "FF8000" and returns "255.128.0", while &H8000 gives "8000" and returns "128.0.0".
@@ -18,8 +17,7 @@ Partial Public Class AnaSayfa
         sG = Val("&H" & Mid(sHexColor, 3, 2))
         sB = Val("&H" & Mid(sHexColor, 5, 2))
 
-        RgbColor = sR & "." & sG & "." & sB
-        Return RgbColor
+        Return sR & "." & sG & "." & sB
 
     End Function
 
