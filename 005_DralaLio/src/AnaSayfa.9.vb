@@ -374,9 +374,9 @@ ekle:
         ' raised by Clear and Add.
         screen_sec_blok = True
         OpenScreenSeç.Items.Clear()
-        Dim asd As Integer
-        For asd = 0 To DataGridView1.RowCount - 1
-            OpenScreenSeç.Items.Add(DataGridView1.Rows(asd).Cells(1).Value)
+        Dim i As Integer
+        For i = 0 To DataGridView1.RowCount - 1
+            OpenScreenSeç.Items.Add(DataGridView1.Rows(i).Cells(1).Value)
         Next
         screen_sec_blok = False
         CopyScreenSeç.Enabled = False
