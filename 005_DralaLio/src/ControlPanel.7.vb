@@ -65,8 +65,8 @@ Partial Public Class ControlPanel
             Return ""
         End If
         ' This drops the last 4 characters, so it assumes a dot plus a three-letter extension.
-        Dim ayyy As String = Mid(res_yol, 1, res_yol.Length - 4)
-        Dim path_Cıkıs As String = IO.Path.Combine(ayyy, "Picture_")
+        Dim projectFolder As String = Mid(res_yol, 1, res_yol.Length - 4)
+        Dim path_Cıkıs As String = IO.Path.Combine(projectFolder, "Picture_")
         i = 1
         Do
             res_yol = path_Cıkıs & i & ".Pic"
