@@ -60,9 +60,9 @@ Partial Public Class Tag_Creator
 
                         ' The node text is matched against PlcNameListArr. The PlcInfoListArr
                         ' entry at the same index becomes the child node.
-                        Dim TableName As Integer = AnaSayfa.PlcNameListArr.IndexOf(TreeView5.SelectedNode.Text)
-                        If TableName > -1 Then
-                            TreeView5.SelectedNode.Nodes.Add(AnaSayfa.PlcInfoListArr(TableName))
+                        Dim index As Integer = AnaSayfa.PlcNameListArr.IndexOf(TreeView5.SelectedNode.Text)
+                        If index > -1 Then
+                            TreeView5.SelectedNode.Nodes.Add(AnaSayfa.PlcInfoListArr(index))
                             TreeView5.SelectedNode.Expand()
                         End If
                     End If
