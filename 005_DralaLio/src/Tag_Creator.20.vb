@@ -292,9 +292,9 @@ Hata:
 
                         ' The stored network info for this driver becomes its single child node,
                         ' matched by the node text.
-                        Dim videb As Integer = AnaSayfa.PlcNameListArr.IndexOf(TreeView7.SelectedNode.Text)
-                        If videb > -1 Then
-                            TreeView7.SelectedNode.Nodes.Add(AnaSayfa.PlcInfoListArr.Item(videb))
+                        Dim index As Integer = AnaSayfa.PlcNameListArr.IndexOf(TreeView7.SelectedNode.Text)
+                        If index > -1 Then
+                            TreeView7.SelectedNode.Nodes.Add(AnaSayfa.PlcInfoListArr.Item(index))
                             TreeView7.SelectedNode.Expand()
                         End If
                     End If
