@@ -87,22 +87,22 @@ Partial Public Class Tag_Creator
     ''' when an address was replaced, and False when either list is empty.
     ''' </summary>
     Function TcpFindAlternateIp(TcpSrv As Integer)
-        Dim kkl As Integer
+        Dim index As Integer
         If ServerIpArray.Count = 0 Or ServerIp2Array.Count = 0 Then
             Return False
         ElseIf TekSefer = False Then
             TekSefer = True
             ' Primary to backup is tried first, then backup to primary, using the same index in
             ' both arrays.
-            kkl = Array.IndexOf(ServerIpArray, TcpIp_Query(0)(TcpSrv))
-            If kkl > -1 Then
-                TcpIp_Query(0)(TcpSrv) = ServerIp2Array(kkl)
+            index = Array.IndexOf(ServerIpArray, TcpIp_Query(0)(TcpSrv))
+            If index > -1 Then
+                TcpIp_Query(0)(TcpSrv) = ServerIp2Array(index)
                 Return True
             End If
 
-            kkl = Array.IndexOf(ServerIp2Array, TcpIp_Query(0)(TcpSrv))
-            If kkl > -1 Then
-                TcpIp_Query(0)(TcpSrv) = ServerIpArray(kkl)
+            index = Array.IndexOf(ServerIp2Array, TcpIp_Query(0)(TcpSrv))
+            If index > -1 Then
+                TcpIp_Query(0)(TcpSrv) = ServerIpArray(index)
                 Return True
             End If
             Return False
