@@ -242,25 +242,25 @@ L0:
             red_client.ReceiveTimeout = Timeout
             red_client.SendTimeout = Timeout
 
-            Dim fider As System.Net.Sockets.NetworkStream = red_client.GetStream()
-            fider.ReadTimeout = Timeout
-            fider.WriteTimeout = Timeout
+            Dim stream As System.Net.Sockets.NetworkStream = red_client.GetStream()
+            stream.ReadTimeout = Timeout
+            stream.WriteTimeout = Timeout
 
             Dim fbyte(red_client.ReceiveBufferSize - 1) As Byte
             Dim Alınan As New System.Text.StringBuilder
             Dim sendb() As Byte = System.Text.Encoding.Default.GetBytes("Redundant" & Chr(2) & Query)
-            fider.Write(sendb, 0, sendb.Length)
+            stream.Write(sendb, 0, sendb.Length)
             Dim backcnt As Integer = 0
             Do
-                backcnt = fider.Read(fbyte, 0, fbyte.Length)
+                backcnt = stream.Read(fbyte, 0, fbyte.Length)
                 System.Threading.Thread.Sleep(1)
                 Alınan.AppendFormat("{0}", System.Text.Encoding.Default.GetString(fbyte, 0, backcnt))
-            Loop While fider.DataAvailable = True
+            Loop While stream.DataAvailable = True
             ' The reply must be exactly "OK". Any other reply leaves Sonuc at 0, which the
             ' completion handler treats as a failure.
             If Alınan.ToString = "OK" Then Sonuc = 1
 
-            fider.Close()
+            stream.Close()
             red_client.Close()
 
             OutArray.Add(Sonuc)
