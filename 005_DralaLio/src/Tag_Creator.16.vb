@@ -40,7 +40,7 @@ Partial Public Class Tag_Creator
             Exit Sub
         End If
         'aramadan silinen tag int means
-        Dim EEE(DataGridView1.RowCount) As Integer
+        Dim SilinecekSatir(DataGridView1.RowCount) As Integer
         Dim İlkTagIndex As Integer
         ' Deleting an info node leaves the network's tags and panel in place.
         If TreeView3.SelectedNode.Level = 1 Then
@@ -53,7 +53,7 @@ Partial Public Class Tag_Creator
 
             For z = 0 To DataGridView1.RowCount - 1
                 If TreeView3.SelectedNode.Text = DataGridView1.Rows(z).Cells(0).Value Then
-                    EEE(İlkTagIndex) = z
+                    SilinecekSatir(İlkTagIndex) = z
                     İlkTagIndex = İlkTagIndex + 1
                 End If
             Next z
@@ -62,7 +62,7 @@ Partial Public Class Tag_Creator
                 ' Each removal shifts later rows up by one, so the saved index is reduced by the
                 ' number already removed. For example, matches at 3, 4 and 9 are removed at 3,
                 ' then 3, then 7.
-                DataGridView1.Rows.Remove(DataGridView1.Rows(EEE(z) - KulDegisVar))
+                DataGridView1.Rows.Remove(DataGridView1.Rows(SilinecekSatir(z) - KulDegisVar))
                 KulDegisVar = KulDegisVar + 1
             Next z
 
@@ -172,14 +172,14 @@ hata:
                 Catch ex As Exception
                 End Try
                 'aramadan silinen tag int means
-                Dim EEE(DataGridView1.RowCount) As Integer
+                Dim SilinecekSatir(DataGridView1.RowCount) As Integer
                 ' Columns 1, 4, 6 and 7 of the old rows are kept so that user edits survive the
                 ' rebuild. They are put back by tag name after tag_say().
                 Dim RtuChange(DataGridView1.RowCount, 3) As String
                 Dim İlkTagIndex As Integer = 0
                 For z = 0 To DataGridView1.RowCount - 1
                     If Modbus_.Name = DataGridView1.Rows(z).Cells(0).Value Then
-                        EEE(İlkTagIndex) = z
+                        SilinecekSatir(İlkTagIndex) = z
                         RtuChange(İlkTagIndex, 0) = (DataGridView1.Rows(z).Cells(1).Value)
                         RtuChange(İlkTagIndex, 1) = (DataGridView1.Rows(z).Cells(4).Value)
                         RtuChange(İlkTagIndex, 2) = (DataGridView1.Rows(z).Cells(6).Value)
@@ -191,13 +191,13 @@ hata:
                 For z = 0 To İlkTagIndex - 1
                     ' Same shift as in deletion: subtract the count already removed, because
                     ' earlier removals moved later rows up.
-                    DataGridView1.Rows.Remove(DataGridView1.Rows(EEE(z) - KulDegisVar))
+                    DataGridView1.Rows.Remove(DataGridView1.Rows(SilinecekSatir(z) - KulDegisVar))
                     KulDegisVar = KulDegisVar + 1
                 Next z
                 ' The new block goes where the driver's first old row was, so its place in the
-                ' table is kept. If the driver had no rows, EEE(0) is 0 and the block goes at the
+                ' table is kept. If the driver had no rows, SilinecekSatir(0) is 0 and the block goes at the
                 ' top.
-                İlkTagIndex = EEE(0)
+                İlkTagIndex = SilinecekSatir(0)
                 For z = 0 To (Taglist.Length / 7 - 1)
                     ' Inserting repeatedly at the same index makes one blank row per driver tag.
                     DataGridView1.Rows.Insert(İlkTagIndex)
