@@ -54,13 +54,13 @@ Partial Public Class Tag_Creator
 
         ' Both arrays get RowCount + 1 slots. tplst keeps each old row's name and cells 4, 6 and 7
         ' so the user's settings survive the rebuild.
-        Dim ast(DataGridView1.RowCount) As Integer
+        Dim SilinecekSatir(DataGridView1.RowCount) As Integer
         Dim tplst(DataGridView1.RowCount, 3) As String
 
         Dim k As Integer = 0
         For i = 0 To DataGridView1.RowCount - 1
             If kontrol.Name = DataGridView1.Rows(i).Cells(0).Value Then
-                ast(k) = i
+                SilinecekSatir(k) = i
                 tplst(k, 0) = DataGridView1.Rows(i).Cells(1).Value
                 tplst(k, 1) = DataGridView1.Rows(i).Cells(4).Value
                 tplst(k, 2) = DataGridView1.Rows(i).Cells(6).Value
@@ -73,12 +73,12 @@ Partial Public Class Tag_Creator
         For a = 0 To k - 1
             ' Each Remove shifts later rows up by one, so the a-th saved index is reduced by a;
             ' rows 5, 6 and 7 are removed as 5, 5 and 5.
-            DataGridView1.Rows.Remove(DataGridView1.Rows(ast(a) - a))
+            DataGridView1.Rows.Remove(DataGridView1.Rows(SilinecekSatir(a) - a))
         Next
 
-        ' New rows go where the network's first old row stood. With no old rows ast(0) is still 0,
+        ' New rows go where the network's first old row stood. With no old rows SilinecekSatir(0) is still 0,
         ' so they go at the top.
-        k = ast(0)
+        k = SilinecekSatir(0)
         For i = 0 To MpiSrvObj.Length / 7 - 1
             DataGridView1.Rows.Insert(k)
         Next
