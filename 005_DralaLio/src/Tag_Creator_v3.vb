@@ -428,12 +428,12 @@ a:
             End If
         Next
 
-        Dim A9 As Integer
+        Dim i As Integer
         Dim Removed As Integer
 
-        For A9 = 0 To ListeIndex - 1
+        For i = 0 To ListeIndex - 1
             ' Same offset as on delete: matched rows 3, 4 and 9 are removed as 3, 3 and 7.
-            DataGridView1.Rows.Remove(DataGridView1.Rows(liste(A9) - Removed))
+            DataGridView1.Rows.Remove(DataGridView1.Rows(liste(i) - Removed))
             Removed = Removed + 1
         Next
 
