@@ -441,18 +441,18 @@ err1:
         For id = 0 To TcpComError.Length - 1
             SrvSenkCallList.Add(TcpIp_Query(0)(id))
             TcpComError(id) = 0
-            Dim oylist1 As ArrayList = New ArrayList
+            Dim SendTask As ArrayList = New ArrayList
             ' CreateBackWorkServer reads this list by position, so the item order 0 to 6 must not
             ' change.
-            oylist1.Add(id)   '0
-            oylist1.Add(ControlPanel.NumericUpDown6.Value)  '1
+            SendTask.Add(id)   '0
+            SendTask.Add(ControlPanel.NumericUpDown6.Value)  '1
             ' Chr(2) is appended to the request text as sent.
-            oylist1.Add("Tag List" & Chr(2))                '2
-            oylist1.Add("TagList")                         '3
-            oylist1.Add(-1)                                 '4
-            oylist1.Add(False)                              '5
-            oylist1.Add(ControlPanel.NumericUpDown19.Value) '6
-            CreateBackWorkServer(oylist1)
+            SendTask.Add("Tag List" & Chr(2))                '2
+            SendTask.Add("TagList")                         '3
+            SendTask.Add(-1)                                 '4
+            SendTask.Add(False)                              '5
+            SendTask.Add(ControlPanel.NumericUpDown19.Value) '6
+            CreateBackWorkServer(SendTask)
         Next
         ' Polling: reads and writes take turns, so each is sent once per poll time (NumericUpDown7).
         TcpTimer.Interval = ControlPanel.NumericUpDown7.Value / 2
