@@ -258,15 +258,15 @@ Partial Public Class AnaSayfa
         path = project_folder & "\Communication.hbr"
         objWriter = My.Computer.FileSystem.OpenTextFileWriter(path, False)
 
-        Dim kidd As Integer = 1
+        Dim endOffset As Integer = 1
         If Array.IndexOf(Tag_Creator.TagTableTagName, "ServerConnectionFault") > -1 Then
-            kidd = 22
+            endOffset = 22
         End If
 
-        ' With kidd at 1 every tag row is written; when "ServerConnectionFault" is among the tag
-        ' names kidd becomes 22 and the last 21 rows are left out. For example, 100 rows write
+        ' With endOffset at 1 every tag row is written; when "ServerConnectionFault" is among the tag
+        ' names endOffset becomes 22 and the last 21 rows are left out. For example, 100 rows write
         ' rows 0 to 78, and under 22 rows nothing is written.
-        For a As Integer = 0 To Tag_Creator.DataGridView1.RowCount - kidd
+        For a As Integer = 0 To Tag_Creator.DataGridView1.RowCount - endOffset
             textSatir = Tag_Creator.DataGridView1.Rows(a).Cells(0).Value & "¶"
             textSatir &= Tag_Creator.DataGridView1.Rows(a).Cells(1).Value & "¶"
             textSatir &= Tag_Creator.DataGridView1.Rows(a).Cells(2).Value & "¶"
