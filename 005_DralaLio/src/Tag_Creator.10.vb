@@ -18,7 +18,7 @@ Partial Public Class Tag_Creator
         Dim k, i, m, n As Integer
         ' ChrW(2) separates the items in multi-value cells and in cell Tag strings throughout this
         ' method.
-        Const Value As String = ChrW(2)
+        Const Separator As String = ChrW(2)
         Dim kil As String
         Dim ModuleCheck() As String
         Dim ModulePathCheck() As String, model() As String
@@ -69,7 +69,7 @@ Partial Public Class Tag_Creator
                 ElseIf kontrolstring = ControlPanel.ReportDatagrid.Rows(i).Cells(39).Value Then
                     GoTo NextRow
                 Else
-                    ModuleCheck = Split(ControlPanel.ReportDatagrid.Rows(i).Cells(9).Value, Value)
+                    ModuleCheck = Split(ControlPanel.ReportDatagrid.Rows(i).Cells(9).Value, Separator)
                     ' Loops bounded by Length - 2 leave out the last Split element, which holds
                     ' whatever follows the final separator.
                     For m = 0 To ModuleCheck.Length - 2
@@ -102,7 +102,7 @@ Partial Public Class Tag_Creator
                     ' field. For example, "Tag" & ChrW(2) & "Level1" gives ModuleCheck(1) =
                     ' "Level1".
                     If ControlPanel.ScheduleGrid.Rows(i).Cells(0).Tag.ToString().StartsWith("Tag") Then
-                        ModuleCheck = Split(ControlPanel.ScheduleGrid.Rows(i).Cells(0).Tag, Value)
+                        ModuleCheck = Split(ControlPanel.ScheduleGrid.Rows(i).Cells(0).Tag, Separator)
                         If ModuleCheck(1) = kontrolstring Then
                             GoTo NextRow
                         End If
@@ -112,7 +112,7 @@ Partial Public Class Tag_Creator
                     GoTo NextRow
                 ElseIf ControlPanel.ScheduleGrid.Rows(i).Cells(1).Tag <> "" Then
                     If ControlPanel.ScheduleGrid.Rows(i).Cells(1).Tag.ToString().StartsWith("Tag") Then
-                        ModuleCheck = Split(ControlPanel.ScheduleGrid.Rows(i).Cells(1).Tag, Value)
+                        ModuleCheck = Split(ControlPanel.ScheduleGrid.Rows(i).Cells(1).Tag, Separator)
                         If ModuleCheck(1) = kontrolstring Then
                             GoTo NextRow
                         End If
@@ -123,7 +123,7 @@ Partial Public Class Tag_Creator
                 ' backslashes. For ConsToTag only the second param is a tag. For TagToTag both
                 ' params are tags. For E-mail and Sms every param except the last is compared. For
                 ' example, "TagToTag/Level1\Level2" gives model = {"Level1", "Level2"}.
-                ModuleCheck = Split(ControlPanel.ScheduleGrid.Rows(i).Cells(4).Tag, Value)
+                ModuleCheck = Split(ControlPanel.ScheduleGrid.Rows(i).Cells(4).Tag, Separator)
                 For m = 0 To ModuleCheck.Length - 2
                     ModulePathCheck = Split(ModuleCheck(m), "/")
                     If ModulePathCheck(0) = "ConsToTag" Then
@@ -153,7 +153,7 @@ Partial Public Class Tag_Creator
             For i = 0 To AnaSayfa.DataGridView2.RowCount - 1
 
 
-                ModuleCheck = Split(AnaSayfa.DataGridView2.Rows(i).Cells(20).Value, Value)
+                ModuleCheck = Split(AnaSayfa.DataGridView2.Rows(i).Cells(20).Value, Separator)
                 For m = 0 To ModuleCheck.Length - 2
                     ModulePathCheck = Split(ModuleCheck(m), "/")
 
@@ -183,7 +183,7 @@ Partial Public Class Tag_Creator
                 ' last one.
                 For m = 21 To 31
                     kontrolstring1 = AnaSayfa.DataGridView2.Rows(i).Cells(m).Value
-                    ModuleCheck = Split(kontrolstring1, Value)
+                    ModuleCheck = Split(kontrolstring1, Separator)
                     For n = 0 To ModuleCheck.Length - 1
                         kil = ModuleCheck(n)
                         If kontrolstring = kil Then
@@ -196,7 +196,7 @@ Partial Public Class Tag_Creator
                 ' In their "/"-separated entries the third field is a tag name. In cell 13, the
                 ' second field is also a comma-separated list of tags.
                 If AnaSayfa.DataGridView2.Rows(i).Cells(1).Value.ToString().StartsWith("Active") Then
-                    ModuleCheck = Split(AnaSayfa.DataGridView2.Rows(i).Cells(13).Value, Value)
+                    ModuleCheck = Split(AnaSayfa.DataGridView2.Rows(i).Cells(13).Value, Separator)
                     For m = 0 To ModuleCheck.Length - 2
                         ModulePathCheck = Split(ModuleCheck(m), "/")
                         If ModulePathCheck(2) = kontrolstring Then
@@ -208,7 +208,7 @@ Partial Public Class Tag_Creator
                         End If
                     Next
 
-                    ModuleCheck = Split(AnaSayfa.DataGridView2.Rows(i).Cells(17).Value, Value)
+                    ModuleCheck = Split(AnaSayfa.DataGridView2.Rows(i).Cells(17).Value, Separator)
                     For m = 0 To ModuleCheck.Length - 2
                         ModulePathCheck = Split(ModuleCheck(m), "/")
                         If ModulePathCheck(2) = kontrolstring Then
@@ -221,7 +221,7 @@ Partial Public Class Tag_Creator
                 ' "Tag"-prefixed format as the schedule cells.
                 If AnaSayfa.DataGridView2.Rows(i).Cells(22).Tag <> "" Then
                     If AnaSayfa.DataGridView2.Rows(i).Cells(22).Tag.ToString().StartsWith("Tag") Then
-                        ModuleCheck = Split(AnaSayfa.DataGridView2.Rows(i).Cells(22).Tag, Value)
+                        ModuleCheck = Split(AnaSayfa.DataGridView2.Rows(i).Cells(22).Tag, Separator)
                         If ModuleCheck(1) = kontrolstring Then
                             GoTo NextRow
                         End If
@@ -229,7 +229,7 @@ Partial Public Class Tag_Creator
                 End If
                 If AnaSayfa.DataGridView2.Rows(i).Cells(23).Tag <> "" Then
                     If AnaSayfa.DataGridView2.Rows(i).Cells(23).Tag.ToString().StartsWith("Tag") Then
-                        ModuleCheck = Split(AnaSayfa.DataGridView2.Rows(i).Cells(23).Tag, Value)
+                        ModuleCheck = Split(AnaSayfa.DataGridView2.Rows(i).Cells(23).Tag, Separator)
                         If ModuleCheck(1) = kontrolstring Then
                             GoTo NextRow
                         End If
@@ -238,7 +238,7 @@ Partial Public Class Tag_Creator
 
                 If AnaSayfa.DataGridView2.Rows(i).Cells(29).Tag <> "" Then
                     If AnaSayfa.DataGridView2.Rows(i).Cells(29).Tag.ToString().StartsWith("Tag") Then
-                        ModuleCheck = Split(AnaSayfa.DataGridView2.Rows(i).Cells(29).Tag, Value)
+                        ModuleCheck = Split(AnaSayfa.DataGridView2.Rows(i).Cells(29).Tag, Separator)
                         If ModuleCheck(1) = kontrolstring Then
                             GoTo NextRow
                         End If
@@ -247,7 +247,7 @@ Partial Public Class Tag_Creator
 
                 If AnaSayfa.DataGridView2.Rows(i).Cells(30).Tag <> "" Then
                     If AnaSayfa.DataGridView2.Rows(i).Cells(30).Tag.ToString().StartsWith("Tag") Then
-                        ModuleCheck = Split(AnaSayfa.DataGridView2.Rows(i).Cells(30).Tag, Value)
+                        ModuleCheck = Split(AnaSayfa.DataGridView2.Rows(i).Cells(30).Tag, Separator)
                         If ModuleCheck(1) = kontrolstring Then
                             GoTo NextRow
                         End If
@@ -256,7 +256,7 @@ Partial Public Class Tag_Creator
 
                 If AnaSayfa.DataGridView2.Rows(i).Cells(31).Tag <> "" Then
                     If AnaSayfa.DataGridView2.Rows(i).Cells(31).Tag.ToString().StartsWith("Tag") Then
-                        ModuleCheck = Split(AnaSayfa.DataGridView2.Rows(i).Cells(31).Tag, Value)
+                        ModuleCheck = Split(AnaSayfa.DataGridView2.Rows(i).Cells(31).Tag, Separator)
                         If ModuleCheck(1) = kontrolstring Then
                             GoTo NextRow
                         End If
@@ -271,7 +271,7 @@ Partial Public Class Tag_Creator
                 ' one.
                 For m = 21 To 28
                     kontrolstring1 = AnaSayfa.TSDatagrid.Rows(i).Cells(m).Value
-                    ModuleCheck = Split(kontrolstring1, Value)
+                    ModuleCheck = Split(kontrolstring1, Separator)
                     For n = 0 To ModuleCheck.Length - 1
                         kil = ModuleCheck(n)
                         If kontrolstring = kil Then
@@ -281,7 +281,7 @@ Partial Public Class Tag_Creator
                 Next
 
 
-                ModuleCheck = Split(AnaSayfa.TSDatagrid.Rows(i).Cells(29).Value, Value)
+                ModuleCheck = Split(AnaSayfa.TSDatagrid.Rows(i).Cells(29).Value, Separator)
                 For m = 0 To ModuleCheck.Length - 2
                     ModulePathCheck = Split(ModuleCheck(m), "/")
                     If ModulePathCheck(0) = "ConsToTag" Then
@@ -323,7 +323,7 @@ Partial Public Class Tag_Creator
                 End If
 
 
-                ModuleCheck = Split(Alarm.AlarmGrid.Rows(i).Cells(10).Value, Value)
+                ModuleCheck = Split(Alarm.AlarmGrid.Rows(i).Cells(10).Value, Separator)
                 For m = 0 To ModuleCheck.Length - 2
                     ModulePathCheck = Split(ModuleCheck(m), "/")
 
@@ -350,7 +350,7 @@ Partial Public Class Tag_Creator
                     End If
                 Next
 
-                ModuleCheck = Split(Alarm.AlarmGrid.Rows(i).Cells(12).Value, Value)
+                ModuleCheck = Split(Alarm.AlarmGrid.Rows(i).Cells(12).Value, Separator)
                 For m = 0 To ModuleCheck.Length - 2
                     ModulePathCheck = Split(ModuleCheck(m), "/")
 
@@ -381,7 +381,7 @@ Partial Public Class Tag_Creator
                     GoTo NextRow
                 ElseIf Alarm.AlarmGrid.Rows(i).Cells(5).Tag <> "" Then
                     If Alarm.AlarmGrid.Rows(i).Cells(5).Tag.ToString().StartsWith("Tag") Then
-                        ModuleCheck = Split(Alarm.AlarmGrid.Rows(i).Cells(5).Tag, Value)
+                        ModuleCheck = Split(Alarm.AlarmGrid.Rows(i).Cells(5).Tag, Separator)
                         If ModuleCheck(1) = kontrolstring Then
                             GoTo NextRow
                         End If
