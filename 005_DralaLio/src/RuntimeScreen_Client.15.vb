@@ -13,15 +13,15 @@ Partial Public Class RuntimeScreen_Client
         ' While obje_yap_blok is set, every press and release handler returns at once.
         If obje_yap_blok = True Then Return
 
-        If CType(sender, Object).name.ToString.StartsWith("Chart_") = True Then
+        If sender.name.ToString.StartsWith("Chart_") = True Then
 
-            If CType(e, Object).Button = MouseButtons.Right Then
+            If e.Button = MouseButtons.Right Then
 
-                obje_satır_bul(CType(sender, Object).name)
+                obje_satır_bul(sender.name)
 
                 ' The Zoom item is shown only when the first series has XValueType 8, 9 or 10, its
                 ' Type is neither 15 nor 16, and this row is not flagged in DissableGrfIndex.
-                If ((CType(CType(CType(sender, Object), Object).Series(0), Object).XValueType = 8) Or (CType(CType(CType(sender, Object), Object).Series(0), Object).XValueType = 9) Or (CType(CType(CType(sender, Object), Object).Series(0), Object).XValueType = 10)) And CType(CType(CType(sender, Object), Object).Series(0), Object).Type <> 15 And CType(CType(CType(sender, Object), Object).Series(0), Object).Type <> 16 And DissableGrfIndex(obje_satır) = False Then
+                If ((sender.Series(0).XValueType = 8) Or (sender.Series(0).XValueType = 9) Or (sender.Series(0).XValueType = 10)) And sender.Series(0).Type <> 15 And sender.Series(0).Type <> 16 And DissableGrfIndex(obje_satır) = False Then
 
                     ZoomToolStripMenuItem.Visible = True
 
@@ -46,8 +46,8 @@ Partial Public Class RuntimeScreen_Client
 
         End If
 
-        If CType(e, Object).Button = MouseButtons.Left Then
-            posi = obje_satır_bul(CType(sender, Object).name)
+        If e.Button = MouseButtons.Left Then
+            posi = obje_satır_bul(sender.name)
 
             ' Column 19 holds the object's actions. False selects the press action, and rows past
             ' the grid are ignored.
@@ -92,17 +92,17 @@ Partial Public Class RuntimeScreen_Client
         If obje_yap_blok = True Then Return
         If upblok = True Then Return
 
-        If CType(sender, Object).name.ToString.StartsWith("Gauge_") = True Then
+        If sender.name.ToString.StartsWith("Gauge_") = True Then
 
             aktif_obje = ""
             obje = sender
             ' obje_satır is read after this lookup, so the lookup has to run first.
-            obje_satır_bul(CType(sender, Object).name)
+            obje_satır_bul(sender.name)
             gauge_value_yaz(obje_satır)
 
         End If
 
-        posi = obje_satır_bul(CType(sender, Object).name)
+        posi = obje_satır_bul(sender.name)
 
         If posi < DataGridView1.RowCount Then UpDownSelect(sender, DataGridView1.Rows(posi).Cells(19).Value, True)
 
@@ -122,7 +122,7 @@ Partial Public Class RuntimeScreen_Client
         If upblok = True Then Return
         If e.Button <> MouseButtons.Left Then Return
 
-        posi = TS_obje_satır_bul(CType(sender, Object).name)
+        posi = TS_obje_satır_bul(sender.name)
         ' Toolstrip objects keep their actions in column 28 of TSDatagrid.
         If posi < TSDatagrid.RowCount Then UpDownSelect(sender, TSDatagrid.Rows(posi).Cells(28).Value, True)
 
@@ -133,12 +133,12 @@ Partial Public Class RuntimeScreen_Client
         If obje_yap_blok = True Then Return
         If e.Button = MouseButtons.Left Then
             ' A left press on a TS_Prog object is ignored before focus changes.
-            If CType(sender, Object).name.ToString.StartsWith("TS_Prog") Then Return
+            If sender.name.ToString.StartsWith("TS_Prog") Then Return
         End If
         On Error Resume Next
         ffultekk.Select()
         If e.Button = MouseButtons.Left Then
-            posi = TS_obje_satır_bul(CType(sender, Object).name)
+            posi = TS_obje_satır_bul(sender.name)
             If posi < TSDatagrid.RowCount Then UpDownSelect(sender, TSDatagrid.Rows(posi).Cells(28).Value, False)
         End If
     End Sub
