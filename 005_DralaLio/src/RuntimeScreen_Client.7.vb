@@ -183,9 +183,7 @@ Scrub:
 
         Dim imdata(img2.Length) As Byte
 
-        Dim readMeBitch As Integer
-
-        readMeBitch = img2.Read(imdata, 0, img2.Length)
+        img2.Read(imdata, 0, img2.Length)
         Return imdata
     End Function
 
