@@ -208,8 +208,7 @@ Scrub:
 
         art2x = temp(0) 'Left_Locatiom
         If art2x.Count = 0 Then
-            Dim buffer() As Byte = System.Text.Encoding.ASCII.GetBytes("")
-            Return buffer
+            Return System.Text.Encoding.ASCII.GetBytes("")
         End If
 
         arty2 = temp(1) 'Top_Location
@@ -229,9 +228,7 @@ Scrub:
 
         str = tar2x & Chr(2) & tar2y & Chr(2) & tar2w & Chr(2) & tar2h & Chr(2) & tartype & Chr(2) & tarname & Chr(2) & tagz
 
-        Dim imdata() As Byte = System.Text.Encoding.UTF8.GetBytes(str)
-
-        Return imdata
+        Return System.Text.Encoding.UTF8.GetBytes(str)
 
     End Function
 
