@@ -58,7 +58,7 @@ hata:
 hata:
     End Sub
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        Dim vitesseFont As SolidBrush = New SolidBrush(Color.Blue)
+        Dim textBrush As SolidBrush = New SolidBrush(Color.Blue)
         pageno = pageno + 1
         Dim eskiRenk As Color
         Dim eskiRenk_ As Color
@@ -80,13 +80,13 @@ hata:
         k = leftMargin
         PenAB = New Pen(Color.Gray)
         PenAB2 = New Pen(Color.Gray)
-        e.Graphics.DrawString(DataGridView1.Rows(obje_satır_bul_2(Last_obje.Name)).Cells(18).Value, New Font("arial", 12, FontStyle.Regular), vitesseFont, leftMargin, topMargin)
+        e.Graphics.DrawString(DataGridView1.Rows(obje_satır_bul_2(Last_obje.Name)).Cells(18).Value, New Font("arial", 12, FontStyle.Regular), textBrush, leftMargin, topMargin)
         topMargin = topMargin + 22
-        e.Graphics.DrawString(Now, New Font("arial", 12, FontStyle.Regular), vitesseFont, leftMargin, topMargin)
-        e.Graphics.DrawString("Page No: " & pageno, New Font("arial", 12, FontStyle.Regular), vitesseFont, e.PageBounds.Right - 250, topMargin)
+        e.Graphics.DrawString(Now, New Font("arial", 12, FontStyle.Regular), textBrush, leftMargin, topMargin)
+        e.Graphics.DrawString("Page No: " & pageno, New Font("arial", 12, FontStyle.Regular), textBrush, e.PageBounds.Right - 250, topMargin)
         topMargin = topMargin + 22
         For i = 0 To Last_obje.ColumnCount - 1
-            e.Graphics.DrawString(Last_obje.Columns(i).HeaderText, Last_obje.Font, vitesseFont, leftMargin, topMargin)
+            e.Graphics.DrawString(Last_obje.Columns(i).HeaderText, Last_obje.Font, textBrush, leftMargin, topMargin)
             leftMargin = leftMargin + CInt(Last_obje.Columns(i).Width * 1.1)
         Next
         For j As Integer = PrintStep To Last_obje.RowCount - 1
@@ -98,13 +98,13 @@ hata:
             End If
             leftMargin = k
 
-            vitesseFont.Color = Last_obje.Item(0, j).Style.ForeColor
-            eskiRenk_ = vitesseFont.Color
-            If eskiRenk_.ToArgb = 0 Then vitesseFont.Color = Color.Black
-            PenAB.Color = vitesseFont.Color
+            textBrush.Color = Last_obje.Item(0, j).Style.ForeColor
+            eskiRenk_ = textBrush.Color
+            If eskiRenk_.ToArgb = 0 Then textBrush.Color = Color.Black
+            PenAB.Color = textBrush.Color
             For i = 0 To Last_obje.ColumnCount - 1
                 e.Graphics.DrawLine(PenAB2, leftMargin, topMargin - 2, leftMargin + CInt(Last_obje.Columns(i).Width * 1.1), topMargin - 2)
-                e.Graphics.DrawString(Last_obje.Rows(j).Cells(i).Value, Last_obje.Font, vitesseFont, leftMargin, topMargin)
+                e.Graphics.DrawString(Last_obje.Rows(j).Cells(i).Value, Last_obje.Font, textBrush, leftMargin, topMargin)
                 leftMargin = leftMargin + CInt(Last_obje.Columns(i).Width * 1.1)
             Next
         Next
