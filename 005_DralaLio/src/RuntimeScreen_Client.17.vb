@@ -177,7 +177,7 @@ yeni_screen:  ' If Screen is new
         On Error GoTo Err_
 
 
-        Dim drrr As Boolean
+        Dim gridFound As Boolean
         Dim finddigrf As Boolean
         Dim raporsatırno As Integer
 
@@ -231,7 +231,7 @@ yeni_screen:  ' If Screen is new
                 If wf.Name = ControlPanel.ReportDatagrid.Rows(raporsatırno).Cells(14).Value Then
                     wf.Rows.Clear()
                     wdgc = wf
-                    drrr = True
+                    gridFound = True
                     Exit For
                 End If
             Next
@@ -262,7 +262,7 @@ yeni_screen:  ' If Screen is new
         rapor_chart.Add(wchart)
 
 
-        If drrr = False And finddigrf = False Then
+        If gridFound = False And finddigrf = False Then
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
             Exit Sub
         End If
@@ -275,7 +275,7 @@ yeni_screen:  ' If Screen is new
 
 
         wtinfoArray.Add(finddigrf)
-        wtinfoArray.Add(drrr)
+        wtinfoArray.Add(gridFound)
         wtinfoArray.Add(raporsatırno)
         wtinfoArray.Add(ControlPanel.ReportDatagrid)
         wtinfoArray.Add(AnaSayfa.account_name)
@@ -290,7 +290,7 @@ yeni_screen:  ' If Screen is new
         wtinfoArray.Add(reporttitle)
 
         wtinfoArray.Add(ControlPanel.TextBox4.Text)
-        If drrr = True Then
+        If gridFound = True Then
             wtinfoArray.Add(rapor_datagrid(rapor_datagrid.Count - 1).Name)
         Else
             ' An empty name is still added, so that later positions do not shift.
