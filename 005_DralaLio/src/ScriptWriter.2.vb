@@ -121,9 +121,9 @@ Partial Public Class ScriptWriter
             If result.Errors.HasErrors Then
                 ' Yes there are errors.  List them out so user can correct them.
                 For Each e As System.CodeDom.Compiler.CompilerError In result.Errors
-                    Dim goods As New ListViewItem(e.ErrorText)
-                    goods.SubItems.Add(e.Line.ToString)
-                    lvwErrors.Items.Add(goods)
+                    Dim errorItem As New ListViewItem(e.ErrorText)
+                    errorItem.SubItems.Add(e.Line.ToString)
+                    lvwErrors.Items.Add(errorItem)
                 Next
             End If
 
