@@ -309,10 +309,10 @@ Partial Public Class ScriptWriter
                         Dim aa As Single = Tag_Creator.DataGridView1.Rows(sayi).Cells(3).Value
                         rr.SetValue(scriptobj, aa)
                     ElseIf Tag_Creator.DataGridView1.Rows(sayi).Cells(2).Value = "Date Time" Then
-                        ' After the loop, sgs and sdf hold column 1 and the row of the last Date
-                        ' Time tag bound.
-                        sgs = Tag_Creator.DataGridView1.Rows(sayi).Cells(1).Value
-                        sdf = sayi
+                        ' After the loop, dateTimeTagName and dateTimeTagRow hold column 1 and the
+                        ' row of the last Date Time tag bound.
+                        dateTimeTagName = Tag_Creator.DataGridView1.Rows(sayi).Cells(1).Value
+                        dateTimeTagRow = sayi
                         Dim aa As Date = Tag_Creator.DataGridView1.Rows(sayi).Cells(3).Value
                         rr.SetValue(scriptobj, aa)
                     ElseIf Tag_Creator.DataGridView1.Rows(sayi).Cells(2).Value = "String" Then

@@ -59,8 +59,8 @@ Partial Public Class ScriptWriter
     ''' "vbs" compiles the script as Visual Basic, "css" as C# (ToolStripComboBox1 index 0 / 1).
     ''' </summary>
     Friend script_tip As String = "vbs"
-    Dim sgs As String
-    Dim sdf As Integer
+    Dim dateTimeTagName As String
+    Dim dateTimeTagRow As Integer
 
     ''' <summary>
     ''' Shadows the built-in Chr within this class, mapping one byte through the system ANSI code
