@@ -197,11 +197,11 @@ son:
             Dim drawFont As System.Drawing.Font
             drawFont = New System.Drawing.Font("Arial", 10, System.Drawing.FontStyle.Regular)
 
-            Dim pdfontt As PDFFont
-            pdfontt = New PDFFont(drawFont, False)
+            Dim headerFont As PDFFont
+            headerFont = New PDFFont(drawFont, False)
 
-            g.DrawString(50, 50, DataGridView1.Rows(obje_satır).Cells(18).Value, PDFColor.Black, pdfontt, 10)
-            g.DrawString(450, 50, Now, PDFColor.Black, pdfontt, 10)
+            g.DrawString(50, 50, DataGridView1.Rows(obje_satır).Cells(18).Value, PDFColor.Black, headerFont, 10)
+            g.DrawString(450, 50, Now, PDFColor.Black, headerFont, 10)
 
             Dim ms As New MemoryStream
 
