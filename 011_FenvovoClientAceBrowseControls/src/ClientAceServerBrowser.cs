@@ -381,7 +381,7 @@ namespace Fenvovo.ClientAce.BrowseControls
             TreeNode addWS = new TreeNode("<Select to add webservice (press F2 to edit)>", Resources.ICON_NEW_XMLSERVER, Resources.ICON_NEW_SERVER);
             // This string tag marks the placeholder: AfterSelect and F2 allow label editing on
             // string tags, and AfterLabelEdit compares it to known placeholder texts.
-            addWS.Tag = "Add Webservice";
+            addWS.Tag = WebservicesAPI.AddWebserviceText;
 
             wsNode.TreeNode.Tag = wsNode;
             wsNode.TreeNode.Nodes.Add(addWS);
@@ -528,7 +528,7 @@ namespace Fenvovo.ClientAce.BrowseControls
                 }
                 else if (e.Node.Tag.GetType() == typeof(string))
                 {
-                    if ((string)(e.Node.Tag) == "Add Webservice" || (string)(e.Node.Tag) == WebservicesAPI.AddWebserviceText)
+                    if ((string)(e.Node.Tag) == WebservicesAPI.AddWebserviceText)
                     {
                         m_WebservicesAPI.AddWebservice(e.Label);
                         e.CancelEdit = true;
