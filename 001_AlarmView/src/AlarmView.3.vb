@@ -14,8 +14,7 @@ Partial Public Class AlarmView
     ''' </summary>
     Public Sub Test()
         Try
-            Dim DatabaseConnection As SqlConnection
-            DatabaseConnection = New SqlConnection
+            Using DatabaseConnection As New SqlConnection
             ' Only the text before the first "&" is used as the server. Without an "&" the
             ' whole ServerName is used.
             Dim newServerName() As String = Split(ServerName, "&")
@@ -29,6 +28,7 @@ Partial Public Class AlarmView
             ' refresh are skipped.
             Dim result As String = command.ExecuteScalar
             DatabaseConnection.Close()
+            End Using
             MsgBox("Server connection successful.")
             RefreshListOfAlarm()
         Catch ex As Exception
@@ -54,6 +54,7 @@ Partial Public Class AlarmView
                 Dim line_split() As String
                 Dim objReader As StreamReader
                 objReader = GetStreamReader(openFile.FileName)
+                Try
 
                 Do While objReader.Peek() >= 0
                     line = objReader.ReadLine()
@@ -80,7 +81,9 @@ Partial Public Class AlarmView
                         Exit Do
                     End If
                 Loop
+                Finally
                 objReader.Close()
+                End Try
                 'Add end .. this adds to the array
 
                 ReDim RemoteAck(AlarmNameList.Count - 1)
@@ -200,7 +203,7 @@ Partial Public Class AlarmView
 
     Private Sub BackgroundWorker2_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker2.DoWork
         Try
-            Dim pck As New OfficeOpenXml.ExcelPackage()
+            Using pck As New OfficeOpenXml.ExcelPackage()
             Dim ws As OfficeOpenXml.ExcelWorksheet = pck.Workbook.Worksheets.Add("Sheet 1")
 
 
@@ -233,12 +236,14 @@ Partial Public Class AlarmView
 
             Dim file As New FileInfo(File_Name)
             pck.SaveAs(file)
+            End Using
 
 
         Catch ex As Exception
-            ' The error is shown and swallowed, so RunWorkerCompleted still runs and
-            ' re-enables Export.
+            ' The error is shown and the work is marked cancelled, so RunWorkerCompleted
+            ' still runs and re-enables Export.
             MsgBox(ex.ToString)
+            e.Cancel = True
         End Try
     End Sub
 
@@ -249,7 +254,7 @@ Partial Public Class AlarmView
         ' Excel is started only when the Excel.Application key exists under HKEY_CLASSES_ROOT.
         ' The path is quoted so that a name with spaces reaches Excel as one argument.
         Dim reg As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey("Excel.Application")
-        If Not reg Is Nothing Then
+        If Not reg Is Nothing AndAlso Not e.Cancelled Then
             Process.Start("EXCEL.EXE", """" & File_Name & """")
         End If
 
