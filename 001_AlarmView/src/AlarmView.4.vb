@@ -13,12 +13,12 @@ Partial Public Class AlarmView
     ''' reader must split on ¶ and read the fields in exactly this order.
     ''' </summary>
     Public Sub ayar_gotur(ByVal path As String)
+        Dim dosya As IO.StreamWriter = Nothing
         Try
             ' An empty path writes nothing and leaves any existing file untouched.
             If path = "" Then
                 Exit Sub
             End If
-            Dim dosya As IO.StreamWriter
             ' False overwrites rather than appends. This overload writes UTF-8, which
             ' GetStreamReader tries first.
             dosya = My.Computer.FileSystem.OpenTextFileWriter(path, False)
@@ -95,6 +95,10 @@ Partial Public Class AlarmView
             ' Any failure is reported in a message box and not rethrown, so callers cannot tell
             ' that the save failed.
             MsgBox(ex.ToString)
+        Finally
+            If dosya IsNot Nothing Then
+                dosya.Close()
+            End If
         End Try
     End Sub
 
