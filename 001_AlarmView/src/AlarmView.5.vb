@@ -54,7 +54,7 @@ Partial Class AlarmView
 
             say = 0
             If My.Computer.FileSystem.FileExists(path) = True Then
-                Dim myreader As StreamReader = CType(GetStreamReader(path), StreamReader)
+                Using myreader As StreamReader = CType(GetStreamReader(path), StreamReader)
 
 
                 Do While myreader.Peek() >= 0
@@ -168,7 +168,7 @@ Partial Class AlarmView
                                 Me.PriorityEnbSeç.SelectedItem = values(71)
                                 Me.DtGridEnbSeç.SelectedItem = values(72)
 
-                                Me.MaxRowCntCombo.SelectedItem = values(73)
+                                If values.Length >= 74 Then Me.MaxRowCntCombo.SelectedItem = values(73) Else Me.MaxRowCntCombo.SelectedItem = "1000"
                             Else
                                 Me.GroupBSeç.SelectedItem = "True"
                                 Me.PriorityBSeç.SelectedItem = "True"
@@ -232,6 +232,7 @@ Partial Class AlarmView
                 Loop
 
                 myreader.Close()
+                End Using
             End If
 
 
@@ -485,6 +486,8 @@ Partial Class AlarmView
 ' Reached both after a normal read and after any error. On error the result holds whatever rows
 ' were read before it, possibly none.
 Hata:
+        If read IsNot Nothing Then read.Close()
+        If con11 IsNot Nothing Then con11.Close()
         SatırSayName = New ArrayList
         SatırSayName.Add(datasayName)
         SatırSayName.Add(DbLastValue)
