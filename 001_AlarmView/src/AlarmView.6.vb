@@ -82,16 +82,16 @@ Partial Public Class AlarmView
                                 DataGridView1.Rows(ListIndex).Cells(9).Value = Value(9)
                                 DataGridView1.Rows(ListIndex).Cells(10).Value = Value(10)
                             Else
-                                Alarmremove.Add(ListIndex)
+                                Alarmremove.Add(Value(11))
                             End If
                         End If
                     Next
                 End If
 
                 Dim LoopListIndex As Integer
-                ' Indexes are removed from the last collected to the first.
+                ' Keys are removed from the last collected to the first, each at its current index.
                 For RowLoop = 0 To Alarmremove.Count - 1
-                    LoopListIndex = Alarmremove.Item(Alarmremove.Count - (RowLoop + 1))
+                    LoopListIndex = LastValue.IndexOf(Alarmremove.Item(Alarmremove.Count - (RowLoop + 1)))
                     DataGridView1.Rows.RemoveAt(LoopListIndex)
                     LastValue.RemoveAt(LoopListIndex)
                 Next
