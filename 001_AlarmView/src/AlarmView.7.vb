@@ -97,9 +97,14 @@ LastStep:
 
     End Sub
 
+    Private Shared ReadOnly SelectorLock As New Object
+
     Private Sub AckBackWorker_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs)
         On Error GoTo ExitStep
         Dim SqlCon As New SqlConnection
+        Dim lockTaken As Boolean = False
+        System.Threading.Monitor.Enter(SelectorLock)
+        lockTaken = True
         Dim selector As Boolean = SQLConnectionSelector
         If SQLConnectionScriptAlternative <> "" Then
             If SQLConnectionSelector Then
@@ -115,6 +120,8 @@ LastStep:
 
         SqlCon.Open()
         SQLConnectionSelector = selector
+        System.Threading.Monitor.Exit(SelectorLock)
+        lockTaken = False
         Dim dataString As String = e.Argument(0)
         Dim sqlcom As New SqlCommand(dataString, SqlCon)
         sqlcom.Parameters.AddWithValue("@AckUserName", e.Argument(1))
@@ -124,6 +131,9 @@ LastStep:
         sqlcom.ExecuteNonQuery()
         SqlCon.Close()
 ExitStep:
+        If lockTaken Then System.Threading.Monitor.Exit(SelectorLock)
+        If sqlcom IsNot Nothing Then sqlcom.Dispose()
+        SqlCon.Dispose()
 
     End Sub
 
@@ -175,7 +185,7 @@ ExitStep:
     End Sub
 
     Private Sub HistoricalOld_Click(sender As System.Object, e As System.EventArgs) Handles HistoricalOld.Click
-        On Error Resume Next
+        On Error GoTo ExitStep
         If property_mode Then
             Exit Sub
         End If
@@ -206,7 +216,7 @@ ExitStep:
         End If
 
         If Filter.NumericUpDown5.Enabled = False Then
-            If GroupCombo.SelectedItem = "All Group" Then
+            If CStr(GroupCombo.SelectedItem) = "All Group" Then
                 Filter.NumericUpDown5.Value = 0
                 Filter.NumericUpDown6.Value = 255
             Else
@@ -216,7 +226,7 @@ ExitStep:
 
         End If
         If Filter.NumericUpDown8.Enabled = False Then
-            If PriorityCombo.SelectedItem = "All Priority" Then
+            If CStr(PriorityCombo.SelectedItem) = "All Priority" Then
                 Filter.NumericUpDown8.Value = 0
                 Filter.NumericUpDown7.Value = 255
             Else
@@ -352,7 +362,7 @@ ExitStep:
 
             End If
 
-            If Filter.NumericUpDown5.Value > 1 Or Filter.NumericUpDown6.Value < 255 Then
+            If Filter.NumericUpDown5.Value > 0 Or Filter.NumericUpDown6.Value < 255 Then
                 If FilterStr.Length > 0 Then
                     FilterStr += " AND [GroupNo] >= '" & Filter.NumericUpDown5.Value _
                     & "' AND [GroupNo] <= '" & (Filter.NumericUpDown6.Value) & "'"
@@ -382,6 +392,7 @@ ExitStep:
 
 
         End If
+ExitStep:
     End Sub
 
 
