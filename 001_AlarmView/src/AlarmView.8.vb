@@ -102,6 +102,12 @@ Partial Public Class AlarmView
         con.Close()
 
 last:
+        If Err.Number <> 0 Then
+            Dim ex As Exception = Err.GetException()
+            If ReadAlarms IsNot Nothing Then ReadAlarms.Close()
+            con.Close()
+            Throw ex
+        End If
         ALLRESS = New ArrayList
         ALLRESS.Add(RESULTS)
         e.Result = ALLRESS
@@ -119,6 +125,11 @@ last:
         HistoricalOld.Enabled = True
 
         If e.Cancelled = True Then Exit Sub
+
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message)
+            Exit Sub
+        End If
 
 
         Dim AllResults As New ArrayList
@@ -182,6 +193,7 @@ last:
         Dim Str As String
         Dim OperatorMessage1 As String
         Dim DateTime As String
+        Dim con As SqlConnection = Nothing
 
         If e.ColumnIndex = 9 Then
 
@@ -212,7 +224,7 @@ typeagain:
 
 
                 Dim Sqlcommand As SqlCommand
-                Dim con = New SqlConnection
+                con = New SqlConnection
 
                 Dim a As Boolean
 
@@ -247,6 +259,11 @@ typeagain:
         End If
 
 hata:
+        If Err.Number <> 0 Then
+            Dim msg As String = Err.Description
+            If con IsNot Nothing Then con.Close()
+            MsgBox(msg)
+        End If
 
     End Sub
     Private Sub DataGridView1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles DataGridView1.MouseClick
