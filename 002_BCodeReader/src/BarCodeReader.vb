@@ -8,6 +8,7 @@ Public Class BarCodeReader
     Private PollSyc As Byte
     Public BarcodeVar As Boolean
     Public BarcodeValue As String
+    Private PendingBuffer As String = ""
 
     Public Shadows Event ReadBarcode_(ByVal sender As Object, ByVal TagId As UInt32, ByVal Value As String)
 
@@ -81,7 +82,8 @@ Public Class BarCodeReader
         TimeOutSyc = False
         PollSyc = 0
 
-        Buffer = SerialPort2.ReadExisting()
+        Buffer = PendingBuffer & SerialPort2.ReadExisting()
+        PendingBuffer = ""
         If Buffer = "" Then Exit Sub
 
         ' A positive terminator code keeps only the text before its first match. For example, code
@@ -93,6 +95,8 @@ Public Class BarCodeReader
                     GoTo RemoveSuffix_Exit
                 End If
             Next
+            PendingBuffer = Buffer
+            Exit Sub
         Else
             Value = Buffer
         End If
