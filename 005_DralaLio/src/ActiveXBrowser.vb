@@ -31,6 +31,7 @@ Public Class ActiveXBrowser
             MyParentForm.AxPath = DataGridView1.Rows(DataGridView1.CurrentCell.RowIndex).Cells(1).Value
             MyParentForm.AxTypeName = DataGridView1.Rows(DataGridView1.CurrentCell.RowIndex).Cells(2).Value
         Else
+            If DataGridView2.CurrentCell Is Nothing Then Exit Sub
             MyParentForm.AxProgId = DataGridView2.Rows(DataGridView2.CurrentCell.RowIndex).Cells(0).Value
             MyParentForm.AxPath = DataGridView2.Rows(DataGridView2.CurrentCell.RowIndex).Cells(1).Value
             MyParentForm.AxTypeName = DataGridView2.Rows(DataGridView2.CurrentCell.RowIndex).Cells(2).Value
@@ -284,6 +285,7 @@ Public Class ActiveXBrowser
                         End If
                     End If
                 Next
+                f.Dispose()
 
                 If ar_Types.Count = 0 Then
                     MessageBox.Show("Import .Net component not successful !", "Cannot create .Net component.")
