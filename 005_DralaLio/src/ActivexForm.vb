@@ -325,7 +325,11 @@ Oldu:
                 k = k + 1
                 strList = strList & pythinfo.Name & "(" & pythinfo.ParameterType.Name & "), "
             Next
-            EventGrid.Rows.Add(tinfo.Name, Mid(strList, 1, strList.Length - 2))
+            If strList <> "" Then
+                EventGrid.Rows.Add(tinfo.Name, Mid(strList, 1, strList.Length - 2))
+            Else
+                EventGrid.Rows.Add(tinfo.Name, "")
+            End If
             ' Events with more than 10 parameters are marked unusable, and their visibility
             ' follows CheckBox3 at once.
             If k > 10 Then
@@ -801,7 +805,7 @@ Oldu:
             Dim bir As Boolean
             Dim i As Integer
             For i = 0 To DataGridView1.RowCount - 1
-                If DataGridView1.Rows(i).Selected Or DataGridView1.Rows(i).Cells(0).Selected Or DataGridView1.Rows(i).Cells(1).Selected Or DataGridView1.Rows(i).Cells(2).Selected Then
+                If DataGridView1.Rows(i).Selected Or DataGridView1.Rows(i).Cells(0).Selected Or DataGridView1.Rows(i).Cells(1).Selected Or DataGridView1.Rows(i).Cells(2).Selected Or DataGridView1.Rows(i).Cells(3).Selected Or DataGridView1.Rows(i).Cells(4).Selected Then
                     If i = DataGridView1.RowCount - 1 Then
                         DataGridView1.Rows.Add()
                         Return i + 1
@@ -810,8 +814,8 @@ Oldu:
                     End If
                 Else
                     If bir Then
-                        DataGridView1.Rows.Insert(i - 1)
-                        Return i - 1
+                        DataGridView1.Rows.Insert(i)
+                        Return i
                     End If
                 End If
             Next
@@ -946,6 +950,7 @@ Oldu:
         ScriptListesiYap()
         Dim temp() As String
         temp = Split(new_file.SaveFileDialog1.FileName, "\", , CompareMethod.Binary)
+        new_file.Dispose()
         ComboBox3.SelectedItem = temp(temp.Length - 1)
     End Sub
 
@@ -965,6 +970,7 @@ Oldu:
         new_file.StartTip = 2
         new_file.OpenFileDialog1_FileName = script_path
         new_file.ShowDialog()
+        new_file.Dispose()
         ScriptListesiYap()
         ComboBox3.SelectedItem = temp_name
     End Sub
