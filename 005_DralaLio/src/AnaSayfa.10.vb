@@ -366,8 +366,8 @@ END_TOOL_STRIP_ITEM:
         If Directory.Exists(path_giriş) = False Then
             If path_giriş <> "" Then
                 MsgBox("ActiveX object copy but property file not copy. Directory can not found: " & path_giriş)
-                Return ""
             End If
+            Return ""
         End If
 
         Dim directories As New ArrayList
