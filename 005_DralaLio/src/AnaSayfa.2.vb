@@ -33,6 +33,16 @@ Partial Public Class AnaSayfa
         ' or connection does not stop the rest of the clearing. No error is reported.
         On Error Resume Next
 
+        ' Returning False here stops the reset before anything has been cleared.
+        If ScriptWriterClose() = False Then
+
+
+            Cursor.Current = Cursors.Default
+            Return False
+
+
+        End If
+
         PlcInfoListArr.Clear()
         PlcInfoListArr.TrimToSize()
         PlcNameListArr.Clear()
@@ -56,16 +66,6 @@ Partial Public Class AnaSayfa
 
         ActiveXFromFile.Clear()
         ActiveXFromFile.TrimToSize()
-
-        ' Returning False here stops the reset, but the lists cleared above stay empty.
-        If ScriptWriterClose() = False Then
-
-
-            Cursor.Current = Cursors.Default
-            Return False
-
-
-        End If
 
         ControlPanel.Disableden = True
         ControlPanel.ModbusDisableden = True
@@ -380,13 +380,20 @@ Partial Public Class AnaSayfa
 
         End If
 
+        Dim EskiYol As String = OpenFileDialog1.FileName
+        Dim EskiKayit As Boolean = kayıt_profil
+
         If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
             ' Clearing the unsaved flag first keeps new_ from asking to save again after the user
             ' has already answered above.
             kayıt_profil = False
             Dim DosyaYolu As String = OpenFileDialog1.FileName
-            new_()
+            If new_() = False Then
+                OpenFileDialog1.FileName = EskiYol
+                kayıt_profil = EskiKayit
+                Exit Sub
+            End If
             ' new_ empties OpenFileDialog1.FileName, so the chosen path is kept in DosyaYolu and
             ' put back before the project is loaded.
             OpenFileDialog1.FileName = DosyaYolu
@@ -632,7 +639,7 @@ err_:
         Dim runFilePath As String
         Dim runName As String
 
-        ' Top-level files are copied with overwrite. An error ends the copy without a message, and
+        ' Top-level files are copied with overwrite. An error ends the copy with a message, and
         ' files already copied stay in place.
         For Each FilePath As String In Directory.GetFiles(project_folder)
 
@@ -661,6 +668,8 @@ err_:
         Exit Sub
 
 err_:
+
+        MessageBox.Show(Err.Description, "Runtime copy error!")
 
     End Sub
 
@@ -742,7 +751,7 @@ err_:
 
         On Error GoTo err_
 
-        Dim t As String() = Split(SaveFileDialog1.FileName, "\")
+        Dim t As String() = Split(Name.Replace("/", "\"), "\")
         ' More than two pieces means more than one dot: "Line.wtr" gives 2 and passes, while
         ' "Line.A.wtr" gives 3 and fails. Any error also returns False.
         Dim c As String() = Split(t(t.Length - 1), ".")
@@ -775,7 +784,7 @@ err_:
         ' nothing is deleted.
         For s = 0 To DataGridView2.RowCount - 1
 
-            If DataGridView2.Rows(s).Cells(1).Value.ToString.StartsWith("Recipe") Then
+            If Convert.ToString(DataGridView2.Rows(s).Cells(1).Value).StartsWith("Recipe") Then
 
                 Exit Sub
 
