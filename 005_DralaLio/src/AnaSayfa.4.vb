@@ -704,6 +704,7 @@ Partial Public Class AnaSayfa
         Return True
 
 kys:    MsgBox(Err.Description)
+        If objWriter IsNot Nothing Then objWriter.Close()
         Return False
     End Function
 #End Region
