@@ -19,6 +19,7 @@ Partial Public Class AnaSayfa
         Dim project_path As String = ""
 
         Cursor.Current = Cursors.AppStarting
+        PrevLocation = Me.Location
 
         account_name = "Administrator"
         If My.Computer.FileSystem.FileExists(path) = True Then
@@ -121,8 +122,8 @@ Partial Public Class AnaSayfa
                             DataGridView1.Rows(DataGridView1.RowCount - 1).Cells(14).Value = 1000
                         End If
 
-                        ' Field 16 exists only from version 70. Older rows get 100.
-                        If Acves >= 70 Then
+                        ' Field 16 exists only from version 70. Older or shorter rows get 100.
+                        If Acves >= 70 And haam.Length > 16 Then
                             DataGridView1.Rows(DataGridView1.RowCount - 1).Cells(15).Value = haam(16)
 
                         Else
@@ -178,7 +179,9 @@ Partial Public Class AnaSayfa
                     ' file is opened with FileMode.Open, so a missing image raises an exception
                     ' that nothing here catches.
                     FOS = New FileStream(project_folder & "\UserObject_" & a & ".pic", FileMode.Open)
-                    Bitty = New Bitmap(FOS)
+                    Using tmpBmp As New Bitmap(FOS)
+                        Bitty = New Bitmap(tmpBmp)
+                    End Using
                     FOS.Close()
                     a = a + 1
                     Dim ff As String
@@ -220,7 +223,7 @@ Partial Public Class AnaSayfa
 
                 line = dosya.ReadLine()
                 haam = Split(line, "¶")
-                If haam.Length >= 1 Then
+                If haam.Length >= 2 Then
                     ChartSeriName.Add(haam(0))
                     ChartTagName.Add(haam(1))
                 End If
@@ -465,11 +468,14 @@ Partial Public Class AnaSayfa
                     DataGridView2.Rows(DataGridView2.RowCount - 1).Cells(30).Value = haam(35)
                     DataGridView2.Rows(DataGridView2.RowCount - 1).Cells(31).Value = haam(36)
 
-                    ' Cell tags 22, 23, 29, 30 and 31 are set only for lines with more than 38
-                    ' fields. Shorter lines leave those tags unset.
+                    ' Cell tags 22 and 23 are set only for lines with more than 38 fields, and
+                    ' cell tags 29, 30 and 31 only for lines with more than 41. Shorter lines
+                    ' leave those tags unset.
                     If haam.Length > 38 Then
                         DataGridView2.Rows(DataGridView2.RowCount - 1).Cells(22).Tag = haam(37)
                         DataGridView2.Rows(DataGridView2.RowCount - 1).Cells(23).Tag = haam(38)
+                    End If
+                    If haam.Length > 41 Then
                         DataGridView2.Rows(DataGridView2.RowCount - 1).Cells(29).Tag = haam(39)
                         DataGridView2.Rows(DataGridView2.RowCount - 1).Cells(30).Tag = haam(40)
                         DataGridView2.Rows(DataGridView2.RowCount - 1).Cells(31).Tag = haam(41)
@@ -824,7 +830,7 @@ Partial Public Class AnaSayfa
             ' This is a bulk fill. All rows are added in one call, then the cells are written by
             ' index starting at 0. That assumes Tag_Creator.DataGridView1 has no rows yet. Var(7)
             ' is read, which the Length > 7 check above guarantees.
-            If Acves > 108 Then
+            If Acves > 107 Then
 
 
                 Dim Үмид As Integer
@@ -1017,7 +1023,7 @@ SoruBitti:
                 haam = Split(line, "¶")
 
                 ' A schedule line with fewer than nine elements aborts the whole load.
-                If haam.Length < 9 Then GoTo Terket
+                If haam.Length < 9 Then dosya.Close() : GoTo Terket
 
 
                 ControlPanel.ScheduleGrid.Rows.Add(haam(0), haam(1), haam(2), haam(3), haam(4), haam(5))
@@ -1053,7 +1059,7 @@ SoruBitti:
                     ' The first settings line needs at least 13 elements, otherwise the load
                     ' aborts. Assigning text to a NumericUpDown raises an exception if the number
                     ' lies outside its Minimum to Maximum range.
-                    If haam.Length < 13 Then GoTo Terket
+                    If haam.Length < 13 Then dosya.Close() : GoTo Terket
 
                     ControlPanel.ComboBox1.SelectedItem = haam(0)
                     ControlPanel.ComboBox2.SelectedItem = haam(1)
@@ -1143,7 +1149,7 @@ SoruBitti:
                     If Acves < 108 Then
                         ' A user row needs at least four elements, otherwise the whole load
                         ' aborts. Fields 0 to 2 pass through calcul_coz before display.
-                        If haam.Length < 4 Then GoTo Terket
+                        If haam.Length < 4 Then dosya.Close() : GoTo Terket
 
                         ControlPanel.DataGridView1.Rows.Add(calcul_coz(haam(0)), calcul_coz(haam(1)), calcul_coz(haam(2)))
                     Else
@@ -1165,7 +1171,7 @@ SoruBitti:
                             Else
 
 
-                                If haam.Length < 4 Then GoTo Terket
+                                If haam.Length < 4 Then dosya.Close() : GoTo Terket
 
                                 ControlPanel.DataGridView1.Rows.Add(calcul_coz(haam(0)), calcul_coz(haam(1)), calcul_coz(haam(2)))
 
@@ -1218,7 +1224,7 @@ SoruBitti:
                                 Case Else
 
 
-                                    If haam.Length < 4 Then GoTo Terket
+                                    If haam.Length < 4 Then dosya.Close() : GoTo Terket
 
                                     ControlPanel.DataGridView1.Rows.Add(calcul_coz(haam(0)), calcul_coz(haam(1)), calcul_coz(haam(2)))
 
@@ -1296,7 +1302,7 @@ SoruBitti:
 
                     ' The network line needs at least nine elements. CheckBox3 is only ever set
                     ' here, never cleared.
-                    If haam.Length < 9 Then GoTo Terket
+                    If haam.Length < 9 Then dosya.Close() : GoTo Terket
                     If haam(1) = "1" Then
                         ControlPanel.CheckBox3.Checked = True
                     End If
@@ -1525,7 +1531,7 @@ SoruBitti:
 
                     ' The messaging line needs at least 17 elements, otherwise the load aborts.
                     ' Only "2" in field 16 selects the script mode.
-                    If haam.Length < 17 Then GoTo Terket
+                    If haam.Length < 17 Then dosya.Close() : GoTo Terket
                     ControlPanel.ComboBox13.Text = haam(0)
                     ControlPanel.ComboBox12.SelectedItem = haam(1)
                     ControlPanel.ComboBox11.SelectedItem = haam(2)
@@ -1624,7 +1630,7 @@ SoruBitti:
                 haam = Split(line, "¶")
                 ' A print template line with fewer than eight elements aborts the load. Exactly
                 ' eight elements, where field 7 is only the empty tail, gives "Portrait".
-                If haam.Length < 8 Then GoTo Terket
+                If haam.Length < 8 Then dosya.Close() : GoTo Terket
 
                 If haam.Length < 9 Then
                     ControlPanel.DataGridView4.Rows.Add(haam(0), haam(1), Path_Revision(project_path, haam(2)), haam(3), haam(4), haam(5), haam(6), "Portrait")
@@ -1655,7 +1661,7 @@ SoruBitti:
 
                 haam = Split(line, "¶")
                 ' A print object line needs at least ten elements, otherwise the load aborts.
-                If haam.Length < 10 Then GoTo Terket
+                If haam.Length < 10 Then dosya.Close() : GoTo Terket
                 ControlPanel.DataGridView5.Rows.Add(haam(0), haam(1), haam(2), haam(3), haam(4), haam(5))
 
                 ControlPanel.DataGridView5(3, ControlPanel.DataGridView5.RowCount - 1).Style.Font = font_getir(haam(6))
@@ -1683,7 +1689,7 @@ SoruBitti:
                 line = dosya.ReadLine()
                 haam = Split(line, "¶")
                 ' A barcode reader line needs at least four elements, otherwise the load aborts.
-                If haam.Length < 4 Then GoTo Terket
+                If haam.Length < 4 Then dosya.Close() : GoTo Terket
                 ControlPanel.BarcodeReaderGrid.Rows.Add(haam(0), haam(1), haam(2))
                 ControlPanel.BarcodeReaderTempCombo.Items.Add(haam(0))
             Loop
@@ -1758,7 +1764,7 @@ teretla:
                 ' Alarm lines with fewer than 13 elements are control lines. Under five elements,
                 ' or any name other than PrintFunction, aborts the load.
                 If haam.Length < 13 Then
-                    If haam.Length < 5 Then GoTo Terket
+                    If haam.Length < 5 Then FileOkum.Close() : GoTo Terket
                     If haam(0) = "PrintFunction" Then
 
                         If haam(1) = "True" Then
@@ -1794,6 +1800,7 @@ teretla:
                         ' of the file.
                         GoTo TerketIm
                     Else
+                        FileOkum.Close()
                         GoTo Terket
                     End If
                 Else
@@ -1981,8 +1988,8 @@ TerketIm:
 Terket:
         Cursor.Current = Cursors.Default
         MsgBox("Project file is wrong, please use backup file here: " & project_folder.ToString & "\Backup\")
-        ' PrevLocation is never assigned in this method, so the form moves to (0,0) and is resized
-        ' to 800 by 600 before it is reset.
+        ' PrevLocation holds the location from the start of this method, so the form returns there
+        ' and is resized to 800 by 600 before it is reset.
         Me.Location = PrevLocation
         Me.Height = 600
         Me.Width = 800
