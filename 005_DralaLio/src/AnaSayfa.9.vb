@@ -9,9 +9,10 @@ Partial Public Class AnaSayfa
         Dim sR As String 'Red
         Dim sHexColor As String
 
-        ' Hex drops leading zeros, and the pairs are then read from the left. For example &HFF8000
-        ' gives "FF8000" and returns "255.128.0", while &H8000 gives "8000" and returns "128.0.0".
-        sHexColor = Hex(value)
+        ' Hex drops leading zeros, so it is padded to six digits before the pairs are read from the
+        ' left. For example &HFF8000 gives "FF8000" and returns "255.128.0", while &H8000 gives
+        ' "008000" and returns "0.128.0".
+        sHexColor = Hex(value).PadLeft(6, "0"c)
         sHexColor = Replace(sHexColor, "#", "")
         sR = Val("&H" & Mid(sHexColor, 1, 2))
         sG = Val("&H" & Mid(sHexColor, 3, 2))
