@@ -351,7 +351,7 @@ Partial Public Class ControlPanel
     ''' present. The check is exact only for single characters, and a space trims to "" and fails.
     ''' </summary>
     Function IsValidURL(ByVal strURL As String) As Boolean
-        Dim regexstr As String = "[0-9a-zA-Z_/~*?.,;:%=_$s&'@!)(+]"
+        Dim regexstr As String = "[0-9a-zA-Z_/~*?.,;:%=_$s&'@!)(+-]"
         Return MatchString(strURL, regexstr)
     End Function
 
