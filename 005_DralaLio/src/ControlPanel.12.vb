@@ -110,8 +110,8 @@ Partial Public Class ControlPanel
             If index > -1 Then
                 gecici_new.Tag_Index = index
                 AddHandler gecici_new.ReadBarcode_, AddressOf BarcodeReader_ReadValue_
-                GroupBox_gecici.Controls.Add(gecici_new)
             End If
+            GroupBox_gecici.Controls.Add(gecici_new)
             gecici_new.Visible = False
             gecici_new.Start()
         Next
@@ -242,6 +242,7 @@ Hata:
     Friend Sub SetDefaultSettings()
         Try
             Dim Ayarlar() As String = Split(AnaSayfa.GetMySettings("Ayarlar"), "¶")
+            If Ayarlar.Length < 8 Then ReDim Preserve Ayarlar(7)
             Ayarlar(5) = TextBox6.Text
             Ayarlar(6) = TextBox7.Text
             Ayarlar(7) = TextBox8.Text
