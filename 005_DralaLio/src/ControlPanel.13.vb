@@ -153,6 +153,7 @@ Continue_Dong:
             ' An error on one row jumps to the next row and leaves that row uncoloured.
             On Error GoTo cont_for
             SqlTableName = Red_Dgw.Rows(i).Cells(0).Value
+            loop_int = 0
             ' ProgressChanged shows the table name through the shared SqlTableName.
             sender.ReportProgress(0)
 
@@ -182,8 +183,8 @@ VerifyDB_Loop_Eski_Kaydet:
                             ' and its result replaces cell 6, the value this check reads on the
                             ' next pass.
                             Red_Dgw.Rows(i).Cells(6).Value = UstDataAl(loc_Cn_Str, rem_Cn_Str, Red_Dgw.Rows(i).Cells(0).Value, lok_lastval)
-                            ' loop_int is never reset, so the limit of 10 passes is shared by
-                            ' every row of one run. Later rows still get one copy call each.
+                            ' loop_int is reset for each row, so every row gets up to 10
+                            ' passes of its own.
                             loop_int += 1
                             If loop_int < 10 Then
                                 GoTo VerifyDB_Loop_Eski_Kaydet
@@ -224,6 +225,10 @@ cont_for:
         e.Result = Return_Arr
         Exit Sub
 err_:
+        If rem_dr IsNot Nothing Then rem_dr.Close()
+        If rem_sqlConn IsNot Nothing Then rem_sqlConn.Close()
+        If loc_dr IsNot Nothing Then loc_dr.Close()
+        If loc_sqlConn IsNot Nothing Then loc_sqlConn.Close()
         Cursor.Current = Cursors.Default
         MessageBox.Show(Err.Description, "Verify Not Completed.")
         e.Result = Return_Arr
@@ -248,13 +253,13 @@ err_:
         Dim Tmp_Array_lok_lastval() As String
         Tmp_Array_lok_lastval = Split(lok_lastval, " ")
         ' Format "G" drops milliseconds, so they are put back between the time and the AM/PM part.
-        ' For example, 2:07:09 PM becomes 2:07:09.045 PM, which keeps the filter precise to the
-        ' millisecond.
+        ' For example, 2:07:09 PM becomes 2:07:09.045 PM. The filter itself takes date_time as a
+        ' typed value.
         lok_lastval = Tmp_Array_lok_lastval(0) & " " & Tmp_Array_lok_lastval(1) & "." & date_time.Millisecond.ToString("000") & " " & Tmp_Array_lok_lastval(2)
         ' The comparison is strict, so a row stamped exactly at the cutoff is not copied.
         CmdQuery2 = "SELECT * FROM [" + Replace(TableName, "]", "]]") + "] WHERE DateTime > @lastval"
         Dim cmd2 As New SqlCommand(CmdQuery2, rem_sqlConn2)
-        cmd2.Parameters.AddWithValue("@lastval", lok_lastval)
+        cmd2.Parameters.AddWithValue("@lastval", date_time)
         Dim rem_dr2 As SqlDataReader = cmd2.ExecuteReader()
         If rem_dr2.HasRows Then
             ' No column mappings are set, so SqlBulkCopy matches columns by position. The remote
@@ -288,7 +293,7 @@ err_:
         lok_lastval = Tmp_Array_lok_lastval(0) & " " & Tmp_Array_lok_lastval(1) & "." & date_time.Millisecond.ToString("000") & " " & Tmp_Array_lok_lastval(2)
         CmdQuery2 = "SELECT * FROM [" + Replace(TableName, "]", "]]") + "] WHERE DateTime < @lastval"
         Dim cmd2 As New SqlCommand(CmdQuery2, rem_sqlConn2)
-        cmd2.Parameters.AddWithValue("@lastval", lok_lastval)
+        cmd2.Parameters.AddWithValue("@lastval", date_time)
         Dim rem_dr2 As SqlDataReader = cmd2.ExecuteReader()
         If rem_dr2.HasRows Then
             Using bulkCopy As SqlBulkCopy = New SqlBulkCopy(loc_sqlConn)
@@ -310,7 +315,7 @@ err_:
 
         Dim msgInt As Integer
         Dim Red_Dgw As DataGridView
-        msgInt = e.Result(0)
+        msgInt = e.Result(1)
 
         ' Only a finished run carries the grid at index 2.
         If e.Result.Count > 2 Then
@@ -354,6 +359,7 @@ err_:
         sqlConn.Close()
         Return (gelen_data)
 err_:
+        If sqlConn IsNot Nothing Then sqlConn.Close()
         Return (Now.ToString())
     End Function
 
@@ -372,6 +378,7 @@ err_:
         sqlConn.Close()
         Return (gelen_data)
 err_:
+        If sqlConn IsNot Nothing Then sqlConn.Close()
         Return (Now.ToString())
     End Function
 
@@ -388,6 +395,7 @@ err_:
         sqlConn.Close()
         Return (gelen_data)
 err_:
+        If sqlConn IsNot Nothing Then sqlConn.Close()
         Return (0)
     End Function
 
@@ -410,7 +418,8 @@ err_:
         sqlConn.Close()
 ' The success path also reaches this label, and on an error the columns read so far are returned.
 err_:
-
+        If sqlReader IsNot Nothing Then sqlReader.Close()
+        If sqlConn IsNot Nothing Then sqlConn.Close()
         Return (liste)
     End Function
 
