@@ -406,8 +406,8 @@ Partial Public Class ControlPanel
     Private Sub Button3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button3.Click
         If SQL_Test() = False Then Exit Sub
 
+        Dim conn As SqlConnection = New SqlConnection
         Try
-            Dim conn As SqlConnection = New SqlConnection
             Dim databasename As String
             Dim myreader As SqlDataReader
             Dim comando As SqlCommand
@@ -461,6 +461,7 @@ Partial Public Class ControlPanel
             System.Windows.Forms.Cursor.Current = Cursors.Default
 
         Catch ex As Exception
+            conn.Close()
             System.Windows.Forms.Cursor.Current = Cursors.Default
             MsgBox("Not Connected Message: " & ex.Message)
         End Try
@@ -542,6 +543,7 @@ Partial Public Class ControlPanel
 
 L0:
         ' Any failed step ends here. It shows the error and returns False.
+        If conn IsNot Nothing Then conn.Close()
         MessageBox.Show(Err.Description)
         Return False
     End Function
@@ -574,7 +576,7 @@ L0:
         Return True
 ' Unlike ModifyAlarmTable, a failure here returns False without showing a message.
 L0:
-
+        If conn IsNot Nothing Then conn.Close()
         Return False
     End Function
 End Class
