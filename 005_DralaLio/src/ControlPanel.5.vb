@@ -48,9 +48,9 @@ Partial Public Class ControlPanel
 
 
     Friend Sub SQL_SetIdentityColumn()
+        Dim SQL_cn As New SqlClient.SqlConnection
         Try
             Dim SQL_co As SqlClient.SqlCommand
-            Dim SQL_cn As New SqlClient.SqlConnection
             Dim sayac As Integer
             SQL_cn.ConnectionString = "Server=" & TextBox6.Text & ";uid=" & TextBox8.Text & ";pwd=" & TextBox7.Text & ";database=" & ComboBox10.Text & ";Connection Timeout=" & SQLTimout.Value
             SQL_cn.Open()
@@ -73,6 +73,7 @@ Partial Public Class ControlPanel
             Next
             SQL_cn.Close()
         Catch ex As Exception
+            SQL_cn.Close()
             MessageBox.Show(ex.ToString, ex.Message)
         End Try
     End Sub
@@ -167,6 +168,7 @@ Partial Public Class ControlPanel
         SQL_cn.Close()
         Return kayitsayisi
 hataver:
+        SQL_cn.Close()
         Return "0"
     End Function
 
@@ -178,7 +180,7 @@ hataver:
         Dim kayitsayisi As String
         SQL_cn.ConnectionString = "Server=" & TextBox6.Text & ";uid=" & TextBox8.Text & ";pwd=" & TextBox7.Text & ";database=" & ComboBox10.Text & ";Connection Timeout=" & SQLTimout.Value
         SQL_cn.Open()
-        Dim SQLstr As String = "SELECT Top 1 [LastValue] FROM " & QuoteName(TableName)
+        Dim SQLstr As String = "SELECT Top 1 [LastValue] FROM " & QuoteName(TableName) & " ORDER BY [LastValue]"
         SQL_co = New SqlClient.SqlCommand(SQLstr, SQL_cn)
 
         ' An empty table returns Nothing here instead of "0".
@@ -186,6 +188,7 @@ hataver:
         SQL_cn.Close()
         Return kayitsayisi
 hataver:
+        SQL_cn.Close()
         Return "0"
     End Function
 
@@ -237,6 +240,8 @@ hataver:
         SQLreader.Close()
         SQL_cn.Close()
 hataver:
+        If SQLreader IsNot Nothing Then SQLreader.Close()
+        SQL_cn.Close()
         Return kolon
     End Function
 
@@ -334,6 +339,7 @@ hata:
         MsgBox("Database delete successful.")
         Exit Sub
 hata1:
+        SQL_cn.Close()
         MessageBox.Show(Err.Description, "Database cannot delete!")
     End Sub
 
@@ -374,6 +380,7 @@ hata:
         MsgBox("Database shrink successful.")
         Exit Sub
 hata1:
+        SQL_cn.Close()
         MessageBox.Show(Err.Description, "Database cannot shrink!")
     End Sub
 
@@ -429,6 +436,7 @@ hata:
         Cursor.Current = Cursors.Default
         Return True
 hata:
+        SQL_cn.Close()
 
         Cursor.Current = Cursors.Default
         MessageBox.Show(Err.Description, "Database connection error!")
@@ -473,6 +481,7 @@ hata:
         Cursor.Current = Cursors.Default
         Return True
 hata:
+        SQL_cn.Close()
         Cursor.Current = Cursors.Default
         MessageBox.Show(Err.Description, "Database connection error!")
         Return False
