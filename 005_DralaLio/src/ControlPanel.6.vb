@@ -22,6 +22,7 @@ Partial Public Class ControlPanel
             If PrintResolution.BackColor = Color.Salmon Then MsgBox("Print resolution invalid!") : Return
 
             PanelYazdır()
+            If bmp Is Nothing Then Return
             If PrinterLandspace.Text = "Landscape" Then
                 PrintDocument1.DefaultPageSettings.Landscape = True
             Else
@@ -42,6 +43,7 @@ Partial Public Class ControlPanel
         If PrintResolution.BackColor = Color.Salmon Then MsgBox("Print resolution invalid!") : Return
 
         PanelYazdır()
+        If bmp Is Nothing Then Return
         If PrinterLandspace.Text = "Landscape" Then
             PrintDocument1.DefaultPageSettings.Landscape = True
         Else
@@ -90,6 +92,7 @@ Partial Public Class ControlPanel
             G = Me.CreateGraphics
             girilendeger = CType(Me.PrintResolution, ToolStripControlHost).Text
             Dim LogicalDpi As Integer = G.DpiX
+            G.Dispose()
             Dim abb As New Bitmap(girilendeger * Panel2.Width \ LogicalDpi, girilendeger * Panel2.Height \ LogicalDpi)
             abb.SetResolution(girilendeger, girilendeger)
             Dim PanelSayfa = Graphics.FromImage(abb)
@@ -105,21 +108,25 @@ Partial Public Class ControlPanel
             Dim kntr As Integer
             Dim ToString(10000) As String
 
+            Try
             For Each ctrl In Panel2.Controls
                 If Mid(ctrl.name, 1, 6) = "Label_" Then
                     ToString(kntr) = ctrl.Text
                     kntr = kntr + 1
                     ctrl.Text = PrintPanel.ValueGetir(ctrl.Text)
-                    PanelSayfa.FillRectangle(New SolidBrush(ctrl.Backcolor), New Rectangle(CInt((girilendeger * ctrl.Location.X) / LogicalDpi), CInt((girilendeger * ctrl.Location.y) / LogicalDpi), CInt((girilendeger * ctrl.Width) / LogicalDpi), CInt((girilendeger * ctrl.Height) / LogicalDpi)))
-                    PanelSayfa.DrawString(ctrl.Text, ctrl.Font, New SolidBrush(ctrl.Forecolor), (girilendeger * ctrl.Location.X) / LogicalDpi, (girilendeger * ctrl.Location.Y) / LogicalDpi)
+                    Using fonFirca As New SolidBrush(ctrl.Backcolor), yaziFirca As New SolidBrush(ctrl.Forecolor)
+                    PanelSayfa.FillRectangle(fonFirca, New Rectangle(CInt((girilendeger * ctrl.Location.X) / LogicalDpi), CInt((girilendeger * ctrl.Location.y) / LogicalDpi), CInt((girilendeger * ctrl.Width) / LogicalDpi), CInt((girilendeger * ctrl.Height) / LogicalDpi)))
+                    PanelSayfa.DrawString(ctrl.Text, ctrl.Font, yaziFirca, (girilendeger * ctrl.Location.X) / LogicalDpi, (girilendeger * ctrl.Location.Y) / LogicalDpi)
+                    End Using
                 End If
                 If Mid(ctrl.name, 1, 6) = "Barcod" Then
                     Dim mystr() As String = Split(ctrl.Tag, Chr(2))
                     Dim AlinacakDosyaYolu As String = ImageDIR & "\" & mystr(0)
-                    Dim AkisNesnesi As New FileStream(AlinacakDosyaYolu, FileMode.Open)
+                    Using AkisNesnesi As New FileStream(AlinacakDosyaYolu, FileMode.Open)
                     Dim Formatlayici As New BinaryFormatter()
                     BarcodeWizard.BarcodeBuilderUI1.Barcode = Formatlayici.Deserialize(AkisNesnesi)
                     AkisNesnesi.Close()
+                    End Using
                     If mystr(1) <> "NotSet" Then BarcodeWizard.BarcodeBuilderUI1.Barcode.Code = PrintPanel.ValueGetir(mystr(1))
                     If mystr(2) <> "NotSet" Then BarcodeWizard.BarcodeBuilderUI1.Barcode.Text = PrintPanel.ValueGetir(mystr(2))
                     Dim konum As New Point
@@ -128,18 +135,24 @@ Partial Public Class ControlPanel
                     PanelSayfa.DrawImage(BarcodeWizard.BarcodeBuilderUI1.Barcode.Image, konum)
                 End If
             Next
+            Finally
+            Dim islenen As Integer = kntr
             kntr = 0
             For Each ctrl In Panel2.Controls
-                If Mid(ctrl.name, 1, 6) = "Label_" Then
+                If Mid(ctrl.name, 1, 6) = "Label_" AndAlso kntr < islenen Then
                     ctrl.Text = ToString(kntr)
                     kntr = kntr + 1
                 End If
             Next
+            End Try
 
             PanelSayfa.Dispose()
+            If bmp IsNot Nothing Then bmp.Dispose()
             bmp = abb
         Catch ex As Exception
             MessageBox.Show(ex.ToString(), ex.Message)
+            If bmp IsNot Nothing Then bmp.Dispose()
+            bmp = Nothing
         End Try
     End Sub
 
