@@ -45,7 +45,9 @@ Partial Public Class ControlPanel
                 ' An empty path means the project has not been saved yet, so the current
                 ' background is kept.
                 If BackImgPath <> "" Then
+                    Dim eskiResim As Image = Panel2.BackgroundImage
                     Panel2.BackgroundImage = Image.FromFile(BackImgPath)
+                    If eskiResim IsNot Nothing Then eskiResim.Dispose()
                 End If
             End If
         Catch ex As Exception
@@ -85,7 +87,9 @@ Partial Public Class ControlPanel
     End Sub
     Private Sub BackgroundClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BackgroundClear.Click
         Try
+            Dim eskiResim As Image = Panel2.BackgroundImage
             Panel2.BackgroundImage = Nothing
+            If eskiResim IsNot Nothing Then eskiResim.Dispose()
             BackImgPath = ""
         Catch ex As Exception
             MessageBox.Show(ex.ToString(), ex.Message)
@@ -94,11 +98,18 @@ Partial Public Class ControlPanel
     Private Sub ClearToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearToolStripMenuItem.Click
         Try
             If MsgBox("If You Want To All Object Delete Press yes", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+                Dim silinen(Panel2.Controls.Count - 1) As Control
+                Panel2.Controls.CopyTo(silinen, 0)
                 Panel2.Controls.Clear()
+                For Each c As Control In silinen
+                    If c IsNot işaret Then c.Dispose()
+                Next
                 ' obje still refers to a removed label, and its name is replaced here.
                 obje.name = "Label_bos"
                 BackImgPath = ""
+                Dim eskiResim As Image = Panel2.BackgroundImage
                 Panel2.BackgroundImage = Nothing
+                If eskiResim IsNot Nothing Then eskiResim.Dispose()
             End If
         Catch ex As Exception
             MessageBox.Show(ex.ToString(), ex.Message)
