@@ -24,14 +24,16 @@ Partial Public Class ControlPanel
         c.DrawRectangle(p, a, 0, 4, 4)
         c.DrawRectangle(p, en, b, 4, 4)
         c.DrawRectangle(p, a, boy, 4, 4)
-        c.FillRectangle(New SolidBrush(Color.White), New Rectangle(1, 1, 3, 3))
-        c.FillRectangle(New SolidBrush(Color.White), New Rectangle(1, boy + 1, 3, 3))
-        c.FillRectangle(New SolidBrush(Color.White), New Rectangle(en + 1, 1, 3, 3))
-        c.FillRectangle(New SolidBrush(Color.White), New Rectangle(en + 1, boy + 1, 3, 3))
-        c.FillRectangle(New SolidBrush(Color.White), New Rectangle(1, b + 1, 3, 3))
-        c.FillRectangle(New SolidBrush(Color.White), New Rectangle(a + 1, 1, 3, 3))
-        c.FillRectangle(New SolidBrush(Color.White), New Rectangle(en + 1, b + 1, 3, 3))
-        c.FillRectangle(New SolidBrush(Color.White), New Rectangle(a + 1, boy + 1, 3, 3))
+        c.FillRectangle(Brushes.White, New Rectangle(1, 1, 3, 3))
+        c.FillRectangle(Brushes.White, New Rectangle(1, boy + 1, 3, 3))
+        c.FillRectangle(Brushes.White, New Rectangle(en + 1, 1, 3, 3))
+        c.FillRectangle(Brushes.White, New Rectangle(en + 1, boy + 1, 3, 3))
+        c.FillRectangle(Brushes.White, New Rectangle(1, b + 1, 3, 3))
+        c.FillRectangle(Brushes.White, New Rectangle(a + 1, 1, 3, 3))
+        c.FillRectangle(Brushes.White, New Rectangle(en + 1, b + 1, 3, 3))
+        c.FillRectangle(Brushes.White, New Rectangle(a + 1, boy + 1, 3, 3))
+        c.Dispose()
+        p.Dispose()
         Dim pict As PanelTransparent = New PanelTransparent(bit)
 
 
@@ -86,13 +88,14 @@ Partial Public Class ControlPanel
                 End Try
             End If
 
-            Dim file As New System.IO.FileStream(path, IO.FileMode.Open)
+            Using file As New System.IO.FileStream(path, IO.FileMode.Open)
             Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
             BarcodeWizard.BarcodeBuilderUI1.Barcode = bf.Deserialize(file)
             photo.Tag = "Default.Dat" & Chr(2) & "NotSet" & Chr(2) & "NotSet"
 
 
             file.Close()
+            End Using
             photo.Image = BarcodeWizard.BarcodeBuilderUI1.Barcode.Image
             Panel2.Controls.Add(photo)
             photo.BringToFront()
