@@ -10,10 +10,11 @@ Partial Public Class ControlPanel
             Dim bilgi() As String = Split(obje.Tag, Chr(2))
             Dim dosya As String = dizinString & "\" & bilgi(0)
 
-            Dim fs As New FileStream(dosya, FileMode.Open)
-            Dim bFormatter As BinaryFormatter = New BinaryFormatter()
-            BarcodeWizard.BarcodeBuilderUI1.Barcode = CType(bFormatter.Deserialize(fs), Neodynamic.SDK.BarcodeProfessional)
-            fs.Close()
+            Using fs As New FileStream(dosya, FileMode.Open)
+                Dim bFormatter As BinaryFormatter = New BinaryFormatter()
+                BarcodeWizard.BarcodeBuilderUI1.Barcode = CType(bFormatter.Deserialize(fs), Neodynamic.SDK.BarcodeProfessional)
+                fs.Close()
+            End Using
 
             If bilgi(1) <> "NotSet" Then
                 dosya = PrintPanel.ValueGetir(bilgi(1))
@@ -28,10 +29,11 @@ Partial Public Class ControlPanel
 
             If BarcodeWizard.ShowDialog = DialogResult.OK Then
                 dosya = dizinString & "\" & bilgi(0)
-                Dim fss As New FileStream(dosya, FileMode.Create)
-                Dim b As BinaryFormatter = New BinaryFormatter()
-                b.Serialize(fss, BarcodeWizard.BarcodeBuilderUI1.Barcode)
-                fss.Close()
+                Using fss As New FileStream(dosya, FileMode.Create)
+                    Dim b As BinaryFormatter = New BinaryFormatter()
+                    b.Serialize(fss, BarcodeWizard.BarcodeBuilderUI1.Barcode)
+                    fss.Close()
+                End Using
                 obje.Image = BarcodeWizard.BarcodeBuilderUI1.Barcode.Image
                 obje.Height = obje.Image.Height
                 obje.Width = obje.Image.Width
