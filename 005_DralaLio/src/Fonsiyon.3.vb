@@ -339,7 +339,7 @@ Partial Public Class Fonsiyon
 
             If Tag_Creator.integer_kontrol(Tag_Creator.StandartTagTip(Index), ConsStr) = False Then
 
-                ConstantTextCheck = 0
+                Return 0
             Else
                 Return Tag_Creator.Ret_Sayi
             End If
