@@ -17,6 +17,7 @@ Public Class ModbusTcpSlave
         thread.Start()
 
 MB_Error:
+        If Err.Number <> 0 Then MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Modbus TCP Slave cannot start!")
         Return
 
     End Sub
