@@ -27,6 +27,7 @@ Public Class PrintPanel
 
             grx = Me.CreateGraphics
             Dim Cevir As Integer = grx.DpiX
+            grx.Dispose()
             Dim setup() = Split(obje.Tag, Strings.Chr(2))
             Dim resolution As Integer = setup(2)
             Dim bmp1 As New Bitmap(CInt(resolution * obje.Width / Cevir), CInt(resolution * obje.Height / Cevir))
@@ -64,20 +65,20 @@ Public Class PrintPanel
                 If Mid(obj.name, 1, 6) = "Barcod" Then
                     Dim v() As String = Split(obj.Tag, Strings.Chr(2))
                     Dim str As String = path & "\" & v(0)
-                    Dim file As New System.IO.FileStream(str, IO.FileMode.Open)
+                    Using file As New System.IO.FileStream(str, IO.FileMode.Open)
                     Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
                     BarcodeWizard.BarcodeBuilderUI1.Barcode = CType(formatter.Deserialize(file), Neodynamic.SDK.BarcodeProfessional)
-                    file.Close()
+                    End Using
                     If v(1) <> "NotSet" Then
                         tagName = v(1)
                         Dim x As Integer = Array.IndexOf(Tag_Creator.TagTableTagName, tagName)
-                        BarcodeWizard.BarcodeBuilderUI1.Barcode.Code = Tag_Creator.DataGridView1.Rows(x).Cells(3).Value
+                        BarcodeWizard.BarcodeBuilderUI1.Barcode.Code = ValueGetir(tagName)
 
                     End If
                     If v(2) <> "NotSet" Then
                         tagName = v(2)
                         Dim x As Integer = Array.IndexOf(Tag_Creator.TagTableTagName, tagName)
-                        BarcodeWizard.BarcodeBuilderUI1.Barcode.Text = Tag_Creator.DataGridView1.Rows(x).Cells(3).Value
+                        BarcodeWizard.BarcodeBuilderUI1.Barcode.Text = ValueGetir(tagName)
                     End If
                     Dim point1 As New Point
                     point1.X = CInt(resolution * obj.Location.X) / Cevir
@@ -94,6 +95,7 @@ Public Class PrintPanel
                 End If
             Next
             gr.Dispose()
+            If bmp IsNot Nothing Then bmp.Dispose()
             bmp = bmp1
             If setup(3) = "Landscape" Then
                 Me.PrintDocument1.DefaultPageSettings.Landscape = True
@@ -190,13 +192,13 @@ Public Class PrintPanel
                     loc.Y = locvector(1)
                     pub.Location = loc
                     Dim str As String = path + "\" & ControlPanel.DataGridView5.Rows(i).Cells(2).Value
-                    Dim file As New System.IO.FileStream(str, IO.FileMode.Open)
+                    Using file As New System.IO.FileStream(str, IO.FileMode.Open)
                     Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
                     BarcodeWizard.BarcodeBuilderUI1.Barcode = CType(formatter.Deserialize(file), Neodynamic.SDK.BarcodeProfessional)
                     pub.Tag = ControlPanel.DataGridView5.Rows(i).Cells(2).Value & Strings.Chr(2) & _
                               ControlPanel.DataGridView5.Rows(i).Cells(3).Value & Strings.Chr(2) & _
                               ControlPanel.DataGridView5.Rows(i).Cells(4).Value
-                    file.Close()
+                    End Using
 
                     If ControlPanel.DataGridView5.Rows(i).Cells(3).Value <> "NotSet" Then
                         BarcodeWizard.BarcodeBuilderUI1.Barcode.Code = ValueGetir(ControlPanel.DataGridView5.Rows(i).Cells(3).Value)
