@@ -106,7 +106,7 @@ Partial Public Class RuntimeScreen_Client
                         ' Maximum - LargeChange + 1 is the highest value a user can reach by
                         ' dragging a scroll bar, so it is the upper limit here instead of Maximum.
                         If (obje.maximum - obje.LargeChange + 1) < Val(Tag_Creator.DataGridView1.Rows(sec_int).Cells(3).Value) Then
-                            obje.value = obje.maximum - obje.LargeChange + 1
+                            obje.value = obje.minimum
                         ElseIf obje.minimum > Val(Tag_Creator.DataGridView1.Rows(sec_int).Cells(3).Value) Then
                             obje.value = obje.minimum
                         Else
@@ -535,6 +535,7 @@ obje_hata:
                 DissableGrfIndex(k) = True
             End If
 
+            On Error GoTo -1
             Continue For
 
         Next
