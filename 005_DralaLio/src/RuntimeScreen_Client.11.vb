@@ -176,7 +176,9 @@ hata:
             Continue For
 hata_:
             MessageBox.Show(Err.Description, obje.name)
+            On Error GoTo -1
         Next i
+        On Error GoTo hata
         ' The status bar mirrors the parent RuntimeScreen's labels.
         ToolStripStatusLabel1.Visible = Me.RuntimeScreen.ToolStripStatusLabel1.Visible
         ToolStripStatusLabel2.Visible = Me.RuntimeScreen.ToolStripStatusLabel2.Visible
