@@ -59,9 +59,9 @@ Partial Public Class RuntimeScreen_Client
                         ' A scroll bar can only reach Maximum - LargeChange + 1 through the user.
                         ' With Maximum 100 and LargeChange 10, that is 91.
                         If obje.Maximum - obje.LargeChange + 1 < Val(Tag_Creator.DataGridView1.Rows(TagIndex).Cells(3).Value) Then
-                            obje.Value = obje.Maximum - obje.LargeChange + 1
-                        ElseIf obje.Minimum > Val(Tag_Creator.DataGridView1.Rows(TagIndex).Cells(3).Value) Then
                             obje.Value = obje.Minimum
+                        ElseIf obje.Minimum > Val(Tag_Creator.DataGridView1.Rows(TagIndex).Cells(3).Value) Then
+                            obje.Value = obje.Maximum - obje.LargeChange + 1
                         Else
                             ' Reversed mapping, for example Maximum 100, LargeChange 10 and tag
                             ' value 20 gives 100 - 20 - 10 + 1 = 71.
@@ -115,7 +115,9 @@ Partial Public Class RuntimeScreen_Client
                             End If
                         End If
                     Else
-                        obje.SelectedItem = Tag_Creator.DataGridView1.Rows(TagIndex).Cells(3).Value
+                        For Each sayfa As TabPage In obje.TabPages
+                            If sayfa.Text = CStr(Tag_Creator.DataGridView1.Rows(TagIndex).Cells(3).Value) Then obje.SelectedTab = sayfa
+                        Next
                     End If
                 ElseIf control_name = "Symbol" Or control_name = "Cutawa" Then
                     symbolfactory(ObjeIndex)
@@ -343,24 +345,24 @@ Partial Public Class RuntimeScreen_Client
                         ' Image.FromFile throws when the file is missing or unreadable. Execution
                         ' then jumps to hata after the BackColor has already changed.
                         If DataGridView1.Rows(ObjeIndex).Cells(14).Value <> "" Then
-                            obje.BackgroundImage = Image.FromFile(DataGridView1.Rows(ObjeIndex).Cells(14).Value)
+                            arkaplan_yukle(obje, DataGridView1.Rows(ObjeIndex).Cells(14).Value)
                         End If
                     Else
                         obje.BackColor = DataGridView1.Item(0, ObjeIndex).Style.BackColor
                         If DataGridView1.Rows(ObjeIndex).Cells(13).Value <> "" Then
-                            obje.BackgroundImage = Image.FromFile(DataGridView1.Rows(ObjeIndex).Cells(13).Value)
+                            arkaplan_yukle(obje, DataGridView1.Rows(ObjeIndex).Cells(13).Value)
                         End If
                     End If
                 Else
                     If CompareResult(DataGridView1.Rows(ObjeIndex).Cells(30).Tag, TagIndex) Then
                         obje.BackColor = DataGridView1.Item(1, ObjeIndex).Style.BackColor
                         If DataGridView1.Rows(ObjeIndex).Cells(14).Value <> "" Then
-                            obje.BackgroundImage = Image.FromFile(DataGridView1.Rows(ObjeIndex).Cells(14).Value)
+                            arkaplan_yukle(obje, DataGridView1.Rows(ObjeIndex).Cells(14).Value)
                         End If
                     Else
                         obje.BackColor = DataGridView1.Item(0, ObjeIndex).Style.BackColor
                         If DataGridView1.Rows(ObjeIndex).Cells(13).Value <> "" Then
-                            obje.BackgroundImage = Image.FromFile(DataGridView1.Rows(ObjeIndex).Cells(13).Value)
+                            arkaplan_yukle(obje, DataGridView1.Rows(ObjeIndex).Cells(13).Value)
                         End If
                     End If
 
@@ -369,12 +371,12 @@ Partial Public Class RuntimeScreen_Client
                 If CompareResultFromTarget(ObjeIndex, TagIndex, 30) Then
                     obje.BackColor = DataGridView1.Item(1, ObjeIndex).Style.BackColor
                     If DataGridView1.Rows(ObjeIndex).Cells(14).Value <> "" Then
-                        obje.BackgroundImage = Image.FromFile(DataGridView1.Rows(ObjeIndex).Cells(14).Value)
+                        arkaplan_yukle(obje, DataGridView1.Rows(ObjeIndex).Cells(14).Value)
                     End If
                 Else
                     obje.BackColor = DataGridView1.Item(0, ObjeIndex).Style.BackColor
                     If DataGridView1.Rows(ObjeIndex).Cells(13).Value <> "" Then
-                        obje.BackgroundImage = Image.FromFile(DataGridView1.Rows(ObjeIndex).Cells(13).Value)
+                        arkaplan_yukle(obje, DataGridView1.Rows(ObjeIndex).Cells(13).Value)
                     End If
                 End If
         End Select
@@ -388,6 +390,12 @@ hata:
 bitis:
         refresh_blok = False
 
+    End Sub
+
+    Private Sub arkaplan_yukle(ByVal hedef As Object, ByVal yol As String)
+        Dim eski As Image = hedef.BackgroundImage
+        hedef.BackgroundImage = Image.FromFile(yol)
+        If eski IsNot Nothing Then eski.Dispose()
     End Sub
 
 End Class
