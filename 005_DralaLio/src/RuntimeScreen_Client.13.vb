@@ -60,6 +60,7 @@ Partial Public Class RuntimeScreen_Client
 
             If sender.name.ToString.StartsWith("Numeri") = True Then
                 obje_row = obje_satır_bul(sender.name)
+                item_value = DataGridView1.Rows(obje_row).Cells(20).Value
                 OnScreenKey.TextBox1.Text = sender.Value
                 If OnScreenKey.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     If IsNumeric(OnScreenKey.TextBox1.Text) Then
