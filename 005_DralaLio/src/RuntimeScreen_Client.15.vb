@@ -214,6 +214,7 @@ Partial Public Class RuntimeScreen_Client
                         End If
                     End If
                 End If
+                Return Nothing
             End If
 
 
