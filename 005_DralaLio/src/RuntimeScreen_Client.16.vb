@@ -136,6 +136,7 @@ Partial Public Class RuntimeScreen_Client
                     On Error GoTo hata1
                     If ControlPanel.TextBox19.Text = "" Or ControlPanel.TextBox17.Text = "" Or ControlPanel.TextBox14.Text = "" Or ControlPanel.TextBox13.Text = "" Or ControlPanel.TextBox15.Text = "" Then
                         AnaSayfa.SmsOrEmailFault = True
+                        On Error GoTo hata
                         Continue For
                     End If
                     Dim ozsistem As Date = Now
@@ -173,6 +174,7 @@ Partial Public Class RuntimeScreen_Client
                     GoTo geç
 hata1:
                     AnaSayfa.SmsOrEmailFault = True
+                    Resume geç
 geç:
                     ' This puts back the outer handler for the actions that follow.
                     On Error GoTo hata
@@ -271,6 +273,7 @@ hata:
 
         bitmap.SetResolution(CSng(array(2)), CSng(array(2)))
         ' PrintPage draws from memoryImage, so it must be set before Print is called.
+        If memoryImage IsNot Nothing Then memoryImage.Dispose()
         memoryImage = bitmap
         If array(3) = "Landscape" Then
             PrintDocument2.DefaultPageSettings.Landscape = True
