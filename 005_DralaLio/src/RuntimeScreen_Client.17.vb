@@ -158,8 +158,7 @@ yeni_screen:  ' If Screen is new
     Sub SmtpClient_OnCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
         If CBool(e.Cancelled) = True Then
             AnaSayfa.SmsOrEmailFault = True
-        End If
-        If e.Error IsNot Nothing Then
+        ElseIf e.Error IsNot Nothing Then
             AnaSayfa.SmsOrEmailFault = True
         Else
 
@@ -209,7 +208,11 @@ yeni_screen:  ' If Screen is new
                 Dim cntstr(1) As String
                 cntstr(0) = ""
                 cntstr(1) = ControlPanel.ReportDatagrid.Rows(raporsatırno).Cells(11).Value & "\NewWindow"
+                Dim cntBefore As Integer = RemoteScreen_Arr.Count
                 ScreenBulAc(cntstr)
+                If RemoteScreen_Arr.Count <= cntBefore Then
+                    Exit Sub
+                End If
                 ' This relies on ScreenBulAc having appended the new window as the last entry.
                 Dim Form_Rem As RuntimeScreen_Client = RemoteScreen_Arr.Item(RemoteScreen_Arr.Count - 1)
                 Form_Rem.ReportAfterClose = True
