@@ -161,9 +161,9 @@ Partial Public Class RuntimeScreen_Client
                     End If
                 End If
                 grid.Rows.Add(satir_dizeleri)
-                ' A failure while styling a row skips to the next row instead of ending the
+                ' A failure while styling a row is skipped instead of ending the
                 ' report.
-                On Error GoTo dsf
+                On Error Resume Next
                 row_count = grid.RowCount - 1
                 ' Even row indexes, starting with the first row at 0, take the style of grid2
                 ' column 1; odd rows take column 0.
@@ -175,6 +175,7 @@ Partial Public Class RuntimeScreen_Client
                     grid.Rows(row_count).DefaultCellStyle.ForeColor = grid2(0, rapor_satiri).Style.ForeColor
                     grid.Rows(row_count).DefaultCellStyle.BackColor = grid2(0, rapor_satiri).Style.BackColor
                 End If
+                On Error GoTo Hata1
 dsf:
             Loop
             On Error GoTo Hata1
