@@ -69,6 +69,13 @@ Partial Public Class RuntimeScreen_Client
             End If
             If Grafik Then
 
+                For ci As Integer = rapor_chart(GrapTabInd).Controls.Count - 1 To 0 Step -1
+                    Dim oldCtl As Control = rapor_chart(GrapTabInd).Controls(ci)
+                    If TypeOf oldCtl Is PictureBox AndAlso DirectCast(oldCtl, PictureBox).Image IsNot Nothing Then
+                        DirectCast(oldCtl, PictureBox).Image.Dispose()
+                    End If
+                    oldCtl.Dispose()
+                Next
                 rapor_chart(GrapTabInd).Controls.Clear()
 
                 pic = New PictureBox
@@ -126,6 +133,7 @@ Partial Public Class RuntimeScreen_Client
                     If ControlPanel.ReportDatagrid.Rows.Item(DtGridTabInd).Cells(23).Value <> True Then
                         YetkiOkuyucu = Registry.ClassesRoot.OpenSubKey("Excel.Application")
                         If YetkiOkuyucu IsNot Nothing Then
+                            YetkiOkuyucu.Close()
                             GoTo jmp
                         End If
                     End If
