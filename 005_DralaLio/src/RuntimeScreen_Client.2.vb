@@ -99,14 +99,14 @@ ObjeBulundu:
                         obje.Items(i).BackColor = TSDatagrid.Item(1, TsObjeIndex).Style.BackColor
                     Else
                         obje.Items(i).BackColor = Color.Transparent
-                        obje.Items(i).BackgroundImage = Image.FromFile(TSDatagrid.Rows(TsObjeIndex).Cells(9).Value)
+                        ArkaPlanResmiDegistir(obje.Items(i), TSDatagrid.Rows(TsObjeIndex).Cells(9).Value)
                     End If
                 Else
                     If TSDatagrid.Rows(TsObjeIndex).Cells(8).Value = "" Then
                         obje.Items(i).BackColor = TSDatagrid.Item(0, TsObjeIndex).Style.BackColor
                     Else
                         obje.Items(i).BackColor = Color.Transparent
-                        obje.Items(i).BackgroundImage = Image.FromFile(TSDatagrid.Rows(TsObjeIndex).Cells(8).Value)
+                        ArkaPlanResmiDegistir(obje.Items(i), TSDatagrid.Rows(TsObjeIndex).Cells(8).Value)
                     End If
                 End If
             Case 25
@@ -142,5 +142,14 @@ ToolStripstatu_Hata:
         MsgBox(Err.Description)
 
         refresh_blok = False
+    End Sub
+
+    ' Loads a copy of the image so the file is not held open, and releases the previous one.
+    Private Sub ArkaPlanResmiDegistir(ByVal nesne As Object, ByVal yol As String)
+        Dim eskiResim As Image = nesne.BackgroundImage
+        Using kaynak As Image = Image.FromFile(yol)
+            nesne.BackgroundImage = New Bitmap(kaynak)
+        End Using
+        If eskiResim IsNot Nothing Then eskiResim.Dispose()
     End Sub
 End Class
