@@ -475,6 +475,8 @@ HELP_LANGUAGE:
         ' The window handle is read before Quit because it is still needed afterwards for the
         ' WM_QUIT post.
         i = ExApp.Hwnd
+        ' Without alerts, Quit does not stop on a save prompt for an unsaved workbook.
+        ExApp.DisplayAlerts = False
         ExApp.Quit()
         PostMessage(i, WM_QUIT, 0, 0)
         ReleaseComObject(ExApp)

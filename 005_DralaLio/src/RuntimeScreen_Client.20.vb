@@ -38,6 +38,7 @@ Partial Public Class RuntimeScreen_Client
         Dim ExcelFileExtension As String
 
         Dim BrowseExcelPath_With_TagsName As String
+        Dim gelenVeriTopla_Array_Values As Object = Nothing
         ' Captured before the thread culture is switched. Title and date parsing therefore use the
         ' program's culture, not Excel's.
         Dim CurrentCultureInfoValueString As String = System.Globalization.CultureInfo.CurrentCulture.IetfLanguageTag
@@ -55,19 +56,18 @@ Partial Public Class RuntimeScreen_Client
             Dim dblsumTopla() As Double
 
             Dim ObjApp As Microsoft.Office.Interop.Excel.Application
-            Dim gelenVeriTopla_Array_Values As Object
 
             ' Cell 23 true starts a new blank workbook, with the extension chosen by Excel
             ' version. Otherwise the template at the path in cell 24 is opened and its extension
             ' is kept.
             If ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(23).Value = True Then
                 ObjApp = New Microsoft.Office.Interop.Excel.Application
-                ObjApp.Workbooks.Add()
                 gelenVeriTopla_Array_Values = ObjApp
+                ObjApp.Workbooks.Add()
 
-                ' Version is a string compared as a number: "12.0" gives .xls and "14.0" gives
+                ' Version is a string compared as a number: "11.0" gives .xls and "12.0" gives
                 ' .xlsx.
-                If ObjApp.Application.Version < 13 Then
+                If ObjApp.Application.Version < 12 Then
                     ExcelFileExtension = ".xls"
                 Else
                     ExcelFileExtension = ".xlsx"
@@ -76,10 +76,10 @@ Partial Public Class RuntimeScreen_Client
             Else
                 Dim ObjApp_ExcelOpen As Microsoft.Office.Interop.Excel.Application
                 ObjApp_ExcelOpen = New Microsoft.Office.Interop.Excel.Application
+                gelenVeriTopla_Array_Values = ObjApp_ExcelOpen
                 ObjApp_ExcelOpen.Workbooks.Open(ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(24).Value)
 
                 ExcelFileExtension = System.IO.Path.GetExtension(ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(24).Value.ToString)
-                gelenVeriTopla_Array_Values = ObjApp_ExcelOpen
 
             End If
             ' Title row: report name from cell 0, the browse path and the current time in "G"
@@ -148,7 +148,7 @@ Partial Public Class RuntimeScreen_Client
                 ' currentRow_RecData + 3 is therefore the first free row. Example: data rows 0 to
                 ' 3 sit in sheet rows 3 to 6, and totals go in row 7. Without totals that row
                 ' stays empty.
-                If ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(29).Value = True Then
+                If ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(29).Value = True And ExcelDetailDGW.RowCount >= baslangic_satiri Then
                     For currentvalue_dblsum = 0 To ExcelDetailDGW.ColumnCount - 1 Step 1
                         gelenVeriTopla(currentvalue_dblsum) = ""
 
@@ -159,8 +159,8 @@ Partial Public Class RuntimeScreen_Client
                             gelenVeriTopla(currentvalue_dblsum) = dblsumTopla(currentvalue_dblsum).ToString
 
                         ElseIf IsDate(ExcelDetailDGW.Rows(0).Cells(currentvalue_dblsum).Value) And IsDate(ExcelDetailDGW.Rows(ExcelDetailDGW.RowCount - baslangic_satiri).Cells(currentvalue_dblsum).Value) Then
-                            Dim date_0 As Date = ExcelDetailDGW.Rows(0).Cells(currentvalue_dblsum).Value
-                            Dim date_Last As Date = ExcelDetailDGW.Rows(ExcelDetailDGW.RowCount - baslangic_satiri).Cells(currentvalue_dblsum).Value
+                            Dim date_0 As Date = Date.Parse(ExcelDetailDGW.Rows(0).Cells(currentvalue_dblsum).Value, New System.Globalization.CultureInfo(CurrentCultureInfoValueString, False))
+                            Dim date_Last As Date = Date.Parse(ExcelDetailDGW.Rows(ExcelDetailDGW.RowCount - baslangic_satiri).Cells(currentvalue_dblsum).Value, New System.Globalization.CultureInfo(CurrentCultureInfoValueString, False))
 
                             Dim Diff_Date As System.TimeSpan = date_Last.Subtract(date_0)
 
@@ -205,7 +205,7 @@ Partial Public Class RuntimeScreen_Client
                 If ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(35).Value <> "" And ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(35).Value <> "NotSet" Then
                     currentColunm_index = Array.IndexOf(Seriport_test_val, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(35).Value)
 
-                    If currentColunm_index > -1 Then
+                    If currentColunm_index > -1 And gelenVeriTopla.Length > 1 Then
                         gelenVeriTopla(1) = Excel_Val_Getir(currentColunm_index, CurrentCultureInfoValueString, ExcelRaporParamDGW)
                     End If
                 End If
@@ -227,7 +227,7 @@ Partial Public Class RuntimeScreen_Client
                 If ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(36).Value <> "" And ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(36).Value <> "NotSet" Then
                     currentColunm_index = Array.IndexOf(Seriport_test_val, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(36).Value)
 
-                    If currentColunm_index > -1 Then
+                    If currentColunm_index > -1 And gelenVeriTopla.Length > 1 Then
                         gelenVeriTopla(1) = Excel_Val_Getir(currentColunm_index, CurrentCultureInfoValueString, ExcelRaporParamDGW)
                     End If
                 End If
@@ -248,7 +248,7 @@ Partial Public Class RuntimeScreen_Client
                 If ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(37).Value <> "" And ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(37).Value <> "NotSet" Then
                     currentColunm_index = Array.IndexOf(Seriport_test_val, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(37).Value)
 
-                    If currentColunm_index > -1 Then
+                    If currentColunm_index > -1 And gelenVeriTopla.Length > 1 Then
                         gelenVeriTopla(1) = Excel_Val_Getir(currentColunm_index, CurrentCultureInfoValueString, ExcelRaporParamDGW)
                     End If
                 End If
@@ -270,7 +270,7 @@ Partial Public Class RuntimeScreen_Client
                 If ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(38).Value <> "" And ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(38).Value <> "NotSet" Then
                     currentColunm_index = Array.IndexOf(Seriport_test_val, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(38).Value)
 
-                    If currentColunm_index > -1 Then
+                    If currentColunm_index > -1 And gelenVeriTopla.Length > 1 Then
                         gelenVeriTopla(1) = Excel_Val_Getir(currentColunm_index, CurrentCultureInfoValueString, ExcelRaporParamDGW)
                     End If
                 End If
@@ -292,7 +292,7 @@ Partial Public Class RuntimeScreen_Client
                 If ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(39).Value <> "" And ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(39).Value <> "NotSet" Then
                     currentColunm_index = Array.IndexOf(Seriport_test_val, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(39).Value)
 
-                    If currentColunm_index > -1 Then
+                    If currentColunm_index > -1 And gelenVeriTopla.Length > 1 Then
                         gelenVeriTopla(1) = Excel_Val_Getir(currentColunm_index, CurrentCultureInfoValueString, ExcelRaporParamDGW)
                     End If
                 End If
@@ -313,6 +313,7 @@ Partial Public Class RuntimeScreen_Client
             gelenVeriTopla_Array_Values.ActiveWorkbook.SaveAs(BrowseExcelPath_With_TagsName)
             gelenVeriTopla_Array_Values.Quit()
             AnaSayfa.KillExcell(gelenVeriTopla_Array_Values)
+            gelenVeriTopla_Array_Values = Nothing
             ' Cell 26 opens the saved file through its shell association.
             If ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(26).Value = True Then
                 If My.Computer.FileSystem.FileExists(BrowseExcelPath_With_TagsName) Then
@@ -327,8 +328,11 @@ Partial Public Class RuntimeScreen_Client
                 e.Result = MailReturnValues
             End If
         Catch ex As Exception
-            ' Errors are only shown to the user. e.Result stays unset, so no mail follows a failed
-            ' report.
+            ' Errors are shown to the user and the report's Excel instance is closed. e.Result
+            ' stays unset, so no mail follows a failed report.
+            If gelenVeriTopla_Array_Values IsNot Nothing Then
+                AnaSayfa.KillExcell(gelenVeriTopla_Array_Values)
+            End If
             MsgBox(ex.Message)
 
         End Try
