@@ -49,6 +49,7 @@ hata:
 
         Dim YeniPath As String
         Dim CultureIetfLanguageTag As String = System.Globalization.CultureInfo.CurrentCulture.IetfLanguageTag
+        Dim newpackage As ExcelPackage = Nothing
 
         Try
 
@@ -58,7 +59,7 @@ hata:
                 Exit Sub
             End If
 
-            Dim newpackage As New ExcelPackage
+            newpackage = New ExcelPackage
             newpackage.Workbook.Worksheets.Add("Sheet 1")
 
             ' This is declared as Object so that, after the ReDim, it can hold numbers and
@@ -112,7 +113,7 @@ hata:
                             Dim time As DateTime = DateTime.Parse(DataGrid.Rows(RowIndex).Cells(colindex).Value, New System.Globalization.CultureInfo(CultureIetfLanguageTag, False))
                             strings(colindex) = time
                         Else
-                            strings(colindex) = DataGrid.Rows(RowIndex).Cells(colindex).Value
+                            strings(colindex) = Convert.ToString(DataGrid.Rows(RowIndex).Cells(colindex).Value)
                         End If
 
                         ' Totals add up only when cell 29 is True and the cell is numeric.
@@ -152,7 +153,7 @@ hata:
                             ' Whole days are split off because GetTime_from_ms drops them. A span
                             ' of 2.5 days gives Day = 2 and a remainder of 43,200,000 ms, shown as
                             ' "Diff=2 day 12:0:0.0" when the separator is ":".
-                            If diffResult.TotalDays > 1 Then
+                            If diffResult.TotalDays >= 1 Then
 
                                 Dim Day As Integer
                                 Day = CInt(Int(diffResult.TotalDays))
@@ -364,6 +365,12 @@ hata:
 
             ' Any failure is shown here, and Result stays Nothing.
             MsgBox(ex.Message)
+
+        Finally
+
+            If newpackage IsNot Nothing Then
+                newpackage.Dispose()
+            End If
 
         End Try
 
