@@ -87,7 +87,9 @@ Partial Public Class RuntimeScreen_Client
                 pdf_gCore.DrawString(50, 65, seq_grid.Rows(obje_satır_bul_rapor(rapor_chartı.Name, seq_grid)).Cells(18).Value, PDFColor.Black, fntPDFBase, 10)
 
                 Dim img As System.Drawing.Image
-                img = System.Drawing.Image.FromStream(chart_resim_b1)
+                Using chart_kaynak As System.Drawing.Image = System.Drawing.Image.FromStream(chart_resim_b1)
+                    img = New System.Drawing.Bitmap(chart_kaynak)
+                End Using
                 chart_resim_b1.Close()
                 Dim chartheight As Integer
 
@@ -131,7 +133,7 @@ Partial Public Class RuntimeScreen_Client
             Else
                 ' Once a table is drawn, the first row's height replaces 22 as the spacing for the
                 ' lines after the table.
-                gridwidth_sabit = BlankDatagrid.Rows(0).Height
+                If BlankDatagrid.RowCount > 0 Then gridwidth_sabit = BlankDatagrid.Rows(0).Height
 
                 gridheight = 50
 
@@ -202,7 +204,7 @@ Partial Public Class RuntimeScreen_Client
                         ' Each separator runs 1.1 times the column width, so the lines of adjacent
                         ' columns overlap with no gap.
                         pdf_gCore.DrawLine(gridheight, gridwidth - fontheight, gridheight + CInt(BlankDatagrid.Columns(z).Width * 1.1), gridwidth - fontheight, PDFColor.Silver)
-                        pdf_gCore.DrawString(gridheight, gridwidth, BlankDatagrid.Rows(y).Cells(z).Value.ToString, PDFColor.Black, _FontHeader_, header_font_size)
+                        pdf_gCore.DrawString(gridheight, gridwidth, Convert.ToString(BlankDatagrid.Rows(y).Cells(z).Value), PDFColor.Black, _FontHeader_, header_font_size)
                         gridheight = gridheight + BlankDatagrid.Columns(z).Width
                         ' Numeric cells are added only when recipe column 29 is set. Non-numeric
                         ' cells are left out of the column total.
