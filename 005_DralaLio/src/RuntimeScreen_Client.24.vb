@@ -46,6 +46,7 @@ Partial Class RuntimeScreen_Client
                         il.Emit(Reflection.Emit.OpCodes.Ldloc_0)
                         il.Emit(Reflection.Emit.OpCodes.Ldc_I4, m)
                         il.Emit(Reflection.Emit.OpCodes.Ldarg, m + 1)
+                        If HandlerParams(m + 1).IsValueType Then il.Emit(Reflection.Emit.OpCodes.Box, HandlerParams(m + 1))
                         il.Emit(Reflection.Emit.OpCodes.Stelem_Ref)
                     Next
 
