@@ -865,7 +865,7 @@ Partial Public Class RuntimeScreen_Client
                             For x = 0 To TSDatagrid.RowCount - 1
                                 If dizi(y) = TSDatagrid.Rows(x).Cells(0).Value Then Exit For
                             Next x
-                            If x > TSDatagrid.RowCount - 1 Then Exit For
+                            If x > TSDatagrid.RowCount - 1 Then Continue For
                             TS_obje_satır = x
                             TS_obje_yap()
                         Next y
@@ -923,7 +923,7 @@ Partial Public Class RuntimeScreen_Client
                 minValue_ = Split(DataGridView1.Rows(obje_satır).Cells(12).Value, Chr(2), -1, CompareMethod.Binary)
                 maxValue_ = Split(DataGridView1.Rows(obje_satır).Cells(13).Value, Chr(2), -1, CompareMethod.Binary)
                 For i As Integer = 0 To obje.ChartAreas.Count - 1
-                    If obje.Series(i).XValueType = ChartValueTypes.DateTime Or obje.Series(i).XValueType = ChartValueTypes.Date Or obje.Series(i).XValueType = ChartValueTypes.Time Then
+                    If i < obje.Series.Count AndAlso (obje.Series(i).XValueType = ChartValueTypes.DateTime Or obje.Series(i).XValueType = ChartValueTypes.Date Or obje.Series(i).XValueType = ChartValueTypes.Time) Then
                         obje.ChartAreas(i).CursorX.IntervalType = Dundas.Charting.WinControl.DateTimeIntervalType.Milliseconds
                     End If
                     If minValue_.Length - 1 > i Then
