@@ -46,15 +46,21 @@ Partial Public Class RuntimeScreen_Client
                     en = 2
                 End If
 
-                g.FillRectangle(New SolidBrush(arkaplan), New Rectangle(0, 0, en - 1, boy - 1))
+                Using pinsel As New SolidBrush(arkaplan)
+                    g.FillRectangle(pinsel, New Rectangle(0, 0, en - 1, boy - 1))
+                End Using
             End If
 
             If DataGridView1.Rows(obje_satır).Cells(9).Value = "Line" Then
-                g.FillRectangle(New SolidBrush(arkaplan), New Rectangle(0, 0, en - 1, boy - 1))
+                Using pinsel As New SolidBrush(arkaplan)
+                    g.FillRectangle(pinsel, New Rectangle(0, 0, en - 1, boy - 1))
+                End Using
             End If
 
             If DataGridView1.Rows(obje_satır).Cells(9).Value = "Circle" Then
-                g.FillEllipse(New SolidBrush(arkaplan), New Rectangle(0, 0, en - 1, boy - 1))
+                Using pinsel As New SolidBrush(arkaplan)
+                    g.FillEllipse(pinsel, New Rectangle(0, 0, en - 1, boy - 1))
+                End Using
             End If
         End If
 
@@ -111,12 +117,15 @@ Partial Public Class RuntimeScreen_Client
                     ' Cell 4 takes the height and cell 5 the width.
                     DataGridView1.Rows(obje_satır).Cells(4).Value = hedef_icon.Height
                     DataGridView1.Rows(obje_satır).Cells(5).Value = hedef_icon.Width
+                    hedef_icon.Dispose()
                 End If
 
             Case "InvisibleButton"
 
         End Select
 
+        myPen.Dispose()
+        g.Dispose()
         Return resim_nesne
     End Function
 
