@@ -132,12 +132,12 @@ Partial Public Class RuntimeScreen_Client
                 TSDatagrid.Rows(TS_obje_satır).Cells(17).Value = TS_Com.Width
             End If
 
-            TS_obje_ismi = TSDatagrid.Rows(TS_obje_satır).Cells(2).Value
-            If TS_obje_ismi <> "" Then
+            Dim TS_Com_öğeler As String = TSDatagrid.Rows(TS_obje_satır).Cells(2).Value
+            If TS_Com_öğeler <> "" Then
                 ' Entries are separated by Chr(2), and each one, including the last, must end with
                 ' Chr(2). "A" & Chr(2) & "B" & Chr(2) splits into {"A", "B", ""}, and the loop
                 ' adds A and B. A final entry without a trailing Chr(2) is not added.
-                Dim Items() As String = Split(TS_obje_ismi, Chr(2))
+                Dim Items() As String = Split(TS_Com_öğeler, Chr(2))
                 For a As Integer = 0 To Items.Length - 2
                     TS_Com.Items.Add(Items(a))
                 Next
@@ -156,7 +156,7 @@ Partial Public Class RuntimeScreen_Client
 
             ' Turns off shortcut keys and the context menu in the text box.
             TS_Tex.ShortcutsEnabled = False
-            TS_Tex.Text = TSDatagrid.Rows(TS_obje_satır).Cells(2).Value
+            If TSDatagrid.Rows(TS_obje_satır).Cells(20).Value <> -1 Then TS_Tex.Text = TSDatagrid.Rows(TS_obje_satır).Cells(2).Value
             ' Val reads the leading number, so empty or non-numeric text gives 0.
             TS_Tex.MaxLength = Val(TSDatagrid.Rows(TS_obje_satır).Cells(11).Value)
             TS_Tex.Font = TSDatagrid.Item(0, TS_obje_satır).Style.Font()
