@@ -174,7 +174,7 @@ Bitis:
     Public Function GetTimeStamp(ByVal str_sp() As String)
         For printcount As Integer = 0 To str_sp.Length - 1
             If IsNumeric(str_sp(printcount)) Then
-                If str_sp(printcount) < DataGridView1.RowCount Then
+                If str_sp(printcount) < Tag_Creator.DataGridView1.RowCount Then
                     If str_sp(printcount) > -1 Then
                         Dim AlarmEventTag = Tag_Creator.DataGridView1.Rows(str_sp(printcount)).Cells(1).Value.ToString
                         If str_sp.Length = 1 Then
