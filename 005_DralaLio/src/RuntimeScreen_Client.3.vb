@@ -39,6 +39,11 @@ Partial Public Class RuntimeScreen_Client
                     obje.StateIndicators(Obje_tip(objects_count)).Value = value
                 End If
 hata:
+                If Err.Number <> 0 Then
+                    System.Diagnostics.Trace.TraceWarning("gauge_value row " & obje_row & " item " & objects_count & ": " & Err.Description)
+                    On Error GoTo -1
+                    Err.Clear()
+                End If
             End If
         Next
     End Sub
