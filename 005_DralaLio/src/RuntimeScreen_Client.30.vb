@@ -381,7 +381,7 @@ Partial Public Class RuntimeScreen_Client
                 progressbar1.Width = Last_obje.Width
                 progressbar1.Maximum = Last_obje.RowCount
                 progressbar1.BringToFront()
-                Dim excel As New ExcelPackage
+                Using excel As New ExcelPackage
 
                 excel.Workbook.Worksheets.Add("Sheet 1")
                 For c = 0 To Last_obje.ColumnCount - 1
@@ -405,6 +405,7 @@ Partial Public Class RuntimeScreen_Client
                 Dim fi As New System.IO.FileInfo(savefile.FileName)
 
                 excel.SaveAs(fi)
+                End Using
             End If
         Catch exceLHata As Exception
             MsgBox(exceLHata.Message)
