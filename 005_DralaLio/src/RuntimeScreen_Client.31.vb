@@ -96,8 +96,8 @@ Partial Public Class RuntimeScreen_Client
                         cls_x += Last_obje.Columns(cı).Width
                     Next
                 Next
-                pdfDoc.Pages.Add(page)
             End If
+            pdfDoc.Pages.Add(page)
             Dim fs As FileStream = New FileStream(SaveFileDialog2.FileName, FileMode.Create, FileAccess.Write)
 
             ' Finally closes the stream even when Generate throws, and the outer Catch then
@@ -142,10 +142,13 @@ Partial Public Class RuntimeScreen_Client
 
     Private Sub Chart_reset_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
         Dim Buttons As Object
+        Dim resetBtn As Button = CType(sender, Button)
+        RemoveHandler resetBtn.MouseDown, AddressOf Chart_reset_MouseDown
         Buttons = sender.tag
         Buttons.Tag = ""
         ' Clearing the chart's controls removes the Reset button.
         Buttons.controls.clear()
+        Me.BeginInvoke(New MethodInvoker(AddressOf resetBtn.Dispose))
         DissableGrfIndex(obje_satır_bul_2(Buttons.Name)) = False
 
 
