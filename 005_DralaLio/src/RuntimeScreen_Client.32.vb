@@ -11,7 +11,7 @@ Partial Public Class RuntimeScreen_Client
 #Region " Olaylar "
 
     Private Sub SeriesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SeriesToolStripMenuItem.Click
-        ' Any error jumps to the end with no message, which can leave the chart only partly
+        ' Any error jumps to the end and shows its message, which can leave the chart only partly
         ' rebuilt.
         On Error GoTo son
         ChartSeries.DataGridView1.Rows.Clear()
@@ -29,7 +29,7 @@ Partial Public Class RuntimeScreen_Client
         ChartSeries.ConnectionStr = DataGridView1.Rows(iSatır).Cells(2).Value
 
         ' The first series is kept as a template before all series are removed, so new series copy
-        ' its type, axes and chart area. With no series this line fails silently.
+        ' its type, axes and chart area. With no series this line fails and the error is shown.
         Dim serL As Series : serL = Last_obje.Series(0)
 
         If CBool(ChartSeries.ShowDialog() = Windows.Forms.DialogResult.OK) Then
@@ -100,6 +100,7 @@ secimVar:
         End If
         Exit Sub
 son:
+        MsgBox(Err.Description)
 
     End Sub
 
@@ -206,8 +207,8 @@ son:
             Dim ms As New MemoryStream
 
             Last_obje.SaveAsImage(ms, Dundas.Charting.WinControl.ChartImageFormat.Jpeg)
+            ms.Position = 0
             Dim img As System.Drawing.Image = System.Drawing.Image.FromStream(ms)
-            ms.Close()
 
             Dim h As Integer : h = img.Height
             Dim w As Integer : w = img.Width
@@ -237,6 +238,9 @@ son:
             Finally
                 f.Flush()
                 f.Close()
+                img.Dispose()
+                ms.Close()
+                drawFont.Dispose()
             End Try
 
             ' Opens the saved PDF in the program Windows has set for it.
