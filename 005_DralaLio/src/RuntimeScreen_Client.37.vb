@@ -287,6 +287,9 @@ Partial Public Class RuntimeScreen_Client
                     End If
                     b += b * (tmpval / 50)
                 Next
+                For i = eski To -1
+                    b += b * (tmpval / 50)
+                Next
                 NewVal = b / a
             Else
                 For i = eski To -1
@@ -356,6 +359,9 @@ Partial Public Class RuntimeScreen_Client
                     If eski <= i Then
                         a += a * (tmpval / 50)
                     End If
+                    b += b * (tmpval / 50)
+                Next
+                For i = 1 To eski
                     b += b * (tmpval / 50)
                 Next
                 NewVal = a / b
@@ -442,9 +448,8 @@ Partial Public Class RuntimeScreen_Client
         Dim a As System.Drawing.Font
         For i = 0 To ZoomInfoArr.Count - 1
             a = ZoomInfoArr(i).Obje.Font
-            ' The new font keeps only the family and size, so style uses the constructor default
-            ' (Regular).
-            ZoomInfoArr(i).Obje.Font = New System.Drawing.Font(a.FontFamily, a.Size * Zm)
+            ' The new font keeps the family and style and scales the size.
+            ZoomInfoArr(i).Obje.Font = New System.Drawing.Font(a.FontFamily, CSng(a.Size * Zm), a.Style)
         Next
     End Sub
     Private Sub OrginalSizeOfControls()
@@ -458,7 +463,7 @@ Partial Public Class RuntimeScreen_Client
             ' triggering layout for controls that are unchanged.
             If a.Obje.Font.Size <> a.Font Then
                 Font = a.Obje.Font
-                a.Obje.Font = New Font(Font.FontFamily, a.Font)
+                a.Obje.Font = New Font(Font.FontFamily, a.Font, Font.Style)
             End If
             If a.Obje.Height <> a.Height Then a.Obje.Height = a.Height
             If a.Obje.Width <> a.Width Then a.Obje.Width = a.Width
