@@ -37,9 +37,9 @@ Partial Public Class RuntimeScreen_Client
         ' Entries are tag rows per column, and -1 leaves that column unset.
         Dim tag_satirlari() As String = Split(DataGridView1.Rows(obje_row).Cells(23).Value, Chr(2))
         For indeks = 0 To obje.ColumnCount - 1
-            ' Exit Sub leaves the whole method, so when the list has fewer entries than the table
-            ' has columns the row colouring below is skipped too.
-            If indeks > tag_satirlari.Length - 2 Then Exit Sub
+            ' Exit For leaves only the loop, so when the list has fewer entries than the table
+            ' has columns the row colouring below still runs.
+            If indeks > tag_satirlari.Length - 2 Then Exit For
             If tag_satirlari(indeks) > -1 Then
                 obje.Rows(obje_d_j).Cells(indeks).Value = Tag_Creator.DataGridView1.Rows(tag_satirlari(indeks)).Cells(3).Value
             End If
