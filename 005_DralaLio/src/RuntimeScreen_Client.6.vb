@@ -85,31 +85,38 @@ Partial Public Class RuntimeScreen_Client
             ' Local charts read the cached last value instead of querying. A table missing from
             ' the cache skips the refresh.
             Dim LastValueRowIndex As Integer = Array.IndexOf(AnaSayfa.LastValueTableName, ChartTableName(5))
-            If LastValueRowIndex = -1 Then Exit Sub
+            If LastValueRowIndex = -1 Then
+                SqlConnection.Close()
+                Exit Sub
+            End If
             MaxLastValue = AnaSayfa.LastValue(LastValueRowIndex)
         End If
 
         'XY Chart Olusturuluyor
         If DataGridView1.Rows(obje_satır).Cells(3).Value = "1" Then
             Xy_Chart(MaxLastValue)
+            SqlConnection.Close()
             Exit Sub
         End If
 
         ' Below 1 means nothing is logged. XY charts are handled before this check.
         If MaxLastValue < 1 Then
+            SqlConnection.Close()
             Exit Sub
         End If
 
         SQL_Select_Script = "SELECT MAX([DateTime]) FROM " & ChartTableName(5)
         Dim sqlCmd3 As New SqlCommand(SQL_Select_Script, SqlConnection)
-        Dim DateTime_satir As String = sqlCmd3.ExecuteScalar.ToString
+        Dim DateTime_deger As Object = sqlCmd3.ExecuteScalar
+        Dim DateTime_satir As String = DateTime_deger.ToString
         ' MAX returns NULL for an empty table, which shows up here as an empty string.
         If DateTime_satir = "" Then
+            SqlConnection.Close()
             Exit Sub
         End If
 
 
-        Dim sonZaman As Date = DateTime_satir
+        Dim sonZaman As Date = DateTime_deger
 
         ' The "G" format used in the queries drops milliseconds. Adding a second keeps the last
         ' row inside the BETWEEN range and the axis maximum.
@@ -164,6 +171,8 @@ Partial Public Class RuntimeScreen_Client
                 obje.Series(Kolon).Points.DataBindXY(PiePointName, PiePointValue)
                 Kolon = ""
                 Satir = ""
+                ReDim PiePointValue(obje.Series.Count)
+                ReDim PiePointName(obje.Series.Count)
             Else
                 For I = 0 To obje.Series.Count - 1
                     If obje.Series(I).ChartArea = obje.ChartAreas(J).Name Then
@@ -344,6 +353,7 @@ Partial Public Class RuntimeScreen_Client
                                         LastValueColumn & ","
 
                     KolonColumns = New ArrayList
+                    OrderByAvg = ""
                     For I = 0 To obje.Series.Count - 1
                         If obje.Series(I).ChartArea = obje.ChartAreas(J).Name Then
                             ' A column shared by several series is selected and averaged only
@@ -460,6 +470,7 @@ LoadChart:
 
 HATA:
         ' SqlBaglantiDurum is set only after a remote query succeeds.
+        If SqlConnection IsNot Nothing Then SqlConnection.Close()
         If SqlBaglantiDurum = True Then
             DissableGrfIndex(obje_satır) = True
         Else
