@@ -98,7 +98,7 @@ Partial Public Class RuntimeScreen_Client
 
         myStringToWrite &= "ima=new Image();" & vbNewLine
         ' The random part defeats caching; komut, isim and val follow as '?'-separated fields.
-        myStringToWrite &= "ima.src= 'images/" & first_name & ".png?' + Math.random() + '?' + komut + '?' + isim + '?' + val;" & vbNewLine
+        myStringToWrite &= "ima.src= 'images/" & first_name & ".png?' + Math.random() + '?' + komut + '?' + isim + '?' + encodeURIComponent(val);" & vbNewLine
         ' loadImageComplate runs here at once. The visible image is swapped only in its onload, so
         ' the old frame stays on screen until the new one has loaded.
         myStringToWrite &= "ima.onloadcomplete=loadImageComplate();" & vbNewLine

@@ -502,7 +502,7 @@ Byz_Source_2:
                             End If
                             clientIP = clientSocket.Client.RemoteEndPoint.ToString
 
-                            users.WebControlCommand.Add("WebSet¶" & aa1(3) & "¶" & clientIP & "¶" & userName & "¶" & aa1(4))
+                            users.WebControlCommand.Add("WebSet¶" & aa1(3) & "¶" & clientIP & "¶" & userName & "¶" & Uri.UnescapeDataString(aa1(4)))
                             While users.WebControlCommand.Count <> 0
                                 System.Threading.Thread.Sleep(100)
                             End While
@@ -630,7 +630,7 @@ Byz_Source:
                             Dim clientIP As String = ""
 
                             clientIP = clientSocket.Client.RemoteEndPoint.ToString
-                            users.WebControlCommand.Add("WebSet¶" & adrr(3) & "¶" & clientIP & "¶¶" & adrr(4))
+                            users.WebControlCommand.Add("WebSet¶" & adrr(3) & "¶" & clientIP & "¶¶" & Uri.UnescapeDataString(adrr(4)))
                             While users.WebControlCommand.Count <> 0
                                 System.Threading.Thread.Sleep(100)
                             End While
