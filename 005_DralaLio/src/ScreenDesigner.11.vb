@@ -116,6 +116,7 @@ Partial Public Class ScreenDesigner
                 If EnableConstant.Checked Then
                     ' The constant is checked again against the newly chosen trigger tag.
                     EnableConstantText.Text = ConstantTextCheck(EnableTriggerTag.Text, EnableConstantText.Text)
+                    mdichild.DataGridView1.Rows(mdichild.obje_satır).Cells(21).Tag = "Con" & Chr(2) & EnableConstantText.Text & Chr(2) & CompareType("Enable")
                 End If
             Else
                 EnableCompareMethod.Enabled = False
