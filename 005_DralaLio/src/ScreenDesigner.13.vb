@@ -177,6 +177,7 @@ Partial Public Class ScreenDesigner
 
                 gaughTag = s.DataGridView1.Rows(s.obje_satır).Cells(20).Value
                 gaughTags = Strings.Split(gaughTag, Chr(2))
+                If gaughTags.Length < ValueGaugeControl.SelectedIndex + 2 Then ReDim Preserve gaughTags(ValueGaugeControl.SelectedIndex + 1)
                 ' Only the tag of the gauge selected in ValueGaugeControl is replaced. Tag
                 ' positions match item positions in cell 10.
                 gaughTags(ValueGaugeControl.SelectedIndex) = TagDialog.ComboBox1.Text
