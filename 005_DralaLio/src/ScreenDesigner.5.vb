@@ -255,6 +255,9 @@ Partial Public Class ScreenDesigner
             If i > 2 Then
                 SpaceObjectHorizontalEqual.Enabled = True
                 SpaceObjectVerticalEqual.Enabled = True
+            Else
+                SpaceObjectHorizontalEqual.Enabled = False
+                SpaceObjectVerticalEqual.Enabled = False
             End If
             SizeObjectHorizontalEqual.Enabled = True
             SizeObjectVerticalEqual.Enabled = True
@@ -341,7 +344,7 @@ Partial Public Class ScreenDesigner
             BringToFrontOne.Enabled = False
             SendToBackButton.Enabled = False
             SendToBackOne.Enabled = False
-            AddUserObjectButton.Enabled = False
+            AddUserObjectButton.Enabled = True
         ElseIf CopyButton.Enabled = True Then
             BringToFrontButton.Enabled = True
             BringToFrontOne.Enabled = True
@@ -374,6 +377,8 @@ Partial Public Class ScreenDesigner
         Next
 
     End Sub
+
+    Private objeCursor As Cursor
 
     Private Sub TreeView1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TreeView1.MouseDown
         On Error Resume Next
@@ -451,8 +456,15 @@ Partial Public Class ScreenDesigner
         End If
         ' The toolbox image becomes the cursor while the control is held for dropping. Timer3
         ' restores the default cursor when the button is released.
+        ' The cursor owns the icon handle, so disposing the previous drop cursor releases it.
+        Dim eskiCursor As Cursor = objeCursor
         objeicon = Drawing.Icon.FromHandle(bmp.GetHicon())
-        Me.Cursor = New Cursor(objeicon.Handle)
+        objeCursor = New Cursor(objeicon.Handle)
+        If objeCursor IsNot eskiCursor Then
+            Me.Cursor = objeCursor
+            If eskiCursor IsNot Nothing Then eskiCursor.Dispose()
+        End If
+        If bmp IsNot TreeView1.SelectedNode.Tag Then bmp.Dispose()
         ObjeTut = True
 
         Timer3.Enabled = True
