@@ -16,6 +16,7 @@ Partial Public Class ScreenDesigner
     End Sub
 
     Private Sub RefreshScriptListButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshScriptListButton.Click
+        If ActiveMdiChild Is Nothing Then Exit Sub
         Dim dummy As Screen = ActiveMdiChild
         dummy.screen_script_doldur()
         ScriptListeleriGetir(dummy)
@@ -229,9 +230,6 @@ Partial Public Class ScreenDesigner
             Case 9
                 If AnaSayfa.HelpLanguages = 2 Then
                     TextBox6.Text = "3 ayrı olay için function belirlenebilir. 1- Screen Loading Script: Screen ilk açıldığında çalışan 2- Screen Refresh Script: Screen refresh olduğunda çalışan. 3- Screen Closing Script: Screen kapandığında çalışan. Bu scriptler Script Writer bölümünde oluşturulur."
-                    TextBox6.Text += "3 ayrı olay için function belirlenebilir. 1- Screen Loading Script: Screen ilk açıldığında çalışan 2- Screen Refresh Script: Screen refresh olduğunda çalışan. 3- Screen Closing Script: Screen kapandığında çalışan. Bu scriptler Script Writer bölümünde oluşturulur."
-                    TextBox6.Text += "3 ayrı olay için function belirlenebilir. 1- Screen Loading Script: Screen ilk açıldığında çalışan 2- Screen Refresh Script: Screen refresh olduğunda çalışan. 3- Screen Closing Script: Screen kapandığında çalışan. Bu scriptler Script Writer bölümünde oluşturulur."
-                    TextBox6.Text += "3 ayrı olay için function belirlenebilir. 1- Screen Loading Script: Screen ilk açıldığında çalışan 2- Screen Refresh Script: Screen refresh olduğunda çalışan. 3- Screen Closing Script: Screen kapandığında çalışan. Bu scriptler Script Writer bölümünde oluşturulur."
                 Else
                     TextBox6.Text = "Functions can be associated with 3 events: 1- Screen Loading Script 2- Screen Refresh Script 3- Screen Closing Script Scripts created in Script Writer section."
                 End If
