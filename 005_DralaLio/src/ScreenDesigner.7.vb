@@ -486,6 +486,7 @@ Partial Public Class ScreenDesigner
             TextMultiLine.Checked = s.DataGridView1.Rows(s.obje_satır).Cells(12).Value
         Else
             If KontrolTip.StartsWith("Label") Then
+                TextLength.Visible = False
                 TextMultiLine.Text = "Auto Size"
                 TextMultiLine.Visible = True
                 TextMultiLine.Checked = s.DataGridView1.Rows(s.obje_satır).Cells(12).Value
