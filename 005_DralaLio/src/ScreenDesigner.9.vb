@@ -88,7 +88,7 @@ Partial Public Class ScreenDesigner
         ' them.
         If Not objename.StartsWith("Drawin") And Not objename.StartsWith("ToolSt") Then
             BackOnColor.Visible = True
-            If s.DataGridView1.Item(1, s.obje_satır).Style.BackColor.Name = ("Transparent") Then
+            If s.DataGridView1.Item(0, s.obje_satır).Style.BackColor.Name = ("Transparent") Then
                 Dim box As New TextBox
                 BackOnColor.BackColor = box.BackColor
             Else
@@ -178,7 +178,7 @@ Partial Public Class ScreenDesigner
         On Error Resume Next
         Dim AktifEkran As Screen = ActiveMdiChild
         AktifEkran.DefaultSec_Click(AktifEkran.DefaultSeç, e)
-        BackOnColor.BackColor = AktifEkran.obje.BackColor
+        BackOffColor.BackColor = AktifEkran.obje.BackColor
     End Sub
     Private Sub BackOnImageSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BackOnImageSet.Click
         On Error Resume Next
@@ -196,7 +196,7 @@ Partial Public Class ScreenDesigner
         On Error Resume Next
         Dim AktifEkran As Screen = ActiveMdiChild
         AktifEkran.BackColorEmptySec_Click(AktifEkran.BackColorEmptySeç, e)
-        BackOffColor.BackColor = AktifEkran.DataGridView1.Item(0, AktifEkran.obje_satır).Style.BackColor
+        BackOffColor.BackColor = AktifEkran.DataGridView1.Item(1, AktifEkran.obje_satır).Style.BackColor
     End Sub
     Private Sub BackTriggerTagSet_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BackTriggerTagSet.Click
         On Error Resume Next
