@@ -111,7 +111,7 @@ Partial Public Class ScreenDesigner
     ''' error paths, or the window stays frozen.
     ''' </summary>
     Declare Function LockWindowUpdate Lib "user32" _
-                     (ByVal hwndLock As Long) As Long
+                     (ByVal hwndLock As IntPtr) As Long
 
 #End Region
 
