@@ -742,7 +742,7 @@ Partial Public Class ScriptWriter
         ' next match. A match at index 10 makes the next search start at 11. With no match after
         ' the caret, it wraps to the start of the text. RichTextBoxFinds.None makes the match
         ' case-insensitive.
-        Dim Index As Long = txtSourceCode.Find(SearchText.Text, txtSourceCode.SelectionStart + 1, RichTextBoxFinds.None)
+        Dim Index As Long = txtSourceCode.Find(SearchText.Text, Math.Min(txtSourceCode.SelectionStart + 1, txtSourceCode.TextLength), RichTextBoxFinds.None)
         If Index = -1 Then Index = txtSourceCode.Find(SearchText.Text, 0, _
                                                        RichTextBoxFinds.None)
 
@@ -756,7 +756,7 @@ Partial Public Class ScriptWriter
     Private Sub SearchText_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles SearchText.KeyDown
         If e.KeyCode = Keys.Return Then
             ' Enter in the search box runs the same find-next-with-wrap as the search button.
-            Dim Index As Long = txtSourceCode.Find(SearchText.Text, txtSourceCode.SelectionStart + 1, RichTextBoxFinds.None)
+            Dim Index As Long = txtSourceCode.Find(SearchText.Text, Math.Min(txtSourceCode.SelectionStart + 1, txtSourceCode.TextLength), RichTextBoxFinds.None)
             If Index = -1 Then Index = txtSourceCode.Find(SearchText.Text, 0, _
                                                            RichTextBoxFinds.None)
             If Index > -1 Then
