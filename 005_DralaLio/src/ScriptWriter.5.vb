@@ -33,11 +33,11 @@ Partial Public Class ScriptWriter
                 ' Index 0 means VB with the ' marker; any other index means C# with the // marker.
                 If ToolStripComboBox1.SelectedIndex = 0 Then
                     CommetedChar = CommetedChar + 1
-                    ParseLine_Vb("'" & s & vbLf)
+                    ParseLine_Vb("'" & s & If(StrLine < a.Count, vbLf, ""))
                     CommentedLength = CommentedLength + 1
                 Else
                     CommetedChar = CommetedChar + 2
-                    ParseLine_C("//" & s & vbLf)
+                    ParseLine_C("//" & s & If(StrLine < a.Count, vbLf, ""))
                     CommentedLength = CommentedLength + 2
                 End If
             Else
@@ -105,10 +105,9 @@ Partial Public Class ScriptWriter
             ' comparison is strict.
             If _selectionstart <= txtSourceCode.SelectionStart And _selectionlength + _selectionstart - CommentedLength > txtSourceCode.SelectionStart Then
                 If ToolStripComboBox1.SelectedIndex = 0 Then
-                    ' The count grows for every selected line, whether or not the line began with
-                    ' a marker.
-                    CommentedLength = CommentedLength + 1
+                    ' The count grows only for selected lines that began with a marker.
                     If s.StartsWith("'") Then
+                        CommentedLength = CommentedLength + 1
                         ' Mid is 1-based, so starting at 2 drops the leading quote. "'x = 1"
                         ' becomes "x = 1".
                         ParseLine_Vb(Mid(s, 2, s.Length - 1) & vbLf)
@@ -116,8 +115,8 @@ Partial Public Class ScriptWriter
                         ParseLine_Vb(s & vbLf)
                     End If
                 Else
-                    CommentedLength = CommentedLength + 2
                     If s.StartsWith("//") Then
+                        CommentedLength = CommentedLength + 2
                         ParseLine_C(Mid(s, 3, s.Length - 2) & vbLf)
                     Else
                         ParseLine_C(s & vbLf)
@@ -184,11 +183,11 @@ Partial Public Class ScriptWriter
                     CommetedChar = CommetedChar + 1
                     ' Each selected line gets one tab in both languages, so the end bound and the
                     ' selection grow by one per line.
-                    ParseLine_Vb(vbTab & s & vbLf)
+                    ParseLine_Vb(vbTab & s & If(StrLine < a.Count, vbLf, ""))
                     CommentedLength = CommentedLength + 1
                 Else
                     CommetedChar = CommetedChar + 1
-                    ParseLine_C(vbTab & s & vbLf)
+                    ParseLine_C(vbTab & s & If(StrLine < a.Count, vbLf, ""))
                     CommentedLength = CommentedLength + 1
                 End If
             Else
