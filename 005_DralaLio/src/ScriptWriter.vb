@@ -133,8 +133,8 @@ Partial Public Class ScriptWriter
         If RWTagValue_Check() Then script_test(False, "")
     End Sub
     Private Sub TestRunButon_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TestRunButon.Click
-        ' Errors from the checks or script_test are silently skipped here.
-        On Error Resume Next
+        ' Errors from the checks or script_test are shown to the user here.
+        On Error GoTo TestRunError
 
         ' Answering No skips the script entirely.
         If txtSourceCode.Find("ObjectOfActiveScreene") > -1 Or txtSourceCode.Find("ObjectNameOfActiveScreen") > -1 Or _
@@ -156,6 +156,9 @@ Partial Public Class ScriptWriter
             End If
             Exit Sub
         End If
+        Exit Sub
+TestRunError:
+        MsgBox(Err.Description)
     End Sub
 
     Private Sub ScriptWriter_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
