@@ -59,7 +59,7 @@ Public Class SoundDialog
             ' "siren.wav" (9 chars) becomes "siren" (5 chars).
             soundName = Mid(soundName, 1, soundName.Length - 4)
             For i = 0 To ComboBox3.Items.Count - 1
-                If ComboBox3.Items.Item(i) = soundName Then
+                If String.Equals(CStr(ComboBox3.Items.Item(i)), soundName, StringComparison.OrdinalIgnoreCase) Then
                     MsgBox("This sound file already exists!")
                     Exit Sub
                 End If
@@ -162,7 +162,14 @@ hata:
         mciSendString(strCommand, strErrorBuffer, 128, hWndParent)
         ' Record to the open file under the "capture" alias. 
         strCommand = "record capture"
-        mciSendString(strCommand, strErrorBuffer, 128, hWndParent)
+        If mciSendString(strCommand, strErrorBuffer, 128, hWndParent) <> 0 Then
+            mciSendString("close capture", strErrorBuffer, 128, hWndParent)
+            Button13.Enabled = True
+            Button14.Enabled = True
+            Button16.Enabled = True
+            MsgBox("Sound file can not creating!")
+            Exit Sub
+        End If
 
         SesKayıt = True
 
@@ -198,7 +205,12 @@ hata:
             strErrorBuffer = Space(128)
             ' Save the captured audio to a file. 
             strCommand = "save capture " & """" & AnaSayfa.project_folder & "\" & ComboBox3.Text & ".sfl" & """"
-            mciSendString(strCommand, strErrorBuffer, 128, hWndParent)
+            If mciSendString(strCommand, strErrorBuffer, 128, hWndParent) <> 0 Then
+                mciSendString("close capture", strErrorBuffer, 128, hWndParent)
+                SesKayıt = False
+                MsgBox("Sound file can not creating!")
+                Exit Sub
+            End If
             ' Close the file. 
             strCommand = "close capture"
             mciSendString(strCommand, strErrorBuffer, 128, hWndParent)
