@@ -322,7 +322,7 @@ Partial Public Class Tag_Creator
                 SearchTagCounter += 1
             End If
 
-            If Alarm.AlarmGrid.Rows(counter1).Cells(21).Value <> "" Then
+            If Alarm.AlarmGrid.Rows(counter1).Cells(20).Value <> "" Then
                 SearchTags(SearchTagCounter) = Alarm.AlarmGrid.Rows(counter1).Cells(20).Value
                 SearchTagCounter += 1
             End If
