@@ -93,6 +93,7 @@ Partial Public Class Tag_Creator
             ' Closing brackets are doubled so that a tag name such as "a]b" becomes the column
             ' "[a]]b]".
             ValueArray(TableIndex) &= ",[" & CType(DataGridView1.Rows(historical_satır(i)).Cells(1).Value, String).Replace("]", "]]") & "]"
+            Values = "" : FloatValue = 0 : DateTimefload = Nothing
 
             If (DataGridView1.Rows(historical_satır(i)).Cells(2).Value = "Floatpoint") Then
                 FloatValue = DataGridView1.Rows(historical_satır(i)).Cells(3).Value
@@ -125,6 +126,7 @@ Partial Public Class Tag_Creator
         ' "045".
         If Cycle.Interval Mod 1000 <> 0 Then
             DateTmNow = Now
+            Values = DateTmNow.ToString("G", System.Globalization.CultureInfo.CreateSpecificCulture("en-US"))
             DelayTimeMillisecond = DateTmNow.Millisecond
             If DelayTimeMillisecond < 10 Then
                 DelayTimeMillisecond = "00" & DelayTimeMillisecond
@@ -281,6 +283,7 @@ L0:
 L2:
 
         On Error Resume Next
+        If red_client IsNot Nothing Then red_client.Close()
         If Mark = False And SendServer <> "" Then
             Mark = True
             If RedundanduntIpSira Then
@@ -356,8 +359,8 @@ L2:
                     lparams.Add(ServerIp2Array)
                     Dim TmpQue As String = RedundantQuery(0)
                     For I = 1 To RedundantQuery.Count - 1
-                        TmpQue &= RedundantQuery(I)
                         If I > 1000 Then Exit For
+                        TmpQue &= RedundantQuery(I)
                     Next
                     lparams.Add(TmpQue)
                     lparams.Add(I - 1)
@@ -381,8 +384,8 @@ L2:
                     Dim I As Integer
                     Dim TmpQue As String = RedundantQuery(0)
                     For I = 1 To RedundantQuery.Count - 1
-                        TmpQue &= RedundantQuery(I)
                         If I > 1000 Then Exit For
+                        TmpQue &= RedundantQuery(I)
                     Next
                     lparams.Add(TmpQue)
                     lparams.Add(I - 1)
