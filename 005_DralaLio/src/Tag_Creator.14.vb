@@ -133,6 +133,7 @@ Partial Public Class Tag_Creator
 
         ServerView.Nodes.Clear()
         ItemView.Items.Clear()
+        UpdateItemCount(-totalItemCount)
 
         For Each key In opcServerTable.Keys
             server = opcServerTable(key)
