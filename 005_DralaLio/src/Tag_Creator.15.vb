@@ -261,9 +261,7 @@ Partial Public Class Tag_Creator
                     'tag listede var mı?
                     Dim ListPosition As Integer = -1
                     ListPosition = Array.IndexOf(TagTableTagName, MpiSrvObj(4, i))
-                    If ListPosition > -1 Then
-                        MainListIndex(i) = ListPosition
-                    End If
+                    MainListIndex(i) = ListPosition
                 Next
                 kontrol.MainTagIndex = MainListIndex
 
@@ -323,6 +321,7 @@ h:
     Private Sub MpiServer1_ReadValue_(ByVal sender As Object, ByVal TagId As UInt32, ByVal Value As String)
         ' Values are dropped unless Connected is set.
         If Connected = False Then Exit Sub
+        If sender.MainTagIndex(TagId) < 0 Then Exit Sub
         ValueRead(sender.MainTagIndex(TagId), Value)
     End Sub
     Private Sub AddModbusNet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddModbusNet.Click
