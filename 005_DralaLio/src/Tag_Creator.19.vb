@@ -266,7 +266,7 @@ found:
                     Dim tagIdx As Integer = -1
 
                     tagIdx = Array.IndexOf(Tag_Creator.TagTableTagName, myArray(4, yenile))
-                    If tagIdx > -1 Then MainTagIdx(yenile) = tagIdx
+                    MainTagIdx(yenile) = tagIdx
                 Next
 
                 ' Must be set before Connect_, because ReadValue_ translates TagId through
@@ -327,6 +327,7 @@ err:
         ' TagId is the driver's tag position, not a grid row.
         If Connected = False Then Exit Sub
         Dim tagId1 As Integer = sender.MainTagIndex(TagId)
+        If tagId1 < 0 Then Exit Sub
         ValueRead(tagId1, Value)
     End Sub
 #End Region
