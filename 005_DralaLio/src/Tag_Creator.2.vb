@@ -100,6 +100,8 @@ Partial Public Class Tag_Creator
                                 Help.ShowHelp(Me, "DralaLio_Tr_Help.chm", "Profinet.html")
                             Case 7
                                 Help.ShowHelp(Me, "DralaLio_Tr_Help.chm", "Host-Link.html")
+                            Case 8
+                                Help.ShowHelp(Me, "DralaLio_Tr_Help.chm", "Mewtocol.html")
                         End Select
                         Exit Do
                     Case Else
