@@ -65,6 +65,14 @@ Partial Public Class Tag_Creator
         For Each ctrl As Control In SplitContainer9.Panel2.Controls
             If ctrl.Name = TreeView7.SelectedNode.Text Then
                 SplitContainer9.Panel2.Controls.Remove(ctrl)
+                Dim Host As HostLink.HostLink_ = TryCast(ctrl, HostLink.HostLink_)
+                If Host IsNot Nothing Then
+                    RemoveHandler Host.ReadValue_, AddressOf Hostlink1_ReadValue_
+                    RemoveHandler Host.Connected_, AddressOf Hostlink1_Connected_
+                    RemoveHandler Host.GenericErr_, AddressOf Hostlink1_GenericErr_
+                    RemoveHandler Host.TimeOut_, AddressOf Hostlink1_TimeOut_
+                End If
+                ctrl.Dispose()
                 TreeView7.SelectedNode.Remove()
                 If TreeView7.Nodes.Count > 0 Then
                     TreeView7.SelectedNode = TreeView7.Nodes(0)
