@@ -73,9 +73,9 @@ Hata:
         TreeView8.SelectedNode.ImageIndex = 1
         TreeView8.SelectedNode.SelectedImageIndex = 1
         Dim strPath As String = Application.ExecutablePath
-        ' This removes the last 9 characters of the executable path and appends the default file
+        ' This takes the folder of the executable path and appends the default file
         ' name. For example, "C:\App\DralaLio.exe" gives "C:\App\Mewtocol_Default.mwt".
-        strPath = Mid(strPath, 1, strPath.Length - 9) & "Mewtocol_Default.mwt"
+        strPath = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(strPath), "Mewtocol_Default.mwt")
         If My.Computer.FileSystem.FileExists(strPath) Then _Mewtocol.LoadSettings_ = strPath
     End Sub
 
@@ -138,6 +138,7 @@ Hata:
         For Each ctl As Control In SplitContainer10.Panel2.Controls
             If ctl.Name = TreeView8.SelectedNode.Text Then
                 SplitContainer10.Panel2.Controls.Remove(ctl)
+                ctl.Dispose()
                 TreeView8.SelectedNode.Remove()
                 If TreeView8.Nodes.Count > 0 Then TreeView8.SelectedNode = TreeView8.Nodes(0)
                 ' Leaving right after Remove keeps the For Each from continuing over the changed
