@@ -67,7 +67,7 @@ Partial Public Class Tag_Creator
                 For j As Integer = 0 To CInt((arry.Length / 7) - 1)
                     indx = -1
                     indx = Array.IndexOf(TagTableTagName, arry(4, j))
-                    If indx > -1 Then indexArray(j) = indx
+                    indexArray(j) = indx
                 Next
                 ' MainTagIndex maps a station tag position to its grid row. ReadValue and the
                 ' value_yaz writers depend on this mapping.
