@@ -212,7 +212,7 @@ Partial Public Class Tag_Creator
                     Else
 
 
-                        DisableServer.Add(TcpIp_Query(0)(CountTag))
+                        If DisableServer.IndexOf(TcpIp_Query(0)(CountTag)) = -1 Then DisableServer.Add(TcpIp_Query(0)(CountTag))
 
                         ' Resetting the flag lets TcpFindAlternateIp swap this server's address
                         ' once.
