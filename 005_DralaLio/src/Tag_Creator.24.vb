@@ -87,7 +87,7 @@ Partial Public Class Tag_Creator
                         TagIndex.Add(t & "¶" & tempTagIndex(t))
                         TagIndexRead += t & Chr(2)
                     Else
-                        Dim Tcp_Query As String = tempTagName(t) & "¶" & t & "¶" & DataGridView1.Rows(tempTagIndex(t)).Cells(3).Value & Chr(2)
+                        Dim Tcp_Query As String = tempTagName(t) & "¶" & tempTagType(t) & "¶" & DataGridView1.Rows(tempTagIndex(t)).Cells(3).Value & Chr(2)
                         TcpWriteQuery.Add(Tcp_Query)
                         TcpWriteTagId.Add(tempTagIndex(t))
                         TcpWriteServerId.Add(TcpSrv)
@@ -328,7 +328,7 @@ L3:
 ' Case-insensitive prefix search on column 1. It starts below the current row and wraps to the top
 ' once, so at most two passes are made.
 L0:     For i = FirstIndex To DataGridView1.RowCount - 1
-            If DataGridView1.Rows(i).Cells(1).Value.ToString.ToLower.StartsWith(SearchText.Text.ToLower) Then
+            If DataGridView1.Rows(i).Cells(1).Value IsNot Nothing AndAlso DataGridView1.Rows(i).Cells(1).Value.ToString.ToLower.StartsWith(SearchText.Text.ToLower) Then
                 DataGridView1.CurrentCell = DataGridView1.Rows(i).Cells(1)
                 Exit Sub
             End If
