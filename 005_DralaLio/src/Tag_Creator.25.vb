@@ -402,7 +402,7 @@ Partial Public Class Tag_Creator
             Else
                 PlcNodeInfo8 = "" 'Kullanýcý eðer Plc name deðiþtirmiþe net infodan bulamaz ve listte bulunmaz.Yukarýda Index bulunamaz.Bunu önlemek için bu kod var
             End If
-            For PlcForNum8 = Nothing To (PlcTagListPanel8.Length / 7) - 1
+            For PlcForNum8 = Nothing To (PlcTagListPanel8.Length / 8) - 1
                 x = x + 1
                 Dimen8(0) = PlcListPanel8.Name
                 Dimen8(1) = PlcNodeInfo8
@@ -520,6 +520,13 @@ OpenXL_Exit:
 
         ' Errors during cleanup are ignored so that they cannot jump back into OpenXL_Err.
         On Error Resume Next
+
+        If xlApp IsNot Nothing Then
+            xlApp.DisplayAlerts = False
+            xlApp.Quit()
+            Marshal.ReleaseComObject(xlApp)
+            xlApp = Nothing
+        End If
 
         System.Threading.Thread.CurrentThread.CurrentCulture = CurrentDebug
 

@@ -46,6 +46,9 @@ namespace Microsoft.Office.Interop.Excel
             }
         }
 
+        /// <summary>There are no prompts to show: the setting is kept and nothing else.</summary>
+        public bool DisplayAlerts { get; set; }
+
         public void Quit()
         {
             foreach (Workbook wb in workbooks) wb.Close();
