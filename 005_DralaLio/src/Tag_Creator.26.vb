@@ -15,13 +15,6 @@ Partial Public Class Tag_Creator
         Else
             Exit Sub
         End If
-        ' The PLC name and info lists are parallel and are rebuilt from the protocol sheets below.
-        ' Clearing both here keeps index n of one matching index n of the other.
-        AnaSayfa.PlcNameListArr.Clear()
-        AnaSayfa.PlcNameListArr.TrimToSize()
-        AnaSayfa.PlcInfoListArr.Clear()
-        AnaSayfa.PlcInfoListArr.TrimToSize()
-
         Cursor.Current = Cursors.WaitCursor
         Dim hata, i, k As Integer, Chart_() As String
         Dim TextKontrol() As Boolean, Tabletext As String
@@ -73,6 +66,12 @@ Partial Public Class Tag_Creator
             MsgBox("Invalid Excel Sheet Collection")
             GoTo ccv
         Else
+            ' The PLC name and info lists are parallel and are rebuilt from the protocol sheets below.
+            ' Clearing both here keeps index n of one matching index n of the other.
+            AnaSayfa.PlcNameListArr.Clear()
+            AnaSayfa.PlcNameListArr.TrimToSize()
+            AnaSayfa.PlcInfoListArr.Clear()
+            AnaSayfa.PlcInfoListArr.TrimToSize()
             DataGridView1.Rows.Clear()
             Chart_ = {}
             ReDim Chart_(7)
@@ -431,6 +430,7 @@ Partial Public Class Tag_Creator
 
                         End If
                     Next
+                    i = k - 1
                 Else
                     ' A tag missing from the registered list is reported on its own row only.
                     ReDim Preserve HataMsg_NT(HataMsg_NT.Length)
@@ -453,7 +453,7 @@ Partial Public Class Tag_Creator
                 End If
             Next
 
-            If HataMsg_NT.Length > 0 Or HataMsg1.Length > 0 Or HataMsg2.Length > 0 Then
+            If HataMsg_NT.Length > 0 Or HataMsg1.Length > 0 Or HataMsg2.Length > 0 Or HataMsg_OPC.Length > 0 Then
                 HataMsg_NT = HataMsg_NT : HataMsg1 = HataMsg1
                 Dim invalidtaglistform As New System.Windows.Forms.Form
                 invalidtaglistform.Text = "Invalid Tag List Table."
@@ -479,6 +479,15 @@ Partial Public Class Tag_Creator
                     display.Text &= HataMsg_NT(i) & vbCrLf
                 Next
                 If HataMsg_NT.Length > 0 Then
+                    display.Text &= "------------------------------" & vbCrLf
+                End If
+                If HataMsg_OPC.Length > 0 Then
+                    display.Text &= "Tag Name Or Network Synchronization Fault(From Opc Client):" & vbCrLf
+                End If
+                For i = 0 To HataMsg_OPC.Length - 1
+                    display.Text &= HataMsg_OPC(i) & vbCrLf
+                Next
+                If HataMsg_OPC.Length > 0 Then
                     display.Text &= "------------------------------" & vbCrLf
                 End If
                 If HataMsg1.Length > 0 Then
