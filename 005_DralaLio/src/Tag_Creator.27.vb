@@ -131,6 +131,7 @@ A:
                 ' and slave files have no "C" lines.
                 If tip <> "Profinet" And tip <> "Modbus Rtu Slave" Then
 
+                    linetag = ""
                     For k = j To datagrid.Rows.Count - 2
                         If lineb <> datagrid.Rows(k).Cells(2).Value Then Exit For
                         If linetag <> (datagrid.Rows(k).Cells(3).Value & "'" & datagrid.Rows(k).Cells(4).Value) Then
@@ -192,12 +193,14 @@ hata:
         sw.Close()
 
 yaz:
-        On Error Resume Next
+        On Error GoTo -1
+        On Error GoTo hata
         If i >= datagrid.RowCount - 1 Then GoTo X
 
         GoTo L10
 
 X:
+        On Error Resume Next
         ' The network builder runs once, after all device files are written.
         Select Case tip
 
