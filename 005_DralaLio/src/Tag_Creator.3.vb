@@ -151,6 +151,7 @@ en_001:
 
                         If Not IsNumeric(DataGridView1.Rows(z_05).Cells(7).Value) Then
                             DataGridView1.Rows(z_05).Cells(7).Value = ""
+                            Continue For
 
                         ElseIf DataGridView1.Rows(z_05).Cells(7).Value < 1 Then
                             DataGridView1.Rows(z_05).Cells(7).Value = ""
@@ -174,9 +175,12 @@ en_001:
 
                                 Case "String", "Date Time"
                                     DataGridView1.Rows(z_05).Cells(7).Value = ""
+                                    Continue For
 
                                 Case Else
                                     If DataGridView1.Rows(z_05).Cells(7).Value < 30001 Then DataGridView1.Rows(z_05).Cells(7).Value = 30001
+                                    If (DataGridView1.Rows(z_05).Cells(2).Value = "Floatpoint" Or DataGridView1.Rows(z_05).Cells(2).Value.ToString.EndsWith("32")) _
+                                    And DataGridView1.Rows(z_05).Cells(7).Value > 105535 Then DataGridView1.Rows(z_05).Cells(7).Value = 105535
 
                             End Select
 
