@@ -195,6 +195,7 @@ Partial Public Class Tag_Creator
         ' "Internal\Scale\<source>\<TextBox2>\<TextBox3>\<TextBox5>\<TextBox4>\<decimals>". For
         ' example, "Internal\Scale\Tank1\0\65535\0\100\3". TextBox5 comes before TextBox4 both
         ' when reading and when writing, so the two orders must stay the same.
+        If DataGridView1.CurrentCellAddress.Y < 0 Then Exit Sub
         st = Split(DataGridView1.Rows.Item(DataGridView1.CurrentCellAddress.Y).Cells(0).Value, "\")
         ScaleTag.DataGridView1.Rows.Clear()
         ScaleTag.ComboBox1.Items.Clear()
@@ -317,6 +318,7 @@ Partial Public Class Tag_Creator
         Dim st() As String
         Dim st1 As String
         Dim y As Integer
+        If DataGridView1.CurrentCellAddress.Y < 0 Then Exit Sub
         st = Split(DataGridView1.Rows.Item(DataGridView1.CurrentCellAddress.Y).Cells(0).Value, "\")
         If st.Length > 1 Then
             If st(0) = "Internal" And st(1) = "Scale" Then
