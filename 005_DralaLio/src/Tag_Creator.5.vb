@@ -313,7 +313,7 @@ hata:
                             ' A column whose SQL type no longer matches the tag type is dropped,
                             ' and its name is queued in AlterColumnTable so it is added again with
                             ' the right type.
-                            If SQLTipControl(Me.DataGridView1.Rows(ekleme).Cells(2).Value, SqlColumnType.Item(said)) = False Then
+                            If (SQLTipControl(Me.DataGridView1.Rows(ekleme).Cells(2).Value, SqlColumnType.Item(said)) = False) And Not ((Me.DataGridView1.Rows(ekleme).Cells(0).Value <> "SQL Inp.\Out.") And (Me.DataGridView1.Rows(ekleme).Cells(4).Value = "Not Historical")) Then
                                 'eğer type eşleşmiyorsa bunu alta alıyoruz ve sql atılacak
                                 DropColumn.Add(SqlColumnName.Item(said))
                                 DropColumnTable.Add(TableNamelist.Item(sonuc))
@@ -501,6 +501,7 @@ hata:
 ' Each ALTER runs without a transaction, so statements that ran before the error stay applied.
 hata2:
         Cursor.Current = Cursors.Default
+        If sqlcomm IsNot Nothing Then sqlcomm.Close()
         MessageBox.Show(Err.Description, "SQL Server error message!")
 
         If Not Ek_Tag = "" Then
@@ -552,6 +553,8 @@ hata2:
         Return True
 
 hata:
+        If cmdr IsNot Nothing Then cmdr.Close()
+        If sqlcomm IsNot Nothing Then sqlcomm.Close()
         MessageBox.Show(Err.Description, "SQL Server Connection Error!")
         Return False
 
