@@ -244,9 +244,9 @@ Hata:
 
 
     Private Sub TabControl1_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
-        ' Errors are skipped so that index_old is still updated and the next switch writes back
-        ' the correct tab.
-        On Error Resume Next
+        ' Errors are reported and the remaining steps still run, so index_old is updated and the
+        ' next switch writes back the correct tab.
+        On Error GoTo Hata
         ' Declared As Object so NotAvailableTagName is bound at runtime. Every device panel must
         ' provide that method.
         Dim selected_panel As Object
@@ -291,7 +291,7 @@ Hata:
         Dim panel9tag As Control
         Dim panel10tag As Control
 
-        If TabControl1.SelectedIndex = 2 Then
+        If TabControl1.SelectedIndex = 2 AndAlso TreeView2.SelectedNode IsNot Nothing Then
             ' A panel is matched when its Name equals the text of the node selected in that tab's
             ' tree.
             For Each panel2 In SplitContainer5.Panel2.Controls
@@ -302,7 +302,7 @@ Hata:
             Next
         End If
 
-        If TabControl1.SelectedIndex = 3 Then
+        If TabControl1.SelectedIndex = 3 AndAlso TreeView4.SelectedNode IsNot Nothing Then
             For Each panel10 In SplitContainer1.Panel2.Controls
                 If panel10.Name = TreeView4.SelectedNode.Text Then
                     selected_panel = panel10
@@ -311,7 +311,7 @@ Hata:
             Next
         End If
 
-        If TabControl1.SelectedIndex = 4 Then
+        If TabControl1.SelectedIndex = 4 AndAlso TreeView3.SelectedNode IsNot Nothing Then
             For Each panel5tag In SplitContainer6.Panel2.Controls
                 If panel5tag.Name = TreeView3.SelectedNode.Text Then
                     selected_panel = panel5tag
@@ -320,7 +320,7 @@ Hata:
             Next
         End If
 
-        If TabControl1.SelectedIndex = 5 Then
+        If TabControl1.SelectedIndex = 5 AndAlso TreeView5.SelectedNode IsNot Nothing Then
             For Each panel7tag In SplitContainer7.Panel2.Controls
                 If panel7tag.Name = TreeView5.SelectedNode.Text Then
                     selected_panel = panel7tag
@@ -329,7 +329,7 @@ Hata:
             Next
         End If
 
-        If TabControl1.SelectedIndex = 6 Then
+        If TabControl1.SelectedIndex = 6 AndAlso TreeView6.SelectedNode IsNot Nothing Then
             For Each panel8tag In SplitContainer8.Panel2.Controls
                 If panel8tag.Name = TreeView6.SelectedNode.Text Then
                     selected_panel = panel8tag
@@ -338,7 +338,7 @@ Hata:
             Next
         End If
 
-        If TabControl1.SelectedIndex = 7 Then
+        If TabControl1.SelectedIndex = 7 AndAlso TreeView7.SelectedNode IsNot Nothing Then
             For Each panel9tag In SplitContainer9.Panel2.Controls
                 If panel9tag.Name = TreeView7.SelectedNode.Text Then
                     selected_panel = panel9tag
@@ -347,7 +347,7 @@ Hata:
             Next
         End If
 
-        If TabControl1.SelectedIndex = 8 Then
+        If TabControl1.SelectedIndex = 8 AndAlso TreeView8.SelectedNode IsNot Nothing Then
             For Each panel10tag In SplitContainer10.Panel2.Controls
                 If panel10tag.Name = TreeView8.SelectedNode.Text Then
                     selected_panel = panel10tag
@@ -357,6 +357,11 @@ Hata:
         End If
 
         index_old = TabControl1.SelectedIndex
+        Exit Sub
+
+Hata:
+        MessageBox.Show(Err.Description)
+        Resume Next
 
     End Sub
 
