@@ -299,7 +299,7 @@ a:
             RtuNetYol = TreeView5.SelectedNode.Text
         End If
 
-        If RtuNodeOld = RtuNetYol Then
+        If RtuSlvNodeOld = RtuNetYol Then
             Exit Sub
         End If
 
