@@ -44,9 +44,10 @@ Public Class WebProcessClass
 
         Do
             bytesRead = networkStream.Read(bytes, 0, bytes.Length)
+            request = request & Encoding.ASCII.GetString(bytes, 0, bytesRead)
             System.Threading.Thread.Sleep(1)
         Loop While networkStream.DataAvailable
-        httpRequestLine = Encoding.ASCII.GetString(bytes, 0, bytesRead)
+        httpRequestLine = request
 
 
         Dim rootFolder = AnaSayfa.project_folder & "\WWWRoot\"
@@ -66,19 +67,18 @@ Public Class WebProcessClass
                 If methodstring(1).StartsWith("/html_form_action.asp?") Then
                     Dim gelen_url = Split(methodstring(1), "?")
                     Dim usr_pas = Split(gelen_url(1), "&")
-                    usr_name = Mid(usr_pas(0), 6, usr_pas(0).Length)
-                    Psw = Mid(usr_pas(1), 5, usr_pas(1).Length)
+                    usr_name = Uri.UnescapeDataString(Mid(usr_pas(0), 6, usr_pas(0).Length).Replace("+", " "))
+                    Psw = Uri.UnescapeDataString(Mid(usr_pas(1), 5, usr_pas(1).Length).Replace("+", " "))
 
                     Dim indx = RuntimeScreen.WebUser.IndexOf(usr_name)
 
                     If indx > -1 Then
 
-                        If RuntimeScreen.WebPassword(indx) = Psw Or (usr_name = "Administrator" And Psw = "<ADMIN_PASSWORD>") Then
-                            Dim bytes_txtpass As Object = System.Text.Encoding.ASCII.GetBytes(usr_name & Psw & Now.ToString)
-                            Dim pass As Double = 98.7654321
-                            For i As Integer = 0 To bytes_txtpass.Length - 1
-                                pass = pass * bytes_txtpass(i)
-                            Next
+                        If RuntimeScreen.WebPassword(indx) = Psw Then
+                            Dim bytes_txtpass(15) As Byte
+                            Dim rng As New System.Security.Cryptography.RNGCryptoServiceProvider()
+                            rng.GetBytes(bytes_txtpass)
+                            Dim pass As String = BitConverter.ToString(bytes_txtpass).Replace("-", "")
 
 
                             HTTPSession.User_Arr_Name.Add(usr_name)
@@ -522,6 +522,11 @@ Byz_Source_2:
         End If '----------------------------------
 
 send_response:
+        If filebytes Is Nothing Then
+            writeBuffer = Encoding.ASCII.GetBytes("HTTP/1.0 404 Not Found" & vbCrLf & "Server: WebServer 1.0" & vbCrLf & "Content-Length: 0" & vbCrLf & vbCrLf)
+            networkStream.Write(writeBuffer, 0, writeBuffer.Length)
+            Exit Sub
+        End If
         headerString = "HTTP/1.0 200 OK" & vbCrLf & _
             "Server: WebServer 1.0" & vbCrLf & _
             "Content-Length: " & filebytes.Length & vbCrLf & _
@@ -723,6 +728,7 @@ err_button:
         If httpRequest.EndsWith("gif") Then Return "image/gif"
         If httpRequest.EndsWith("jpg") Then Return "image/jpeg"
         If httpRequest.EndsWith("jpeg") Then Return "image/jpeg"
+        If httpRequest.EndsWith("png") Then Return "image/png"
         If httpRequest.EndsWith("pdf") Then Return "application/pdf"
         If httpRequest.EndsWith("pdf") Then Return "application/pdf"
         If httpRequest.EndsWith("doc") Then Return "application/msword"
