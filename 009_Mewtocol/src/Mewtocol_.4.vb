@@ -33,10 +33,10 @@ Partial Public Class Mewtocol_
         For satır = 0 To (DataGridView2.RowCount - 1)
             DataGridView2.Rows(satır).Cells(8).Value = ""
             ' True only on the last row, which always closes the group. A Boolean there is sized
-            ' as one word (2 bytes) so the range covers it.
+            ' as one word (2 bytes) so the range covers it, or as one contact of T and C.
             If (DataGridView2.RowCount - 1) <= satır Then
                 If DataGridView2.Rows(satır).Cells(9).Value = 0 Then
-                    toplam_uzunluk += 2
+                    toplam_uzunluk += If(DataGridView2.Rows(satır).Cells(3).Value.ToString.StartsWith("T") Or DataGridView2.Rows(satır).Cells(3).Value.ToString.StartsWith("C"), 1, 2)
                 Else
                     toplam_uzunluk = DataGridView2.Rows(satır).Cells(9).Value + toplam_uzunluk
                 End If
@@ -44,8 +44,14 @@ Partial Public Class Mewtocol_
                 toplam_uzunluk = DataGridView2.Rows(satır).Cells(9).Value + toplam_uzunluk
                 ' A row joins the group only if Cells(0) and Cells(1) match the group's first row
                 ' and its address follows the previous one.
-                If DataGridView2.Rows(yeni_satır_index).Cells(0).Value <> DataGridView2.Rows(satır + 1).Cells(0).Value Then GoTo yenileştir
-                If DataGridView2.Rows(yeni_satır_index).Cells(1).Value <> DataGridView2.Rows(satır + 1).Cells(1).Value Then GoTo yenileştir
+                If DataGridView2.Rows(yeni_satır_index).Cells(0).Value <> DataGridView2.Rows(satır + 1).Cells(0).Value Then
+                    If DataGridView2.Rows(satır).Cells(9).Value = 0 Then toplam_uzunluk += If(DataGridView2.Rows(satır).Cells(3).Value.ToString.StartsWith("T") Or DataGridView2.Rows(satır).Cells(3).Value.ToString.StartsWith("C"), 1, 2)
+                    GoTo yenileştir
+                End If
+                If DataGridView2.Rows(yeni_satır_index).Cells(1).Value <> DataGridView2.Rows(satır + 1).Cells(1).Value Then
+                    If DataGridView2.Rows(satır).Cells(9).Value = 0 Then toplam_uzunluk += If(DataGridView2.Rows(satır).Cells(3).Value.ToString.StartsWith("T") Or DataGridView2.Rows(satır).Cells(3).Value.ToString.StartsWith("C"), 1, 2)
+                    GoTo yenileştir
+                End If
                 Dim temp_txt As String() = Split(DataGridView2.Rows(satır).Cells(3).Value, " ") 'Bölgeyi alalım, örnek: D100
                 Dim temp_adres As String() = Split(temp_txt(1), ".") ' ".00" kısmından kurtarıyapım
                 temp_txt = Split(DataGridView2.Rows(satır + 1).Cells(3).Value, " ")
@@ -119,9 +125,11 @@ yenileştir:
             If Query(6) <> vbNullChar Then temp_query &= Query(6)
             If Query(7) <> vbNullChar Then temp_query &= Query(7)
             temp_query &= hex_byte_adres
-            ' For T and C the count is in contacts, so it is rounded up to whole 16-contact words.
+            ' For T and C the count is in contacts, counted from the start of the first word, so it
+            ' is rounded up to whole 16-contact words.
             ' For example, 20 contacts gives 2 words, which is 4 bytes.
             If DataGridView2.Rows(satır).Cells(3).Value.ToString.StartsWith("T") Or DataGridView2.Rows(satır).Cells(3).Value.ToString.StartsWith("C") Then
+                toplam_uzunluk += CInt(Split(DataGridView2.Rows(yeni_satır_index).Cells(3).Value, " ")(1)) Mod 16
                 i_word = toplam_uzunluk / 16
                 If (i_word * 16) < toplam_uzunluk Then i_word += 1
                 toplam_uzunluk = i_word * 2
