@@ -180,7 +180,7 @@ Partial Public Class Mewtocol_
     End Function
 
     Function StationAdrBul()
-        Dim a As Integer = -1
+        Dim a As Integer = 0
 0:      a = a + 1
         Dim eleman() As String
         Dim ele() As String
@@ -379,8 +379,8 @@ Partial Public Class Mewtocol_
         If integer_kontrol("Usigned int16", CycleSec.Text) = False Then
             Exit Sub
         End If
-        ' This handler accepts 1 to 100.
-        If CycleSec.Text < 1 Or CycleSec.Text > 100 Then
+        ' This handler accepts 1 to 10000.
+        If CycleSec.Text < 1 Or CycleSec.Text > 10000 Then
             CycleSec.BackColor = Color.Salmon
             Exit Sub
         End If
