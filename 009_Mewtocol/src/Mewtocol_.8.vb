@@ -308,7 +308,7 @@ Cik:
     End Sub
 
     Private Sub Kaydet()
-        Dim yaz As System.IO.StreamWriter
+        Dim yaz As System.IO.StreamWriter = Nothing
         Dim Satir As String
         Try
             ' In group view, GroupGotur runs with the selected node's text before anything is
@@ -349,6 +349,12 @@ Cik:
             Next
             yaz.Close()
         Catch ex As Exception
+            If yaz IsNot Nothing Then
+                Try
+                    yaz.Close()
+                Catch
+                End Try
+            End If
             RaiseEvent GenericErr_(Me, "File Save Error:" & ex.Message)
         End Try
 
