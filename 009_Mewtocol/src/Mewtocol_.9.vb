@@ -8,11 +8,14 @@ Partial Public Class Mewtocol_
 #Region " Event Free Public Function dan Property "
     Public Property NetworkInfo_() As String
         Get
-            Return TreeView1.Nodes(0).Text
+            If TreeView1.Nodes.Count > 0 Then Return TreeView1.Nodes(0).Text
+            Return ""
         End Get
         Set(ByVal value As String)
             If TreeView1.Nodes.Count > 0 Then
-                PollTime = value
+                ' The poll interval is the seventh comma-separated field of the network text.
+                Dim InfoParts() As String = Split(value, ",", , CompareMethod.Binary)
+                If InfoParts.Length > 6 Then PollTime = Val(InfoParts(6))
                 TreeView1.Nodes(0).Text = value
             End If
         End Set
