@@ -10,12 +10,12 @@ Partial Class Mewtocol_
     Private Sub KayitGetir()
         Try
             Acılıs()
-            ' xsira and ysira count the A and B lines read so far. A B line goes under the latest
+            ' xsira counts the A lines read so far and ysira the B lines under the latest A. A B line goes under the latest
             ' A, and a C line uses ysira to find its parent. A B before any A, or a C before any
             ' B, indexes -1 and ends the load through the catch.
             Dim xsira, ysira As Integer
             If My.Computer.FileSystem.FileExists(FileName_) Then
-                Dim objReader As System.IO.StreamReader = GetStreamReader()
+                Using objReader As System.IO.StreamReader = GetStreamReader()
                 Dim dizi() As String
                 Dim txt As String
 
@@ -95,6 +95,7 @@ Partial Class Mewtocol_
                     If dizi(0) = "A" Then
                         TreeView1.Nodes.Add(dizi(1))
                         xsira += 1
+                        ysira = 0
                     End If
 
                     If dizi(0) = "B" Then
@@ -116,13 +117,14 @@ Partial Class Mewtocol_
                             DataGridView2.Rows(DataGridView2.RowCount - 1).Cells(3).Value = dizi(4)
                             DataGridView2.Rows(DataGridView2.RowCount - 1).Cells(4).Value = dizi(5)
                             DataGridView2.Rows(DataGridView2.RowCount - 1).Cells(5).Value = dizi(6)
-                            DataGridView2.Rows(DataGridView2.RowCount - 1).Cells(6).Value = dizi(7)
-                            DataGridView2.Rows(DataGridView2.RowCount - 1).Cells(7).Value = dizi(8)
+                            If dizi.Length > 7 Then DataGridView2.Rows(DataGridView2.RowCount - 1).Cells(6).Value = dizi(7)
+                            If dizi.Length > 8 Then DataGridView2.Rows(DataGridView2.RowCount - 1).Cells(7).Value = dizi(8)
                         End If
                     End If
 
                 Loop
                 objReader.Close()
+                End Using
             End If
         Catch ex As Exception
             RaiseEvent GenericErr_(Me, "File Load Error:" & ex.Message)
@@ -230,6 +232,10 @@ Partial Class Mewtocol_
             End If
         End Get
         Set(ByVal value As String)
+            If TagId > DataGridView2.RowCount - 1 Then
+                RaiseEvent SetErr_(Me, TagId)
+                Exit Property
+            End If
             ' When not connected, the current value is re-reported with ReadValue_, so the host
             ' can undo its edit, and then SetErr_ is raised.
             If Connect_ = False Then
@@ -240,10 +246,6 @@ Partial Class Mewtocol_
             ' An empty value writes nothing and only re-reports the current value.
             If value = "" Then
                 RaiseEvent ReadValue_(Me, TagId, DataGridView2.Rows(TagId).Cells(6).Value)
-                Exit Property
-            End If
-            If TagId > DataGridView2.RowCount - 1 Then
-                RaiseEvent SetErr_(Me, TagId)
                 Exit Property
             End If
             ' If the value does not fit the column 5 type, the old value is re-reported and
