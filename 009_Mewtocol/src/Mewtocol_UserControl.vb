@@ -39,7 +39,7 @@ Partial Public Class Mewtocol_
 
         'bu kısımda aynı grubuma sahip node header ları buluyor
         For Ii = 0 To DataGridView2.RowCount - 1 Step +1
-            If StrArray(0) = DataGridView2.Rows(Ii).Cells(1).Value Then
+            If StrArray(0) = DataGridView2.Rows(Ii).Cells(1).Value AndAlso FGroupName = DataGridView2.Rows(Ii).Cells(0).Value Then
                 Head(Louse) = Ii
                 Louse += 1
             End If
@@ -257,8 +257,8 @@ Partial Public Class Mewtocol_
         ' Clipboard text is this marker followed by one "¶"-terminated record per row, with the
         ' five cells joined by Chr(2). Two rows give marker¶a␂b␂c␂d␂e¶f␂g␂h␂i␂j¶.
         Dim SirtV As String = "CopyRow_DralaLio¶"
-        For Ii = 0 To DataGridView1.RowCount - 2
-            If (DataGridView1.Rows(Ii).Selected = True) Or (DataGridView1.Rows(Ii).Cells(0).Selected = True) Then
+        For Ii = 0 To DataGridView1.RowCount - 1
+            If Not DataGridView1.Rows(Ii).IsNewRow AndAlso ((DataGridView1.Rows(Ii).Selected = True) Or (DataGridView1.Rows(Ii).Cells(0).Selected = True)) Then
                 SirtV = SirtV & DataGridView1.Rows(Ii).Cells(0).Value & Chr(2) & DataGridView1.Rows(Ii).Cells(1).Value & Chr(2) & DataGridView1.Rows(Ii).Cells(2).Value & Chr(2) & DataGridView1.Rows(Ii).Cells(3).Value & Chr(2) & DataGridView1.Rows(Ii).Cells(4).Value & "¶"
             End If
         Next
@@ -325,8 +325,8 @@ Errr:
         Dim Ii, Sayii As Integer
         Dim SelectRows(DataGridView1.RowCount) As Integer
 
-        For Ii = 0 To DataGridView1.RowCount - 2
-            If (DataGridView1.Rows(Ii).Selected = True) Or (DataGridView1.Rows(Ii).Cells(0).Selected = True) Then
+        For Ii = 0 To DataGridView1.RowCount - 1
+            If Not DataGridView1.Rows(Ii).IsNewRow AndAlso ((DataGridView1.Rows(Ii).Selected = True) Or (DataGridView1.Rows(Ii).Cells(0).Selected = True)) Then
                 SelectRows(Sayii) = Ii
                 Sayii += 1
             End If
