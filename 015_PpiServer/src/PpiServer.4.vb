@@ -47,6 +47,7 @@ Partial Public Class PpiServer
             stationAdress = Split(TreeView1.SelectedNode.Text, "'")
             TreeView1.SelectedNode.Text = stationAdress(0) & "'" & "Adress " & StationAdr.Text
             IstasyonChange(TreeView1.SelectedNode.Text)
+            NodeOld_ = TreeView1.SelectedNode.Text
             NetPropertDoldur()
         End If
     End Sub
@@ -66,6 +67,7 @@ Partial Public Class PpiServer
             stationAdress = Split(TreeView1.SelectedNode.Text, "'")
             TreeView1.SelectedNode.Text = stationAdress(0) & "'" & "Adress " & StationAdr.Text
             IstasyonChange(TreeView1.SelectedNode.Text)
+            NodeOld_ = TreeView1.SelectedNode.Text
             NetPropertDoldur()
         End If
     End Sub
@@ -164,8 +166,8 @@ Partial Public Class PpiServer
     Private Sub CycleSec_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles CycleSec.Validated
         Dim GroupParts() As String
 
-        ' Leaving the box accepts cycles from 1 to 100.
-        If integer_kontrol("Usigned int16", CycleSec.Text) = False OrElse (CycleSec.Text < 1 Or CycleSec.Text > 100) Then
+        ' Leaving the box accepts cycles from 1 to 10000.
+        If integer_kontrol("Usigned int16", CycleSec.Text) = False OrElse (CycleSec.Text < 1 Or CycleSec.Text > 10000) Then
             CycleSec.BackColor = Color.Salmon
             Exit Sub
         Else
@@ -465,6 +467,7 @@ Float:
                 DataGridView1.Rows(DataGridView1.RowCount - tabSelect).Cells(0).ErrorText = DataGridView2.Rows(i).Cells(3).ErrorText
                 DataGridView1.Rows(DataGridView1.RowCount - tabSelect).Cells(1).ErrorText = DataGridView2.Rows(i).Cells(4).ErrorText
                 DataGridView1.Rows(DataGridView1.RowCount - tabSelect).Cells(2).ErrorText = DataGridView2.Rows(i).Cells(5).ErrorText
+                DataGridView1.Rows(DataGridView1.RowCount - tabSelect).Cells(3).ErrorText = DataGridView2.Rows(i).Cells(6).ErrorText
                 DataGridView1.Rows(DataGridView1.RowCount - tabSelect).Cells(4).ErrorText = DataGridView2.Rows(i).Cells(7).ErrorText
             End If
         Next
