@@ -225,8 +225,10 @@ Partial Public Class PpiServer
             DataGridView1.Rows(Row_index).Cells(4).Value = Row_cell(4)
             Row_index = Row_index + 1
         Next
-        ' The normal path returns here. HataKontrol and GroupGotur run only after an error, e.g.
+        ' HataKontrol and GroupGotur run on the normal path and also after an error, e.g.
         ' no current cell or a row with fewer than five fields.
+        HataKontrol()
+        GroupGotur(TreeView1.SelectedNode.Text)
         Exit Sub
 HATA:
         HataKontrol()
