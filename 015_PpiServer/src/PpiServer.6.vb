@@ -127,6 +127,7 @@ Partial Public Class PpiServer
                 ' From here any runtime error while parsing the address, such as no part after the
                 ' space so ArrVal(1) does not exist, jumps to HataVar and the row is marked Wrong
                 ' Adress.
+                On Error GoTo -1
                 On Error GoTo HataVar
 
                 tag = DataGridView1.Rows(a).Cells(0).Value
