@@ -80,6 +80,7 @@ Partial Public Class PpiServer
             ' address (third field of the root text) or held by another station. Re-setting a
             ' station's current address is allowed.
             If value > 126 Then Exit Property
+            If TreeView1.Nodes.Count = 0 Then Exit Property
             Dim stemp(), stemp2() As String
             Dim strtmp As String
             For i As Integer = 0 To TreeView1.Nodes.Count - 1 'aynı adres var mı diye ilk kontrol yapılıyor
