@@ -358,7 +358,7 @@ devam:
 
             If dialog.ShowDialog = System.Windows.Forms.DialogResult.OK Then
 
-                Dim pack As ExcelPackage = New ExcelPackage()
+                Using pack As ExcelPackage = New ExcelPackage()
                 Dim SHeet As ExcelWorksheet = pack.Workbook.Worksheets.Add("Sheet 1")
 
                 ProgressBar1.Value = 0
@@ -390,6 +390,7 @@ devam:
 
                 Dim file As FileInfo = New FileInfo(dialog.FileName)
                 pack.SaveAs(file)
+                End Using
 
                 ' Excel is started only when the Excel.Application ProgID is registered. The file
                 ' name is quoted so that paths with spaces open.
@@ -397,6 +398,7 @@ devam:
 
                 If Not reg Is Nothing Then
                     System.Diagnostics.Process.Start("EXCEL.EXE", """" & dialog.FileName & """")
+                    reg.Close()
 
                 End If
             End If
