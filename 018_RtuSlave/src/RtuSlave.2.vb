@@ -190,7 +190,7 @@ L1:     RaiseEvent GenericErr_(Me, errMsg)
     Private Sub SerialPort1_DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
         ' Runs on the port's worker thread. Clearing Poke_ tells the next tick that more bytes
         ' arrived, so the frame stays open.
-        Poke_ = False
+        If SerialPort1.BytesToRead > 0 Then Poke_ = False
     End Sub
 
     Private Sub ReadValue()
@@ -379,8 +379,10 @@ L0:         If Connection_ = False Then
 
             End Select
         Catch ex As Exception
+            BadSay()
+            RceiveQuery_Reg.Text = ex.Message
         End Try
-' Reached on every path, including a swallowed exception, so the next frame fills Byt_ from index
+' Reached on every path, including a caught exception, so the next frame fills Byt_ from index
 ' 0.
 L1:     BytCnt_ = 0
     End Sub
