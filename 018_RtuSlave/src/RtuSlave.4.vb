@@ -243,6 +243,7 @@ Partial Public Class RtuSlave
         DataGridView1.Rows.Clear()
         DataGridView2.Rows.Clear()
         TreeView1.Nodes.Clear()
+        TagCount.Text = CStr(DataGridView2.RowCount)
     End Sub
 
 
