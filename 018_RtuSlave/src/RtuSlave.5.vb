@@ -36,9 +36,9 @@ Partial Public Class RtuSlave
 
                     mydate = textt
 
-                    ' Parts are not zero-padded. 09:05:03.007 yields 9, 5 and 3 joined by
-                    ' AyracTime, then "." and "7".
-                    Ret_Sayi = mydate.Hour & AyracTime & mydate.Minute & AyracTime & mydate.Second & "." & Mid(mydate.Millisecond.ToString, 1, 3)
+                    ' Hour, minute and second are not zero-padded; milliseconds are. 09:05:03.007
+                    ' yields 9, 5 and 3 joined by AyracTime, then "." and "007".
+                    Ret_Sayi = mydate.Hour & AyracTime & mydate.Minute & AyracTime & mydate.Second & "." & Mid(mydate.Millisecond.ToString("000"), 1, 3)
 
                     integer_kontrol = True
                 Catch ex As Exception
