@@ -33,11 +33,12 @@ Partial Public Class RtuSlave
     End Function
 
     Private Sub KayitGetir()
+        Dim file As System.IO.StreamReader = Nothing
         Try
             Acılıs()
 
             If My.Computer.FileSystem.FileExists(FileName_) Then
-                Dim file As System.IO.StreamReader = GetStreamReader()
+                file = GetStreamReader()
                 Dim app_width, sub_count As Integer
                 Dim Point As Point
                 Dim Chunks() As String
@@ -149,6 +150,8 @@ Partial Public Class RtuSlave
 
         Catch ex As Exception
             RaiseEvent GenericErr_(Me, "File Load Error:" & ex.Message)
+        Finally
+            If file IsNot Nothing Then file.Close()
         End Try
 
         ' This part runs even after a load error, so whatever nodes were read still get selected
@@ -218,6 +221,11 @@ Partial Public Class RtuSlave
         If DataGridMenuEnb = False Then Exit Sub
         If Not Connect.Enabled Then Exit Sub
         If SelectNode <> 1 Then Exit Sub
+
+        Insert.Enabled = False
+        CutToolStripMenuItem.Enabled = False
+        CopyToolStripMenuItem.Enabled = False
+        DeleteToolStripMenuItem.Enabled = False
 
         If DataGridView1.RowCount > 1 Then
             For i = 0 To DataGridView1.RowCount - 1
