@@ -279,6 +279,15 @@ Partial Public Class Mewtocol_
     Private Sub GroupGetir(ByVal GroupName As String)
         Dim s() As String = Split(GroupName, "'")
         Dim baslangic As Integer
+        Dim FGroupName As String
+        ' The station is found as in GroupGotur, so the rows shown are the rows it puts back.
+        For Kk = 0 To TreeView1.Nodes.Count - 1
+            For Jj = 0 To TreeView1.Nodes(Kk).Nodes.Count - 1
+                For Ll = 0 To TreeView1.Nodes(Kk).Nodes(Jj).Nodes.Count - 1
+                    If GroupName = TreeView1.Nodes(Kk).Nodes(Jj).Nodes(Ll).Text Then FGroupName = TreeView1.Nodes(Kk).Nodes(Jj).Text
+                Next
+            Next
+        Next
         ' When the grid shows the new-row placeholder, it stays last, so a row just added is
         ' second from the end.
         If DataGridView1.AllowUserToAddRows = False Then
@@ -288,8 +297,8 @@ Partial Public Class Mewtocol_
         End If
         For i = 0 To DataGridView2.RowCount - 1
             ' A row belongs to the group when column 1 matches the group name up to the first
-            ' apostrophe. Columns 3 to 7 of DataGridView2 map to columns 0 to 4 here.
-            If s(0) = DataGridView2.Rows(i).Cells(1).Value Then
+            ' apostrophe and column 0 its station. Columns 3 to 7 of DataGridView2 map to columns 0 to 4 here.
+            If s(0) = DataGridView2.Rows(i).Cells(1).Value AndAlso FGroupName = DataGridView2.Rows(i).Cells(0).Value Then
                 DataGridView1.Rows.Add()
                 DataGridView1.Rows(DataGridView1.RowCount - baslangic).Cells(0).Value = DataGridView2.Rows(i).Cells(3).Value
                 DataGridView1.Rows(DataGridView1.RowCount - baslangic).Cells(1).Value = DataGridView2.Rows(i).Cells(4).Value
