@@ -66,7 +66,7 @@ Partial Public Class Mewtocol_
         ElseIf tip = "Time Of Day" Then
             Try
                 Dim t As Date = CDate(textt)
-                Ret_Sayi = CStr(t.Hour) & AyracTime & t.Minute & AyracTime & t.Second & "." & Mid(t.Millisecond.ToString, 1, 3)
+                Ret_Sayi = CStr(t.Hour) & AyracTime & t.Minute & AyracTime & t.Second & "." & Mid(t.Millisecond.ToString("000"), 1, 3)
                 Return True
             Catch ex As Exception
                 Return False
