@@ -10,7 +10,7 @@ Partial Public Class PpiServer
 
     ' Kayıt dosyasını kaydetme..
     Private Sub Kaydet()
-        Dim sw As StreamWriter, Satır As String
+        Dim sw As StreamWriter = Nothing, Satır As String
         Dim i As Integer, Ana As Integer, f As Integer
         Try
             ' Runs before the file is opened, so whatever it changes in the tree or grids is part
@@ -75,6 +75,12 @@ Partial Public Class PpiServer
             Next
             sw.Close()
         Catch ex As Exception
+            If sw IsNot Nothing Then
+                Try
+                    sw.Close()
+                Catch
+                End Try
+            End If
             RaiseEvent GenericErr_(Me, "File Save Error:" & ex.Message)
         End Try
     End Sub
