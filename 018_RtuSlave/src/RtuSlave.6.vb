@@ -405,14 +405,13 @@ L1:
     End Sub
 
     Private Sub Kaydet()
+        Dim sw As System.IO.StreamWriter = Nothing
         Try
             ' With SelectNode = 1, GroupGotur runs before anything is written, so the Tag lines
             ' reflect whatever it changes.
             If SelectNode = 1 Then
                 GroupGotur(TreeView1.SelectedNode.Text)
             End If
-
-            Dim sw As System.IO.StreamWriter
 
             sw = My.Computer.FileSystem.OpenTextFileWriter(FileName_, False)
 
@@ -478,6 +477,12 @@ L1:
             sw.Close()
 
         Catch ex As Exception
+            If sw IsNot Nothing Then
+                Try
+                    sw.Close()
+                Catch
+                End Try
+            End If
             RaiseEvent GenericErr_(Me, "File Save Error:" & ex.Message)
         End Try
 
