@@ -100,7 +100,7 @@ err1:
         Return My.Computer.FileSystem.OpenTextFileReader(FileName_, System.Text.Encoding.Default)
     End Function
     Private Sub KayitGetir()
-        Dim sr As StreamReader
+        Dim sr As StreamReader = Nothing
         Dim ReadLine As String, okunan() As String
         Dim I As Integer, D As Integer, Loc As Point
         Dim FilenOpen() As Integer
@@ -206,6 +206,8 @@ err1:
             End If
         Catch ex As Exception
             RaiseEvent GenericErr_(Me, "File Load Error:" & ex.Message)
+        Finally
+            If sr IsNot Nothing Then sr.Close()
         End Try
         ' Closes VB file number 1 if it is open. Any error is ignored so the tree refresh below
         ' still runs.
