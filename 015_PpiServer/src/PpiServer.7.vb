@@ -488,13 +488,15 @@ err1:
 
     Public Property NetworkInfo_() As String
         Get
-            ' Requires at least one root node; an empty tree throws here.
-            Return TreeView1.Nodes(0).Text
+            If TreeView1.Nodes.Count > 0 Then Return TreeView1.Nodes(0).Text
+            Return ""
         End Get
         Set(ByVal value As String)
             If Connect.Enabled = False Then Exit Property
             If TreeView1.Nodes.Count Then
-                PcBaudrate = value
+                ' The baud rate is the second comma-separated field of the network text.
+                Dim InfoParts() As String = Split(value, ",", , CompareMethod.Binary)
+                If InfoParts.Length > 1 Then PcBaudrate = Val(InfoParts(1))
                 TreeView1.Nodes(0).Text = value
             End If
         End Set
