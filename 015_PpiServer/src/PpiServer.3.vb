@@ -451,6 +451,7 @@ adres_sayisi:
             ' Only the name before the apostrophe changes. The address part is kept as it is.
             TreeView1.SelectedNode.Text = StationName.Text + "'" + Kare(1)
             IstasyonChange(TreeView1.SelectedNode.Text)
+            NodeOld_ = TreeView1.SelectedNode.Text
         End If
     End Sub
     ''' <summary>
@@ -468,6 +469,7 @@ adres_sayisi:
             Kare = Split(TreeView1.SelectedNode.Text, "'")
             TreeView1.SelectedNode.Text = StationName.Text + "'" + Kare(1)
             IstasyonChange(TreeView1.SelectedNode.Text)
+            NodeOld_ = TreeView1.SelectedNode.Text
         End If
     End Sub
 
