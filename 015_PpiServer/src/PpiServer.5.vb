@@ -22,7 +22,7 @@ Partial Public Class PpiServer
         Dim rows(DataGridView2.RowCount) As Integer
         Dim index As Integer
         For I = 0 To DataGridView2.RowCount - 1
-            If nodename(0) = DataGridView2.Rows(I).Cells(1).Value Then
+            If nodename(0) = DataGridView2.Rows(I).Cells(1).Value AndAlso Grup = DataGridView2.Rows(I).Cells(0).Value Then
                 rows(index) = I
                 index += 1
             End If
