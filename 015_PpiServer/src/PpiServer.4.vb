@@ -439,8 +439,17 @@ Float:
 #Region "Group Modul"
     Private Sub GroupGetir(ByVal GroupName As String)
         Dim GName() As String
+        Dim Grup As String
 
         GName = Split(GroupName, "'")
+        ' The station is found as in GroupGotur, so the rows shown are the rows it puts back.
+        For I = 0 To TreeView1.Nodes.Count - 1
+            For j = 0 To TreeView1.Nodes(I).Nodes.Count - 1
+                For K = 0 To TreeView1.Nodes(I).Nodes(j).Nodes.Count - 1
+                    If GroupName = TreeView1.Nodes(I).Nodes(j).Nodes(K).Text Then Grup = TreeView1.Nodes(I).Nodes(j).Text
+                Next
+            Next
+        Next
 
         Dim tabSelect As Integer
 
@@ -454,7 +463,7 @@ Float:
         End If
 
         For i As Integer = 0 To DataGridView2.RowCount - 1
-            If GName(0) = DataGridView2.Rows(i).Cells(1).Value Then
+            If GName(0) = DataGridView2.Rows(i).Cells(1).Value AndAlso Grup = DataGridView2.Rows(i).Cells(0).Value Then
                 DataGridView1.Rows.Add()
                 ' Columns 3 to 7 of the full variable grid map onto columns 0 to 4 of the grid
                 ' shown for the group.
