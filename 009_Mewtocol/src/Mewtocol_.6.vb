@@ -236,6 +236,7 @@ Partial Public Class Mewtocol_
         ' Tag rows are renamed before the node text changes, so both stay in step.
         IstasyonChange(config)
         TreeView1.SelectedNode.Text = config
+        NodeOld_ = TreeView1.SelectedNode.Text
     End Sub
 
     Private Sub DEleToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DEleToolStripMenuItem.Click
