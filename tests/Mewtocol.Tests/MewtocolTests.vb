@@ -52,6 +52,50 @@ Public Class MewtocolTests
     End Sub
 
     <Fact>
+    Public Sub ReadsABitThatEndsItsGroupBeforeAnotherGroup()
+        Using line As New PtyLine
+            Dim plc As New MewtocolPlc
+            plc.Registers("R1") = &H4
+            plc.Registers("D100") = 1234
+            plc.Start(line.B)
+            Dim st As String = "Station 1'1,2"
+            Dim f As String = Path.GetTempFileName()
+            File.WriteAllLines(f, {"D¶1¶1¶1¶1¶1¶1¶", "A¶Mewtocol'" & line.A & ",9600,Odd,1,8,None,50,300", "B¶" & st, "C¶Group 1'Cycle 1", "C¶Group 2'Cycle 1",
+                "Tag¶" & st & "¶Group 1¶Cycle 1¶R 1.2¶Tag_1¶Boolean¶False¶", "Tag¶" & st & "¶Group 2¶Cycle 1¶DW 100¶Tag_2¶Usigned int16¶0¶"})
+            Dim values As New Dictionary(Of UInteger, String)
+            Dim m = Loaded(f)
+            AddHandler m.ReadValue_, Sub(s, id, v) values(id) = v
+            m.MainTagIndex = {0, 1}
+            m.Connect_ = True
+            Assert.True(PtyLine.WaitFor(Function() values.ContainsKey(1)), "no values read")
+            Assert.True(PtyLine.WaitFor(Function() values.ContainsKey(0) AndAlso values(0) = "True"), "bit R 1.2 not read")
+            m.Connect_ = False
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReadsTimerContactsAcrossAWordBoundary()
+        Using line As New PtyLine
+            Dim plc As New MewtocolPlc
+            plc.Registers("T0") = &H8000
+            plc.Registers("T1") = &H1
+            plc.Start(line.B)
+            Dim st As String = "Station 1'1,2"
+            Dim f As String = Path.GetTempFileName()
+            File.WriteAllLines(f, {"D¶1¶1¶1¶1¶1¶1¶", "A¶Mewtocol'" & line.A & ",9600,Odd,1,8,None,50,300", "B¶" & st, "C¶Group 1'Cycle 1",
+                "Tag¶" & st & "¶Group 1¶Cycle 1¶T 15¶Tag_1¶Boolean¶False¶", "Tag¶" & st & "¶Group 1¶Cycle 1¶T 16¶Tag_2¶Boolean¶False¶"})
+            Dim values As New Dictionary(Of UInteger, String)
+            Dim m = Loaded(f)
+            AddHandler m.ReadValue_, Sub(s, id, v) values(id) = v
+            m.MainTagIndex = {0, 1}
+            m.Connect_ = True
+            Assert.True(PtyLine.WaitFor(Function() values.ContainsKey(0) AndAlso values(0) = "True"), "contact T 15 not read")
+            Assert.True(PtyLine.WaitFor(Function() values.ContainsKey(1) AndAlso values(1) = "True"), "contact T 16 not read")
+            m.Connect_ = False
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SilentStationRaisesTimeOut()
         Using line As New PtyLine
             Dim plc As New MewtocolPlc
