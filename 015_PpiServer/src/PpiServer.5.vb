@@ -157,6 +157,10 @@ Partial Public Class PpiServer
         If DataGridMenuEnb = False Then Exit Sub
         If Connect.Enabled = False Then Exit Sub
         If SelectNode <> 2 Then Exit Sub
+        Insert.Enabled = False
+        CutToolStripMenuItem.Enabled = False
+        CopyToolStripMenuItem.Enabled = False
+        DeleteToolStripMenuItem.Enabled = False
         If DataGridView1.RowCount > 1 Then
             Dim obj As Integer
             For I = 0 To DataGridView1.RowCount - 1
