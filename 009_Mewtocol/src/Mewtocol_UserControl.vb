@@ -206,6 +206,11 @@ Partial Public Class Mewtocol_
         If Me.Connect.Enabled = False Then Exit Sub
         If SelectNode <> 2 Then Exit Sub
 
+        Insert.Enabled = False
+        CutToolStripMenuItem.Enabled = False
+        CopyToolStripMenuItem.Enabled = False
+        DeleteToolStripMenuItem.Enabled = False
+
         If DataGridView1.RowCount > 1 Then
 
             For Yy As Integer = 0 To DataGridView1.RowCount - 1
