@@ -195,8 +195,8 @@ Partial Public Class PpiServer
 
     Private Sub CopyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyToolStripMenuItem.Click
         Dim istr As String = "CopyRow_DralaLio¶"
-        For I = 0 To DataGridView1.RowCount - 2
-            If (DataGridView1.Rows(I).Selected = True) Or (DataGridView1.Rows(I).Cells(0).Selected = True) Then
+        For I = 0 To DataGridView1.RowCount - 1
+            If Not DataGridView1.Rows(I).IsNewRow AndAlso ((DataGridView1.Rows(I).Selected = True) Or (DataGridView1.Rows(I).Cells(0).Selected = True)) Then
                 ' Each row is five fields split by Chr(2) and closed by ¶, after the header. A
                 ' field holding either character would shift the fields on paste. Nothing values
                 ' become empty text.
@@ -284,9 +284,9 @@ TagAc:
     Private Sub DeleteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteToolStripMenuItem.Click
         Dim index As Integer
         Dim Dels(DataGridView1.RowCount) As Integer
-        ' The last grid row is never collected.
-        For I = 0 To DataGridView1.RowCount - 2
-            If (DataGridView1.Rows(I).Selected = True) Or (DataGridView1.Rows(I).Cells(0).Selected = True) Then
+        ' The new-row placeholder is never collected.
+        For I = 0 To DataGridView1.RowCount - 1
+            If Not DataGridView1.Rows(I).IsNewRow AndAlso ((DataGridView1.Rows(I).Selected = True) Or (DataGridView1.Rows(I).Cells(0).Selected = True)) Then
                 Dels(index) = I
                 index += 1
             End If
