@@ -268,9 +268,9 @@ Partial Public Class RtuSlave
         Dim data As String = "CopyRow_DralaLio¶"
         Dim i As Integer
 
-        ' The last grid row is never copied or deleted.
-        For i = 0 To DataGridView1.RowCount - 2
-            If DataGridView1.Rows(i).Selected Or DataGridView1.Rows(i).Cells(0).Selected Then
+        ' The new-row placeholder is never copied or deleted.
+        For i = 0 To DataGridView1.RowCount - 1
+            If Not DataGridView1.Rows(i).IsNewRow AndAlso (DataGridView1.Rows(i).Selected Or DataGridView1.Rows(i).Cells(0).Selected) Then
                 data = data & DataGridView1.Rows(i).Cells(0).Value & Chr(2) & DataGridView1.Rows(i).Cells(1).Value & Chr(2) & DataGridView1.Rows(i).Cells(2).Value & Chr(2) & DataGridView1.Rows(i).Cells(3).Value & "¶"
             End If
         Next
@@ -349,8 +349,8 @@ EndTagNameKontrol:
     Private Sub DeleteToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeleteToolStripMenuItem.Click
         Dim i, i1, DelRowCount As Integer
         Dim DelRows(DataGridView1.RowCount) As Integer
-        For i = 0 To DataGridView1.RowCount - 2
-            If DataGridView1.Rows(i).Selected Or DataGridView1.Rows(i).Cells(0).Selected Then
+        For i = 0 To DataGridView1.RowCount - 1
+            If Not DataGridView1.Rows(i).IsNewRow AndAlso (DataGridView1.Rows(i).Selected Or DataGridView1.Rows(i).Cells(0).Selected) Then
                 DelRows(DelRowCount) = i
                 DelRowCount += 1
             End If
