@@ -110,16 +110,16 @@ Partial Public Class ScriptWriter
                         CommentedLength = CommentedLength + 1
                         ' Mid is 1-based, so starting at 2 drops the leading quote. "'x = 1"
                         ' becomes "x = 1".
-                        ParseLine_Vb(Mid(s, 2, s.Length - 1) & vbLf)
+                        ParseLine_Vb(Mid(s, 2, s.Length - 1) & If(StrLine < a.Count, vbLf, ""))
                     Else
-                        ParseLine_Vb(s & vbLf)
+                        ParseLine_Vb(s & If(StrLine < a.Count, vbLf, ""))
                     End If
                 Else
                     If s.StartsWith("//") Then
                         CommentedLength = CommentedLength + 2
-                        ParseLine_C(Mid(s, 3, s.Length - 2) & vbLf)
+                        ParseLine_C(Mid(s, 3, s.Length - 2) & If(StrLine < a.Count, vbLf, ""))
                     Else
-                        ParseLine_C(s & vbLf)
+                        ParseLine_C(s & If(StrLine < a.Count, vbLf, ""))
                     End If
                 End If
             Else
@@ -248,10 +248,10 @@ Partial Public Class ScriptWriter
                 If ToolStripComboBox1.SelectedIndex = 0 Then
                     CommentedLength = CommentedLength + 1
                     ' Exactly one leading tab is removed; spaces are not treated as indentation.
-                    ParseLine_Vb(Mid(s, 2, s.Length - 1) & vbLf)
+                    ParseLine_Vb(Mid(s, 2, s.Length - 1) & If(StrLine < a.Count, vbLf, ""))
                 Else
                     CommentedLength = CommentedLength + 1
-                    ParseLine_C(Mid(s, 2, s.Length - 1) & vbLf)
+                    ParseLine_C(Mid(s, 2, s.Length - 1) & If(StrLine < a.Count, vbLf, ""))
                 End If
             Else
 noCommand:
