@@ -649,6 +649,11 @@ Byz_Source:
         End If
 
 send_response:
+        If filebytes Is Nothing Then
+            writeBuffer = Encoding.ASCII.GetBytes("HTTP/1.0 404 Not Found" & vbCrLf & "Server: WebServer 1.0" & vbCrLf & "Content-Length: 0" & vbCrLf & vbCrLf)
+            networkStream.Write(writeBuffer, 0, writeBuffer.Length)
+            Exit Sub
+        End If
         headerString = "HTTP/1.0 200 OK" & vbCrLf & _
             "Server: WebServer 1.0" & vbCrLf & _
             "Content-Length: " & filebytes.Length & vbCrLf & _
