@@ -161,14 +161,14 @@ Public Class ServersTests
 
     ' One HTTP request as a browser sends it (the page's address as Referer), on another thread
     ' while this (the UI) thread keeps the runtime's timers going; Nothing when no answer came.
-    Private Shared Function Http(ByVal port As Integer, ByVal path As String, ByVal referer As String) As String
+    Private Shared Function Http(ByVal port As Integer, ByVal path As String, ByVal referer As String, Optional ByVal header As String = "") As String
         Dim answer As String = Nothing
         Dim t As New Threading.Thread(Sub()
                                           Try
                                               Using c As New TcpClient("127.0.0.1", port)
                                                   Dim s As NetworkStream = c.GetStream()
                                                   s.ReadTimeout = 20000
-                                                  Dim q() As Byte = Text.Encoding.ASCII.GetBytes("GET " & path & " HTTP/1.1" & vbCrLf & "Host: 127.0.0.1:" & port & vbCrLf & "User-Agent: test" & vbCrLf & "Referer: " & referer & vbCrLf & vbCrLf)
+                                                  Dim q() As Byte = Text.Encoding.ASCII.GetBytes("GET " & path & " HTTP/1.1" & vbCrLf & "Host: 127.0.0.1:" & port & vbCrLf & "User-Agent: test" & vbCrLf & "Referer: " & referer & vbCrLf & header & vbCrLf)
                                                   s.Write(q, 0, q.Length)
                                                   Dim m As New IO.MemoryStream, buf(8191) As Byte, n As Integer
                                                   Do
@@ -285,6 +285,21 @@ Public Class ServersTests
             Http(port, "/images/Main.png?0.6?2?TextBox_1?55", page)
             Assert.Equal("55", CStr(Forms.Tag_Creator.DataGridView1.Rows(0).Cells(3).Value))
             Assert.Equal("55", Forms.RuntimeScreen.Controls.Find("Label_1", True)(0).Text)
+        Finally
+            StopWebRuntime(users)
+        End Try
+    End Sub
+
+    ' A browser's request longer than one read of the server (here a long cookie header) still
+    ' logs the user in.
+    <Fact>
+    Public Sub WebServerLogsInFromARequestLongerThanOneRead()
+        Dim port As Integer = FreePort()
+        Dim users As List(Of Object()) = Nothing
+        Try
+            users = StartWebRuntimeForOp1(port)
+            Dim ok As String = Http(port, "/html_form_action.asp?user=op1&psw=pw1", "", "Cookie: c=" & New String("a"c, 2000) & vbCrLf)
+            Assert.Contains("url=Main.html?", ok)
         Finally
             StopWebRuntime(users)
         End Try
