@@ -669,8 +669,8 @@ Partial Public Class ScreenDesigner
 
 
         If TagDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
-            ' The chosen tag name replaces the Value of cell 28. The expression in its Tag is kept
-            ' as it is.
+            ' The chosen tag name replaces the Value of cell 28. The expression in its Tag is kept,
+            ' except that a constant rechecked below is stored again.
             s.DataGridView1.Rows(s.obje_satır).Cells(28).Value = TagDialog.ComboBox1.Text
             TextTriggerTag.Text = TagDialog.ComboBox1.Text
             If TextTriggerTag.Text <> "" And TextTriggerTag.Text <> "NotSet" Then
@@ -680,7 +680,7 @@ Partial Public Class ScreenDesigner
                     ' A new trigger tag may have a different data type, so the current constant is
                     ' checked again against it.
                     TextConstantText.Text = ConstantTextCheck(TextTriggerTag.Text, TextConstantText.Text)
-
+                    s.DataGridView1.Rows(s.obje_satır).Cells(28).Tag = ("Con" + Chr(2) + TextConstantText.Text + Chr(2) & CompareType("Text"))
                 End If
             Else
                 TextCompareMethod.Enabled = False
