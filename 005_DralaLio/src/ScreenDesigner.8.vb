@@ -277,7 +277,10 @@ Partial Public Class ScreenDesigner
                 ForeCompareMethod.Enabled = True
                 ' With constant mode on, the constant is rechecked against the newly chosen tag,
                 ' which is the value just written to Cells(29).Value.
-                If ForeConstant.Checked Then ForeConstantText.Text = ConstantTextCheck(ForeTriggerTag.Text, ForeConstantText.Text)
+                If ForeConstant.Checked Then
+                    ForeConstantText.Text = ConstantTextCheck(ForeTriggerTag.Text, ForeConstantText.Text)
+                    aktifchild.DataGridView1.Rows(aktifchild.obje_satır).Cells(29).Tag = "Con" + Chr(2) + ForeConstantText.Text + Chr(2) & CompareType("Fore")
+                End If
             End If
         End If
     End Sub
