@@ -215,7 +215,10 @@ Partial Public Class ScreenDesigner
             If BackTriggerTag.Text <> "" And BackTriggerTag.Text <> "NotSet" Then
                 BackCompareMethod.Enabled = True
                 ' In constant mode, the constant is checked again against the new trigger tag.
-                If BackConstant.Checked = True Then BackConstantText.Text = ConstantTextCheck(BackTriggerTag.Text, BackConstantText.Text)
+                If BackConstant.Checked = True Then
+                    BackConstantText.Text = ConstantTextCheck(BackTriggerTag.Text, BackConstantText.Text)
+                    AktifEkran.DataGridView1.Rows(AktifEkran.obje_satır).Cells(30).Tag = "Con" & Chr(2) & BackConstantText.Text & Chr(2) & CompareType("Back")
+                End If
             Else
                 BackCompareMethod.Enabled = False
             End If
@@ -446,7 +449,10 @@ Partial Public Class ScreenDesigner
             ImageTriggerTag.Text = TagDialog.ComboBox1.Text
             If ImageTriggerTag.Text <> "" And ImageTriggerTag.Text <> "NotSet" Then
                 ImageCompareMethod.Enabled = True
-                If ImageConstant.Checked = True Then ImageConstantText.Text = ConstantTextCheck(ImageTriggerTag.Text, ImageConstantText.Text)
+                If ImageConstant.Checked = True Then
+                    ImageConstantText.Text = ConstantTextCheck(ImageTriggerTag.Text, ImageConstantText.Text)
+                    AktifEkran.DataGridView1.Rows(AktifEkran.obje_satır).Cells(28).Tag = "Con" & Chr(2) & ImageConstantText.Text & Chr(2) & CompareType("Image")
+                End If
             Else
                 ImageCompareMethod.Enabled = False
             End If
