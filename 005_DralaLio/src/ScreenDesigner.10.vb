@@ -336,10 +336,11 @@ Partial Public Class ScreenDesigner
             AnimationTriggerTag.Text = TagDialog.ComboBox1.Text
             If AnimationTriggerTag.Text <> "" And AnimationTriggerTag.Text <> "NotSet" Then
                 AnimationCompareMethod.Enabled = True
-                ' Only the text box is refreshed against the new trigger tag. The compare string
-                ' in Cells(22).Tag keeps its earlier constant until Enter, Validated or a source
-                ' change stores it again.
-                If AnimationConstant.Checked = True Then AnimationConstantText.Text = ConstantTextCheck(AnimationTriggerTag.Text, AnimationConstantText.Text)
+                ' The constant is checked again against the new trigger tag and stored at once.
+                If AnimationConstant.Checked = True Then
+                    AnimationConstantText.Text = ConstantTextCheck(AnimationTriggerTag.Text, AnimationConstantText.Text)
+                    ssc.DataGridView1.Rows(ssc.obje_satır).Cells(22).Tag = "Con" & Chr(2) & AnimationConstantText.Text & Chr(2) & CompareType("Animation")
+                End If
             Else
                 AnimationCompareMethod.Enabled = False
             End If
