@@ -102,7 +102,7 @@ Partial Public Class ScreenDesigner
     ''' Win32 GetDesktopWindow returns the handle of the desktop window, which covers the whole
     ''' screen.
     ''' </summary>
-    Declare Function GetDesktopWindow Lib "user32" () As Long
+    Declare Function GetDesktopWindow Lib "user32" () As IntPtr
 
     ''' <summary>
     ''' Win32 LockWindowUpdate stops drawing in the given window until it is called again with zero.
