@@ -212,6 +212,7 @@ hataver:
         SQL_cn.Close()
         Return kayitsayisi
 hataver:
+        SQL_cn.Close()
         Return Now
     End Function
 
@@ -264,6 +265,8 @@ hataver:
         SQLreader.Close()
         SQL_cn.Close()
 hataver:
+        If SQLreader IsNot Nothing Then SQLreader.Close()
+        SQL_cn.Close()
         Return kolon
     End Function
 
@@ -285,6 +288,7 @@ hataver:
         SQL_cn.Close()
         Return kayitsayisi
 hataver:
+        SQL_cn.Close()
         Return "0"
     End Function
 
@@ -509,6 +513,7 @@ hata:
         Cursor.Current = Cursors.Default
         Return True
 hata:
+        SQL_cn.Close()
         Cursor.Current = Cursors.Default
         MessageBox.Show(Err.Description, "Database connection error!")
         Return False
@@ -519,8 +524,8 @@ hata:
     ''' its AlarmTable and EventTable are created by sql_table_getir.
     ''' </summary>
     Friend Function CreateDataBase(ByVal DataBaseName As String) As Boolean
+        Dim SQL_cn As New SqlClient.SqlConnection
         Try
-            Dim SQL_cn As New SqlClient.SqlConnection
             SQL_cn.ConnectionString = "Server=" & TextBox6.Text & ";uid=" & TextBox8.Text & ";pwd=" & TextBox7.Text & ";Connection Timeout=" & SQLTimout.Value
             SQL_cn.Open()
             Dim SQL_co As New SqlClient.SqlCommand("CREATE DATABASE " & QuoteName(DataBaseName), SQL_cn)
@@ -532,6 +537,7 @@ hata:
             sql_table_getir(True)
             Return True
         Catch ex As Exception
+            SQL_cn.Close()
             MessageBox.Show(ex.Message, "Database cannot create!")
             Return False
         End Try
@@ -542,9 +548,9 @@ hata:
     ''' from the server; otherwise the listed names stay) and refreshes their LastValue counters.
     ''' </summary>
     Friend Sub sql_table_getir(ByVal tip As Boolean)
+        Dim SQL_cn As New SqlClient.SqlConnection
         Try
             If tip Then
-                Dim SQL_cn As New SqlClient.SqlConnection
                 SQL_cn.ConnectionString = "Server=" & TextBox6.Text & ";uid=" & TextBox8.Text & ";pwd=" & TextBox7.Text & ";database=" & ComboBox10.Text & ";Connection Timeout=" & SQLTimout.Value
                 SQL_cn.Open()
                 Dim SQL_co As New SqlClient.SqlCommand("SELECT TABLE_NAME FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_TYPE = 'BASE TABLE' ORDER BY TABLE_NAME", SQL_cn)
@@ -558,6 +564,7 @@ hata:
             End If
             LastValueDoldur(True)
         Catch ex As Exception
+            SQL_cn.Close()
             MessageBox.Show(ex.Message, "Database connection error!")
         End Try
     End Sub
