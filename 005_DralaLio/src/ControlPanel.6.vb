@@ -97,7 +97,7 @@ Partial Public Class ControlPanel
             abb.SetResolution(girilendeger, girilendeger)
             Dim PanelSayfa = Graphics.FromImage(abb)
             Try
-                PanelSayfa.FillRectangle(New SolidBrush(Color.White), New Rectangle(0, 0, (girilendeger * Panel2.Width) / LogicalDpi, (girilendeger * Panel2.Height) / LogicalDpi))
+                PanelSayfa.FillRectangle(Brushes.White, New Rectangle(0, 0, (girilendeger * Panel2.Width) / LogicalDpi, (girilendeger * Panel2.Height) / LogicalDpi))
                 PanelSayfa.DrawImage(Panel2.BackgroundImage, New Point(0, 0))
             Catch ex As Exception
             End Try
