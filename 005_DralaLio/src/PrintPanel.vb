@@ -36,7 +36,7 @@ Public Class PrintPanel
             Dim gr As Graphics = Graphics.FromImage(bmp1)
 
             Try
-                gr.FillRectangle(New SolidBrush(Color.White), New Rectangle(0, 0, CInt(resolution * obje.Width / Cevir), CInt(resolution * obje.Height / Cevir)))
+                gr.FillRectangle(Brushes.White, New Rectangle(0, 0, CInt(resolution * obje.Width / Cevir), CInt(resolution * obje.Height / Cevir)))
                 gr.DrawImage(obje.BackgroundImage, New Point(0, 0))
             Catch ex As Exception
 
@@ -46,6 +46,7 @@ Public Class PrintPanel
             Dim tagName As String
             Dim path As String = Mid(AnaSayfa.OpenFileDialog1.FileName, 1, AnaSayfa.OpenFileDialog1.FileName.Length - 4)
             Dim sent(ControlPanel.DataGridView5.RowCount - 1) As String
+            Try
             For Each obj In obje.Controls
                 If Mid(obj.name, 1, 6) = "Label_" Then
                     sent(i) = obj.Text
@@ -58,8 +59,10 @@ Public Class PrintPanel
                     Else
                         obj.Text = "Tag not found"
                     End If
-                    gr.FillRectangle(New SolidBrush(CType(obj.Backcolor, Color)), New Rectangle(CInt(resolution * obj.Location.X) / Cevir, CInt(resolution * obj.Location.y) / Cevir, CInt(resolution * obj.Width) / Cevir, CInt(resolution * obj.Height) / Cevir))
-                    gr.DrawString(obj.Text, obj.Font, New SolidBrush(CType(obj.Forecolor, Color)), CInt(resolution * obj.Location.X) / Cevir, CInt(resolution * obj.Location.Y) / Cevir)
+                    Using fonFirca As New SolidBrush(CType(obj.Backcolor, Color)), yaziFirca As New SolidBrush(CType(obj.Forecolor, Color))
+                    gr.FillRectangle(fonFirca, New Rectangle(CInt(resolution * obj.Location.X) / Cevir, CInt(resolution * obj.Location.y) / Cevir, CInt(resolution * obj.Width) / Cevir, CInt(resolution * obj.Height) / Cevir))
+                    gr.DrawString(obj.Text, obj.Font, yaziFirca, CInt(resolution * obj.Location.X) / Cevir, CInt(resolution * obj.Location.Y) / Cevir)
+                    End Using
                 End If
 
                 If Mid(obj.name, 1, 6) = "Barcod" Then
@@ -87,13 +90,16 @@ Public Class PrintPanel
                 End If
 
             Next
+            Finally
+            Dim islenen As Integer = i
             i = 0
             For Each obj In obje.Controls
-                If Mid(obj.name, 1, 6) = "Label_" Then
+                If Mid(obj.name, 1, 6) = "Label_" AndAlso i < islenen Then
                     obj.text = sent(i)
                     i = i + 1
                 End If
             Next
+            End Try
             gr.Dispose()
             If bmp IsNot Nothing Then bmp.Dispose()
             bmp = bmp1
