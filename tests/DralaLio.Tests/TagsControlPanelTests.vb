@@ -396,6 +396,35 @@ Public Class TagsControlPanelTests
         Assert.Empty(cp.TemplateCombo.Items)
     End Sub
 
+    ' The runtime's print of a template whose barcode is bound to a built-in tag (the user name)
+    ' writes the image with the tag's value in the barcode.
+    <Fact>
+    Public Sub PrintedBarcodeBoundToTheUserNameCarriesIt()
+        Dim d As String = TempDir("usr"), folder As String = TempDir("usrprinted")
+        Dim ana As AnaSayfa = Forms.AnaSayfa
+        ana.OpenFileDialog1.FileName = d & ".spr"
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Default.Dat"), IO.Path.Combine(d, "Default.Dat"))
+        Dim before As String = ana.account_name
+        ana.account_name = "Operator1"
+        Dim cp As ControlPanel = Forms.ControlPanel
+        cp.DataGridView4.Rows.Clear()
+        cp.DataGridView5.Rows.Clear()
+        cp.DataGridView4.Rows.Add("Users", "Print Image File", "", "200", "400", folder, "96", "Portrait")
+        cp.DataGridView5.Rows.Add("Users", "Barcode_0", "Default.Dat", "UserName", "NotSet", "10;10")
+        Dim texts As New List(Of String)
+        Using t As Timer = CloseBoxes(texts)
+            Forms.PrintPanel.PanelYazdır("Users")
+        End Using
+        ana.account_name = before
+        Forms.PrintPanel.Controls("Users").Dispose()
+        cp.DataGridView4.Rows.Clear()
+        cp.DataGridView5.Rows.Clear()
+        Assert.Empty(texts)
+        Using bmp As New Drawing.Bitmap(IO.Directory.GetFiles(folder, "*.bmp").Single())
+            Assert.Equal("Operator1", New ZXing.BarcodeReader().Decode(bmp).Text)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ScheduleLineIsCopiedAndPastedWithItsFunctions()
         Dim cp As ControlPanel = Forms.ControlPanel
