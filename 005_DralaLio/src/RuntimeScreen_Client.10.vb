@@ -108,7 +108,7 @@ Partial Public Class RuntimeScreen_Client
                         If (obje.maximum - obje.LargeChange + 1) < Val(Tag_Creator.DataGridView1.Rows(sec_int).Cells(3).Value) Then
                             obje.value = obje.minimum
                         ElseIf obje.minimum > Val(Tag_Creator.DataGridView1.Rows(sec_int).Cells(3).Value) Then
-                            obje.value = obje.minimum
+                            obje.value = obje.maximum - obje.LargeChange + 1
                         Else
                             ' Inverted mapping, so a larger tag value gives a smaller bar value.
                             ' With Maximum 100, LargeChange 10 and tag 20 the bar gets 100 - 20 -
