@@ -170,7 +170,9 @@ Partial Public Class RuntimeScreen_Client
 
                         End If
                     Else 'string  ise
-                        obje.SelectedItem = Tag_Creator.DataGridView1.Rows(sec_int).Cells(3).Value
+                        For Each sayfa As TabPage In obje.TabPages
+                            If sayfa.Text = CStr(Tag_Creator.DataGridView1.Rows(sec_int).Cells(3).Value) Then obje.SelectedTab = sayfa
+                        Next
                     End If
 
 
