@@ -296,6 +296,70 @@ Public Class DesignerRuntimeTests
         End Try
     End Sub
 
+    ' The drawn screen and one more object, tool toolText on Tag_tagNumber (whose value is value),
+    ' opened by the runtime.
+    Private Shared Function OpenRuntimeWith(ByVal toolText As String, ByVal tagNumber As Integer, Optional ByVal value As String = "0") As RuntimeScreen
+        Dim row As Integer = NewProjectScreen()
+        Forms.Tag_Creator.DataGridView1.Rows(tagNumber - 1).Cells(3).Value = value
+        DrawScreen(row)
+        Dim s As New DralaLio.Screen
+        s.screen_satır_no = row
+        s.Show()
+        s.AddObject(toolText, 300, 10)
+        s.DataGridView1.Rows(s.obje_satır).Cells(20).Value = "Tag_" & tagNumber
+        s.Close()
+        Forms.AnaSayfa.NewScreen("")
+        NewDatabase()
+        Return ShowInRuntime(row)
+    End Function
+
+    ' With the on-screen keypad on, a value entered for a numeric up-down goes to its own tag only.
+    <Fact>
+    Public Sub KeypadEntryOfANumericUpDownWritesItsOwnTag()
+        Dim rs As RuntimeScreen = OpenRuntimeWith("Numeric Up Down", 3)
+        Dim keypad As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler keypad.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms
+                                        If TypeOf f Is OnScreenKey Then
+                                            CType(f, OnScreenKey).TextBox1.Text = "5"
+                                            CType(f, OnScreenKey).Button13.PerformClick()
+                                            Exit For
+                                        End If
+                                    Next
+                                End Sub
+        Dim klavye As Boolean = Forms.ControlPanel.CheckBox2.Checked
+        Forms.ControlPanel.CheckBox2.Checked = True
+        keypad.Start()
+        Try
+            Dim nud As NumericUpDown = rs.Controls.Find("NumericUpDown_1", True)(0)
+            GetType(RuntimeScreen_Client).GetMethod("obje_Text_MouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(rs, New Object() {nud, EventArgs.Empty})
+            Assert.Equal({"0", "0", "5"}, Enumerable.Range(0, 3).Select(Function(i) CStr(Forms.Tag_Creator.DataGridView1.Rows(i).Cells(3).Value)).ToArray)
+        Finally
+            keypad.Dispose()
+            Forms.ControlPanel.CheckBox2.Checked = klavye
+            CloseRuntime(rs)
+        End Try
+    End Sub
+
+    ' A new scroll bar maps its tag reversed (0 at Maximum - LargeChange + 1 = 100, 100 at 0): a
+    ' value above the range puts it at 0, at the screen's start and on a change alike.
+    <Fact>
+    Public Sub ReversedScrollBarShowsATagAboveItsRangeAtItsEnd()
+        Dim rs As RuntimeScreen = OpenRuntimeWith("Ver.Scroll Bar", 2, "150")
+        Try
+            Dim bar As VScrollBar = rs.Controls.Find("VScrollBar_1", True)(0)
+            Assert.Equal(0, bar.Value)
+            rs.val_gir(1, "20", "")
+            rs.refresh_sub()
+            Assert.Equal(80, bar.Value)
+            rs.val_gir(1, "150", "")
+            rs.refresh_sub()
+            Assert.Equal(0, bar.Value)
+        Finally
+            CloseRuntime(rs)
+        End Try
+    End Sub
+
     ' The multiple designer's Open list opens the chosen screen as its child.
     <Fact>
     Public Sub MultipleDesignerOpensAScreenFromItsOpenList()
