@@ -164,10 +164,10 @@ Partial Public Class RuntimeScreen_Client
 
                             Dim Diff_Date As System.TimeSpan = date_Last.Subtract(date_0)
 
-                            ' A span over one day is shown as whole days plus the remainder in ms.
-                            ' Example: 2.5 days gives "Diff=2 day " plus the text for 43200000 ms.
-                            ' A negative span leaves the cell blank.
-                            If Diff_Date.TotalDays > 1 Then
+                            ' A span of one day or more is shown as whole days plus the remainder
+                            ' in ms. Example: 2.5 days gives "Diff=2 day " plus the text for
+                            ' 43200000 ms. A negative span leaves the cell blank.
+                            If Diff_Date.TotalDays >= 1 Then
                                 Dim Returnstring_Total_Diff_Day_Totalstring As Integer = Math.Floor(Diff_Date.TotalDays)
                                 gelenVeriTopla(currentvalue_dblsum) = "Diff=" & Returnstring_Total_Diff_Day_Totalstring & " day " & GetTime_from_ms(Diff_Date.TotalMilliseconds - (Returnstring_Total_Diff_Day_Totalstring * 86400000.0))
 
