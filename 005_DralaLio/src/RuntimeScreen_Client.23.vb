@@ -235,9 +235,8 @@ Partial Public Class RuntimeScreen_Client
                             Dim dtDiff As TimeSpan = dtEnd.Subtract(dtStart)
                             pdf_gCore.DrawLine(gridheight, gridwidth - fontheight, gridheight + CInt(BlankDatagrid.Columns(z).Width * 1.1), gridwidth - fontheight, PDFColor.Silver)
 
-                            ' A span of exactly one day or less goes to the branch below, without
-                            ' a day count.
-                            If dtDiff.TotalDays > 1 Then
+                            ' A span under one day goes to the branch below, without a day count.
+                            If dtDiff.TotalDays >= 1 Then
                                 ' The row loop has finished, so y is reused here to hold whole
                                 ' days.
                                 y = Int(dtDiff.TotalDays)
