@@ -203,7 +203,7 @@ hata:
 
                     Dim index As Integer = Array.IndexOf(StringArray, SettingsDatagrid.Rows(SatirNo).Cells(35).Value)
 
-                    If index > -1 Then
+                    If index > -1 And strings.Length > 1 Then
                         strings(1) = Excel_Val_Getir(index, CultureIetfLanguageTag, ControlDGV)
                     End If
 
@@ -232,7 +232,7 @@ hata:
 
                     Dim index As Integer = Array.IndexOf(StringArray, SettingsDatagrid.Rows(SatirNo).Cells(36).Value)
 
-                    If index > -1 Then
+                    If index > -1 And strings.Length > 1 Then
                         strings(1) = Excel_Val_Getir(index, CultureIetfLanguageTag, ControlDGV)
                     End If
 
@@ -260,7 +260,7 @@ hata:
 
                     Dim index As Integer = Array.IndexOf(StringArray, SettingsDatagrid.Rows(SatirNo).Cells(37).Value)
 
-                    If index > -1 Then
+                    If index > -1 And strings.Length > 1 Then
                         strings(1) = Excel_Val_Getir(index, CultureIetfLanguageTag, ControlDGV)
                     End If
 
@@ -288,7 +288,7 @@ hata:
 
                     Dim index As Integer = Array.IndexOf(StringArray, SettingsDatagrid.Rows(SatirNo).Cells(38).Value)
 
-                    If index > -1 Then
+                    If index > -1 And strings.Length > 1 Then
                         strings(1) = Excel_Val_Getir(index, CultureIetfLanguageTag, ControlDGV)
                     End If
 
@@ -316,7 +316,7 @@ hata:
 
                     Dim index As Integer = Array.IndexOf(StringArray, SettingsDatagrid.Rows(SatirNo).Cells(39).Value)
 
-                    If index > -1 Then
+                    If index > -1 And strings.Length > 1 Then
                         strings(1) = Excel_Val_Getir(index, CultureIetfLanguageTag, ControlDGV)
                     End If
 
