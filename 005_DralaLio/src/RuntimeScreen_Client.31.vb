@@ -92,7 +92,7 @@ Partial Public Class RuntimeScreen_Client
                         ' The separator is drawn row_space above the text and is 10% wider than
                         ' the column.
                         g.DrawLine(cls_x, cls_h - row_space, cls_x + CInt(Last_obje.Columns(cı).Width * 1.1), cls_h - row_space, dbAutoTrack.PDFWriter.Graphics.PDFColor.Silver)
-                        g.DrawString(cls_x, cls_h, Last_obje.Rows(sat_h).Cells(cı).Value.ToString, dbAutoTrack.PDFWriter.Graphics.PDFColor.Black, hdr_f, row_font_s)
+                        g.DrawString(cls_x, cls_h, Convert.ToString(Last_obje.Rows(sat_h).Cells(cı).Value), dbAutoTrack.PDFWriter.Graphics.PDFColor.Black, hdr_f, row_font_s)
                         cls_x += Last_obje.Columns(cı).Width
                     Next
                 Next
