@@ -122,7 +122,7 @@ son:
 
             If sf.ShowDialog() = DialogResult.OK Then
 
-                Dim excelPkg = New ExcelPackage()
+                Using excelPkg As New ExcelPackage()
                 excelPkg.Workbook.Worksheets.Add("Sheet 1")
                 excelPkg.Workbook.Worksheets(1).Cells(1, 1).Value = "X axis value"
 
@@ -158,6 +158,7 @@ son:
 
                 Dim excelFile = New FileInfo(sf.FileName)
                 excelPkg.SaveAs(excelFile)
+                End Using
 
             End If
 
