@@ -81,8 +81,11 @@ Partial Public Class RuntimeScreen_Client
                 pic = New PictureBox
                 pic.Height = rapor_chart(GrapTabInd).Height
                 pic.Width = rapor_chart(GrapTabInd).Width
-                ' The same stream is passed to the PDF job as item 11 below.
-                Img = Drawing.Image.FromStream(StrWriter)
+                ' The same stream is passed to the PDF job as item 11 below, which closes it, so
+                ' the picture keeps a copy.
+                Using chart_kaynak As Image = Drawing.Image.FromStream(StrWriter)
+                    Img = New Bitmap(chart_kaynak)
+                End Using
                 pic.Image = Img
                 pic.SizeMode = PictureBoxSizeMode.StretchImage
                 rapor_chart(GrapTabInd).Controls.Add(pic)
