@@ -241,4 +241,35 @@ Public Class ReportsTests
         End Try
     End Sub
 
+    ' A runtime data grid with no rows exported to PDF from its context menu: the file is a PDF
+    ' with the title page and the grid's column headers.
+    <Fact>
+    Public Sub RuntimeGridWithNoRowsExportedToPdfHoldsItsHeaders()
+        Dim row As Integer = NewScreen(Sub(s)
+                                           s.AddObject("Data Grid View", 10, 10)
+                                           With s.DataGridView1.Rows(s.obje_satır)
+                                               .Cells(1).Value = "Product" & Chr(2) & "Amount" & Chr(2)
+                                               .Cells(2).Value = .Cells(1).Value
+                                               .Cells(11).Value = "0" & Chr(2) & "0" & Chr(2)
+                                               IO.File.WriteAllLines(CStr(.Cells(12).Value), New String() {})
+                                           End With
+                                       End Sub)
+        Dim pdf As String = IO.Path.Combine(TempDir("gridpdf_"), "grid.pdf")
+        Dim rs As RuntimeScreen = Forms.RuntimeScreen
+        Dim answer As Windows.Forms.Timer = Answerer(pdf)
+        Try
+            rs.screen_satır_no = row
+            rs.Show()
+            Dim grid As DataGridView = rs.Controls.Find("DataGridView_1", True)(0)
+            rs.obje_CellMouseDown(grid, New DataGridViewCellMouseEventArgs(0, 0, 5, 5, New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)))
+            rs.ExportPdfToolStripMenuItem1.PerformClick()
+            rs.TransferExcel.Close()
+            Dim texts As List(Of String) = PdfTexts(pdf)
+            Assert.Contains("Product", texts)
+            Assert.Contains("Amount", texts)
+        Finally
+            Finish(rs, answer)
+        End Try
+    End Sub
+
 End Class
