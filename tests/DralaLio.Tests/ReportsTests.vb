@@ -207,6 +207,71 @@ Public Class ReportsTests
         End Try
     End Sub
 
+    ' The same report with totals on, over a time column whose first and last rows are exactly
+    ' one day apart: the totals row of the PDF and of the workbook gives the span as one day.
+    <Fact>
+    Public Sub RuntimeReportTotalsGiveASpanOfExactlyOneDayAsOneDay()
+        Dim row As Integer = NewScreen(Sub(s)
+                                           s.AddObject("Data Grid View", 10, 10)
+                                           s.AddObject("Button", 10, 250)
+                                           s.DataGridView1.Rows(s.obje_satır).Cells(19).Value = "MouseUp" & Chr(2) & "CreateReport/Shifts" & Chr(2)
+                                       End Sub)
+        Dim cp As ControlPanel = Forms.ControlPanel
+        Using cn As New SqlClient.SqlConnection("Server=" & cp.TextBox6.Text & ";uid=sa;pwd=" & cp.TextBox7.Text & ";database=" & cp.ComboBox10.Text)
+            cn.Open()
+            Call New SqlClient.SqlCommand("CREATE TABLE [Shifts]([Started] datetime, [Amount] int)", cn).ExecuteNonQuery()
+            Call New SqlClient.SqlCommand("INSERT INTO [Shifts] VALUES ('2024-03-01 06:00:00', 120), ('2024-03-02 06:00:00', 45)", cn).ExecuteNonQuery()
+        End Using
+
+        Dim pdfDir As String = TempDir("reportpdf_")
+        Dim excelDir As String = TempDir("reportxlsx_")
+        cp.ReportDatagrid.Rows.Clear()
+        cp.ReportTemplate.Items.Clear()
+        cp.ReportTemplate.Items.Add("Shifts")
+        cp.ReportTemplate.SelectedItem = "Shifts"
+        cp.Report_ServerName.Text = cp.TextBox6.Text
+        cp.Report_Accunt.Text = "sa"
+        cp.Report_Password.Text = cp.TextBox7.Text
+        cp.Report_Databaselistesi.Text = cp.ComboBox10.Text
+        cp.Report_Query.Text = "SELECT [Started], [Amount] FROM [Shifts]"
+        cp.ReportSelectScreen.Items.Clear()
+        cp.ReportSelectScreen.Items.Add("Screen_1")
+        cp.ReportSelectScreen.SelectedItem = "Screen_1"
+        cp.ReportUseDatagrid.Checked = True
+        cp.ReportSelectDatagrid.SelectedItem = "DataGridView_1"
+        cp.UsePdf.Checked = True
+        cp.TextBox20.Text = pdfDir
+        cp.CheckBox8.Checked = True
+        cp.TextBox21.Text = excelDir
+        cp.ReportCheckBox_topla.Checked = True
+        cp.ButtonSave.PerformClick()
+
+        Dim old = Threading.SynchronizationContext.Current
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+        Dim rs As RuntimeScreen = Forms.RuntimeScreen
+        Dim closer As Windows.Forms.Timer = Answerer("")
+        Try
+            rs.screen_satır_no = row
+            rs.Show()
+            Dim bt As Button = rs.Controls.Find("Button_1", True)(0)
+            GetType(RuntimeScreen_Client).GetMethod("obje_MouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(rs, New Object() {bt, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+            PtyLine.WaitFor(Function() rs.RaporCnt = 0 AndAlso IO.Directory.GetFiles(pdfDir, "*.pdf").Length > 0 AndAlso IO.Directory.GetFiles(excelDir, "*.xlsx").Length > 0, 20000)
+            Assert.True(boxes.Count = 0, String.Join("|", boxes))
+            Dim sep As String = Globalization.CultureInfo.CurrentCulture.DateTimeFormat.TimeSeparator
+            Dim span As String = "Diff=1 day 0" & sep & "0" & sep & "0.0"
+            Assert.Contains(span, PdfTexts(IO.Directory.GetFiles(pdfDir, "*.pdf")(0)))
+            Using book As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(IO.Directory.GetFiles(excelDir, "*.xlsx")(0)))
+                Dim cells = book.Workbook.Worksheets(1).Cells
+                Assert.Equal({span, "165"}, {cells(5, 1).Value, cells(5, 2).Value})
+            End Using
+        Finally
+            Finish(rs, closer)
+            cp.ReportCheckBox_topla.Checked = False
+            cp.ReportDatagrid.Rows.Clear()
+            Threading.SynchronizationContext.SetSynchronizationContext(old)
+        End Try
+    End Sub
+
     ' A runtime data grid, its rows read from its file (as the runtime saved them when the screen
     ' last closed), exported to Excel from its context menu: the workbook holds the grid's columns
     ' and rows.
