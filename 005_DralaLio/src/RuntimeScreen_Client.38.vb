@@ -5,8 +5,8 @@ Imports System.ComponentModel
 Partial Public Class RuntimeScreen_Client
     Inherits System.Windows.Forms.Form
 
-    Declare Function GetDesktopWindow Lib "user32" () As Long
-    Declare Function LockWindowUpdate Lib "user32" (ByVal hwndLock As Long) As Long
+    Declare Function GetDesktopWindow Lib "user32" () As IntPtr
+    Declare Function LockWindowUpdate Lib "user32" (ByVal hwndLock As IntPtr) As Long
 
     Friend ChartZoom As New ChartZoom
     Friend ChartSeries As New ChartSeries
