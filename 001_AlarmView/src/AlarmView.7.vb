@@ -373,7 +373,7 @@ ExitStep:
 
             End If
 
-            If Filter.NumericUpDown8.Value > 1 Or Filter.NumericUpDown7.Value < 255 Then
+            If Filter.NumericUpDown8.Value > 0 Or Filter.NumericUpDown7.Value < 255 Then
                 If FilterStr.Length > 0 Then
                     FilterStr += " AND [PriorityNo] >= '" & Filter.NumericUpDown8.Value _
                     & "' AND [PriorityNo] <= '" & (Filter.NumericUpDown7.Value) & "'"
