@@ -257,6 +257,7 @@ Partial Public Class AlarmView
         If Not reg Is Nothing AndAlso Not e.Cancelled Then
             Process.Start("EXCEL.EXE", """" & File_Name & """")
         End If
+        If Not reg Is Nothing Then reg.Close()
 
     End Sub
 
