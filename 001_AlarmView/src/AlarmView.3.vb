@@ -274,7 +274,7 @@ Partial Public Class AlarmView
             'Yeni Dosya olarak kayıt için
             If Me.SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 ' False truncates an existing file instead of appending to it.
-                Dim writer As System.IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(Me.SaveFileDialog1.FileName, False)
+                Using writer As System.IO.StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(Me.SaveFileDialog1.FileName, False)
                 Dim row_ As String
                 'se preparing the header for csv, that is the first line added to the csv, i have used a ";" because ' i need that to split the string that exists in the cells
                 row_ = Me.DataGridView1.Columns.Item(0).HeaderText & ";"
@@ -308,6 +308,7 @@ Partial Public Class AlarmView
                     writer.WriteLine(row_)
                 Next
                 writer.Close()
+                End Using
             End If
         Catch ex As Exception
             MsgBox(ex.ToString)
