@@ -525,7 +525,7 @@ l0:
         ' Do a time-consuming operation on a separate thread.
         Dim WaitForm As New Form
         Try
-            Dim pck As New ExcelPackage()
+            Using pck As New ExcelPackage()
             Dim ws As ExcelWorksheet = pck.Workbook.Worksheets.Add("Sheet 1")
             Dim ProgBar As New ProgressBar
             ProgBar.Dock = DockStyle.Fill
@@ -550,6 +550,7 @@ l0:
             WaitForm.Dispose()
             Dim fi As FileInfo = New FileInfo(File_Name)
             pck.SaveAs(fi)
+            End Using
         Catch ex As Exception
             Try
                 WaitForm.Close()
@@ -557,6 +558,7 @@ l0:
             Catch
             End Try
             MsgBox(ex.ToString)
+            e.Cancel = True
         End Try
     End Sub
     Private Sub BackgroundWorker2_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker2.RunWorkerCompleted
@@ -564,9 +566,10 @@ l0:
         Export.Enabled = True
         Dim regKey As Microsoft.Win32.RegistryKey
         regKey = Registry.ClassesRoot.OpenSubKey("Excel.Application")
-        If Not regKey Is Nothing Then
+        If Not regKey Is Nothing AndAlso Not e.Cancelled Then
             System.Diagnostics.Process.Start("EXCEL.EXE", """" & File_Name & """")
         End If
+        If Not regKey Is Nothing Then regKey.Close()
 
     End Sub
 
