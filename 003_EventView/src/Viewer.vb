@@ -256,8 +256,7 @@ l0:
     Public Sub Ayar_gotur(ByRef path As String)
         Try
             If path = "" Then Exit Sub
-            Dim objStreamWriter As StreamWriter
-            objStreamWriter = My.Computer.FileSystem.OpenTextFileWriter(path, False)
+            Using objStreamWriter As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(path, False)
             Dim Yazilacak As String
             Yazilacak = DataGridView1.Columns(0).Width & "¶" & DataGridView1.Columns(1).Width & "¶" & DataGridView1.Columns(2).Width & "¶" & DataGridView1.Columns(3).Width & "¶" & DataGridView1.Columns(4).Width & "¶" & DataGridView1.Columns(5).Width & "¶" & DataGridView1.Columns(6).Width & "¶"
             Yazilacak = Yazilacak & DataGridView1.Columns(0).Visible.ToString & "¶" & DataGridView1.Columns(1).Visible.ToString & "¶" & DataGridView1.Columns(2).Visible.ToString & "¶" & DataGridView1.Columns(3).Visible.ToString & "¶" & DataGridView1.Columns(4).Visible.ToString & "¶" & DataGridView1.Columns(5).Visible.ToString & "¶" & DataGridView1.Columns(6).Visible.ToString & "¶"
@@ -270,6 +269,7 @@ l0:
             Yazilacak &= FontSizeCombo.SelectedItem & "¶" & OpMsgVisSec.SelectedItem & "¶" & DataGridView1.Columns(7).HeaderText & "¶" & DataGridView1.Columns(7).Width
             objStreamWriter.WriteLine(Yazilacak)
             objStreamWriter.Close()
+            End Using
         Catch ex As Exception
             MsgBox(ex.ToString)
         End Try
