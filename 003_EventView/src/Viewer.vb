@@ -42,7 +42,7 @@ Public Class Viewer
             Loop
             If OldOpM = YeniOpM.ToString Then Exit Sub
             If IsNumeric(LastValue) Then
-                Dim SQLCon As New SqlConnection
+                Using SQLCon As New SqlConnection
                 Dim SQLCS As Boolean = SQLConnectionSelector
                 If SQLConnectionScriptAlternative <> "" Then
                     If SQLConnectionSelector Then
@@ -62,6 +62,7 @@ Public Class Viewer
                 SqlCmd.Parameters.AddWithValue("@OperatorMessage", YeniOpM.ToString)
                 SqlCmd.Parameters.AddWithValue("@LastValue", LastValue.ToString)
                 SqlCmd.ExecuteNonQuery()
+                End Using
             End If
         End If
     End Sub
@@ -480,6 +481,8 @@ l0:
 l0:
         WaitForm.Close()
         WaitForm.Dispose()
+        If dataReader IsNot Nothing Then dataReader.Close()
+        SQLCon.Close()
         ReturnList.Add(InList)
         e.Result = ReturnList
     End Sub
@@ -614,6 +617,8 @@ l0:
         dataReader.Close()
         SQLCon.Close()
 l0:
+        If dataReader IsNot Nothing Then dataReader.Close()
+        SQLCon.Close()
         ReturnList.Add(InList)
         e.Result = ReturnList
     End Sub
@@ -692,6 +697,8 @@ l0:
         dataReader.Close()
         SQLCon.Close()
 l0:
+        If dataReader IsNot Nothing Then dataReader.Close()
+        SQLCon.Close()
         ReturnList.Add(InList)
         e.Result = ReturnList
     End Sub
