@@ -483,12 +483,17 @@ l0:
         WaitForm.Dispose()
         If dataReader IsNot Nothing Then dataReader.Close()
         SQLCon.Close()
+        If Err.Number <> 0 Then Throw Err.GetException()
         ReturnList.Add(InList)
         e.Result = ReturnList
     End Sub
     Private Sub BackgroundWorker3_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker3.RunWorkerCompleted
         On Error GoTo l0
 
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message)
+            GoTo l0
+        End If
         Dim dataGelen As ArrayList
         Dim i As Integer
         Dim row() As Object
