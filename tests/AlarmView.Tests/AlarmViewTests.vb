@@ -95,6 +95,27 @@ Public Class AlarmViewTests
         Dim grid As DataGridView = WaitForRows(view, 1)
         Assert.Equal("Pump fault", grid.Rows(0).Cells(1).Value)
     End Sub
+    ' Zoom: a group range from 1 to 255 leaves out the alarms of group 0.
+    <Fact>
+    Public Sub ZoomGroupRangeFromOneLeavesOutGroupZero()
+        Dim db As String = Nothing
+        Dim view As Global.AlarmView.AlarmView = RuntimeView(db)
+        Scalar(db, "INSERT INTO AlarmTable([DateTime],[AlarmNo],[Message],[Value],[SetValue],[GroupNo],[PriorityNo]) VALUES (GETDATE(), 1, 'Door open', 1, 1, 0, 1)")
+        Dim operatorHand As New Timer With {.Interval = 100}
+        AddHandler operatorHand.Tick, Sub()
+                                          Dim filter As Form = Application.OpenForms("Filter")
+                                          If filter Is Nothing Then Exit Sub
+                                          operatorHand.Stop()
+                                          ' The dialog keeps its conditions between uses: only the group range stays.
+                                          CType(filter.Controls("DataGridView5"), DataGridView).Rows.Clear()
+                                          CType(filter.Controls("NumericUpDown5"), NumericUpDown).Value = 1
+                                          CType(filter.Controls("OK_Button"), Button).PerformClick()
+                                      End Sub
+        operatorHand.Start()
+        CType(view.Controls("ToolStrip1"), ToolStrip).Items("HistoricalOld").PerformClick()
+        Dim grid As DataGridView = WaitForRows(view, 2)
+        Assert.Equal(New Object() {"Pump fault", "Tank high"}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(1).Value).OrderBy(Function(m) m).ToArray())
+    End Sub
     ''' <summary>Answers the next save dialog (Mono's "Save As" form) with the given file.</summary>
     Private Shared Sub SaveAsOnceOpen(ByVal file As String)
         Dim operatorHand As New Timer With {.Interval = 100}
