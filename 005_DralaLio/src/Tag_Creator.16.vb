@@ -360,16 +360,13 @@ hata:
             For Each TCP As Control In SplitContainer6.Panel2.Controls
                 Dim Modbus_ As Object = TCP
                 Dim Taglist As System.Array = Modbus_.TagList_()
-                ' Maps each driver tag to its row in the main table. Tags not found keep the
-                ' default 0.
+                ' Maps each driver tag to its row in the main table. Tags not found get -1.
                 Dim MainTagIndex(Taglist.Length / 7 - 1) As Integer
                 Dim tagindex As Integer
                 For i As Integer = 0 To Taglist.Length / 7 - 1
                     tagindex = -1
                     tagindex = Array.IndexOf((TagTableTagName), Taglist(4, i))
-                    If tagindex > -1 Then
-                        MainTagIndex(i) = tagindex
-                    End If
+                    MainTagIndex(i) = tagindex
                 Next
                 Modbus_.MainTagIndex = MainTagIndex
                 SayHaa = SayHaa + 1
