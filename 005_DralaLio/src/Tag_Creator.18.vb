@@ -152,10 +152,9 @@ Partial Public Class Tag_Creator
                     Dim index As Integer
                     For a As Integer = 0 To arr.Length / 5 - 1
                         index = -1
-                        ' A name missing from TagTableTagName leaves its slot at the Integer
-                        ' default of 0.
+                        ' A name missing from TagTableTagName gets -1.
                         index = Array.IndexOf(TagTableTagName, arr(2, a))
-                        If index > -1 Then arr_main(a) = index
+                        arr_main(a) = index
                     Next
                     ' ReadValue_ later maps the driver's TagId through this array to a
                     ' TagTableTagName row.
