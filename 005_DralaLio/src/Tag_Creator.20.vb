@@ -360,12 +360,12 @@ Hata:
                 Net = ctrl
                 Dim Veri As Array = Net.TagList_
                 ' This maps each driver tag position to its row in the main tag table. A name that
-                ' is not found keeps index 0.
+                ' is not found gets -1.
                 Dim MainTagIndex(CInt(Veri.Length / 7 - 1)) As Integer
                 For TagSayi As Integer = 0 To CInt(Veri.Length / 7 - 1)
                     Sayi = -1
                     Sayi = Array.IndexOf(TagTableTagName, Veri(4, TagSayi))
-                    If Sayi > -1 Then MainTagIndex(TagSayi) = Sayi
+                    MainTagIndex(TagSayi) = Sayi
                 Next
                 Net.MainTagIndex = MainTagIndex
                 videx += 1
