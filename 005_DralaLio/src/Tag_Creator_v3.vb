@@ -45,8 +45,8 @@ Partial Public Class Tag_Creator
                 Dim ArrayTemp As Array
                 ArrayTemp = Ctrl1.TagList_
                 ' TagList_ here holds 7 fields per tag, so Length / 7 is the tag count, and 70
-                ' elements give indices 0 to 9. A tag whose name is not in TagTableTagName keeps
-                ' index 0.
+                ' elements give indices 0 to 9. A tag whose name is not in TagTableTagName gets
+                ' -1.
                 Dim TempIndex(Math.Round(ArrayTemp.Length / 7 - 1)) As Integer
                 Dim b As Integer
 
@@ -55,9 +55,7 @@ Partial Public Class Tag_Creator
 
                     TagListIndex = Array.IndexOf(TagTableTagName, ArrayTemp(4, b))
 
-                    If TagListIndex > -1 Then
-                        TempIndex(b) = TagListIndex
-                    End If
+                    TempIndex(b) = TagListIndex
                 Next
 
                 Ctrl1.MainTagIndex = TempIndex
