@@ -371,7 +371,7 @@ ekle:
         TreeView2.SelectedNode.SelectedImageIndex = 1
 
         addr = Application.ExecutablePath
-        addr = Mid(addr, 1, addr.Length - 9) & "MpiNet_Default.mpi"
+        addr = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(addr), "MpiNet_Default.mpi")
         If My.Computer.FileSystem.FileExists(addr) = True Then
             MpiServer1.LoadSettings_ = addr
         End If
