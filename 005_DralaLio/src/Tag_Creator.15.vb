@@ -373,7 +373,7 @@ Devam:
 
         'mevcut kayıtlıyı yükle
         SlaveSettingsFile = Application.ExecutablePath
-        SlaveSettingsFile = Mid(SlaveSettingsFile, 1, SlaveSettingsFile.Length - 9) & "RtuNet_Default.rtu"
+        SlaveSettingsFile = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(SlaveSettingsFile), "RtuNet_Default.rtu")
         ' Settings load only when the default file exists.
         If My.Computer.FileSystem.FileExists(SlaveSettingsFile) Then
             RtuServer1.LoadSettings_ = SlaveSettingsFile
