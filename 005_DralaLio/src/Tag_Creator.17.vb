@@ -77,9 +77,8 @@ Hata:
         '**kayitli PLC listesine ekle **
 
         Dosya = Application.ExecutablePath
-        ' Drops the last nine characters of the executable path. This leaves the folder only when
-        ' the file name with extension is nine characters long.
-        Dosya = Mid(Dosya, 1, Dosya.Length - 9) + "PpiNet_Default.ppi"
+        ' The default file sits in the executable's folder.
+        Dosya = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(Dosya), "PpiNet_Default.ppi")
         ' The default settings are loaded only when that file exists.
         If My.Computer.FileSystem.FileExists(Dosya) = True Then NewPpiNetwork.LoadSettings_ = Dosya
     End Sub
