@@ -252,9 +252,8 @@ again:
         TreeView6.SelectedNode.SelectedImageIndex = 1
         Dim dosya As String = Application.ExecutablePath
 
-        ' Drops the last nine characters of the executable path. This leaves the folder only when
-        ' the file name is nine characters long.
-        dosya = Mid(dosya, 1, dosya.Length - 9) & "Profinet_Default.pnt"
+        ' The default file sits in the executable's folder.
+        dosya = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(dosya), "Profinet_Default.pnt")
         ' Without the default file, the new driver keeps its own built-in settings.
         If My.Computer.FileSystem.FileExists(dosya) Then profinet1.LoadSettings_ = dosya
     End Sub
