@@ -376,7 +376,7 @@ again:
 
         Dim Profile = Application.ExecutablePath
 
-        Profile = Mid(Profile, 1, Profile.Length - 9) & "Hostlink_Default.hst"
+        Profile = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(Profile), "Hostlink_Default.hst")
         ' The default settings file is loaded only when present.
         If My.Computer.FileSystem.FileExists(Profile) = True Then myHostlink.LoadSettings_ = Profile
     End Sub
