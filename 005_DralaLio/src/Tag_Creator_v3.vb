@@ -195,7 +195,7 @@ Loop1:
         TreeView5.SelectedNode.SelectedImageIndex = 1
 
         Dim sXmlFile As String = Application.ExecutablePath
-        sXmlFile = Mid$(sXmlFile, 1, sXmlFile.Length - 9) & "RtuSlv_Default.rts"
+        sXmlFile = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(sXmlFile), "RtuSlv_Default.rts")
 
         ' Default settings load only when the file exists. Otherwise the panel keeps its own
         ' defaults.
