@@ -452,6 +452,7 @@ ekle:
         For Each co In SplitContainer5.Panel2.Controls
             If co.Name = TreeView2.SelectedNode.Text Then
                 SplitContainer5.Panel2.Controls.Remove(co)
+                co.Dispose()
                 TreeView2.SelectedNode.Remove()
 
                 If TreeView2.Nodes.Count > 0 Then
