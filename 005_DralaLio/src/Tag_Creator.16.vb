@@ -69,6 +69,7 @@ Partial Public Class Tag_Creator
             For Each TCP As Control In SplitContainer6.Panel2.Controls
                 If TCP.Name = TreeView3.SelectedNode.Text Then
                     SplitContainer6.Panel2.Controls.Remove(TCP)
+                    TCP.Dispose()
                     ' The tree node is removed only when a panel with the same name exists.
                     TreeView3.SelectedNode.Remove()
                     If TreeView3.Nodes.Count > 0 Then
