@@ -143,6 +143,7 @@ Hata:
         For Each ppıControl In SplitContainer1.Panel2.Controls
             If ppıControl.Name = TreeView4.SelectedNode.Text Then
                 SplitContainer1.Panel2.Controls.Remove(ppıControl)
+                ppıControl.Dispose()
                 TreeView4.SelectedNode.Remove()
                 ' Selecting the first remaining network raises AfterSelect, which shows its
                 ' control.
