@@ -325,6 +325,7 @@ again:
         For Each con As Control In SplitContainer8.Panel2.Controls
             If con.Name = TreeView6.SelectedNode.Text Then
                 SplitContainer8.Panel2.Controls.Remove(con)
+                con.Dispose()
                 ' Exits straight after removing the control, because the Controls collection being
                 ' enumerated has just changed.
                 TreeView6.SelectedNode.Remove()
