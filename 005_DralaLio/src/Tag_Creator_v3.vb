@@ -275,6 +275,7 @@ Loop1:
             For Each panel As Control In SplitContainer7.Panel2.Controls
                 If panel.Name = TreeView5.SelectedNode.Text Then
                     SplitContainer7.Panel2.Controls.Remove(panel)
+                    panel.Dispose()
                     TreeView5.SelectedNode.Remove()
                     If TreeView5.Nodes.Count > 0 Then TreeView5.SelectedNode = TreeView5.Nodes(0)
                     Exit For
