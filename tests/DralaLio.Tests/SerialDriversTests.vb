@@ -118,6 +118,29 @@ Public Class SerialDriversTests
         End Try
     End Sub
 
+    ''' <summary>A register of the Rtu Slave network whose tag is not in the tag table (the
+    ''' network's list edited apart from the table) changes no other tag when a master writes it.</summary>
+    <Fact>
+    Public Sub RtuSlaveRegisterOfATagMissingFromTheTableChangesNoOtherTag()
+        Dim line As New PtyLine
+        Dim master As New SerialPort(line.B, 9600)
+        Try
+            Dim folder As String = NewProject({"Rtu Slave / 1", "Speed", "Usigned int16"}, {"Rtu Slave / 1", "Level", "Usigned int16"})
+            RtuSlaveFile(folder, line.A, "40001|Speed|Usigned int16", "40002|Old|Usigned int16", "40003|Level|Usigned int16")
+            Forms.Tag_Creator.RtuSlvNetYap()
+            Connect()
+            master.Open()
+            Assert.Equal(WithCrc(1, 6, 0, 1, 4, &HD2), Ask(master, 8, 1, 6, 0, 1, 4, &HD2))
+            Assert.Equal(WithCrc(1, 6, 0, 2, 0, 9), Ask(master, 8, 1, 6, 0, 2, 0, 9))
+            Assert.True(PtyLine.WaitFor(Function() Value("Level") = "9", 10000))
+            Assert.Equal("0", Value("Speed"))
+        Finally
+            master.Dispose()
+            CloseProject()
+            line.Dispose()
+        End Try
+    End Sub
+
     ''' <summary>A Mewtocol network reads the PLC's data registers into the tag table, and a tag
     ''' written in the program reaches the PLC's register.</summary>
     <Fact>
