@@ -45,10 +45,8 @@ Partial Public Class ScriptWriter
 
             Dim asmdir As String
             asmdir = System.Windows.Forms.Application.ExecutablePath
-            ' Keeps all but the last 9 characters of the executable path as the folder prefix.
-            ' This gives the folder only when the exe file name, extension included, is 9
-            ' characters long, e.g. C:\App\abcde.exe gives C:\App\.
-            asmdir = Mid(asmdir, 1, asmdir.Length - 9)
+            ' The executable's folder, with its separator.
+            asmdir = System.IO.Path.GetDirectoryName(asmdir) & System.IO.Path.DirectorySeparatorChar
 
             If My.Computer.FileSystem.FileExists(asmdir & "ReferencedAssemblies.txt") Then
                 Dim reader As IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(asmdir & "ReferencedAssemblies.txt")
