@@ -74,13 +74,11 @@ Public Class PrintPanel
                     End Using
                     If v(1) <> "NotSet" Then
                         tagName = v(1)
-                        Dim x As Integer = Array.IndexOf(Tag_Creator.TagTableTagName, tagName)
                         BarcodeWizard.BarcodeBuilderUI1.Barcode.Code = ValueGetir(tagName)
 
                     End If
                     If v(2) <> "NotSet" Then
                         tagName = v(2)
-                        Dim x As Integer = Array.IndexOf(Tag_Creator.TagTableTagName, tagName)
                         BarcodeWizard.BarcodeBuilderUI1.Barcode.Text = ValueGetir(tagName)
                     End If
                     Dim point1 As New Point
