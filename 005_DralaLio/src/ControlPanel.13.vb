@@ -242,20 +242,13 @@ err_:
         ' Any failing step is skipped, and the local maximum time is still returned.
         On Error Resume Next
 
-        Dim lok_lastval, CmdQuery2 As String
+        Dim CmdQuery2 As String
         Dim rem_sqlConn2 As New SqlConnection
         rem_sqlConn2.ConnectionString = ConnStr_Rem
         rem_sqlConn2.Open()
         Dim loc_sqlConn As New SqlConnection
         loc_sqlConn.ConnectionString = ConnStr_Loc
         loc_sqlConn.Open()
-        lok_lastval = date_time.ToString("G", System.Globalization.CultureInfo.CreateSpecificCulture("en-US"))
-        Dim Tmp_Array_lok_lastval() As String
-        Tmp_Array_lok_lastval = Split(lok_lastval, " ")
-        ' Format "G" drops milliseconds, so they are put back between the time and the AM/PM part.
-        ' For example, 2:07:09 PM becomes 2:07:09.045 PM. The filter itself takes date_time as a
-        ' typed value.
-        lok_lastval = Tmp_Array_lok_lastval(0) & " " & Tmp_Array_lok_lastval(1) & "." & date_time.Millisecond.ToString("000") & " " & Tmp_Array_lok_lastval(2)
         ' The comparison is strict, so a row stamped exactly at the cutoff is not copied.
         CmdQuery2 = "SELECT * FROM [" + Replace(TableName, "]", "]]") + "] WHERE DateTime > @lastval"
         Dim cmd2 As New SqlCommand(CmdQuery2, rem_sqlConn2)
@@ -280,17 +273,13 @@ err_:
     Public Function AltDataAl(ByVal ConnStr_Loc As String, ByVal ConnStr_Rem As String, ByVal TableName As String, ByVal date_time As Date)
         On Error Resume Next
 
-        Dim lok_lastval, CmdQuery2 As String
+        Dim CmdQuery2 As String
         Dim rem_sqlConn2 As New SqlConnection
         rem_sqlConn2.ConnectionString = ConnStr_Rem
         rem_sqlConn2.Open()
         Dim loc_sqlConn As New SqlConnection
         loc_sqlConn.ConnectionString = ConnStr_Loc
         loc_sqlConn.Open()
-        lok_lastval = date_time.ToString("G", System.Globalization.CultureInfo.CreateSpecificCulture("en-US"))
-        Dim Tmp_Array_lok_lastval() As String
-        Tmp_Array_lok_lastval = Split(lok_lastval, " ")
-        lok_lastval = Tmp_Array_lok_lastval(0) & " " & Tmp_Array_lok_lastval(1) & "." & date_time.Millisecond.ToString("000") & " " & Tmp_Array_lok_lastval(2)
         CmdQuery2 = "SELECT * FROM [" + Replace(TableName, "]", "]]") + "] WHERE DateTime < @lastval"
         Dim cmd2 As New SqlCommand(CmdQuery2, rem_sqlConn2)
         cmd2.Parameters.AddWithValue("@lastval", date_time)
