@@ -259,8 +259,6 @@ Partial Public Class ControlPanel
         ' after the event has finished rather than inside it.
         Timer1.Enabled = False
         Dim myrow As Integer
-        Dim mycount As Integer
-        Dim myrow1 As Integer
         Dim myroww As Integer
 
         ' Row 0 is always the Administrator account with level "10". Both cells are made read-only
@@ -408,7 +406,6 @@ Partial Public Class ControlPanel
 
         Dim conn As SqlConnection = New SqlConnection
         Try
-            Dim databasename As String
             Dim myreader As SqlDataReader
             Dim comando As SqlCommand
             Dim sorgu As String
