@@ -90,7 +90,7 @@ Partial Public Class ControlPanel
             Dim G As Graphics
             Dim girilendeger As Integer
             G = Me.CreateGraphics
-            girilendeger = CType(Me.PrintResolution, ToolStripControlHost).Text
+            girilendeger = Me.PrintResolution.Text
             Dim LogicalDpi As Integer = G.DpiX
             G.Dispose()
             Dim abb As New Bitmap(girilendeger * Panel2.Width \ LogicalDpi, girilendeger * Panel2.Height \ LogicalDpi)
