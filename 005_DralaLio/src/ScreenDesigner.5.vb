@@ -121,7 +121,7 @@ Partial Public Class ScreenDesigner
         On Error Resume Next
         FindComboBox.Items.Clear()
         Dim frm As DralaLio.Screen = ActiveMdiChild
-        OpenCombo.SelectedItem = CType(frm, Form).Text
+        OpenCombo.SelectedItem = frm.Text
         ZoomCombo.SelectedIndex = frm.OldZoom
         Timer2.Enabled = True
     End Sub
@@ -175,7 +175,7 @@ Partial Public Class ScreenDesigner
         ' RefreshBlok stays True while the fields are filled from the screen and is cleared before
         ' Obje_Property_Getir runs.
         frm.RefreshBlok = True
-        ScreenNameTextBox.Text = CType(frm, Form).Text
+        ScreenNameTextBox.Text = frm.Text
         ScreenNoNumeric.Value = CDec(frm.ScreenTagValueSeç.Text)
         frm.screen_script_doldur()
         ScriptListeleriGetir(frm)
