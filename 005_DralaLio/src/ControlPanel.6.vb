@@ -106,12 +106,12 @@ Partial Public Class ControlPanel
             ImageDIR = (Mid(AnaSayfa.OpenFileDialog1.FileName, 1, AnaSayfa.OpenFileDialog1.FileName.Length - 4))
 
             Dim kntr As Integer
-            Dim ToString(10000) As String
+            Dim labelTexts(10000) As String
 
             Try
             For Each ctrl In Panel2.Controls
                 If Mid(ctrl.name, 1, 6) = "Label_" Then
-                    ToString(kntr) = ctrl.Text
+                    labelTexts(kntr) = ctrl.Text
                     kntr = kntr + 1
                     ctrl.Text = PrintPanel.ValueGetir(ctrl.Text)
                     Using fonFirca As New SolidBrush(ctrl.Backcolor), yaziFirca As New SolidBrush(ctrl.Forecolor)
@@ -140,7 +140,7 @@ Partial Public Class ControlPanel
             kntr = 0
             For Each ctrl In Panel2.Controls
                 If Mid(ctrl.name, 1, 6) = "Label_" AndAlso kntr < islenen Then
-                    ctrl.Text = ToString(kntr)
+                    ctrl.Text = labelTexts(kntr)
                     kntr = kntr + 1
                 End If
             Next
