@@ -117,13 +117,13 @@ Partial Public Class ControlPanel
     End Sub
     Private Sub TagAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TagAdd.Click
         Try
-            Dim www As New Label
+            Dim newLabel As New Label
             Dim loc As Point
-            www.Name = obje_no_bul(0)
-            www.Text = "NotSet"
-            AddHandler www.MouseUp, AddressOf obje_MouseUp
-            AddHandler www.MouseDown, AddressOf obje_MouseDown
-            AddHandler www.MouseMove, AddressOf obje_MouseMove
+            newLabel.Name = obje_no_bul(0)
+            newLabel.Text = "NotSet"
+            AddHandler newLabel.MouseUp, AddressOf obje_MouseUp
+            AddHandler newLabel.MouseDown, AddressOf obje_MouseDown
+            AddHandler newLabel.MouseMove, AddressOf obje_MouseMove
             ' These clamp the last click point so a new label starts inside the panel. The margin
             ' is 5 px, and the label is taken as 47x20. With a panel width of 300, X=280 becomes
             ' 253.
@@ -133,13 +133,13 @@ Partial Public Class ControlPanel
             If tik_X + 47 > Panel2.Width Then tik_X = Panel2.Width - 47
             loc.X = tik_X
             loc.Y = tik_Y
-            www.Location = loc
-            www.AutoSize = True
-            Panel2.Controls.Add(www)
-            www.BringToFront()
-            www.TabStop = False
-            ToolTip1.SetToolTip(www, www.Name)
-            obje = www
+            newLabel.Location = loc
+            newLabel.AutoSize = True
+            Panel2.Controls.Add(newLabel)
+            newLabel.BringToFront()
+            newLabel.TabStop = False
+            ToolTip1.SetToolTip(newLabel, newLabel.Name)
+            obje = newLabel
             ciz(obje.Height + 5, obje.Width + 5, obje.Location.X - 3, obje.Location.Y - 3)
             ToolStripStatusLabel5.Text = "Object Name: " & obje.name
             ToolStripStatusLabel3.Text = "X: " & obje.Location.X
