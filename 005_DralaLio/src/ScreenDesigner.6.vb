@@ -5,21 +5,21 @@ Partial Public Class ScreenDesigner
         ' On Error Resume Next also covers the case where ActiveMdiChild is Nothing or is not a
         ' Screen. The assignment or cast fails and the handler does nothing.
         On Error Resume Next
-        Dim dummy As Screen = ActiveMdiChild
-        dummy.ScreenRefreshScriptSeç.SelectedItem = RefreshScriptComboBox.SelectedItem
+        Dim AktifEkran As Screen = ActiveMdiChild
+        AktifEkran.ScreenRefreshScriptSeç.SelectedItem = RefreshScriptComboBox.SelectedItem
     End Sub
 
     Private Sub CloseScriptComboBox_DropDownClosed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseScriptComboBox.DropDownClosed
         On Error Resume Next
-        Dim dummy As Screen = ActiveMdiChild
-        dummy.ScreenClosingScriptSeç.SelectedItem = CloseScriptComboBox.SelectedItem
+        Dim AktifEkran As Screen = ActiveMdiChild
+        AktifEkran.ScreenClosingScriptSeç.SelectedItem = CloseScriptComboBox.SelectedItem
     End Sub
 
     Private Sub RefreshScriptListButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshScriptListButton.Click
         If ActiveMdiChild Is Nothing Then Exit Sub
-        Dim dummy As Screen = ActiveMdiChild
-        dummy.screen_script_doldur()
-        ScriptListeleriGetir(dummy)
+        Dim AktifEkran As Screen = ActiveMdiChild
+        AktifEkran.screen_script_doldur()
+        ScriptListeleriGetir(AktifEkran)
     End Sub
 
     ' The load, refresh and close script lists copy the screen's own lists and choices, as the
@@ -39,169 +39,169 @@ Partial Public Class ScreenDesigner
     Private Sub RefreshScriptNumeric_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshScriptNumeric.ValueChanged
         On Error Resume Next
         If ActiveMdiChild Is Nothing Then Exit Sub
-        Dim dummy As Screen = ActiveMdiChild
+        Dim AktifEkran As Screen = ActiveMdiChild
         ' RefreshBlok makes a change that the screen pushes back into these controls stop here
         ' instead of looping back into the screen. These handlers set it but never clear it, so
         ' later changes are ignored until it is False again.
-        If dummy.RefreshBlok Then Exit Sub
-        dummy.RefreshBlok = True
+        If AktifEkran.RefreshBlok Then Exit Sub
+        AktifEkran.RefreshBlok = True
         ' The screen commits these text boxes on an Enter key-down. Setting the text and then
         ' calling that handler with a synthetic Enter runs the same commit path as typing. The
         ' Decimal value becomes text by implicit conversion, so 500 gives "500".
         Dim ex As New System.Windows.Forms.KeyEventArgs(Keys.Enter)
-        dummy.RefreshTimeSeç.Text = RefreshScriptNumeric.Value
-        dummy.RefreshTimeSeç_KeyDown(dummy.RefreshTimeSeç, ex)
+        AktifEkran.RefreshTimeSeç.Text = RefreshScriptNumeric.Value
+        AktifEkran.RefreshTimeSeç_KeyDown(AktifEkran.RefreshTimeSeç, ex)
 
     End Sub
 
     Private Sub RefreshNumeric_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshNumeric.ValueChanged
         On Error Resume Next
         If ActiveMdiChild Is Nothing Then Exit Sub
-        Dim dummy As Screen = ActiveMdiChild
-        If dummy.RefreshBlok Then Exit Sub
-        dummy.RefreshBlok = True
+        Dim AktifEkran As Screen = ActiveMdiChild
+        If AktifEkran.RefreshBlok Then Exit Sub
+        AktifEkran.RefreshBlok = True
         Dim ex As New System.Windows.Forms.KeyEventArgs(Keys.Enter)
-        dummy.RefreshTimeSeç.Text = RefreshNumeric.Value
-        dummy.RefreshTimeSeç_KeyDown(dummy.RefreshTimeSeç, ex)
+        AktifEkran.RefreshTimeSeç.Text = RefreshNumeric.Value
+        AktifEkran.RefreshTimeSeç_KeyDown(AktifEkran.RefreshTimeSeç, ex)
     End Sub
 
     Private Sub ScreenLocXNumeric_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScreenLocXNumeric.ValueChanged
         On Error Resume Next
         If ActiveMdiChild Is Nothing Then Exit Sub
-        Dim dummy As Screen = ActiveMdiChild
-        If dummy.RefreshBlok Then Exit Sub
-        dummy.RefreshBlok = True
+        Dim AktifEkran As Screen = ActiveMdiChild
+        If AktifEkran.RefreshBlok Then Exit Sub
+        AktifEkran.RefreshBlok = True
         Dim ex As New System.Windows.Forms.KeyEventArgs(Keys.Enter)
-        dummy.StartLocationXSeç.Text = ScreenLocXNumeric.Value
-        dummy.StartLocationXSec_KeyDown(dummy.StartLocationXSeç, ex)
+        AktifEkran.StartLocationXSeç.Text = ScreenLocXNumeric.Value
+        AktifEkran.StartLocationXSec_KeyDown(AktifEkran.StartLocationXSeç, ex)
     End Sub
 
     Private Sub ScreenLocYNumeric_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScreenLocYNumeric.ValueChanged
         On Error Resume Next
         If ActiveMdiChild Is Nothing Then Exit Sub
-        Dim dummy As Screen = ActiveMdiChild
-        If dummy.RefreshBlok Then Exit Sub
-        dummy.RefreshBlok = True
+        Dim AktifEkran As Screen = ActiveMdiChild
+        If AktifEkran.RefreshBlok Then Exit Sub
+        AktifEkran.RefreshBlok = True
         Dim ex As New System.Windows.Forms.KeyEventArgs(Keys.Enter)
-        dummy.StartLocationYSeç.Text = ScreenLocYNumeric.Value
-        dummy.StartLocationYSec_KeyDown(dummy.StartLocationXSeç, ex)
+        AktifEkran.StartLocationYSeç.Text = ScreenLocYNumeric.Value
+        AktifEkran.StartLocationYSec_KeyDown(AktifEkran.StartLocationXSeç, ex)
     End Sub
 
     Private Sub BackColorTextBox_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles BackColorTextBox.MouseClick
         On Error Resume Next
-        Dim dummy As Screen = ActiveMdiChild
+        Dim AktifEkran As Screen = ActiveMdiChild
         Dim ex As New System.Windows.Forms.KeyEventArgs(Keys.Enter)
         ' The colour travels as this text box's BackColor. The screen's click handler receives the
         ' synthetic key arguments as plain EventArgs.
-        dummy.ScreenBackColorSeç.BackColor = BackColorTextBox.BackColor
-        dummy.ScreenBackColorSec_Click(dummy.ScreenBackColorSeç, ex)
+        AktifEkran.ScreenBackColorSeç.BackColor = BackColorTextBox.BackColor
+        AktifEkran.ScreenBackColorSec_Click(AktifEkran.ScreenBackColorSeç, ex)
     End Sub
 
     Private Sub BackImageSetButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BackImageSetButton.Click
         On Error Resume Next
-        Dim dummy As Screen = ActiveMdiChild
+        Dim AktifEkran As Screen = ActiveMdiChild
         Dim ex As New System.Windows.Forms.KeyEventArgs(Keys.Enter)
-        dummy.ScreenBackGroundSec_Click(dummy.ScreenBackGroundSeç, ex)
+        AktifEkran.ScreenBackGroundSec_Click(AktifEkran.ScreenBackGroundSeç, ex)
     End Sub
 
     Private Sub BackImageClrButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BackImageClrButton.Click
         On Error Resume Next
-        Dim dummy As Screen = ActiveMdiChild
+        Dim AktifEkran As Screen = ActiveMdiChild
         Dim ex As New System.Windows.Forms.KeyEventArgs(Keys.Enter)
-        dummy.ClearImageScreen_Click(dummy.ClearImageScreen, ex)
+        AktifEkran.ClearImageScreen_Click(AktifEkran.ClearImageScreen, ex)
     End Sub
 
     Private Sub BackImageLayoutComboBox_DropDownClosed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BackImageLayoutComboBox.DropDownClosed
         On Error Resume Next
-        Dim dummy As Screen = ActiveMdiChild
-        dummy.ScrBackImgLyAç.SelectedItem = BackImageLayoutComboBox.SelectedItem
+        Dim AktifEkran As Screen = ActiveMdiChild
+        AktifEkran.ScrBackImgLyAç.SelectedItem = BackImageLayoutComboBox.SelectedItem
     End Sub
 
     Private Sub ScreenStyleComboBox_DropDownClosed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScreenStyleComboBox.DropDownClosed
         On Error Resume Next
-        Dim dummy As Screen = ActiveMdiChild
-        dummy.ScreenStyleSeç.SelectedItem = ScreenStyleComboBox.SelectedItem
+        Dim AktifEkran As Screen = ActiveMdiChild
+        AktifEkran.ScreenStyleSeç.SelectedItem = ScreenStyleComboBox.SelectedItem
     End Sub
 
     Private Sub TopMostCheckBox_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TopMostCheckBox.MouseClick
         On Error Resume Next
         If ActiveMdiChild Is Nothing Then Exit Sub
-        Dim dummy As Screen = ActiveMdiChild
-        If dummy.RefreshBlok Then Exit Sub
-        dummy.RefreshBlok = True
+        Dim AktifEkran As Screen = ActiveMdiChild
+        If AktifEkran.RefreshBlok Then Exit Sub
+        AktifEkran.RefreshBlok = True
         ' Checked.ToString gives "True" or "False", and that string is matched against the
         ' screen's list items.
-        dummy.ScreenTopMostSeç.SelectedItem = TopMostCheckBox.Checked.ToString
+        AktifEkran.ScreenTopMostSeç.SelectedItem = TopMostCheckBox.Checked.ToString
     End Sub
 
     Private Sub OpacityNumeric_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpacityNumeric.ValueChanged
         On Error Resume Next
         If ActiveMdiChild Is Nothing Then Exit Sub
-        Dim dummy As Screen = ActiveMdiChild
-        If dummy.RefreshBlok Then Exit Sub
-        dummy.RefreshBlok = True
+        Dim AktifEkran As Screen = ActiveMdiChild
+        If AktifEkran.RefreshBlok Then Exit Sub
+        AktifEkran.RefreshBlok = True
         Dim ex As New System.Windows.Forms.KeyEventArgs(Keys.Enter)
-        dummy.Opacity_Seç.Text = OpacityNumeric.Value
-        dummy.Opacity_Seç_KeyDown(dummy.Opacity_Seç, ex)
+        AktifEkran.Opacity_Seç.Text = OpacityNumeric.Value
+        AktifEkran.Opacity_Seç_KeyDown(AktifEkran.Opacity_Seç, ex)
     End Sub
 
     Private Sub SizeWidthNumeric_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SizeWidthNumeric.ValueChanged
         On Error Resume Next
         If ActiveMdiChild Is Nothing Then Exit Sub
-        Dim dummy As Screen = ActiveMdiChild
-        If dummy.RefreshBlok Then Exit Sub
-        dummy.RefreshBlok = True
+        Dim AktifEkran As Screen = ActiveMdiChild
+        If AktifEkran.RefreshBlok Then Exit Sub
+        AktifEkran.RefreshBlok = True
         Dim ex As New System.Windows.Forms.KeyEventArgs(Keys.Enter)
-        dummy.ScreenWidthSeç.Text = SizeWidthNumeric.Value
-        dummy.ScreenWidthSec_KeyDown(dummy.ScreenWidthSeç, ex)
+        AktifEkran.ScreenWidthSeç.Text = SizeWidthNumeric.Value
+        AktifEkran.ScreenWidthSec_KeyDown(AktifEkran.ScreenWidthSeç, ex)
     End Sub
 
     Private Sub SizeHightNumeric_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SizeHightNumeric.ValueChanged
         On Error Resume Next
         If ActiveMdiChild Is Nothing Then Exit Sub
-        Dim dummy As Screen = ActiveMdiChild
-        If dummy.RefreshBlok Then Exit Sub
-        dummy.RefreshBlok = True
+        Dim AktifEkran As Screen = ActiveMdiChild
+        If AktifEkran.RefreshBlok Then Exit Sub
+        AktifEkran.RefreshBlok = True
         Dim ex As New System.Windows.Forms.KeyEventArgs(Keys.Enter)
-        dummy.ScreenHeightSeç.Text = SizeHightNumeric.Value
-        dummy.ScreenHeightSec_KeyDown(dummy.ScreenHeightSeç, ex)
+        AktifEkran.ScreenHeightSeç.Text = SizeHightNumeric.Value
+        AktifEkran.ScreenHeightSec_KeyDown(AktifEkran.ScreenHeightSeç, ex)
     End Sub
 
     Private Sub BringToFrontButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BringToFrontButton.Click
         On Error Resume Next
-        Dim dummy As Screen = ActiveMdiChild
+        Dim AktifEkran As Screen = ActiveMdiChild
         Dim ex As New System.Windows.Forms.KeyEventArgs(Keys.Enter)
-        dummy.BringToFrontSec_Click(dummy.BringToFrontSeç, ex)
+        AktifEkran.BringToFrontSec_Click(AktifEkran.BringToFrontSeç, ex)
     End Sub
 
     Private Sub BringToFrontOne_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BringToFrontOne.Click
         On Error Resume Next
-        Dim dummy As Screen = ActiveMdiChild
+        Dim AktifEkran As Screen = ActiveMdiChild
         Dim ex As New System.Windows.Forms.KeyEventArgs(Keys.Enter)
-        dummy.BringToFrontOneLevelSec_Click(dummy.BringToFrontOneLevelSeç, ex)
+        AktifEkran.BringToFrontOneLevelSec_Click(AktifEkran.BringToFrontOneLevelSeç, ex)
     End Sub
 
     Private Sub SendToBackButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SendToBackButton.Click
         On Error Resume Next
-        Dim dummy As Screen = ActiveMdiChild
+        Dim AktifEkran As Screen = ActiveMdiChild
         Dim ex As New System.Windows.Forms.KeyEventArgs(Keys.Enter)
-        dummy.SentToBackSec_Click(dummy.SentToBackSeç, ex)
+        AktifEkran.SentToBackSec_Click(AktifEkran.SentToBackSeç, ex)
     End Sub
 
     Private Sub SendToBackOne_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SendToBackOne.Click
         On Error Resume Next
-        Dim dummy As Screen = ActiveMdiChild
+        Dim AktifEkran As Screen = ActiveMdiChild
         Dim ex As New System.Windows.Forms.KeyEventArgs(Keys.Enter)
-        dummy.SentToBackOneLevelSec_Click(dummy.SentToBackOneLevelSeç, ex)
+        AktifEkran.SentToBackOneLevelSec_Click(AktifEkran.SentToBackOneLevelSeç, ex)
     End Sub
 
     Private Sub ScreenProperties_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScreenProperties.Click
         On Error Resume Next
-        Dim dummy As Screen = ActiveMdiChild
+        Dim AktifEkran As Screen = ActiveMdiChild
         ' A synthetic left-button press at 0,0 goes to the screen's mouse-down routine. Button2 is
         ' pressed only when its tag is ">".
         Dim ex As New System.Windows.Forms.MouseEventArgs(MouseButtons.Left, 0, 0, 0, 0)
-        dummy.Screen_MouseDownFunc(ex)
+        AktifEkran.Screen_MouseDownFunc(ex)
         If Button2.Tag = ">" Then Button2.PerformClick()
     End Sub
 
@@ -303,9 +303,9 @@ Partial Public Class ScreenDesigner
                     For Each form In MdiChildren
                         If parcalas(0) = form.Text.ToString Then
                             If form.Location.Y < parcalas(1) Then
-                                Dim dummyform As Point = form.Location
-                                dummyform.Y += 10
-                                form.Location = dummyform
+                                Dim AktifEkran As Point = form.Location
+                                AktifEkran.Y += 10
+                                form.Location = AktifEkran
                                 Exit For
                             End If
                         End If
@@ -327,13 +327,13 @@ Partial Public Class ScreenDesigner
             dummyloc.Y -= 10
             Panel3.Location = dummyloc
 
-            Dim dummyform As Screen = ActiveMdiChild
+            Dim AktifEkran As Screen = ActiveMdiChild
             ' The selected object's bottom edge in MDI client coordinates is the screen's Y, plus
             ' the tool strip height, plus the object's Y and height inside the screen, plus the
             ' non-client border and title height (Height minus ClientRectangle.Height). For
             ' example, 300 + 25 + 200 + 50 + 30 = 605 is past a panel top of 600, so every screen
             ' is lifted 10 pixels on this tick.
-            If dummyform.Location.Y + ToolStrip1.Height + dummyform.obje.Location.Y + dummyform.obje.Height + (dummyform.Height - dummyform.ClientRectangle.Height) > Panel3.Location.Y Then
+            If AktifEkran.Location.Y + ToolStrip1.Height + AktifEkran.obje.Location.Y + AktifEkran.obje.Height + (AktifEkran.Height - AktifEkran.ClientRectangle.Height) > Panel3.Location.Y Then
                 ' Original Y positions are saved only on the first lifting tick of an opening, as
                 ' "title:Y", so repeated ticks do not overwrite them with already lifted values.
                 ' The list is cleared only when the panel is fully closed.
