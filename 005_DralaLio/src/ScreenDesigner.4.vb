@@ -92,8 +92,8 @@ Partial Public Class ScreenDesigner
         On Error Resume Next
         'Closing Activated MDI child form
         If MdiChildren.Count = 0 Then Exit Sub
-        Dim fs As Screen = ActiveMdiChild
-        fs.Close()
+        Dim AktifEkran As Screen = ActiveMdiChild
+        AktifEkran.Close()
 
     End Sub
     Private Sub CloseAllButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseAllButton.Click
@@ -145,8 +145,8 @@ bas:
     End Sub
     Private Sub SaveAsButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveAsButton.Click
         If MdiChildren.Count = 0 Then Exit Sub
-        Dim fs As Screen = ActiveMdiChild
-        Dim screen0 As Integer = fs.screen_satır_no
+        Dim AktifEkran As Screen = ActiveMdiChild
+        Dim screen0 As Integer = AktifEkran.screen_satır_no
 
         AnaSayfa.NewScreen("")
         ' The copy is the row NewScreen just appended. Columns 2 to 15 are copied, while column 1,
@@ -161,52 +161,52 @@ bas:
         AnaSayfa.DataGridView1.Rows(screen1).Cells(8).Tag = AnaSayfa.DataGridView1.Rows(screen0).Cells(8).Tag
         ' Column 9 stores the row's own index.
         AnaSayfa.DataGridView1.Rows(screen1).Cells(9).Value = screen1
-        fs.SaveAsFromMdiForm = True
+        AktifEkran.SaveAsFromMdiForm = True
         ' The open form now points at the new row, so the save below writes the copy and the
         ' source row keeps its earlier contents.
-        fs.screen_satır_no = AnaSayfa.DataGridView1.RowCount - 1
-        fs.Text = AnaSayfa.DataGridView1.Rows(fs.screen_satır_no).Cells(1).Value
+        AktifEkran.screen_satır_no = AnaSayfa.DataGridView1.RowCount - 1
+        AktifEkran.Text = AnaSayfa.DataGridView1.Rows(AktifEkran.screen_satır_no).Cells(1).Value
 
-        For i = 0 To fs.DataGridView1.RowCount - 1
+        For i = 0 To AktifEkran.DataGridView1.RowCount - 1
             ' Only the first six characters of the object name pick the ayar_kopyala prefix. For
             ' example, "AlarmView_3" matches "AlarmV".
-            Select Case Mid(CType(fs.DataGridView1.Rows(i).Cells(0).Value, String), 1, 6)
+            Select Case Mid(CType(AktifEkran.DataGridView1.Rows(i).Cells(0).Value, String), 1, 6)
                 Case "AlarmV"
-                    fs.DataGridView1.Rows(i).Cells(1).Value = AnaSayfa.ayar_kopyala(CType(fs.DataGridView1.Rows(i).Cells(1).Value, String), "AlarmView_")
+                    AktifEkran.DataGridView1.Rows(i).Cells(1).Value = AnaSayfa.ayar_kopyala(CType(AktifEkran.DataGridView1.Rows(i).Cells(1).Value, String), "AlarmView_")
                 Case "Recipe"
-                    fs.DataGridView1.Rows(i).Cells(1).Value = AnaSayfa.ayar_kopyala(CType(fs.DataGridView1.Rows(i).Cells(1).Value, String), "RecipeView_")
+                    AktifEkran.DataGridView1.Rows(i).Cells(1).Value = AnaSayfa.ayar_kopyala(CType(AktifEkran.DataGridView1.Rows(i).Cells(1).Value, String), "RecipeView_")
                 Case "Gauge_"
-                    fs.DataGridView1.Rows(i).Cells(1).Value = AnaSayfa.ayar_kopyala(CType(fs.DataGridView1.Rows(i).Cells(1).Value, String), "Gauge_")
+                    AktifEkran.DataGridView1.Rows(i).Cells(1).Value = AnaSayfa.ayar_kopyala(CType(AktifEkran.DataGridView1.Rows(i).Cells(1).Value, String), "Gauge_")
                 Case "Chart_"
-                    fs.DataGridView1.Rows(i).Cells(1).Value = AnaSayfa.ayar_kopyala(CType(fs.DataGridView1.Rows(i).Cells(1).Value, String), "Chart_")
+                    AktifEkran.DataGridView1.Rows(i).Cells(1).Value = AnaSayfa.ayar_kopyala(CType(AktifEkran.DataGridView1.Rows(i).Cells(1).Value, String), "Chart_")
                 Case "Symbol"
-                    fs.DataGridView1.Rows(i).Cells(1).Value = AnaSayfa.ayar_kopyala(CType(fs.DataGridView1.Rows(i).Cells(1).Value, String), "SymbolFactory_")
+                    AktifEkran.DataGridView1.Rows(i).Cells(1).Value = AnaSayfa.ayar_kopyala(CType(AktifEkran.DataGridView1.Rows(i).Cells(1).Value, String), "SymbolFactory_")
                 Case "Cutawa"
-                    fs.DataGridView1.Rows(i).Cells(1).Value = AnaSayfa.ayar_kopyala(CType(fs.DataGridView1.Rows(i).Cells(1).Value, String), "Cutaway_")
+                    AktifEkran.DataGridView1.Rows(i).Cells(1).Value = AnaSayfa.ayar_kopyala(CType(AktifEkran.DataGridView1.Rows(i).Cells(1).Value, String), "Cutaway_")
                 Case "Active"
-                    fs.DataGridView1.Rows(i).Cells(1).Value = AnaSayfa.ayar_kopyala_activex(CType(fs.DataGridView1.Rows(i).Cells(1).Value, String))
+                    AktifEkran.DataGridView1.Rows(i).Cells(1).Value = AnaSayfa.ayar_kopyala_activex(CType(AktifEkran.DataGridView1.Rows(i).Cells(1).Value, String))
 
             End Select
         Next
-        fs.Kaydet_Screen()
+        AktifEkran.Kaydet_Screen()
         ' SaveAsFromMdiForm is true only during this save.
-        fs.SaveAsFromMdiForm = False
-        OpenCombo.Items.Add(fs.Text)
-        OpenCombo.SelectedItem = fs.Text
-        ScreenNameTextBox.Text = fs.Text
-        fs.ScreenNameSeç.Text = fs.Text
+        AktifEkran.SaveAsFromMdiForm = False
+        OpenCombo.Items.Add(AktifEkran.Text)
+        OpenCombo.SelectedItem = AktifEkran.Text
+        ScreenNameTextBox.Text = AktifEkran.Text
+        AktifEkran.ScreenNameSeç.Text = AktifEkran.Text
         ControlPanel.doldur(True)
     End Sub
     Private Sub ScreenDeleteButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScreenDeleteButton.Click
         On Error Resume Next
         If MdiChildren.Count = 0 Then Exit Sub
-        Dim fs As Screen = ActiveMdiChild
-        fs.SaveAsFromMdiForm = True
+        Dim AktifEkran As Screen = ActiveMdiChild
+        AktifEkran.SaveAsFromMdiForm = True
         ' The name is kept before deletion so the same entry is removed from OpenCombo.
         Dim kor As String = OpenCombo.Text
         AnaSayfa.screen_crossreferance(kor)
         If AnaSayfa.DeleteScreen(OpenCombo.Text) = True Then
-            fs.Close()
+            AktifEkran.Close()
             OpenCombo.Items.Remove(kor)
         End If
         ' After the delete, OpenCombo follows whichever screen becomes active, if any is left.
@@ -236,39 +236,39 @@ bas:
     End Sub
 
     Private Sub CutButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CutButton.Click
-        Dim objekopyala As Screen = ActiveMdiChild
+        Dim AktifEkran As Screen = ActiveMdiChild
         ' A disabled LeftButton means the single-object commands apply, and an enabled one means
         ' the group commands apply.
         If Not LeftButton.Enabled Then
             ' The object is copied before it is deleted so that Cut can later be pasted.
-            objekopyala.CopyObje()
-            objekopyala.DeleteObject_Click_sil()
+            AktifEkran.CopyObje()
+            AktifEkran.DeleteObject_Click_sil()
         Else
-            objekopyala.CopyGroup(False)
-            objekopyala.DeleteToolStripMenuItem_Click()
+            AktifEkran.CopyGroup(False)
+            AktifEkran.DeleteToolStripMenuItem_Click()
         End If
     End Sub
 
     Private Sub CopyButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyButton.Click
-        Dim objekopyala As Screen = ActiveMdiChild
+        Dim AktifEkran As Screen = ActiveMdiChild
         If Not LeftButton.Enabled Then
-            objekopyala.CopyObje()
+            AktifEkran.CopyObje()
         Else
-            objekopyala.CopyGroup(False)
+            AktifEkran.CopyGroup(False)
         End If
     End Sub
 
     Private Sub PasteButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PasteButton.Click
         On Error Resume Next
-        Dim objekopyala As Screen = ActiveMdiChild
+        Dim AktifEkran As Screen = ActiveMdiChild
         Dim kymtxt As String
         ' Screen objects are pasted only when the selected object is not a ToolStrip_. Otherwise
         ' the handler exits without checking for tool strip items.
         kymtxt = Clipboard.GetData("DralaLio_Obje").ToString
         If Not IsNothing(kymtxt) Then
             If kymtxt.StartsWith("objekopyala") Then
-                If Not objekopyala.obje.Name.ToString.StartsWith("ToolStrip_") Then
-                    objekopyala.Paste(False)
+                If Not AktifEkran.obje.Name.ToString.StartsWith("ToolStrip_") Then
+                    AktifEkran.Paste(False)
                 Else
                     Exit Sub
                 End If
@@ -278,8 +278,8 @@ bas:
         Dim kymtxt2 As String = CType(Clipboard.GetData("toolstripitemkopyala"), String)
         If Not IsNothing(kymtxt2) Then
             If kymtxt2.StartsWith("toolstripitemkopyala") Then
-                If objekopyala.obje.Name.ToString.StartsWith("ToolStrip_") Then
-                    objekopyala.Ts_Paste()
+                If AktifEkran.obje.Name.ToString.StartsWith("ToolStrip_") Then
+                    AktifEkran.Ts_Paste()
                 Else
                     Exit Sub
                 End If
@@ -288,45 +288,45 @@ bas:
     End Sub
 
     Private Sub DeleteButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteButton.Click
-        Dim objekopyala As Screen = ActiveMdiChild
+        Dim AktifEkran As Screen = ActiveMdiChild
         If Not LeftButton.Enabled Then
             If Not MsgBox("Are you sure you want to delete object ?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then Exit Sub
-            objekopyala.DeleteObject_Click_sil()
+            AktifEkran.DeleteObject_Click_sil()
         Else
             If Not MsgBox("Are you sure you want to delete object ?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then Exit Sub
-            objekopyala.DeleteToolStripMenuItem_Click()
+            AktifEkran.DeleteToolStripMenuItem_Click()
         End If
     End Sub
 
     Private Sub LeftButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LeftButton.Click
         ' The alignment handlers below assume the active MDI child is a Screen.
-        Dim org_lefclick As Screen = ActiveMdiChild
-        org_lefclick.LeftClick()
+        Dim AktifEkran As Screen = ActiveMdiChild
+        AktifEkran.LeftClick()
     End Sub
 
     Private Sub RightButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RightButton.Click
-        Dim org_rghclick As Screen = ActiveMdiChild
-        org_rghclick.RightClick()
+        Dim AktifEkran As Screen = ActiveMdiChild
+        AktifEkran.RightClick()
     End Sub
 
     Private Sub TopButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TopButton.Click
-        Dim org_topclick As Screen = ActiveMdiChild
-        org_topclick.TopClick()
+        Dim AktifEkran As Screen = ActiveMdiChild
+        AktifEkran.TopClick()
     End Sub
 
     Private Sub BottomButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BottomButton.Click
-        Dim org_bottomclick As Screen = ActiveMdiChild
-        org_bottomclick.BottomClick()
+        Dim AktifEkran As Screen = ActiveMdiChild
+        AktifEkran.BottomClick()
     End Sub
 
     Private Sub SpaceObjectHorizontalEqual_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SpaceObjectHorizontalEqual.Click
-        Dim org_spc_hor As Screen = ActiveMdiChild
-        org_spc_hor.SpaceObjectHorizontalEqualClick()
+        Dim AktifEkran As Screen = ActiveMdiChild
+        AktifEkran.SpaceObjectHorizontalEqualClick()
     End Sub
 
     Private Sub SpaceObjectVerticalEqual_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SpaceObjectVerticalEqual.Click
-        Dim org_spc_ver As Screen = ActiveMdiChild
-        org_spc_ver.SpaceObjectVerticalEqualClick()
+        Dim AktifEkran As Screen = ActiveMdiChild
+        AktifEkran.SpaceObjectVerticalEqualClick()
     End Sub
 
 End Class
