@@ -117,9 +117,6 @@ Partial Public Class ScreenDesigner
 
     'Object Page değiştirildiği kodla yapılıyormu belirlemek için kullanılır.
     Friend ObjeTut As Boolean
-    'Proje dosyası açıldığından beri oluşturulmuş screenların dizilerdeki yerini
-    'bulmak için kullanılır.
-    Private asd As Integer
     'Organize sırasındaki nesnelerin yer aldığı Clintler.
     Private ClientOrgLoc As ArrayList
     'Hata mesajı neden ortaya çıktığında gerekli kontrole dönmek için kullanılır.
