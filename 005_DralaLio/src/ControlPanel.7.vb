@@ -177,17 +177,17 @@ Partial Public Class ControlPanel
         If Control.MouseButtons = System.Windows.Forms.MouseButtons.Left Then
             ' The new position is the start location plus the screen-space mouse movement since
             ' MouseDown. A start of (40,60) with a movement of (+10,-5) gives (50,55).
-            xy3 = xy2 + (Control.MousePosition - CType(xy, Size))
+            dragLocation = dragStartLocation + (Control.MousePosition - CType(dragStartMouse, Size))
             ' MouseDown stored işaret's location plus 3, so the clamp works on that shifted point
             ' and the 3 is removed afterwards.
             If sender.name = "işaret" Then
-                If xy3.X < 3 Then xy3.X = 3
-                If xy3.Y < 3 Then xy3.Y = 3
-                If (xy3.Y + işaret.Height - 2) > Panel2.Height Then xy3.Y = Panel2.Height - işaret.Height + 2
-                If (xy3.X + işaret.Width - 2) > Panel2.Width Then xy3.X = Panel2.Width - işaret.Width + 2
-                xy3.X = xy3.X - 3
-                xy3.Y = xy3.Y - 3
-                işaret.Location = xy3
+                If dragLocation.X < 3 Then dragLocation.X = 3
+                If dragLocation.Y < 3 Then dragLocation.Y = 3
+                If (dragLocation.Y + işaret.Height - 2) > Panel2.Height Then dragLocation.Y = Panel2.Height - işaret.Height + 2
+                If (dragLocation.X + işaret.Width - 2) > Panel2.Width Then dragLocation.X = Panel2.Width - işaret.Width + 2
+                dragLocation.X = dragLocation.X - 3
+                dragLocation.Y = dragLocation.Y - 3
+                işaret.Location = dragLocation
             Else
                 Try
                     If işaret = Nothing Then Exit Sub
@@ -195,7 +195,7 @@ Partial Public Class ControlPanel
                 End Try
                 ' For other controls, işaret is moved with a 5 px offset, and the status bar adds
                 ' the 5 back.
-                Dim np As Point = xy3
+                Dim np As Point = dragLocation
                 If np.X < 5 Then np.X = 5
                 If np.Y < 5 Then np.Y = 5
                 If (np.Y + işaret.Height - 4) > Panel2.Height Then np.Y = Panel2.Height - işaret.Height + 4
@@ -213,14 +213,14 @@ Partial Public Class ControlPanel
         If Control.MouseButtons = System.Windows.Forms.MouseButtons.Left Then
             Cursor.Current = Cursors.SizeAll
             If sender.name = "işaret" Then
-                xy = Control.MousePosition
-                xy2 = işaret.Location
-                xy2.X = xy2.X + 3
-                xy2.Y = xy2.Y + 3
+                dragStartMouse = Control.MousePosition
+                dragStartLocation = işaret.Location
+                dragStartLocation.X = dragStartLocation.X + 3
+                dragStartLocation.Y = dragStartLocation.Y + 3
             Else
-                xy = Control.MousePosition
-                xy2 = sender.Location
-                xy3 = sender.Location
+                dragStartMouse = Control.MousePosition
+                dragStartLocation = sender.Location
+                dragLocation = sender.Location
             End If
         End If
         ' The selected object and the status bar update on any mouse button, not only the left

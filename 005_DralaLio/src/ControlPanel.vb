@@ -389,15 +389,15 @@ Partial Public Class ControlPanel
     ''' Point fields start at (0, 0) and are copied by value. Changing a local copy does not update
     ''' the field.
     ''' </summary>
-    Private xy As Point
+    Private dragStartMouse As Point
     ''' <summary>
-    ''' Copied by value like xy, starting at (0, 0).
+    ''' Copied by value like dragStartMouse, starting at (0, 0).
     ''' </summary>
-    Private xy2 As Point
+    Private dragStartLocation As Point
     ''' <summary>
-    ''' Copied by value like xy, starting at (0, 0).
+    ''' Copied by value like dragStartMouse, starting at (0, 0).
     ''' </summary>
-    Private xy3 As Point
+    Private dragLocation As Point
     ''' <summary>
     ''' Nothing until a path is stored. File calls given Nothing throw ArgumentNullException.
     ''' </summary>
