@@ -13,7 +13,7 @@ Partial Public Class AnaSayfa
     Private Sub profil_getir(ByVal path As String)
 
         Dim Xp As Integer
-        Dim Acves As Integer
+        Dim projectVersion As Integer
         Dim X As Integer
         Dim PrevLocation As Point
         Dim project_path As String = ""
@@ -49,14 +49,14 @@ Partial Public Class AnaSayfa
                     ' file. It is treated as version 0, and the whole field is shown as the
                     ' project text.
                     If haam0.Length < 3 Then
-                        Acves = 0
+                        projectVersion = 0
                         ControlPanel.ComboBox10.Text = haam(0)
                     Else
-                        Acves = GetVer(haam0)
+                        projectVersion = GetVer(haam0)
                         ' A result of -1 from GetVer is treated as a project from a newer release.
                         ' The reader is closed and the editor is reset before leaving, so nothing
                         ' partly loaded remains.
-                        If Acves = -1 Then
+                        If projectVersion = -1 Then
                             VersiyonHatali = True
                             MsgBox("This project new version!Your DralaLio is old. Project cannot open.")
                             dosya.Close()
@@ -90,7 +90,7 @@ Partial Public Class AnaSayfa
                         ' Before version 145, field 9 is a plain value and its tag is "False".
                         ' From 145 it is "value:tag", so "abc:True" gives value "abc" and tag
                         ' "True", and the field must contain a colon.
-                        If Acves < 145 Then
+                        If projectVersion < 145 Then
                             DataGridView1.Rows(DataGridView1.RowCount - 1).Cells(8).Value = haam(9)
                             DataGridView1.Rows(DataGridView1.RowCount - 1).Cells(8).Tag = "False"
                         Else
@@ -109,7 +109,7 @@ Partial Public Class AnaSayfa
 
                         ' Cell 14 defaults to 1000 for old files or non-numeric text. At version
                         ' 16 or later, a row of exactly 15 fields leaves cell 14 empty.
-                        If Acves >= 16 Then
+                        If projectVersion >= 16 Then
                             If haam.Length > 15 Then
                                 If IsNumeric(haam(15)) = True Then
                                     DataGridView1.Rows(DataGridView1.RowCount - 1).Cells(14).Value = haam(15)
@@ -123,7 +123,7 @@ Partial Public Class AnaSayfa
                         End If
 
                         ' Field 16 exists only from version 70. Older or shorter rows get 100.
-                        If Acves >= 70 And haam.Length > 16 Then
+                        If projectVersion >= 70 And haam.Length > 16 Then
                             DataGridView1.Rows(DataGridView1.RowCount - 1).Cells(15).Value = haam(16)
 
                         Else
@@ -145,7 +145,7 @@ Partial Public Class AnaSayfa
         project_folder = Mid$(path, 1, path.Length - 4)
 
         ' cymetecRev runs only for projects older than version 121.
-        If Acves < 121 Then
+        If projectVersion < 121 Then
 
             cymetecRev(project_folder)
 
@@ -161,7 +161,7 @@ Partial Public Class AnaSayfa
             Dim haam() As String
             Dim a, b As Integer
 
-            dosya = GetStreamReaderWithVer(Acves, path)
+            dosya = GetStreamReaderWithVer(projectVersion, path)
 
             a = 0
             Do While dosya.Peek() >= 0
@@ -217,7 +217,7 @@ Partial Public Class AnaSayfa
             Dim haam() As String
 
 
-            dosya = GetStreamReaderWithVer(Acves, path)
+            dosya = GetStreamReaderWithVer(projectVersion, path)
 
             Do While dosya.Peek() >= 0
 
@@ -242,7 +242,7 @@ Partial Public Class AnaSayfa
             Dim haam() As String
 
 
-            dosya = GetStreamReaderWithVer(Acves, path)
+            dosya = GetStreamReaderWithVer(projectVersion, path)
 
 
             Do While dosya.Peek() >= 0
@@ -290,7 +290,7 @@ Partial Public Class AnaSayfa
             Dim haam() As String
 
 
-            dosya = GetStreamReaderWithVer(Acves, path)
+            dosya = GetStreamReaderWithVer(projectVersion, path)
 
 
             Do While dosya.Peek() >= 0
@@ -329,7 +329,7 @@ Partial Public Class AnaSayfa
                 Dim haam() As String
 
 
-                dosya = GetStreamReaderWithVer(Acves, path)
+                dosya = GetStreamReaderWithVer(projectVersion, path)
 
 
                 Do While dosya.Peek() >= 0
@@ -426,7 +426,7 @@ Partial Public Class AnaSayfa
                     ' ConsToTag. For example, parts "Main","NotSet",… give "OpenScreen/Main" &
                     ' Chr(2). If there are fewer than seven parts, or every part is "NotSet", cell
                     ' 20 stays empty.
-                    If Acves = 0 Then
+                    If projectVersion = 0 Then
 
                         Dim opr() As String
                         opr = Split(haam(25), Chr(2))
@@ -494,7 +494,7 @@ Partial Public Class AnaSayfa
             Dim line As String
             Dim haam() As String
 
-            dosya = GetStreamReaderWithVer(Acves, path)
+            dosya = GetStreamReaderWithVer(projectVersion, path)
 
 
             Do While dosya.Peek() >= 0
@@ -698,7 +698,7 @@ Partial Public Class AnaSayfa
                         ' This is the same version-0 action conversion as for screen objects. The
                         ' result goes to cell 29, with the same precedence: OpenScreen over Script
                         ' over TagToTag over ConsToTag.
-                        If Acves = 0 Then
+                        If projectVersion = 0 Then
 
 
                             Dim opr() As String
@@ -759,7 +759,7 @@ Partial Public Class AnaSayfa
             Dim Mark As String
             Dim haam() As String
 
-            dosya = GetStreamReaderWithVer(Acves, path)
+            dosya = GetStreamReaderWithVer(projectVersion, path)
 
 
             Do While dosya.Peek() >= 0
@@ -782,11 +782,11 @@ Partial Public Class AnaSayfa
                         ' collected for the bulk fill below. From 98 to 107, the history field is
                         ' rewritten to name Table1. At 97 and below, the history field is a
                         ' Boolean.
-                        If Acves > 107 Then
+                        If projectVersion > 107 Then
 
                             tagar.Add(haam)
                         Else
-                            If Acves > 97 Then
+                            If projectVersion > 97 Then
 
 
                                 If haam(4) = "Not Historical" Then
@@ -830,7 +830,7 @@ Partial Public Class AnaSayfa
             ' This is a bulk fill. All rows are added in one call, then the cells are written by
             ' index starting at 0. That assumes Tag_Creator.DataGridView1 has no rows yet. Var(7)
             ' is read, which the Length > 7 check above guarantees.
-            If Acves > 107 Then
+            If projectVersion > 107 Then
 
 
                 Dim Үмид As Integer
@@ -874,7 +874,7 @@ Partial Public Class AnaSayfa
 
             relarr = New ArrayList
 
-            dosya = GetStreamReaderWithVer(Acves, path)
+            dosya = GetStreamReaderWithVer(projectVersion, path)
 
             Do While dosya.Peek() >= 0
                 line = dosya.ReadLine()
@@ -909,7 +909,7 @@ Partial Public Class AnaSayfa
             dosya.Close()
             ' Values are applied by position only when the value count equals the tag grid row
             ' count. Below version 108, a count mismatch means no value is applied at all.
-            If Acves < 108 Then
+            If projectVersion < 108 Then
 
 
                 If rntar.Count = Tag_Creator.DataGridView1.RowCount Then
@@ -966,7 +966,7 @@ SoruBitti:
             Dim line As String
 
             Dim haam() As String
-            dosya = GetStreamReaderWithVer(Acves, path)
+            dosya = GetStreamReaderWithVer(projectVersion, path)
 
             Do While dosya.Peek() >= 0
 
@@ -989,16 +989,16 @@ SoruBitti:
         Tag_Creator.MpiNetYap()
         Tag_Creator.PpiNetYap()
         Tag_Creator.RtuNetYap()
-        If Acves >= 33 Then
+        If projectVersion >= 33 Then
             Tag_Creator.RtuSlvNetYap()
         End If
-        If Acves >= 51 Then
+        If projectVersion >= 51 Then
             Tag_Creator.ProfinetNetYap()
         End If
-        If Acves >= 70 Then
+        If projectVersion >= 70 Then
             Tag_Creator.HostlinkNetYap()
         End If
-        If Acves >= 104 Then
+        If projectVersion >= 104 Then
             Tag_Creator.MewtocolNetYap()
         End If
 
@@ -1014,7 +1014,7 @@ SoruBitti:
             Dim line As String
 
             Dim haam() As String
-            dosya = GetStreamReaderWithVer(Acves, path)
+            dosya = GetStreamReaderWithVer(projectVersion, path)
 
             Do While dosya.Peek() >= 0
 
@@ -1047,7 +1047,7 @@ SoruBitti:
             Dim line As String
 
             Dim haam() As String
-            dosya = GetStreamReaderWithVer(Acves, path)
+            dosya = GetStreamReaderWithVer(projectVersion, path)
 
 
             Do While dosya.Peek() >= 0
@@ -1096,7 +1096,7 @@ SoruBitti:
 
                     ' Before version 11, or on a short line, the SQL connection fields get fixed
                     ' defaults.
-                    If Acves >= 11 And haam.Length > 16 Then
+                    If projectVersion >= 11 And haam.Length > 16 Then
                         ControlPanel.TextBox6.Text = haam(13)
                         ControlPanel.TextBox7.Text = haam(14)
                         ControlPanel.TextBox8.Text = haam(15)
@@ -1146,14 +1146,14 @@ SoruBitti:
 
                 If Xp > 0 Then
 
-                    If Acves < 108 Then
+                    If projectVersion < 108 Then
                         ' A user row needs at least four elements, otherwise the whole load
                         ' aborts. Fields 0 to 2 pass through calcul_coz before display.
                         If haam.Length < 4 Then dosya.Close() : GoTo Terket
 
                         ControlPanel.DataGridView1.Rows.Add(calcul_coz(haam(0)), calcul_coz(haam(1)), calcul_coz(haam(2)))
                     Else
-                        If Acves < 125 Then
+                        If projectVersion < 125 Then
 
                             If Xp = 1 Then
 
@@ -1243,11 +1243,11 @@ SoruBitti:
             ' From version 108 to 138, both the alarm and event tables must be modifiable. At
             ' exactly 139, only the event table must be. A refusal shows a message and aborts the
             ' load.
-            If Acves < 108 Then
+            If projectVersion < 108 Then
                 ControlPanel.sql_table_getir(True)
 
             Else
-                If Acves < 139 Then
+                If projectVersion < 139 Then
 
                     ControlPanel.sql_table_getir(False)
                     If ControlPanel.ModifyAlarmTable = False Then
@@ -1262,7 +1262,7 @@ SoruBitti:
 
                     ControlPanel.sql_table_getir(False)
                 Else
-                    If Acves = 139 Then
+                    If projectVersion = 139 Then
                         ControlPanel.sql_table_getir(False)
                         If ControlPanel.ModifyEventTable = False Then
                             MsgBox("SQL Server Error Message: Event Table cannot modify!")
@@ -1290,7 +1290,7 @@ SoruBitti:
             Dim line As String
 
             Dim haam(), vals() As String
-            dosya = GetStreamReaderWithVer(Acves, path)
+            dosya = GetStreamReaderWithVer(projectVersion, path)
 
             Do While dosya.Peek() >= 0
 
@@ -1342,7 +1342,7 @@ SoruBitti:
                         ControlPanel.RadioButton4.Checked = True
                     End If
 
-                    If Acves >= 60 Then
+                    If projectVersion >= 60 Then
                         If haam(8) = 1 Then
                             ControlPanel.CheckBox12.Checked = True
                         Else
@@ -1351,7 +1351,7 @@ SoruBitti:
                         ControlPanel.NumericUpDown12.Value = haam(9)
                         ControlPanel.NumericUpDown13.Value = haam(10)
 
-                        If Acves < 110 Then
+                        If projectVersion < 110 Then
                             Dim Sayferler() As String
                             Sayferler = Split(haam(11), Chr(2))
 
@@ -1444,7 +1444,7 @@ SoruBitti:
 
                         ' Modbus settings are read only above version 155 and only when the line
                         ' has more than 22 elements.
-                        If Acves > 155 Then
+                        If projectVersion > 155 Then
                             If haam.Length > 22 Then
                                 If haam(19) = "1" Then
                                     ControlPanel.CheckBox19.Checked = True
@@ -1471,7 +1471,7 @@ SoruBitti:
                 Else
                     ' Before version 138, rows are added one by one. From 138 on, they are
                     ' collected for the bulk fill below.
-                    If Acves < 138 Then
+                    If projectVersion < 138 Then
                         ControlPanel.DataGridView3.Rows.Add(haam(0), haam(1), haam(2), haam(3), haam(4), haam(5))
                     Else
 
@@ -1487,7 +1487,7 @@ SoruBitti:
 
             ' DataGridView3 was cleared when this file was opened, so rows written from index 0
             ' are exactly the rows just added. Each collected line must hold at least six fields.
-            If Acves > 137 Then
+            If projectVersion > 137 Then
 
 
                 Dim Үмид As Integer
@@ -1522,7 +1522,7 @@ SoruBitti:
             Dim line As String
 
             Dim haam() As String
-            dosya = GetStreamReaderWithVer(Acves, path)
+            dosya = GetStreamReaderWithVer(projectVersion, path)
             Do While dosya.Peek() >= 0
                 line = dosya.ReadLine()
                 haam = Split(line, "¶")
@@ -1620,7 +1620,7 @@ SoruBitti:
             Dim line As String
 
             Dim haam() As String
-            dosya = GetStreamReaderWithVer(Acves, path)
+            dosya = GetStreamReaderWithVer(projectVersion, path)
 
 
             Do While dosya.Peek() >= 0
@@ -1652,7 +1652,7 @@ SoruBitti:
             Dim line As String
 
             Dim haam() As String
-            dosya = GetStreamReaderWithVer(Acves, path)
+            dosya = GetStreamReaderWithVer(projectVersion, path)
 
 
             Do While dosya.Peek() >= 0
@@ -1681,7 +1681,7 @@ SoruBitti:
             Dim line As String
 
             Dim haam() As String
-            dosya = GetStreamReaderWithVer(Acves, path)
+            dosya = GetStreamReaderWithVer(projectVersion, path)
 
 
             Do While dosya.Peek() >= 0
@@ -1703,7 +1703,7 @@ SoruBitti:
             Dim line, tom As String
 
             Dim haam() As String
-            dosya = GetStreamReaderWithVer(Acves, path)
+            dosya = GetStreamReaderWithVer(projectVersion, path)
 
 
             Do While dosya.Peek() >= 0
@@ -1754,7 +1754,7 @@ teretla:
 
             Dim haam() As String
 
-            FileOkum = GetStreamReaderWithVer(Acves, path)
+            FileOkum = GetStreamReaderWithVer(projectVersion, path)
 
             Do While FileOkum.Peek() >= 0
 
@@ -1880,7 +1880,7 @@ teretla:
                             ' LemonChiffon and class "2". The colour text is stored as back:fore.
                             Alarm.AlarmGrid.Rows.Add(haam(0), haam(1), haam(2), haam(3), haam(4), "", haam(6), haam(7))
 
-                            If Acves >= 11 And haam.Length > 13 Then
+                            If projectVersion >= 11 And haam.Length > 13 Then
 
                                 If haam(12) = 1 Then
                                     Alarm.AlarmGrid.Rows(Alarm.AlarmGrid.RowCount - 1).Cells(8).Value = True
@@ -1891,13 +1891,13 @@ teretla:
 
                             End If
 
-                            If Acves >= 16 And haam.Length > 15 Then
+                            If projectVersion >= 16 And haam.Length > 15 Then
                                 Alarm.AlarmGrid.Rows(Alarm.AlarmGrid.RowCount - 1).Cells(9).Value = haam(13)
                                 Alarm.AlarmGrid.Rows(Alarm.AlarmGrid.RowCount - 1).Cells(10).Value = haam(14)
 
                                 ' Below version 50, or on a short line, cells 11 and 12 repeat
                                 ' fields 13 and 14.
-                                If Acves >= 50 And haam.Length > 17 Then
+                                If projectVersion >= 50 And haam.Length > 17 Then
                                     Alarm.AlarmGrid.Rows(Alarm.AlarmGrid.RowCount - 1).Cells(11).Value = haam(15)
                                     Alarm.AlarmGrid.Rows(Alarm.AlarmGrid.RowCount - 1).Cells(12).Value = haam(16)
                                 Else
