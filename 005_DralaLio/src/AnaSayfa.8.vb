@@ -833,21 +833,21 @@ Partial Public Class AnaSayfa
             If projectVersion > 107 Then
 
 
-                Dim Үмид As Integer
+                Dim rowIndex As Integer
                 If tagar.Count > 0 Then
                     Tag_Creator.DataGridView1.Rows.Add(tagar.Count)
                     Dim Var(6) As String
-                    For Үмид = 0 To tagar.Count - 1
+                    For rowIndex = 0 To tagar.Count - 1
 
-                        Var = tagar(Үмид)
-                        Tag_Creator.DataGridView1.Rows(Үмид).Cells(0).Value = Var(0)
-                        Tag_Creator.DataGridView1.Rows(Үмид).Cells(1).Value = Var(1)
-                        Tag_Creator.DataGridView1.Rows(Үмид).Cells(2).Value = Var(2)
-                        Tag_Creator.DataGridView1.Rows(Үмид).Cells(3).Value = Var(3)
-                        Tag_Creator.DataGridView1.Rows(Үмид).Cells(4).Value = Var(4)
-                        Tag_Creator.DataGridView1.Rows(Үмид).Cells(5).Value = Var(5)
-                        Tag_Creator.DataGridView1.Rows(Үмид).Cells(6).Value = Var(6)
-                        Tag_Creator.DataGridView1.Rows(Үмид).Cells(7).Value = Var(7)
+                        Var = tagar(rowIndex)
+                        Tag_Creator.DataGridView1.Rows(rowIndex).Cells(0).Value = Var(0)
+                        Tag_Creator.DataGridView1.Rows(rowIndex).Cells(1).Value = Var(1)
+                        Tag_Creator.DataGridView1.Rows(rowIndex).Cells(2).Value = Var(2)
+                        Tag_Creator.DataGridView1.Rows(rowIndex).Cells(3).Value = Var(3)
+                        Tag_Creator.DataGridView1.Rows(rowIndex).Cells(4).Value = Var(4)
+                        Tag_Creator.DataGridView1.Rows(rowIndex).Cells(5).Value = Var(5)
+                        Tag_Creator.DataGridView1.Rows(rowIndex).Cells(6).Value = Var(6)
+                        Tag_Creator.DataGridView1.Rows(rowIndex).Cells(7).Value = Var(7)
                     Next
 
                     ' The collected arrays are released once copied into the grid.
@@ -1490,19 +1490,19 @@ SoruBitti:
             If projectVersion > 137 Then
 
 
-                Dim Үмид As Integer
+                Dim rowIndex As Integer
                 If tmnm.Count > 0 Then
                     ControlPanel.DataGridView3.Rows.Add(tmnm.Count)
                     Dim Var(5) As String
-                    For Үмид = 0 To tmnm.Count - 1
+                    For rowIndex = 0 To tmnm.Count - 1
 
-                        Var = tmnm(Үмид)
-                        ControlPanel.DataGridView3.Rows(Үмид).Cells(0).Value = Var(0)
-                        ControlPanel.DataGridView3.Rows(Үмид).Cells(1).Value = Var(1)
-                        ControlPanel.DataGridView3.Rows(Үмид).Cells(2).Value = Var(2)
-                        ControlPanel.DataGridView3.Rows(Үмид).Cells(3).Value = Var(3)
-                        ControlPanel.DataGridView3.Rows(Үмид).Cells(4).Value = Var(4)
-                        ControlPanel.DataGridView3.Rows(Үмид).Cells(5).Value = Var(5)
+                        Var = tmnm(rowIndex)
+                        ControlPanel.DataGridView3.Rows(rowIndex).Cells(0).Value = Var(0)
+                        ControlPanel.DataGridView3.Rows(rowIndex).Cells(1).Value = Var(1)
+                        ControlPanel.DataGridView3.Rows(rowIndex).Cells(2).Value = Var(2)
+                        ControlPanel.DataGridView3.Rows(rowIndex).Cells(3).Value = Var(3)
+                        ControlPanel.DataGridView3.Rows(rowIndex).Cells(4).Value = Var(4)
+                        ControlPanel.DataGridView3.Rows(rowIndex).Cells(5).Value = Var(5)
                     Next
 
                     tmnm.Clear()
