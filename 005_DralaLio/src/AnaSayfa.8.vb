@@ -94,10 +94,10 @@ Partial Public Class AnaSayfa
                             DataGridView1.Rows(DataGridView1.RowCount - 1).Cells(8).Value = haam(9)
                             DataGridView1.Rows(DataGridView1.RowCount - 1).Cells(8).Tag = "False"
                         Else
-                            Dim Yarrak() As String
-                            Yarrak = Split(haam(9), ":")
-                            DataGridView1.Rows(DataGridView1.RowCount - 1).Cells(8).Value = Yarrak(0)
-                            DataGridView1.Rows(DataGridView1.RowCount - 1).Cells(8).Tag = Yarrak(1)
+                            Dim valueAndTag() As String
+                            valueAndTag = Split(haam(9), ":")
+                            DataGridView1.Rows(DataGridView1.RowCount - 1).Cells(8).Value = valueAndTag(0)
+                            DataGridView1.Rows(DataGridView1.RowCount - 1).Cells(8).Tag = valueAndTag(1)
                         End If
 
                         DataGridView1.Rows(DataGridView1.RowCount - 1).Cells(9).Value = haam(10)
