@@ -172,7 +172,7 @@ Partial Public Class AnaSayfa
                 ' Split always returns at least one element, so this holds for every line, blank
                 ' ones included. Each line therefore creates a node and opens the next image file.
                 If haam.Length >= 1 Then
-                    Dim Yirtik As New TreeNode(haam(0), 30, 30)
+                    Dim objectNode As New TreeNode(haam(0), 30, 30)
                     Dim FOS As FileStream
                     Dim Bitty As Bitmap
                     ' Counter a advances once per line, so line n pairs with UserObject_n.pic. The
@@ -200,8 +200,8 @@ Partial Public Class AnaSayfa
                     Bitty.Tag = ff
                     ' The node's tag holds the bitmap, and the bitmap's tag holds the remaining
                     ' text, so both travel together with the tree node.
-                    Yirtik.Tag = Bitty
-                    UserObjectTreeNode.Add(Yirtik)
+                    objectNode.Tag = Bitty
+                    UserObjectTreeNode.Add(objectNode)
                 End If
 
             Loop
