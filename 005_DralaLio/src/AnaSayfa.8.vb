@@ -174,13 +174,13 @@ Partial Public Class AnaSayfa
                 If haam.Length >= 1 Then
                     Dim objectNode As New TreeNode(haam(0), 30, 30)
                     Dim FOS As FileStream
-                    Dim Bitty As Bitmap
+                    Dim objectImage As Bitmap
                     ' Counter a advances once per line, so line n pairs with UserObject_n.pic. The
                     ' file is opened with FileMode.Open, so a missing image raises an exception
                     ' that nothing here catches.
                     FOS = New FileStream(project_folder & "\UserObject_" & a & ".pic", FileMode.Open)
                     Using tmpBmp As New Bitmap(FOS)
-                        Bitty = New Bitmap(tmpBmp)
+                        objectImage = New Bitmap(tmpBmp)
                     End Using
                     FOS.Close()
                     a = a + 1
@@ -197,10 +197,10 @@ Partial Public Class AnaSayfa
                             ff &= haam(b)
                         End If
                     Next
-                    Bitty.Tag = ff
+                    objectImage.Tag = ff
                     ' The node's tag holds the bitmap, and the bitmap's tag holds the remaining
                     ' text, so both travel together with the tree node.
-                    objectNode.Tag = Bitty
+                    objectNode.Tag = objectImage
                     UserObjectTreeNode.Add(objectNode)
                 End If
 
