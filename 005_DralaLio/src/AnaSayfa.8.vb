@@ -173,16 +173,16 @@ Partial Public Class AnaSayfa
                 ' ones included. Each line therefore creates a node and opens the next image file.
                 If haam.Length >= 1 Then
                     Dim objectNode As New TreeNode(haam(0), 30, 30)
-                    Dim FOS As FileStream
+                    Dim picFile As FileStream
                     Dim objectImage As Bitmap
                     ' Counter a advances once per line, so line n pairs with UserObject_n.pic. The
                     ' file is opened with FileMode.Open, so a missing image raises an exception
                     ' that nothing here catches.
-                    FOS = New FileStream(project_folder & "\UserObject_" & a & ".pic", FileMode.Open)
-                    Using tmpBmp As New Bitmap(FOS)
+                    picFile = New FileStream(project_folder & "\UserObject_" & a & ".pic", FileMode.Open)
+                    Using tmpBmp As New Bitmap(picFile)
                         objectImage = New Bitmap(tmpBmp)
                     End Using
-                    FOS.Close()
+                    picFile.Close()
                     a = a + 1
                     Dim ff As String
                     ff = ""
