@@ -184,20 +184,20 @@ Partial Public Class AnaSayfa
                     End Using
                     picFile.Close()
                     a = a + 1
-                    Dim ff As String
-                    ff = ""
+                    Dim imageText As String
+                    imageText = ""
                     ' This rejoins everything after the first separator unchanged. For example,
                     ' "Name¶a¶b" gives node text "Name" and bitmap tag "a¶b". A line with no
                     ' separator gives an empty tag.
                     For b = 1 To haam.Length - 1
 
                         If b < haam.Length - 1 Then
-                            ff = ff & haam(b) & "¶"
+                            imageText = imageText & haam(b) & "¶"
                         Else
-                            ff &= haam(b)
+                            imageText &= haam(b)
                         End If
                     Next
-                    objectImage.Tag = ff
+                    objectImage.Tag = imageText
                     ' The node's tag holds the bitmap, and the bitmap's tag holds the remaining
                     ' text, so both travel together with the tree node.
                     objectNode.Tag = objectImage
