@@ -191,7 +191,7 @@ Partial Public Class ScriptWriter
         ToolStripProgressBar1.Maximum = lines.Length
         ToolStripProgressBar1.Value = 0
         ToolStripProgressBar1.Visible = True
-        Dim nli As Boolean
+        Dim lineBreakNeeded As Boolean
         blok_ = True
         ' After this clear, each SelectedText assignment inserts at the caret and leaves the caret
         ' after the inserted text. The lines are therefore appended in order.
@@ -202,20 +202,20 @@ Partial Public Class ScriptWriter
                 ToolStripProgressBar1.Value += 1
                 ' The LF goes before every line except the first, so the rebuilt text has the same
                 ' line breaks as the split text and no trailing LF is added.
-                If nli Then
+                If lineBreakNeeded Then
                     txtSourceCode.SelectedText = vbLf
                 End If
                 ParseLine_Vb(s)
-                nli = True
+                lineBreakNeeded = True
             Next s
         Else
             For Each s In lines
                 ToolStripProgressBar1.Value += 1
-                If nli Then
+                If lineBreakNeeded Then
                     txtSourceCode.SelectedText = vbLf
                 End If
                 ParseLine_C(s)
-                nli = True
+                lineBreakNeeded = True
             Next s
         End If
 
