@@ -14,13 +14,13 @@ Public Class RedProcessClass
 
         If ControlPanel.Red_Disableden = True Then Exit Sub
         Dim oListener As TcpListener
-        Dim Balant As TcpClient
+        Dim clientSocket As TcpClient
 
         oListener = CType(oAr.AsyncState, TcpListener)
-        Balant = New TcpClient
+        clientSocket = New TcpClient
 
-        Balant = oListener.EndAcceptTcpClient(oAr)
-        ProcessRequest(Balant, oListener)
+        clientSocket = oListener.EndAcceptTcpClient(oAr)
+        ProcessRequest(clientSocket, oListener)
 
     End Sub
 
