@@ -313,7 +313,7 @@ ForwardError:
     End Sub
 
     Private Sub sendHTMLResponse(ByVal httpRequest As String, ByVal networkStream As NetworkStream, ByVal encod As String, ByVal clientSocket As TcpClient)
-        Dim aa1 As String()
+        Dim queryParts As String()
         Dim filebytes() As Byte
         On Error GoTo HTMLError
         Dim writeBuffer As Object
@@ -322,7 +322,7 @@ ForwardError:
         Dim system_user As Boolean = False
         If httpRequest.EndsWith("html") = False Then
             Dim adr As String() = Split(httpRequest, "?")
-            aa1 = Split(httpRequest, "?")
+            queryParts = Split(httpRequest, "?")
 
 
             If adr.Length < 2 Then GoTo HTML_Error_1
@@ -470,8 +470,8 @@ Byz_Source_2:
                 Else
                     Dim users As RuntimeScreen_Client = CType(RuntimeScreen.RemoteScreen_Arr(src_no), RuntimeScreen_Client)
 
-                    If aa1.Count > 4 Then
-                        If CDbl(aa1(2)) = 1 Then
+                    If queryParts.Count > 4 Then
+                        If CDbl(queryParts(2)) = 1 Then
                             Dim clientIP As String = ""
                             Dim userName As String = ""
                             If user_no > -1 Then
@@ -480,7 +480,7 @@ Byz_Source_2:
 
                             clientIP = clientSocket.Client.RemoteEndPoint.ToString
 
-                            users.WebControlCommand.Add("WebClick¶" & aa1(3) & "¶" & clientIP & "¶" & userName)
+                            users.WebControlCommand.Add("WebClick¶" & queryParts(3) & "¶" & clientIP & "¶" & userName)
                             While users.WebControlCommand.Count <> 0
                                 System.Threading.Thread.Sleep(100)
                             End While
@@ -494,7 +494,7 @@ Byz_Source_2:
                                 filebytes = System.Text.Encoding.ASCII.GetBytes(userName & "?" & HTTPSession.User_Arr(user_no))
                             End If
                             GoTo send_response
-                        ElseIf CDbl(aa1(2)) = 2 Then
+                        ElseIf CDbl(queryParts(2)) = 2 Then
                             Dim clientIP As String = ""
                             Dim userName As String = ""
                             If user_no > -1 Then
@@ -502,7 +502,7 @@ Byz_Source_2:
                             End If
                             clientIP = clientSocket.Client.RemoteEndPoint.ToString
 
-                            users.WebControlCommand.Add("WebSet¶" & aa1(3) & "¶" & clientIP & "¶" & userName & "¶" & Uri.UnescapeDataString(aa1(4)))
+                            users.WebControlCommand.Add("WebSet¶" & queryParts(3) & "¶" & clientIP & "¶" & userName & "¶" & Uri.UnescapeDataString(queryParts(4)))
                             While users.WebControlCommand.Count <> 0
                                 System.Threading.Thread.Sleep(100)
                             End While
