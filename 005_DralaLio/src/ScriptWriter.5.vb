@@ -6,7 +6,6 @@ Partial Public Class ScriptWriter
 
         ' blok_ stays True for the whole rebuild and is cleared at the end.
         blok_ = True
-        Dim i As Integer
         Dim s As String
         Dim StrLine As Integer
         Dim a As String()
@@ -85,7 +84,6 @@ Partial Public Class ScriptWriter
     Private Sub UnComment_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UnComment.Click
 
         blok_ = True
-        Dim i As Integer
         Dim s As String
         Dim StrLine As Integer
 
@@ -160,7 +158,6 @@ Partial Public Class ScriptWriter
 
     Private Sub IndentSelection_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IndentSelection.Click
         blok_ = True
-        Dim i As Integer
         Dim s As String
         Dim StrLine As Integer
 
@@ -225,7 +222,6 @@ Partial Public Class ScriptWriter
     Private Sub UnindentSelection_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UnindentSelection.Click
 
         blok_ = True
-        Dim i As Integer
         Dim s As String
         Dim StrLine As Integer
 
@@ -331,18 +327,14 @@ noCommand:
             Exit Sub
         End If
         Dim Selected_(-1) As String
-        Dim a, b, c, d, s As Integer
+        Dim a, b, c, s As Integer
         Dim ind_() As Boolean
-        Dim z As System.Text.RegularExpressions.Regex
         Dim str() As String
         Dim ayarst() As String
         Dim str_ As String
-        Dim StLine As Integer
         Dim rt As RichTextBox
         Dim Regex_ As System.Text.RegularExpressions.Regex
         Dim tags() As String
-        Dim Str_Code As Object
-        Dim pub As String
 
         ' Collects the selected names in list order. ind_(b) later marks whether Selected_(b) is
         ' already declared.
@@ -467,18 +459,14 @@ devam:
             End If
         Next
 
-        Dim a, b, c, d, s As Integer
+        Dim a, b, c, s As Integer
         Dim ind_() As Boolean
-        Dim z As System.Text.RegularExpressions.Regex
         Dim str() As String
         Dim ayarst() As String
         Dim str_ As String
-        Dim StLine As Integer
         Dim rt As RichTextBox
         Dim Regex_ As System.Text.RegularExpressions.Regex
         Dim tags() As String
-        Dim Str_Code As Object
-        Dim pub As String
         ReDim ind_(Selected_.Length - 1)
         Regex_ = New Regex("\n")
         str = Regex_.Split(txtSourceCode.Text)
