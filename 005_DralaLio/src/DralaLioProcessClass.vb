@@ -59,7 +59,7 @@ Public Class DralaLioProcessClass
         Loop While streamClient.DataAvailable
         Dim Request_Array() As String = Split(bufferSortie.ToString, Chr(2))
         Dim Param_Array() As String
-        Dim I, II, III, TagIndex, DoesExist As Integer
+        Dim I, DoesExist As Integer
 
         'Traitement de la requete 
         If Request_Array(0) = "Tag List" Then
@@ -77,7 +77,6 @@ Public Class DralaLioProcessClass
             Next
         ElseIf Request_Array(0) = "Write" Then
             'Demande d'écriture d'un paquet dans la liste d'écriture
-            III = 0
             For I = 1 To Request_Array.Length - 2
                 If ControlPanel.WriteReceived_TNM.Count < 500000 Then
                     Param_Array = Split(Request_Array(I), "¶")
