@@ -62,7 +62,6 @@ Public Class ModbusProcessClass
             End If
         End If
         bytesRead = 0
-        Dim formatErrorStringBuilder As New System.Text.StringBuilder()
         Dim clientStream As NetworkStream = clientSocket.GetStream()
         While True
             If ControlPanel.ModbusDisableden Then Exit While
