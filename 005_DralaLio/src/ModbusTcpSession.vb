@@ -53,7 +53,6 @@ Public Class ModbusProcessClass
         On Error GoTo line1
         oListener.BeginAcceptSocket(New AsyncCallback(AddressOf Me.ProcessRequestSocket), oListener)
         Dim byteMessage(clientSocket.ReceiveBufferSize - 1) As Byte
-        Dim bytesRead As Integer
         Dim remoteEndPoint As System.Net.IPEndPoint = clientSocket.Client.RemoteEndPoint
         If ControlPanel.CheckBox20_Checked = False Then
             If Array.IndexOf(ModbusTcpSession.EnableIpAdres, remoteEndPoint.Address.ToString) = -1 Then
@@ -61,13 +60,12 @@ Public Class ModbusProcessClass
                 GoTo line1
             End If
         End If
-        bytesRead = 0
         Dim clientStream As NetworkStream = clientSocket.GetStream()
         While True
             If ControlPanel.ModbusDisableden Then Exit While
             'Blocks until a client sends a message
             Do
-                bytesRead = clientStream.Read(byteMessage, 0, byteMessage.Length)
+                clientStream.Read(byteMessage, 0, byteMessage.Length)
                 System.Threading.Thread.Sleep(1)
             Loop While clientStream.DataAvailable = True
             Select Case byteMessage(7) - 1
