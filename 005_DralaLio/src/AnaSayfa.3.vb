@@ -277,7 +277,6 @@ FarkliSürümde:
                 Dim sira, index As Integer
                 If My.Computer.FileSystem.FileExists(project_folder & "\" & "Communication.rnt") Then
                     Dim Line As String = ""
-                    Dim PLC_Index As Integer = 0
                     Dim SceName As New ArrayList
                     Dim VariableName As New ArrayList
                     Dim rd As System.IO.StreamReader
@@ -295,7 +294,6 @@ FarkliSürümde:
                             If Bol.Length > 2 Then
                                 VariableName.Add(Bol(1))
                             End If
-                            PLC_Index += 1
                         Else
                             Line &= vbNewLine
                         End If
