@@ -476,8 +476,6 @@ Partial Public Class AnaSayfa
 
     Private Sub ToolStripButtonBackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonBackup.Click
 
-        Dim yedekDialog As New SaveFileDialog
-
         SaveFileDialog1.Filter = "Zip files (*.zip)|*.zip"
 
         If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
