@@ -112,7 +112,6 @@ Partial Public Class ScriptWriter
             ' Actual compile occurs at this point
             Dim result As System.CodeDom.Compiler.CompilerResults = provider.CompileAssemblyFromSource(params, script)
 
-            Dim errorc As Integer = 0
             ' Are there any errors?
             lvwErrors.Items.Clear()
             ' Every entry in Errors is listed with its line number, not just the first one.
