@@ -333,7 +333,7 @@ Partial Public Class ScriptWriter
             If run Then
                 ' Load must be a public instance method with no parameters. An exception inside it
                 ' reaches the outer Catch and skips all write-back.
-                Dim method As Object = scriptobj.GetType.InvokeMember("Load", System.Reflection.BindingFlags.InvokeMethod, Nothing, scriptobj, Nothing)
+                scriptobj.GetType.InvokeMember("Load", System.Reflection.BindingFlags.InvokeMethod, Nothing, scriptobj, Nothing)
 
                 ' Second pass: copies script results back after Load has run.
                 For Each rr As System.Reflection.FieldInfo In scriptobj.GetType.GetFields
