@@ -286,7 +286,6 @@ L0:
     ''' afterwards.
     ''' </summary>
     Public Sub AlarmAdd(ByVal Index As Integer)
-        Dim ComSel As Integer = ComboBox1.SelectedIndex
         Dim i, ByteNo As Integer
         If Index = -1 Then Index = AlarmGrid.RowCount
         ByteNo = Index
