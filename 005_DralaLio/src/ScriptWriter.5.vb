@@ -14,7 +14,7 @@ Partial Public Class ScriptWriter
         Dim _selectionstart As Integer = txtSourceCode.SelectionStart
         Dim _selectionlength As Integer = txtSourceCode.SelectionLength
         Dim CommentedLength As Long
-        Dim CommetedChar As Integer
+        Dim addedChars As Integer
 
         ' WM_SETREDRAW 0 stops the box from painting while it is emptied and rebuilt line by line.
         ' Painting is turned back on after the selection is restored.
@@ -28,14 +28,14 @@ Partial Public Class ScriptWriter
             ' saved start and the saved end, with the end pushed right by the marker characters
             ' already added. Example: start 10 and length 20 give an end of 30, which becomes 32
             ' after two VB lines have been commented.
-            If _selectionstart <= txtSourceCode.SelectionStart And _selectionlength + _selectionstart + CommetedChar >= txtSourceCode.SelectionStart Then
+            If _selectionstart <= txtSourceCode.SelectionStart And _selectionlength + _selectionstart + addedChars >= txtSourceCode.SelectionStart Then
                 ' Index 0 means VB with the ' marker; any other index means C# with the // marker.
                 If ToolStripComboBox1.SelectedIndex = 0 Then
-                    CommetedChar = CommetedChar + 1
+                    addedChars = addedChars + 1
                     ParseLine_Vb("'" & s & If(StrLine < a.Count, vbLf, ""))
                     CommentedLength = CommentedLength + 1
                 Else
-                    CommetedChar = CommetedChar + 2
+                    addedChars = addedChars + 2
                     ParseLine_C("//" & s & If(StrLine < a.Count, vbLf, ""))
                     CommentedLength = CommentedLength + 2
                 End If
@@ -167,7 +167,7 @@ Partial Public Class ScriptWriter
         Dim _selectionstart As Integer = txtSourceCode.SelectionStart
         Dim _selectionlength As Integer = txtSourceCode.SelectionLength
         Dim CommentedLength As Long
-        Dim CommetedChar As Integer
+        Dim addedChars As Integer
 
         SendMessage(txtSourceCode.Handle, WM_SETREDRAW, 0, IntPtr.Zero)
 
@@ -175,15 +175,15 @@ Partial Public Class ScriptWriter
 
         For Each s In a
             StrLine = StrLine + 1
-            If _selectionstart <= txtSourceCode.SelectionStart And _selectionlength + _selectionstart + CommetedChar >= txtSourceCode.SelectionStart Then
+            If _selectionstart <= txtSourceCode.SelectionStart And _selectionlength + _selectionstart + addedChars >= txtSourceCode.SelectionStart Then
                 If ToolStripComboBox1.SelectedIndex = 0 Then
-                    CommetedChar = CommetedChar + 1
+                    addedChars = addedChars + 1
                     ' Each selected line gets one tab in both languages, so the end bound and the
                     ' selection grow by one per line.
                     ParseLine_Vb(vbTab & s & If(StrLine < a.Count, vbLf, ""))
                     CommentedLength = CommentedLength + 1
                 Else
-                    CommetedChar = CommetedChar + 1
+                    addedChars = addedChars + 1
                     ParseLine_C(vbTab & s & If(StrLine < a.Count, vbLf, ""))
                     CommentedLength = CommentedLength + 1
                 End If
