@@ -293,9 +293,9 @@ Oldu:
             Dim strList As String = ""
             ' A method is usable only if every parameter type and the return type pass
             ' value_typ_conv_method.
-            Dim Visiblity As Boolean = True
+            Dim usable As Boolean = True
             For Each parameteresinfo As System.Reflection.ParameterInfo In pinfo.GetParameters
-                If Visiblity Then Visiblity = value_typ_conv_method(parameteresinfo.ParameterType.Name)
+                If usable Then usable = value_typ_conv_method(parameteresinfo.ParameterType.Name)
                 ' Builds "a(Int32), b(String), ", and the Mid below drops the trailing ", ". Other
                 ' code splits this text on ",", so the format must stay.
                 strList = strList & parameteresinfo.Name & "(" & parameteresinfo.ParameterType.Name & "), "
@@ -305,8 +305,8 @@ Oldu:
             Else
                 MethodGrid.Rows.Add(pinfo.Name, "", pinfo.ReturnType.Name)
             End If
-            If Visiblity Then Visiblity = value_typ_conv_method(pinfo.ReturnType.Name)
-            If Visiblity Then
+            If usable Then usable = value_typ_conv_method(pinfo.ReturnType.Name)
+            If usable Then
                 MethodGrid.Rows(MethodGrid.RowCount - 1).DefaultCellStyle.BackColor = Color.LightGreen
             Else
                 MethodGrid.Rows(MethodGrid.RowCount - 1).DefaultCellStyle.BackColor = Color.Salmon
