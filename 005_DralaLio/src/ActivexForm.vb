@@ -321,9 +321,9 @@ Oldu:
             Dim k As Integer
             Dim strList As String = ""
             k = 0
-            For Each pythinfo As System.Reflection.ParameterInfo In DelegateMethodInfo.GetParameters
+            For Each paraminfo As System.Reflection.ParameterInfo In DelegateMethodInfo.GetParameters
                 k = k + 1
-                strList = strList & pythinfo.Name & "(" & pythinfo.ParameterType.Name & "), "
+                strList = strList & paraminfo.Name & "(" & paraminfo.ParameterType.Name & "), "
             Next
             If strList <> "" Then
                 EventGrid.Rows.Add(tinfo.Name, Mid(strList, 1, strList.Length - 2))
