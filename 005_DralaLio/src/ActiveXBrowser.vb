@@ -200,7 +200,6 @@ Public Class ActiveXBrowser
             Try
 
                 Dim importAx, importAxSeperated() As String
-                Dim mytypeAsObjekt As Object
                 ' The base name is the text after the last backslash, cut at its first dot. For
                 ' example C:\x\Cal.v2.ocx gives Cal, which produces project_folder\AxCalLib.dll.
                 importAxSeperated = Split(OpenFileDialog.FileName, "\")
@@ -222,7 +221,7 @@ Public Class ActiveXBrowser
                 ' The first type in the generated assembly is taken as the control, and nonPublic
                 ' True allows a non-public default constructor.
                 Dim myType As System.Type = myTypes(0)
-                mytypeAsObjekt = Activator.CreateInstance(myType, True)
+                Activator.CreateInstance(myType, True)
 
                 ' AxProgId holds the type's short name here, not a registry ProgID.
                 MyParentForm.AxProgId = myType.Name
