@@ -149,7 +149,7 @@ Partial Public Class AlarmView
     ''' </summary>
     Public Function GetDisplayedRowsEndIndex()
         If DataGridView1.FirstDisplayedScrollingRowIndex = -1 Then Return -1
-        Dim Loop1, endrow, SumOfcellheight As Integer
+        Dim Loop1, SumOfcellheight As Integer
         For Loop1 = DataGridView1.FirstDisplayedScrollingRowIndex To DataGridView1.RowCount - 1
             SumOfcellheight += DataGridView1.Rows(Loop1).Height
             If SumOfcellheight > DataGridView1.Height Then Return Loop1
