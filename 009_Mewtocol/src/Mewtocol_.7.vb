@@ -162,7 +162,6 @@ Partial Public Class Mewtocol_
 
             If IsNumeric(textt) Then
                 Try
-                    Dim sayac As Integer = 0
                     Dim f As Single = CSng(textt)
                     Ret_Sayi = CStr(f)
                     Return True
