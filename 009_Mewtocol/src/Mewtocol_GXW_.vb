@@ -11,7 +11,6 @@ Partial Public Class Mewtocol_
         Dim RowCntr As Short
         Status_Toolstrip.Text = ""
         Dim ValByte(3) As Byte
-        Dim ValBaytTrans(3) As Byte
         Dim deger As String
         Dim rowx As Integer
         Dim AnlgblByt(512) As Byte
