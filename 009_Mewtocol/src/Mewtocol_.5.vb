@@ -37,7 +37,6 @@ Partial Public Class Mewtocol_
         End If
         BytCntOnc_ = RcvStr.Length()
 
-        Dim ui As Integer = CInt(DataGridView2.Rows(RowNo_).Cells(9).Value)
         ' The last 3 chars are the two checksum chars and the CR, and the checksum covers
         ' everything before them. Chars 4-5 must be "$R"; any reply that is not complete by now
         ' also fails here.
