@@ -419,9 +419,7 @@ Float:
         If Mid(textt, textt.Length, 1) = "-" Then Return False
         If Mid(textt, textt.Length, 1) = "+" Then Return False
         If IsNumeric(textt) = True Then
-            Dim g As Integer
             Try
-                g = 0
                 ' CSng throws for values outside the Single range, and that case is reported as
                 ' invalid.
                 Satir = CSng(textt)
