@@ -216,7 +216,6 @@ devam:
 
                 Try
 
-                    Dim commacount As Integer = 0
                     ' The conversion uses the current culture and cuts the value to Single
                     ' precision, so the cell can be rewritten with fewer digits than were typed.
                     Dim sayi As Single = textt
