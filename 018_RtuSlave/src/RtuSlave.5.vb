@@ -11,7 +11,6 @@ Partial Public Class RtuSlave
 
 
         Dim max As String
-        Dim cnt As Integer
         Dim give_bcd_value As String
         Select Case tip
             Case "Date"
@@ -83,7 +82,6 @@ Partial Public Class RtuSlave
                                         If IsNumeric(textt) Then
                                             Try
                                                 Dim snglsayi As Single
-                                                cnt = 0
                                                 ' The text goes through Single, so the stored string
                                                 ' keeps only Single precision.
                                                 snglsayi = textt
