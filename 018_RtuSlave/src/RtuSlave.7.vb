@@ -39,7 +39,7 @@ Partial Public Class RtuSlave
 
             If My.Computer.FileSystem.FileExists(FileName_) Then
                 file = GetStreamReader()
-                Dim app_width, sub_count As Integer
+                Dim app_width As Integer
                 Dim Point As Point
                 Dim Chunks() As String
 
@@ -126,7 +126,6 @@ Partial Public Class RtuSlave
                         ' A "B" line before any "A" line indexes node -1. It throws and is
                         ' reported through GenericErr_, and the rest of the file is not read.
                         TreeView1.Nodes(app_width - 1).Nodes.Add(Chunks(1))
-                        sub_count += 1
                     End If
 
                     If Chunks(0) = "Tag" Then
