@@ -39,7 +39,7 @@ Partial Public Class RtuSlave
 
             If My.Computer.FileSystem.FileExists(FileName_) Then
                 file = GetStreamReader()
-                Dim app_width As Integer
+                Dim topNodeCount As Integer
                 Dim Point As Point
                 Dim Chunks() As String
 
@@ -119,13 +119,13 @@ Partial Public Class RtuSlave
 
                     If Chunks(0) = "A" Then
                         TreeView1.Nodes.Add(Chunks(1))
-                        app_width += 1
+                        topNodeCount += 1
                     End If
 
                     If Chunks(0) = "B" Then
                         ' A "B" line before any "A" line indexes node -1. It throws and is
                         ' reported through GenericErr_, and the rest of the file is not read.
-                        TreeView1.Nodes(app_width - 1).Nodes.Add(Chunks(1))
+                        TreeView1.Nodes(topNodeCount - 1).Nodes.Add(Chunks(1))
                     End If
 
                     If Chunks(0) = "Tag" Then
