@@ -17,11 +17,10 @@ Partial Public Class RtuSlave
         Validate()
         TreeView1.SelectedNode = TreeView1.GetNodeAt(e.X, e.Y)
 
-        ' Clicking empty space leaves SelectedNode Nothing. Reading its Text then throws, and the
+        ' Clicking empty space leaves SelectedNode Nothing. Reading its Level then throws, and the
         ' handler ends here.
         Try
             If TreeView1.Nodes.Count > 0 Then
-                Dim SelectNodeTxt As String = TreeView1.SelectedNode.Text
                 SelectNode = CByte(TreeView1.SelectedNode.Level)
             End If
         Catch ex As Exception
