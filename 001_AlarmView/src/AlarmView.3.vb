@@ -26,7 +26,7 @@ Partial Public Class AlarmView
             ' The count is not used. The query only proves that AlarmTable can be read over
             ' this connection. Any failure goes to the Catch, so the success message and the
             ' refresh are skipped.
-            Dim result As String = command.ExecuteScalar
+            command.ExecuteScalar()
             DatabaseConnection.Close()
             End Using
             MsgBox("Server connection successful.")
