@@ -428,32 +428,32 @@ Partial Class AlarmView
         Dim SatırSayName As ArrayList
         Dim datasayName As New ArrayList
         Dim DbLastValue As New ArrayList
-        Dim con11 As New SqlConnection
+        Dim connection As New SqlConnection
         ' Saved before the toggle below so that a successful connection can undo it.
         Dim selector = SQLConnectionSelector
         If Not SQLConnectionScriptAlternative = "" Then
             If SQLConnectionSelector Then
-                con11.ConnectionString = SQLConnectionScriptAlternative
+                connection.ConnectionString = SQLConnectionScriptAlternative
                 SQLConnectionSelector = False
             Else
-                con11.ConnectionString = SQLConnectionScript
+                connection.ConnectionString = SQLConnectionScript
                 SQLConnectionSelector = True
             End If
 
         Else
-            con11.ConnectionString = SQLConnectionScript
+            connection.ConnectionString = SQLConnectionScript
 
         End If
 
-        con11.Open()
+        connection.Open()
         ' Restores the selector once Open succeeds, so the toggle above only sticks when Open
         ' fails and jumps to Hata. The next run then tries the other server. With no alternative
         ' string the selector is never changed.
         SQLConnectionSelector = selector
-        Dim com11 As New SqlCommand(StringSessiz, con11)
+        Dim command As New SqlCommand(StringSessiz, connection)
 
         Dim read As SqlClient.SqlDataReader
-        read = com11.ExecuteReader
+        read = command.ExecuteReader
         If read.HasRows Then
             While read.Read = True
                 ' One array per row, holding the twelve selected columns in query order. DBNull
@@ -481,13 +481,13 @@ Partial Class AlarmView
         End If
 
         read.Close()
-        con11.Close()
+        connection.Close()
 
 ' Reached both after a normal read and after any error. On error the result holds whatever rows
 ' were read before it, possibly none.
 Hata:
         If read IsNot Nothing Then read.Close()
-        If con11 IsNot Nothing Then con11.Close()
+        If connection IsNot Nothing Then connection.Close()
         SatırSayName = New ArrayList
         SatırSayName.Add(datasayName)
         SatırSayName.Add(DbLastValue)
