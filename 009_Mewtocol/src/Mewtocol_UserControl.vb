@@ -14,7 +14,7 @@ Partial Public Class Mewtocol_
     Private Sub GroupGotur(ByVal GroupName As String)
 
         Dim StrArray() As String
-        Dim Louse As Integer
+        Dim HeadIndex As Integer
         Dim FGroupName As String
 
         For Kk = 0 To TreeView1.Nodes.Count - 1
@@ -40,34 +40,34 @@ Partial Public Class Mewtocol_
         'bu kısımda aynı grubuma sahip node header ları buluyor
         For Ii = 0 To DataGridView2.RowCount - 1 Step +1
             If StrArray(0) = DataGridView2.Rows(Ii).Cells(1).Value AndAlso FGroupName = DataGridView2.Rows(Ii).Cells(0).Value Then
-                Head(Louse) = Ii
-                Louse += 1
+                Head(HeadIndex) = Ii
+                HeadIndex += 1
             End If
         Next
 
 
         'Daha sonra bu headerlar ın altındaki kayıtlar siliniyor
-        Louse -= 1
+        HeadIndex -= 1
 
         ' Removes rows from the highest index down so the stored indices stay valid. Head(0) still
         ' marks where the group's first row was, and the edited rows go back in there.
-        For Ul = 0 To Louse
-            DataGridView2.Rows.Remove(DataGridView2.Rows.Item(Head(Louse - Ul)))
+        For Ul = 0 To HeadIndex
+            DataGridView2.Rows.Remove(DataGridView2.Rows.Item(Head(HeadIndex - Ul)))
         Next
         ' If no rows for this group exist yet, the edited rows are appended at the end and TagDiz
         ' moves them into place.
-        If Louse < 0 Then Head(0) = DataGridView2.RowCount
+        If HeadIndex < 0 Then Head(0) = DataGridView2.RowCount
 
         'Node başına geliyor
         If DataGridView1.AllowUserToAddRows = False Then
             ' With AllowUserToAddRows on, the last row is the empty new-row placeholder and is not
             ' copied. For example, with 4 rows shown and 3 real, Kk runs from 0 to 2.
-            Louse = 1
+            HeadIndex = 1
         Else
-            Louse = 2
+            HeadIndex = 2
         End If
         ' header ile DataGridView1 arasındaki kayıtlar yeni header a aktarliyor
-        For Kk = 0 To DataGridView1.RowCount - Louse
+        For Kk = 0 To DataGridView1.RowCount - HeadIndex
             DataGridView2.Rows.Insert(Head(0) + Kk)
             DataGridView2.Rows.Item(Head(0) + Kk).Cells(0).Value = FGroupName
             DataGridView2.Rows.Item(Head(0) + Kk).Cells(1).Value = StrArray(0)
