@@ -15,9 +15,9 @@ Partial Public Class Tag_Creator
 
     Friend Sub Tag_table_test()
         On Error Resume Next
-        Dim say_05, j, tag_ind, z_05 As Integer
-        Dim k_name As String()
-        Dim tst As String
+        Dim parentRow, j, distinctNameCount, rowIndex As Integer
+        Dim addressParts As String()
+        Dim tagName As String
 
         ReDim TagTableModbus(105536)
         ReDim TagTableModbusType(105536)
@@ -31,73 +31,73 @@ Partial Public Class Tag_Creator
 
         j = 0
 
-        For z_05 = j To DataGridView1.RowCount - 1
+        For rowIndex = j To DataGridView1.RowCount - 1
 
-            tst = CStr(DataGridView1.Rows(z_05).Cells(1).Value)
+            tagName = CStr(DataGridView1.Rows(rowIndex).Cells(1).Value)
             ' Address and parent errors are cleared for each row before being checked again. The
             ' name error is always set again by the branches below.
-            Me.DataGridView1.Rows(z_05).Cells(0).ErrorText = String.Empty
-            Me.DataGridView1.Rows(z_05).Cells(7).ErrorText = String.Empty
+            Me.DataGridView1.Rows(rowIndex).Cells(0).ErrorText = String.Empty
+            Me.DataGridView1.Rows(rowIndex).Cells(7).ErrorText = String.Empty
 
-            If DataGridView1.Rows(z_05).Cells(0).Value.ToString.StartsWith("Bit") Then
+            If DataGridView1.Rows(rowIndex).Cells(0).Value.ToString.StartsWith("Bit") Then
 
-                k_name = Split(CStr(DataGridView1.Rows(z_05).Cells(0).Value), "\")
-                If k_name.Length > 2 Then
+                addressParts = Split(CStr(DataGridView1.Rows(rowIndex).Cells(0).Value), "\")
+                If addressParts.Length > 2 Then
 
                     ' TagTableTagName is read in the same order as the grid rows, so the index
                     ' found here is used as a grid row index. The parent name is the second
                     ' segment and the bit number is the third.
-                    say_05 = System.Array.IndexOf(TagTableTagName, k_name(1))
-                    If say_05 > -1 Then
+                    parentRow = System.Array.IndexOf(TagTableTagName, addressParts(1))
+                    If parentRow > -1 Then
                         ' A bit tag's parent must not itself be a bit tag. If there is no parent,
                         ' or the parent is a bit tag, the "cannot found" error is set.
-                        If Not DataGridView1.Rows(say_05).Cells(0).Value.ToString.StartsWith("Bit") Then
+                        If Not DataGridView1.Rows(parentRow).Cells(0).Value.ToString.StartsWith("Bit") Then
                             GoTo nxt
                         End If
                     End If
-                    Me.DataGridView1.Rows(z_05).Cells(0).ErrorText = "Main Tag cannot found!"
+                    Me.DataGridView1.Rows(rowIndex).Cells(0).ErrorText = "Main Tag cannot found!"
                     GoTo en_001
 nxt:
                     ' Bits 0 to 15 are allowed on a 16-bit parent and any bit on a 32-bit parent.
                     ' Type strings are compared literally, so "Usigned" must match the stored
                     ' values exactly.
-                    If (DataGridView1.Rows(say_05).Cells(2).Value = "Usigned int16" Or DataGridView1.Rows(say_05).Cells(2).Value = "Signed int16") _
-                    And (CDbl(k_name(2)) < 16) Then
+                    If (DataGridView1.Rows(parentRow).Cells(2).Value = "Usigned int16" Or DataGridView1.Rows(parentRow).Cells(2).Value = "Signed int16") _
+                    And (CDbl(addressParts(2)) < 16) Then
                         GoTo en_001
-                    ElseIf DataGridView1.Rows(say_05).Cells(2).Value = "Usigned int32" Then
+                    ElseIf DataGridView1.Rows(parentRow).Cells(2).Value = "Usigned int32" Then
                         GoTo en_001
-                    ElseIf DataGridView1.Rows(say_05).Cells(2).Value = "Signed int32" Then
+                    ElseIf DataGridView1.Rows(parentRow).Cells(2).Value = "Signed int32" Then
                         GoTo en_001
                     End If
-                    Me.DataGridView1.Rows(z_05).Cells(0).ErrorText = "Main Tag, value type is wrong!"
+                    Me.DataGridView1.Rows(rowIndex).Cells(0).ErrorText = "Main Tag, value type is wrong!"
 
                 End If
 
-            ElseIf DataGridView1.Rows(z_05).Cells(0).Value.ToString.StartsWith("Internal") Then
+            ElseIf DataGridView1.Rows(rowIndex).Cells(0).Value.ToString.StartsWith("Internal") Then
 
-                If Not DataGridView1.Rows(z_05).Cells(0).Value.ToString.EndsWith("Internal") Then
-                    k_name = Split(CStr(DataGridView1.Rows(z_05).Cells(0).Value), "\")
+                If Not DataGridView1.Rows(rowIndex).Cells(0).Value.ToString.EndsWith("Internal") Then
+                    addressParts = Split(CStr(DataGridView1.Rows(rowIndex).Cells(0).Value), "\")
                     ' Only internal addresses with more than six segments are checked; the parent
                     ' name is the third segment. A parent may be a 16-bit, 32-bit or float tag.
-                    If k_name.Length > 6 Then
-                        say_05 = System.Array.IndexOf(TagTableTagName, k_name(2))
-                        If say_05 > -1 Then
+                    If addressParts.Length > 6 Then
+                        parentRow = System.Array.IndexOf(TagTableTagName, addressParts(2))
+                        If parentRow > -1 Then
                         Else
-                            Me.DataGridView1.Rows(z_05).Cells(0).ErrorText = "Main Tag cannot found!"
+                            Me.DataGridView1.Rows(rowIndex).Cells(0).ErrorText = "Main Tag cannot found!"
                             GoTo en_001
                         End If
 
-                        If DataGridView1.Rows(say_05).Cells(2).Value = "Usigned int16" _
-                        Or DataGridView1.Rows(say_05).Cells(2).Value = "Signed int16" Then
+                        If DataGridView1.Rows(parentRow).Cells(2).Value = "Usigned int16" _
+                        Or DataGridView1.Rows(parentRow).Cells(2).Value = "Signed int16" Then
                             GoTo en_001
-                        ElseIf DataGridView1.Rows(say_05).Cells(2).Value = "Usigned int32" Then
+                        ElseIf DataGridView1.Rows(parentRow).Cells(2).Value = "Usigned int32" Then
                             GoTo en_001
-                        ElseIf DataGridView1.Rows(say_05).Cells(2).Value = "Signed int32" Then
+                        ElseIf DataGridView1.Rows(parentRow).Cells(2).Value = "Signed int32" Then
                             GoTo en_001
-                        ElseIf DataGridView1.Rows(say_05).Cells(2).Value = "Floatpoint" Then
+                        ElseIf DataGridView1.Rows(parentRow).Cells(2).Value = "Floatpoint" Then
                             GoTo en_001
                         End If
-                        Me.DataGridView1.Rows(z_05).Cells(0).ErrorText = _
+                        Me.DataGridView1.Rows(rowIndex).Cells(0).ErrorText = _
                         "Main Tag, value type is wrong!"
                     End If
                 End If
@@ -108,110 +108,110 @@ en_001:
 
             ' A name may not be empty or begin with a space. A trailing space is reported as an
             ' illegal character below.
-            If tst = "" Or tst.StartsWith(" ") Then
+            If tagName = "" Or tagName.StartsWith(" ") Then
 
-                Me.DataGridView1.Rows(z_05).Cells(1).ErrorText = "Tag name empty not possible!"
+                Me.DataGridView1.Rows(rowIndex).Cells(1).ErrorText = "Tag name empty not possible!"
 
             Else
 
-                If AnaSayfa.karekter(CStr(DataGridView1.Rows(z_05).Cells(1).Value)) = False Or tst.EndsWith(" ") Then
+                If AnaSayfa.karekter(CStr(DataGridView1.Rows(rowIndex).Cells(1).Value)) = False Or tagName.EndsWith(" ") Then
 
-                    Me.DataGridView1.Rows(z_05).Cells(1).ErrorText = "Illegal character!"
+                    Me.DataGridView1.Rows(rowIndex).Cells(1).ErrorText = "Illegal character!"
 
-                ElseIf IsNumeric(tst) = True Then
-                    Me.DataGridView1.Rows(z_05).Cells(1).ErrorText = "Numeric Tag name not possible!"
+                ElseIf IsNumeric(tagName) = True Then
+                    Me.DataGridView1.Rows(rowIndex).Cells(1).ErrorText = "Numeric Tag name not possible!"
                 Else
-                    Me.DataGridView1.Rows(z_05).Cells(1).ErrorText = String.Empty
+                    Me.DataGridView1.Rows(rowIndex).Cells(1).ErrorText = String.Empty
                 End If
 
                 ' A standard name overwrites any earlier name error. Default value and address
                 ' handling run only for non-standard names.
-                If Standart_Tag(tst) Then
-                    Me.DataGridView1.Rows(z_05).Cells(1).ErrorText = "This Tag name not possible! Because DralaLio Standart Tag name."
+                If Standart_Tag(tagName) Then
+                    Me.DataGridView1.Rows(rowIndex).Cells(1).ErrorText = "This Tag name not possible! Because DralaLio Standart Tag name."
 
                 Else
 
                     ' A default that integer_kontrol accepts is replaced by Ret_Sayi. Any other
                     ' default is reset to the current time for Date Time tags and to 0 otherwise.
-                    If integer_kontrol(CStr(DataGridView1.Rows(z_05).Cells(2).Value), CStr(DataGridView1.Rows(z_05).Cells(3).Value)) = False Then
+                    If integer_kontrol(CStr(DataGridView1.Rows(rowIndex).Cells(2).Value), CStr(DataGridView1.Rows(rowIndex).Cells(3).Value)) = False Then
 
-                        If DataGridView1.Rows(z_05).Cells(2).Value = "Date Time" Then
-                            DataGridView1.Rows(z_05).Cells(3).Value = Now()
+                        If DataGridView1.Rows(rowIndex).Cells(2).Value = "Date Time" Then
+                            DataGridView1.Rows(rowIndex).Cells(3).Value = Now()
                         Else
-                            DataGridView1.Rows(z_05).Cells(3).Value = 0
+                            DataGridView1.Rows(rowIndex).Cells(3).Value = 0
                         End If
 
                     Else
-                        DataGridView1.Rows(z_05).Cells(3).Value = Ret_Sayi
+                        DataGridView1.Rows(rowIndex).Cells(3).Value = Ret_Sayi
 
                     End If
 
 
-                    If DataGridView1.Rows(z_05).Cells(7).Value <> "" Then
+                    If DataGridView1.Rows(rowIndex).Cells(7).Value <> "" Then
 
-                        If Not IsNumeric(DataGridView1.Rows(z_05).Cells(7).Value) Then
-                            DataGridView1.Rows(z_05).Cells(7).Value = ""
+                        If Not IsNumeric(DataGridView1.Rows(rowIndex).Cells(7).Value) Then
+                            DataGridView1.Rows(rowIndex).Cells(7).Value = ""
                             Continue For
 
-                        ElseIf DataGridView1.Rows(z_05).Cells(7).Value < 1 Then
-                            DataGridView1.Rows(z_05).Cells(7).Value = ""
+                        ElseIf DataGridView1.Rows(rowIndex).Cells(7).Value < 1 Then
+                            DataGridView1.Rows(rowIndex).Cells(7).Value = ""
                             Continue For
 
                         Else
                             ' Numbers above 105536 are cut to 105536, the upper bound of the
                             ' arrays sized below.
-                            If DataGridView1.Rows(z_05).Cells(7).Value > 105536 Then
-                                DataGridView1.Rows(z_05).Cells(7).Value = 105536
+                            If DataGridView1.Rows(rowIndex).Cells(7).Value > 105536 Then
+                                DataGridView1.Rows(rowIndex).Cells(7).Value = 105536
                             End If
 
                             ' Boolean addresses are capped at 19999 and other numeric types are
                             ' raised to at least 30001. For example, a Boolean at 25000 becomes
                             ' 19999 and an int16 at 100 becomes 30001. String and Date Time tags
                             ' get no address.
-                            Select Case DataGridView1.Rows(z_05).Cells(2).Value
+                            Select Case DataGridView1.Rows(rowIndex).Cells(2).Value
 
                                 Case "Boolean"
-                                    If DataGridView1.Rows(z_05).Cells(7).Value > 19999 Then DataGridView1.Rows(z_05).Cells(7).Value = 19999
+                                    If DataGridView1.Rows(rowIndex).Cells(7).Value > 19999 Then DataGridView1.Rows(rowIndex).Cells(7).Value = 19999
 
                                 Case "String", "Date Time"
-                                    DataGridView1.Rows(z_05).Cells(7).Value = ""
+                                    DataGridView1.Rows(rowIndex).Cells(7).Value = ""
                                     Continue For
 
                                 Case Else
-                                    If DataGridView1.Rows(z_05).Cells(7).Value < 30001 Then DataGridView1.Rows(z_05).Cells(7).Value = 30001
-                                    If (DataGridView1.Rows(z_05).Cells(2).Value = "Floatpoint" Or DataGridView1.Rows(z_05).Cells(2).Value.ToString.EndsWith("32")) _
-                                    And DataGridView1.Rows(z_05).Cells(7).Value > 105535 Then DataGridView1.Rows(z_05).Cells(7).Value = 105535
+                                    If DataGridView1.Rows(rowIndex).Cells(7).Value < 30001 Then DataGridView1.Rows(rowIndex).Cells(7).Value = 30001
+                                    If (DataGridView1.Rows(rowIndex).Cells(2).Value = "Floatpoint" Or DataGridView1.Rows(rowIndex).Cells(2).Value.ToString.EndsWith("32")) _
+                                    And DataGridView1.Rows(rowIndex).Cells(7).Value > 105535 Then DataGridView1.Rows(rowIndex).Cells(7).Value = 105535
 
                             End Select
 
                         End If
 
-                        If DataGridView1.Rows(z_05).Cells(2).Value = "Floatpoint" Or DataGridView1.Rows(z_05).Cells(2).Value.ToString.EndsWith("32") Then
+                        If DataGridView1.Rows(rowIndex).Cells(2).Value = "Floatpoint" Or DataGridView1.Rows(rowIndex).Cells(2).Value.ToString.EndsWith("32") Then
 
                             ' Float and 32-bit tags take two registers, so address 30010 holds
                             ' 30010 and 30011. A clash on either one is flagged, but this row
                             ' still takes both over.
-                            If TagTableModbus(DataGridView1.Rows(z_05).Cells(7).Value) > 0 Or TagTableModbus(DataGridView1.Rows(z_05).Cells(7).Value + 1) > 0 Then
-                                DataGridView1.Rows(z_05).Cells(7).ErrorText = "This address was previously used!"
+                            If TagTableModbus(DataGridView1.Rows(rowIndex).Cells(7).Value) > 0 Or TagTableModbus(DataGridView1.Rows(rowIndex).Cells(7).Value + 1) > 0 Then
+                                DataGridView1.Rows(rowIndex).Cells(7).ErrorText = "This address was previously used!"
                             End If
 
                             ' The table stores the row index plus one, so 0 means the register is
                             ' free and row 0 is stored as 1.
-                            TagTableModbus(DataGridView1.Rows(z_05).Cells(7).Value) = z_05 + 1
-                            TagTableModbus(DataGridView1.Rows(z_05).Cells(7).Value + 1) = z_05 + 1
+                            TagTableModbus(DataGridView1.Rows(rowIndex).Cells(7).Value) = rowIndex + 1
+                            TagTableModbus(DataGridView1.Rows(rowIndex).Cells(7).Value + 1) = rowIndex + 1
 
-                            TagTableModbusType(DataGridView1.Rows(z_05).Cells(7).Value) = CStr(DataGridView1.Rows(z_05).Cells(2).Value)
-                            TagTableModbusType(DataGridView1.Rows(z_05).Cells(7).Value + 1) = CStr(DataGridView1.Rows(z_05).Cells(2).Value)
+                            TagTableModbusType(DataGridView1.Rows(rowIndex).Cells(7).Value) = CStr(DataGridView1.Rows(rowIndex).Cells(2).Value)
+                            TagTableModbusType(DataGridView1.Rows(rowIndex).Cells(7).Value + 1) = CStr(DataGridView1.Rows(rowIndex).Cells(2).Value)
 
                         Else
 
                             ' For 16-bit and Boolean tags, the first row to claim an address keeps
                             ' it. Later rows only get the error text.
-                            If TagTableModbus(DataGridView1.Rows(z_05).Cells(7).Value) > 0 Then
-                                DataGridView1.Rows(z_05).Cells(7).ErrorText = "This address was previously used!"
+                            If TagTableModbus(DataGridView1.Rows(rowIndex).Cells(7).Value) > 0 Then
+                                DataGridView1.Rows(rowIndex).Cells(7).ErrorText = "This address was previously used!"
                             Else
-                                TagTableModbus(DataGridView1.Rows(z_05).Cells(7).Value) = z_05 + 1
-                                TagTableModbusType(DataGridView1.Rows(z_05).Cells(7).Value) = CStr(DataGridView1.Rows(z_05).Cells(2).Value)
+                                TagTableModbus(DataGridView1.Rows(rowIndex).Cells(7).Value) = rowIndex + 1
+                                TagTableModbusType(DataGridView1.Rows(rowIndex).Cells(7).Value) = CStr(DataGridView1.Rows(rowIndex).Cells(2).Value)
                             End If
 
                         End If
@@ -226,17 +226,17 @@ en_001:
 
         ' The per-row scan runs only when the Distinct count is below the array length. Names A,
         ' B, A give 2 against 3.
-        tag_ind = (From s In TagTableTagName Select s Distinct).Count
+        distinctNameCount = (From s In TagTableTagName Select s Distinct).Count
 
-        If tag_ind <> TagTableTagName.Length Then
+        If distinctNameCount <> TagTableTagName.Length Then
 
-            For z_05 = 0 To DataGridView1.RowCount - 1
+            For rowIndex = 0 To DataGridView1.RowCount - 1
                 ' Both copies are flagged. With A, B, A, row 2 fails the first test because its
                 ' first match is row 0. Row 0 fails the second test because another A follows it.
-                If System.Array.IndexOf(TagTableTagName, DataGridView1.Rows(z_05).Cells(1).Value) <> z_05 Then
-                    Me.DataGridView1.Rows(z_05).Cells(1).ErrorText = "Same Tag name not possible!"
-                ElseIf System.Array.IndexOf(TagTableTagName, DataGridView1.Rows(z_05).Cells(1).Value, z_05 + 1) <> -1 Then
-                    Me.DataGridView1.Rows(z_05).Cells(1).ErrorText = "Same Tag name not possible!"
+                If System.Array.IndexOf(TagTableTagName, DataGridView1.Rows(rowIndex).Cells(1).Value) <> rowIndex Then
+                    Me.DataGridView1.Rows(rowIndex).Cells(1).ErrorText = "Same Tag name not possible!"
+                ElseIf System.Array.IndexOf(TagTableTagName, DataGridView1.Rows(rowIndex).Cells(1).Value, rowIndex + 1) <> -1 Then
+                    Me.DataGridView1.Rows(rowIndex).Cells(1).ErrorText = "Same Tag name not possible!"
 
                 End If
 
