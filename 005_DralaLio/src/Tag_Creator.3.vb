@@ -15,7 +15,7 @@ Partial Public Class Tag_Creator
 
     Friend Sub Tag_table_test()
         On Error Resume Next
-        Dim parentRow, j, distinctNameCount, rowIndex As Integer
+        Dim parentRow, distinctNameCount, rowIndex As Integer
         Dim addressParts As String()
         Dim tagName As String
 
@@ -29,9 +29,7 @@ Partial Public Class Tag_Creator
         TagTableModbusSetIndex.TrimToSize()
         taglist_yap()
 
-        j = 0
-
-        For rowIndex = j To DataGridView1.RowCount - 1
+        For rowIndex = 0 To DataGridView1.RowCount - 1
 
             tagName = CStr(DataGridView1.Rows(rowIndex).Cells(1).Value)
             ' Address and parent errors are cleared for each row before being checked again. The
