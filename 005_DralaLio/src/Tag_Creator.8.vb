@@ -42,7 +42,6 @@ Partial Public Class Tag_Creator
 
 
         Dim MySplit, MySplitA, MySplitB As String()
-        Dim ccc As String
         Dim dk As String
         Dim di As String
 
@@ -323,9 +322,7 @@ Partial Public Class Tag_Creator
 
                         For q = 0 To MySplitA.Length - 1
 
-                            ccc = MySplitA(q)
-
-                            If aa = ccc Then
+                            If aa = MySplitA(q) Then
 
 
                                 For iq = 0 To TreeView1.Nodes.Count - 1
@@ -377,9 +374,7 @@ Partial Public Class Tag_Creator
 
                         For t = 0 To MySplitA.Length - 1
 
-                            ccc = MySplitA(t)
-
-                            If aa = ccc Then
+                            If aa = MySplitA(t) Then
 
 
                                 ' Screen roots are matched by text alone. Two rows with the same
@@ -429,8 +424,7 @@ Partial Public Class Tag_Creator
 
                     For q = 0 To MySplit.Length - 1
 
-                        ccc = MySplit(q)
-                        If aa = ccc Then
+                        If aa = MySplit(q) Then
                             For w = 0 To TreeView1.Nodes.Count - 1
 
                                 If TreeView1.Nodes.Item(w).Text = AnaSayfa.DataGridView2.Rows(i).Cells(0).Value Then
@@ -590,9 +584,7 @@ Partial Public Class Tag_Creator
 
                         MySplit = Split(AnaSayfa.DataGridView2.Rows(i).Cells(22).Tag, Chr(2))
 
-                        ccc = MySplit(1)
-
-                        If aa = ccc Then
+                        If aa = MySplit(1) Then
 
 
                             For l = 0 To TreeView1.Nodes.Count - 1
@@ -630,9 +622,7 @@ Partial Public Class Tag_Creator
 
                         MySplit = Split(AnaSayfa.DataGridView2.Rows(i).Cells(23).Tag, Chr(2))
 
-                        ccc = MySplit(1)
-
-                        If aa = ccc Then
+                        If aa = MySplit(1) Then
 
 
                             For l = 0 To TreeView1.Nodes.Count - 1
@@ -670,9 +660,7 @@ Partial Public Class Tag_Creator
 
                         MySplit = Split(AnaSayfa.DataGridView2.Rows(i).Cells(29).Tag, Chr(2))
 
-                        ccc = MySplit(1)
-
-                        If aa = ccc Then
+                        If aa = MySplit(1) Then
 
 
                             For l = 0 To TreeView1.Nodes.Count - 1
@@ -709,9 +697,7 @@ Partial Public Class Tag_Creator
 
                         MySplit = Split(AnaSayfa.DataGridView2.Rows(i).Cells(30).Tag, Chr(2))
 
-                        ccc = MySplit(1)
-
-                        If aa = ccc Then
+                        If aa = MySplit(1) Then
 
 
                             For l = 0 To TreeView1.Nodes.Count - 1
@@ -749,9 +735,7 @@ Partial Public Class Tag_Creator
 
                         MySplit = Split(AnaSayfa.DataGridView2.Rows(i).Cells(31).Tag, Chr(2))
 
-                        ccc = MySplit(1)
-
-                        If aa = ccc Then
+                        If aa = MySplit(1) Then
 
 
                             For l = 0 To TreeView1.Nodes.Count - 1
@@ -798,8 +782,7 @@ Partial Public Class Tag_Creator
 
                     For t = 0 To MySplit.Length - 1
 
-                        ccc = MySplit(t)
-                        If aa = ccc Then
+                        If aa = MySplit(t) Then
                             For w = 0 To TreeView1.Nodes.Count - 1
 
                                 If TreeView1.Nodes.Item(w).Text = AnaSayfa.TSDatagrid.Rows(i).Cells(0).Value Then
@@ -860,9 +843,7 @@ Partial Public Class Tag_Creator
 
                         For t = 0 To MySplitA.Length - 1
 
-                            ccc = MySplitA(t)
-
-                            If aa = ccc Then
+                            If aa = MySplitA(t) Then
 
 
                                 For w = 0 To TreeView1.Nodes.Count - 1
@@ -1037,9 +1018,7 @@ Partial Public Class Tag_Creator
 
                         For q = 0 To MySplitA.Length - 1
 
-                            ccc = MySplitA(q)
-
-                            If aa = ccc Then
+                            If aa = MySplitA(q) Then
 
 
                                 For g = 0 To TreeView1.Nodes.Count - 1
@@ -1084,9 +1063,7 @@ Partial Public Class Tag_Creator
 
                         For q = 0 To MySplitA.Length - 1
 
-                            ccc = MySplitA(q)
-
-                            If aa = ccc Then
+                            If aa = MySplitA(q) Then
 
 
                                 For g = 0 To TreeView1.Nodes.Count - 1
