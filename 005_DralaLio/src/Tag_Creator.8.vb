@@ -32,7 +32,7 @@ Partial Public Class Tag_Creator
         ' Loop counters are shared across sections. After each search loop, w, iq, g, l or m holds
         ' the tree index that was found or added, so they must not be reused before the following
         ' Nodes.Add.
-        Dim i, t, g, l, m, n, etb As Integer
+        Dim i, t, g, l, m, etb As Integer
         Dim q, w, iq As Integer
 
 
@@ -43,7 +43,6 @@ Partial Public Class Tag_Creator
 
         Dim MySplit, MySplitA, MySplitB As String()
         Dim dk As String
-        Dim di As String
 
         Dim str As System.IO.StreamReader
         Dim sTemp As String
