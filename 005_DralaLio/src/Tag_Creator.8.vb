@@ -36,7 +36,7 @@ Partial Public Class Tag_Creator
         Dim q, w, iq As Integer
 
 
-        Dim aa As String
+        Dim searchedTag As String
         Dim folder As String
         Dim fileName As String
 
@@ -52,7 +52,7 @@ Partial Public Class Tag_Creator
 
             ' Column 1 of the selected row is the tag name. Every check below compares whole names
             ' against it, not parts of names.
-            aa = .Item(DataGridView1.CurrentCellAddress.Y).Cells(1).Value
+            searchedTag = .Item(DataGridView1.CurrentCellAddress.Y).Cells(1).Value
 
             TreeView1.Nodes.Clear()
             ' This root is added on every run before any search, so the tree always has it at
@@ -70,7 +70,7 @@ Partial Public Class Tag_Creator
 
                     If MySplit.Length > 2 Then
 
-                        If aa = MySplit(1) Then
+                        If searchedTag = MySplit(1) Then
 
                             For w = 0 To TreeView1.Nodes.Count - 1
 
@@ -113,7 +113,7 @@ Partial Public Class Tag_Creator
 
                         If MySplit.Length > 6 Then
 
-                            If aa = MySplit(2) Then
+                            If searchedTag = MySplit(2) Then
 
                                 For w = 0 To TreeView1.Nodes.Count - 1
 
@@ -147,7 +147,7 @@ Partial Public Class Tag_Creator
             Next
 
             ' A match here adds a heading with no children.
-            If aa = ControlPanel.ComboBox8.Text Then
+            If searchedTag = ControlPanel.ComboBox8.Text Then
 
                 TreeView1.Nodes.Add("Control Panel / Screen Tag")
 
@@ -158,7 +158,7 @@ Partial Public Class Tag_Creator
             For w = 0 To ControlPanel.BarcodeReaderGrid.RowCount - 1
 
 
-                If aa = ControlPanel.BarcodeReaderGrid.Item(2, w).Value Then
+                If searchedTag = ControlPanel.BarcodeReaderGrid.Item(2, w).Value Then
 
 
                     TreeView1.Nodes.Add("Control Panel / Barcode Reader / " & ControlPanel.BarcodeReaderGrid.Item(0, w).Value)
@@ -172,7 +172,7 @@ Partial Public Class Tag_Creator
 
                 ' A schedule line that uses the tag in several places is listed once per match
                 ' under the one shared heading. Lines are numbered from 0, the row index itself.
-                If aa = ControlPanel.ScheduleGrid.Item(0, w).Value Then
+                If searchedTag = ControlPanel.ScheduleGrid.Item(0, w).Value Then
 
 
                     For iq = 0 To TreeView1.Nodes.Count - 1
@@ -209,7 +209,7 @@ Partial Public Class Tag_Creator
 
                     MySplit = Split(ControlPanel.ScheduleGrid.Item(0, w).Tag, Chr(2))
 
-                    If aa = MySplit(1) Then
+                    If searchedTag = MySplit(1) Then
 
 
                         For iq = 0 To TreeView1.Nodes.Count - 1
@@ -239,7 +239,7 @@ Partial Public Class Tag_Creator
                 End If
 
 
-                If aa = ControlPanel.ScheduleGrid.Item(1, w).Value Then
+                If searchedTag = ControlPanel.ScheduleGrid.Item(1, w).Value Then
 
 
                     For iq = 0 To TreeView1.Nodes.Count - 1
@@ -273,7 +273,7 @@ Partial Public Class Tag_Creator
 
                     MySplit = Split(ControlPanel.ScheduleGrid.Item(1, w).Tag, Chr(2))
 
-                    If aa = MySplit(1) Then
+                    If searchedTag = MySplit(1) Then
 
 
                         For iq = 0 To TreeView1.Nodes.Count - 1
@@ -321,7 +321,7 @@ Partial Public Class Tag_Creator
 
                         For q = 0 To MySplitA.Length - 1
 
-                            If aa = MySplitA(q) Then
+                            If searchedTag = MySplitA(q) Then
 
 
                                 For iq = 0 To TreeView1.Nodes.Count - 1
@@ -373,7 +373,7 @@ Partial Public Class Tag_Creator
 
                         For t = 0 To MySplitA.Length - 1
 
-                            If aa = MySplitA(t) Then
+                            If searchedTag = MySplitA(t) Then
 
 
                                 ' Screen roots are matched by text alone. Two rows with the same
@@ -423,7 +423,7 @@ Partial Public Class Tag_Creator
 
                     For q = 0 To MySplit.Length - 1
 
-                        If aa = MySplit(q) Then
+                        If searchedTag = MySplit(q) Then
                             For w = 0 To TreeView1.Nodes.Count - 1
 
                                 If TreeView1.Nodes.Item(w).Text = AnaSayfa.DataGridView2.Rows(i).Cells(0).Value Then
@@ -466,7 +466,7 @@ Partial Public Class Tag_Creator
                             ' than three "/" fields throws, and the catch below ends the check.
                             MySplitB = Split(MySplitA(2), ",")
                             For q = 0 To MySplitB.Length - 1
-                                If aa = MySplitB(q) Then
+                                If searchedTag = MySplitB(q) Then
 
 
                                     For l = 0 To TreeView1.Nodes.Count - 1
@@ -502,7 +502,7 @@ Partial Public Class Tag_Creator
                                 MySplitA = Split(MySplitA(1), ",")
 
                                 For q = 0 To MySplitA.Length - 1
-                                    If aa = MySplitA(q) Then
+                                    If searchedTag = MySplitA(q) Then
 
 
                                         For l = 0 To TreeView1.Nodes.Count - 1
@@ -539,7 +539,7 @@ Partial Public Class Tag_Creator
                             MySplitA = Split(MySplit(g), "/")
 
                             ' In cell 17, field 2 of each entry is a single tag name.
-                            If aa = MySplitA(2) Then
+                            If searchedTag = MySplitA(2) Then
 
 
                                 For l = 0 To TreeView1.Nodes.Count - 1
@@ -583,7 +583,7 @@ Partial Public Class Tag_Creator
 
                         MySplit = Split(AnaSayfa.DataGridView2.Rows(i).Cells(22).Tag, Chr(2))
 
-                        If aa = MySplit(1) Then
+                        If searchedTag = MySplit(1) Then
 
 
                             For l = 0 To TreeView1.Nodes.Count - 1
@@ -621,7 +621,7 @@ Partial Public Class Tag_Creator
 
                         MySplit = Split(AnaSayfa.DataGridView2.Rows(i).Cells(23).Tag, Chr(2))
 
-                        If aa = MySplit(1) Then
+                        If searchedTag = MySplit(1) Then
 
 
                             For l = 0 To TreeView1.Nodes.Count - 1
@@ -659,7 +659,7 @@ Partial Public Class Tag_Creator
 
                         MySplit = Split(AnaSayfa.DataGridView2.Rows(i).Cells(29).Tag, Chr(2))
 
-                        If aa = MySplit(1) Then
+                        If searchedTag = MySplit(1) Then
 
 
                             For l = 0 To TreeView1.Nodes.Count - 1
@@ -696,7 +696,7 @@ Partial Public Class Tag_Creator
 
                         MySplit = Split(AnaSayfa.DataGridView2.Rows(i).Cells(30).Tag, Chr(2))
 
-                        If aa = MySplit(1) Then
+                        If searchedTag = MySplit(1) Then
 
 
                             For l = 0 To TreeView1.Nodes.Count - 1
@@ -734,7 +734,7 @@ Partial Public Class Tag_Creator
 
                         MySplit = Split(AnaSayfa.DataGridView2.Rows(i).Cells(31).Tag, Chr(2))
 
-                        If aa = MySplit(1) Then
+                        If searchedTag = MySplit(1) Then
 
 
                             For l = 0 To TreeView1.Nodes.Count - 1
@@ -781,7 +781,7 @@ Partial Public Class Tag_Creator
 
                     For t = 0 To MySplit.Length - 1
 
-                        If aa = MySplit(t) Then
+                        If searchedTag = MySplit(t) Then
                             For w = 0 To TreeView1.Nodes.Count - 1
 
                                 If TreeView1.Nodes.Item(w).Text = AnaSayfa.TSDatagrid.Rows(i).Cells(0).Value Then
@@ -842,7 +842,7 @@ Partial Public Class Tag_Creator
 
                         For t = 0 To MySplitA.Length - 1
 
-                            If aa = MySplitA(t) Then
+                            If searchedTag = MySplitA(t) Then
 
 
                                 For w = 0 To TreeView1.Nodes.Count - 1
@@ -899,7 +899,7 @@ Partial Public Class Tag_Creator
 
             For i = 0 To Alarm.AlarmGrid.RowCount - 1
 
-                If aa = Alarm.AlarmGrid.Item(0, i).Value Then
+                If searchedTag = Alarm.AlarmGrid.Item(0, i).Value Then
 
                     For g = 0 To TreeView1.Nodes.Count - 1
 
@@ -925,7 +925,7 @@ Partial Public Class Tag_Creator
 
                 End If
 
-                If aa = Alarm.AlarmGrid.Item(3, i).Value Then
+                If searchedTag = Alarm.AlarmGrid.Item(3, i).Value Then
 
                     For g = 0 To TreeView1.Nodes.Count - 1
 
@@ -951,7 +951,7 @@ Partial Public Class Tag_Creator
 
                 End If
 
-                If aa = Alarm.AlarmGrid.Item(20, i).Value Then
+                If searchedTag = Alarm.AlarmGrid.Item(20, i).Value Then
 
                     For g = 0 To TreeView1.Nodes.Count - 1
 
@@ -977,7 +977,7 @@ Partial Public Class Tag_Creator
 
                 End If
 
-                If aa = Alarm.AlarmGrid.Item(21, i).Value Then
+                If searchedTag = Alarm.AlarmGrid.Item(21, i).Value Then
 
                     For g = 0 To TreeView1.Nodes.Count - 1
 
@@ -1017,7 +1017,7 @@ Partial Public Class Tag_Creator
 
                         For q = 0 To MySplitA.Length - 1
 
-                            If aa = MySplitA(q) Then
+                            If searchedTag = MySplitA(q) Then
 
 
                                 For g = 0 To TreeView1.Nodes.Count - 1
@@ -1062,7 +1062,7 @@ Partial Public Class Tag_Creator
 
                         For q = 0 To MySplitA.Length - 1
 
-                            If aa = MySplitA(q) Then
+                            If searchedTag = MySplitA(q) Then
 
 
                                 For g = 0 To TreeView1.Nodes.Count - 1
@@ -1096,7 +1096,7 @@ Partial Public Class Tag_Creator
                 Next
 
 
-                If aa = Alarm.AlarmGrid.Item(5, i).Value Then
+                If searchedTag = Alarm.AlarmGrid.Item(5, i).Value Then
 
                     For g = 0 To TreeView1.Nodes.Count - 1
 
@@ -1126,7 +1126,7 @@ Partial Public Class Tag_Creator
 
                     MySplit = Split(Alarm.AlarmGrid.Item(5, i).Tag, Chr(2))
 
-                    If aa = MySplit(1) Then
+                    If searchedTag = MySplit(1) Then
 
 
                         For g = 0 To TreeView1.Nodes.Count - 1
@@ -1175,7 +1175,7 @@ Partial Public Class Tag_Creator
                         ' name.
                         MySplitA = Split(MySplit(q), ":")
 
-                        If MySplitA(1) = aa Then
+                        If MySplitA(1) = searchedTag Then
 
 
                             For g = 0 To TreeView1.Nodes.Count - 1
@@ -1217,7 +1217,7 @@ Partial Public Class Tag_Creator
                 For q = 3 To 4
 
 
-                    If aa = ControlPanel.DataGridView5.Rows(i).Cells(q).Value Then
+                    If searchedTag = ControlPanel.DataGridView5.Rows(i).Cells(q).Value Then
 
                         For g = 0 To TreeView1.Nodes.Count - 1
 
@@ -1308,7 +1308,7 @@ Partial Public Class Tag_Creator
 
                             End If
 
-                            If aa = MySplit(0) Then
+                            If searchedTag = MySplit(0) Then
 
                                 For g = 0 To TreeView1.Nodes.Count - 1
 
@@ -1364,7 +1364,7 @@ Partial Public Class Tag_Creator
 
                         ' A report row is added once for each column that matches, so it can
                         ' appear more than once.
-                        If ControlPanel.ReportDatagrid.Rows(i).Cells(t).Value = aa Then
+                        If ControlPanel.ReportDatagrid.Rows(i).Cells(t).Value = searchedTag Then
                             If etb = 0 Then
                                 TreeView1.Nodes.Add("Report Manager")
                                 g = TreeView1.Nodes.Count - 1
@@ -1378,7 +1378,7 @@ Partial Public Class Tag_Creator
 
                     For t = 30 To 39
 
-                        If ControlPanel.ReportDatagrid.Rows(i).Cells(t).Value = aa Then
+                        If ControlPanel.ReportDatagrid.Rows(i).Cells(t).Value = searchedTag Then
                             If etb = 0 Then
                                 TreeView1.Nodes.Add("Report Manager")
                                 g = TreeView1.Nodes.Count - 1
@@ -1396,7 +1396,7 @@ Partial Public Class Tag_Creator
 
                     For t = 0 To MySplit.Length - 2
 
-                        If MySplit(t) = aa Then
+                        If MySplit(t) = searchedTag Then
 
                             If etb = 0 Then
                                 TreeView1.Nodes.Add("Report Manager")
