@@ -19,10 +19,9 @@ Partial Public Class Tag_Creator
         ' ChrW(2) separates the items in multi-value cells and in cell Tag strings throughout this
         ' method.
         Const Separator As String = ChrW(2)
-        Dim kil As String
         Dim ModuleCheck() As String
         Dim ModulePathCheck() As String, model() As String
-        Dim kontrolstring, kontrolstring1 As String
+        Dim kontrolstring As String
 
         Dim usedTags As New ArrayList
         usedTags = UsedTagListYap()
@@ -182,11 +181,9 @@ Partial Public Class Tag_Creator
                 ' Columns 21-31 are ChrW(2) lists. Here every element is compared, including the
                 ' last one.
                 For m = 21 To 31
-                    kontrolstring1 = AnaSayfa.DataGridView2.Rows(i).Cells(m).Value
-                    ModuleCheck = Split(kontrolstring1, Separator)
+                    ModuleCheck = Split(AnaSayfa.DataGridView2.Rows(i).Cells(m).Value, Separator)
                     For n = 0 To ModuleCheck.Length - 1
-                        kil = ModuleCheck(n)
-                        If kontrolstring = kil Then
+                        If kontrolstring = ModuleCheck(n) Then
                             GoTo NextRow
                         End If
                     Next
@@ -270,11 +267,9 @@ Partial Public Class Tag_Creator
                 ' Columns 21-28 are ChrW(2) lists. Every element is compared, including the last
                 ' one.
                 For m = 21 To 28
-                    kontrolstring1 = AnaSayfa.TSDatagrid.Rows(i).Cells(m).Value
-                    ModuleCheck = Split(kontrolstring1, Separator)
+                    ModuleCheck = Split(AnaSayfa.TSDatagrid.Rows(i).Cells(m).Value, Separator)
                     For n = 0 To ModuleCheck.Length - 1
-                        kil = ModuleCheck(n)
-                        If kontrolstring = kil Then
+                        If kontrolstring = ModuleCheck(n) Then
                             GoTo NextRow
                         End If
                     Next
