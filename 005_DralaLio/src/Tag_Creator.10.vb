@@ -20,7 +20,7 @@ Partial Public Class Tag_Creator
         ' method.
         Const Separator As String = ChrW(2)
         Dim ModuleCheck() As String
-        Dim ModulePathCheck() As String, model() As String
+        Dim ModulePathCheck() As String, actionParams() As String
         Dim kontrolstring As String
 
         Dim usedTags As New ArrayList
@@ -121,27 +121,27 @@ Partial Public Class Tag_Creator
                 ' Action entries have the form "Kind/params", where params are separated by
                 ' backslashes. For ConsToTag only the second param is a tag. For TagToTag both
                 ' params are tags. For E-mail and Sms every param except the last is compared. For
-                ' example, "TagToTag/Level1\Level2" gives model = {"Level1", "Level2"}.
+                ' example, "TagToTag/Level1\Level2" gives actionParams = {"Level1", "Level2"}.
                 ModuleCheck = Split(ControlPanel.ScheduleGrid.Rows(i).Cells(4).Tag, Separator)
                 For m = 0 To ModuleCheck.Length - 2
                     ModulePathCheck = Split(ModuleCheck(m), "/")
                     If ModulePathCheck(0) = "ConsToTag" Then
-                        model = Split(ModulePathCheck(1), "\")
-                        If model(1) = kontrolstring Then
+                        actionParams = Split(ModulePathCheck(1), "\")
+                        If actionParams(1) = kontrolstring Then
                             GoTo NextRow
                         End If
                     ElseIf ModulePathCheck(0) = "TagToTag" Then
-                        model = Split(ModulePathCheck(1), "\")
-                        If model(0) = kontrolstring Then
+                        actionParams = Split(ModulePathCheck(1), "\")
+                        If actionParams(0) = kontrolstring Then
                             GoTo NextRow
                         End If
-                        If model(1) = kontrolstring Then
+                        If actionParams(1) = kontrolstring Then
                             GoTo NextRow
                         End If
                     ElseIf ModulePathCheck(0) = "E-mail" Or ModulePathCheck(0) = "Sms" Then
-                        model = Split(ModulePathCheck(1), "\")
-                        For n = 0 To model.Length - 2
-                            If model(n) = kontrolstring Then
+                        actionParams = Split(ModulePathCheck(1), "\")
+                        For n = 0 To actionParams.Length - 2
+                            If actionParams(n) = kontrolstring Then
                                 GoTo NextRow
                             End If
                         Next
@@ -157,22 +157,22 @@ Partial Public Class Tag_Creator
                     ModulePathCheck = Split(ModuleCheck(m), "/")
 
                     If ModulePathCheck(0) = "ConsToTag" Then
-                        model = Split(ModulePathCheck(1), "\")
-                        If model(1) = kontrolstring Then
+                        actionParams = Split(ModulePathCheck(1), "\")
+                        If actionParams(1) = kontrolstring Then
                             GoTo NextRow
                         End If
                     ElseIf ModulePathCheck(0) = "TagToTag" Then
-                        model = Split(ModulePathCheck(1), "\")
-                        If model(0) = kontrolstring Then
+                        actionParams = Split(ModulePathCheck(1), "\")
+                        If actionParams(0) = kontrolstring Then
                             GoTo NextRow
                         End If
-                        If model(1) = kontrolstring Then
+                        If actionParams(1) = kontrolstring Then
                             GoTo NextRow
                         End If
                     ElseIf ModulePathCheck(0) = "E-mail" Or ModulePathCheck(0) = "Sms" Then
-                        model = Split(ModulePathCheck(1), "\")
-                        For n = 0 To model.Length - 2
-                            If model(n) = kontrolstring Then
+                        actionParams = Split(ModulePathCheck(1), "\")
+                        For n = 0 To actionParams.Length - 2
+                            If actionParams(n) = kontrolstring Then
                                 GoTo NextRow
                             End If
                         Next
@@ -280,22 +280,22 @@ Partial Public Class Tag_Creator
                 For m = 0 To ModuleCheck.Length - 2
                     ModulePathCheck = Split(ModuleCheck(m), "/")
                     If ModulePathCheck(0) = "ConsToTag" Then
-                        model = Split(ModulePathCheck(1), "\")
-                        If model(1) = kontrolstring Then
+                        actionParams = Split(ModulePathCheck(1), "\")
+                        If actionParams(1) = kontrolstring Then
                             GoTo NextRow
                         End If
                     ElseIf ModulePathCheck(0) = "TagToTag" Then
-                        model = Split(ModulePathCheck(1), "\")
-                        If model(0) = kontrolstring Then
+                        actionParams = Split(ModulePathCheck(1), "\")
+                        If actionParams(0) = kontrolstring Then
                             GoTo NextRow
                         End If
-                        If model(1) = kontrolstring Then
+                        If actionParams(1) = kontrolstring Then
                             GoTo NextRow
                         End If
                     ElseIf ModulePathCheck(0) = "E-mail" Or ModulePathCheck(0) = "Sms" Then
-                        model = Split(ModulePathCheck(1), "\")
-                        For n = 0 To model.Length - 2
-                            If model(n) = kontrolstring Then
+                        actionParams = Split(ModulePathCheck(1), "\")
+                        For n = 0 To actionParams.Length - 2
+                            If actionParams(n) = kontrolstring Then
                                 GoTo NextRow
                             End If
                         Next
@@ -323,22 +323,22 @@ Partial Public Class Tag_Creator
                     ModulePathCheck = Split(ModuleCheck(m), "/")
 
                     If ModulePathCheck(0) = "ConsToTag" Then
-                        model = Split(ModulePathCheck(1), "\")
-                        If model(1) = kontrolstring Then
+                        actionParams = Split(ModulePathCheck(1), "\")
+                        If actionParams(1) = kontrolstring Then
                             GoTo NextRow
                         End If
                     ElseIf ModulePathCheck(0) = "TagToTag" Then
-                        model = Split(ModulePathCheck(1), "\")
-                        If model(0) = kontrolstring Then
+                        actionParams = Split(ModulePathCheck(1), "\")
+                        If actionParams(0) = kontrolstring Then
                             GoTo NextRow
                         End If
-                        If model(1) = kontrolstring Then
+                        If actionParams(1) = kontrolstring Then
                             GoTo NextRow
                         End If
                     ElseIf ModulePathCheck(0) = "E-mail" Or ModulePathCheck(0) = "Sms" Then
-                        model = Split(ModulePathCheck(1), "\")
-                        For n = 0 To model.Length - 2
-                            If model(n) = kontrolstring Then
+                        actionParams = Split(ModulePathCheck(1), "\")
+                        For n = 0 To actionParams.Length - 2
+                            If actionParams(n) = kontrolstring Then
                                 GoTo NextRow
                             End If
                         Next
@@ -350,22 +350,22 @@ Partial Public Class Tag_Creator
                     ModulePathCheck = Split(ModuleCheck(m), "/")
 
                     If ModulePathCheck(0) = "ConsToTag" Then
-                        model = Split(ModulePathCheck(1), "\")
-                        If model(1) = kontrolstring Then
+                        actionParams = Split(ModulePathCheck(1), "\")
+                        If actionParams(1) = kontrolstring Then
                             GoTo NextRow
                         End If
                     ElseIf ModulePathCheck(0) = "TagToTag" Then
-                        model = Split(ModulePathCheck(1), "\")
-                        If model(0) = kontrolstring Then
+                        actionParams = Split(ModulePathCheck(1), "\")
+                        If actionParams(0) = kontrolstring Then
                             GoTo NextRow
                         End If
-                        If model(1) = kontrolstring Then
+                        If actionParams(1) = kontrolstring Then
                             GoTo NextRow
                         End If
                     ElseIf ModulePathCheck(0) = "E-mail" Or ModulePathCheck(0) = "Sms" Then
-                        model = Split(ModulePathCheck(1), "\")
-                        For n = 0 To model.Length - 2
-                            If model(n) = kontrolstring Then
+                        actionParams = Split(ModulePathCheck(1), "\")
+                        For n = 0 To actionParams.Length - 2
+                            If actionParams(n) = kontrolstring Then
                                 GoTo NextRow
                             End If
                         Next
