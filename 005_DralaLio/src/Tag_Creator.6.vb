@@ -98,8 +98,8 @@ Partial Public Class Tag_Creator
         sonuc1 = "SQL existent but Tag table cannot found: "
         sonuc3 = "Tag Value Type Changed: "
 
-        Dim g As New ArrayList
-        Dim j As New ArrayList
+        Dim columnNames As New ArrayList
+        Dim columnTables As New ArrayList
 
         For x = 0 To TagTablehistlistesi.Count - 1
             If sql_column_getir(TagTablehistlistesi.Item(x)) = False Then
@@ -110,10 +110,10 @@ Partial Public Class Tag_Creator
                 For k = 0 To SqlColumnName.Count - 1
 
 
-                    ' g and j are parallel lists: a column name and the table it came from share
-                    ' an index.
-                    g.Add(SqlColumnName.Item(k))
-                    j.Add(TagTablehistlistesi.Item(x))
+                    ' columnNames and columnTables are parallel lists: a column name and the table it
+                    ' came from share an index.
+                    columnNames.Add(SqlColumnName.Item(k))
+                    columnTables.Add(TagTablehistlistesi.Item(x))
 
                     ' The three fixed columns must have exactly these SQL types. Any mismatch
                     ' aborts at once instead of being listed.
@@ -167,13 +167,13 @@ Partial Public Class Tag_Creator
 
                 ' IndexOf returns the first match, so a column name found in several tables is
                 ' compared only against the first table that listed it.
-                x = g.IndexOf(DataGridView1.Rows(I).Cells(1).Value)
+                x = columnNames.IndexOf(DataGridView1.Rows(I).Cells(1).Value)
                 If x = -1 Then
                     sonuc2 = sonuc2 & DataGridView1.Rows(I).Cells(1).Value & ","
                 Else
-                    k = g.IndexOf(DataGridView1.Rows(I).Cells(1).Value)
+                    k = columnNames.IndexOf(DataGridView1.Rows(I).Cells(1).Value)
                     If k <> -1 Then
-                        If ListOfHist(I) <> j.Item(k) Then
+                        If ListOfHist(I) <> columnTables.Item(k) Then
                             sonuc = sonuc & DataGridView1.Rows(I).Cells(1).Value & ","
                         End If
                     Else
