@@ -481,7 +481,6 @@ Hata:
                 Exit For
             End If
             ' Tags whose name is no longer found keep "Not Historical" and empty columns 6 and 7.
-            say = -1
             say = Array.IndexOf(TagTableTagName, tagstore(m, 0))
             If say > -1 Then
                 DataGridView1.Rows(say).Cells(4).Value = tagstore(m, 1)
