@@ -283,74 +283,74 @@ Hata:
             OPC_Grid_getir()
         End If
 
-        Dim panel2 As Control
-        Dim panel10 As Control
-        Dim panel5tag As Control
-        Dim panel7tag As Control
-        Dim panel8tag As Control
-        Dim panel9tag As Control
-        Dim panel10tag As Control
+        Dim mpiPanel As Control
+        Dim ppiPanel As Control
+        Dim rtuPanel As Control
+        Dim rtuSlavePanel As Control
+        Dim profinetPanel As Control
+        Dim hostlinkPanel As Control
+        Dim mewtocolPanel As Control
 
         If TabControl1.SelectedIndex = 2 AndAlso TreeView2.SelectedNode IsNot Nothing Then
             ' A panel is matched when its Name equals the text of the node selected in that tab's
             ' tree.
-            For Each panel2 In SplitContainer5.Panel2.Controls
-                If panel2.Name = TreeView2.SelectedNode.Text Then
-                    selected_panel = panel2
+            For Each mpiPanel In SplitContainer5.Panel2.Controls
+                If mpiPanel.Name = TreeView2.SelectedNode.Text Then
+                    selected_panel = mpiPanel
                     selected_panel.NotAvailableTagName(TaglistesiVer(selected_panel.Name))
                 End If
             Next
         End If
 
         If TabControl1.SelectedIndex = 3 AndAlso TreeView4.SelectedNode IsNot Nothing Then
-            For Each panel10 In SplitContainer1.Panel2.Controls
-                If panel10.Name = TreeView4.SelectedNode.Text Then
-                    selected_panel = panel10
+            For Each ppiPanel In SplitContainer1.Panel2.Controls
+                If ppiPanel.Name = TreeView4.SelectedNode.Text Then
+                    selected_panel = ppiPanel
                     selected_panel.NotAvailableTagName(TaglistesiVer(selected_panel.Name))
                 End If
             Next
         End If
 
         If TabControl1.SelectedIndex = 4 AndAlso TreeView3.SelectedNode IsNot Nothing Then
-            For Each panel5tag In SplitContainer6.Panel2.Controls
-                If panel5tag.Name = TreeView3.SelectedNode.Text Then
-                    selected_panel = panel5tag
+            For Each rtuPanel In SplitContainer6.Panel2.Controls
+                If rtuPanel.Name = TreeView3.SelectedNode.Text Then
+                    selected_panel = rtuPanel
                     selected_panel.NotAvailableTagName(TaglistesiVer(selected_panel.Name))
                 End If
             Next
         End If
 
         If TabControl1.SelectedIndex = 5 AndAlso TreeView5.SelectedNode IsNot Nothing Then
-            For Each panel7tag In SplitContainer7.Panel2.Controls
-                If panel7tag.Name = TreeView5.SelectedNode.Text Then
-                    selected_panel = panel7tag
+            For Each rtuSlavePanel In SplitContainer7.Panel2.Controls
+                If rtuSlavePanel.Name = TreeView5.SelectedNode.Text Then
+                    selected_panel = rtuSlavePanel
                     selected_panel.NotAvailableTagName(TaglistesiVer(selected_panel.Name))
                 End If
             Next
         End If
 
         If TabControl1.SelectedIndex = 6 AndAlso TreeView6.SelectedNode IsNot Nothing Then
-            For Each panel8tag In SplitContainer8.Panel2.Controls
-                If panel8tag.Name = TreeView6.SelectedNode.Text Then
-                    selected_panel = panel8tag
+            For Each profinetPanel In SplitContainer8.Panel2.Controls
+                If profinetPanel.Name = TreeView6.SelectedNode.Text Then
+                    selected_panel = profinetPanel
                     selected_panel.NotAvailableTagName(TaglistesiVer(selected_panel.Name))
                 End If
             Next
         End If
 
         If TabControl1.SelectedIndex = 7 AndAlso TreeView7.SelectedNode IsNot Nothing Then
-            For Each panel9tag In SplitContainer9.Panel2.Controls
-                If panel9tag.Name = TreeView7.SelectedNode.Text Then
-                    selected_panel = panel9tag
+            For Each hostlinkPanel In SplitContainer9.Panel2.Controls
+                If hostlinkPanel.Name = TreeView7.SelectedNode.Text Then
+                    selected_panel = hostlinkPanel
                     selected_panel.NotAvailableTagName(TaglistesiVer(selected_panel.Name))
                 End If
             Next
         End If
 
         If TabControl1.SelectedIndex = 8 AndAlso TreeView8.SelectedNode IsNot Nothing Then
-            For Each panel10tag In SplitContainer10.Panel2.Controls
-                If panel10tag.Name = TreeView8.SelectedNode.Text Then
-                    selected_panel = panel10tag
+            For Each mewtocolPanel In SplitContainer10.Panel2.Controls
+                If mewtocolPanel.Name = TreeView8.SelectedNode.Text Then
+                    selected_panel = mewtocolPanel
                     selected_panel.NotAvailableTagName(TaglistesiVer(selected_panel.Name))
                 End If
             Next
