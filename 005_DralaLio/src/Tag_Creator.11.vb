@@ -40,12 +40,12 @@ Partial Public Class Tag_Creator
         ' Until the category-file step, any statement that throws is skipped and the next one
         ' runs, so a null cell or a too-short split does not stop the scan.
         On Error Resume Next
-        Dim counter1, counter2, counter3, counter4, counter5 As Integer
+        Dim counter1, counter2, counter3, counter4, firstParam As Integer
         Dim stringtoparse As String
-        Dim paranthesplit(), firstsplit(), secondsplit(), fullrowdata() As String
+        Dim actionParams(), firstsplit(), secondsplit(), fullrowdata() As String
         Dim iletisimgenis As Integer
-        Dim FileN As String
-        Dim txt_file, degiskenadi As String
+        Dim folderPath As String
+        Dim categoryLine, degiskenadi As String
         Dim fs As System.IO.StreamReader
 
 
@@ -132,26 +132,26 @@ Partial Public Class Tag_Creator
                 End If
                 ' Entries look like "Kind/arg\arg...". The kinds above carry no tag names and are
                 ' passed over.
-                paranthesplit = Split(secondsplit(1), "\")
+                actionParams = Split(secondsplit(1), "\")
 
                 ' For ConsToTag, field 0 is not read and only field 1 is collected.
                 If secondsplit(0) = "ConsToTag" Then
-                    counter5 = 1
+                    firstParam = 1
                 Else
-                    counter5 = 0
+                    firstParam = 0
                 End If
                 ' E-mail and Sms read every field except the last, so "a\b\c\d" gives four fields
                 ' and indexes 0 to 2 are collected. Other kinds read fields 0 and 1.
                 If secondsplit(0) = "E-mail" Or secondsplit(0) = "Sms" Then
-                    iletisimgenis = paranthesplit.Length - 2
+                    iletisimgenis = actionParams.Length - 2
                 Else
                     iletisimgenis = 1
                 End If
-                For counter3 = counter5 To iletisimgenis
+                For counter3 = firstParam To iletisimgenis
                     If counter3 < 3 And counter2 = 20 Then
                         Continue For
                     End If
-                    SearchTags(SearchTagCounter) = paranthesplit(counter3)
+                    SearchTags(SearchTagCounter) = actionParams(counter3)
                     SearchTagCounter += 1
                 Next
             Next
@@ -179,23 +179,23 @@ Partial Public Class Tag_Creator
                 ElseIf secondsplit(0) = "ActiveX Method" Then
                     Continue For
                 End If
-                paranthesplit = Split(secondsplit(1), "\")
+                actionParams = Split(secondsplit(1), "\")
 
                 If secondsplit(0) = "ConsToTag" Then
-                    counter5 = 1
+                    firstParam = 1
                 Else
-                    counter5 = 0
+                    firstParam = 0
                 End If
                 If secondsplit(0) = "E-mail" Or secondsplit(0) = "Sms" Then
-                    iletisimgenis = paranthesplit.Length - 2
+                    iletisimgenis = actionParams.Length - 2
                 Else
                     iletisimgenis = 1
                 End If
-                For counter3 = counter5 To iletisimgenis
+                For counter3 = firstParam To iletisimgenis
                     If counter3 < 3 And counter2 = 20 Then
                         Continue For
                     End If
-                    SearchTags(SearchTagCounter) = paranthesplit(counter3)
+                    SearchTags(SearchTagCounter) = actionParams(counter3)
                     SearchTagCounter += 1
                 Next
             Next
@@ -287,23 +287,23 @@ Partial Public Class Tag_Creator
                 ElseIf secondsplit(0) = "ActiveX Method" Then
                     Continue For
                 End If
-                paranthesplit = Split(secondsplit(1), "\")
+                actionParams = Split(secondsplit(1), "\")
 
                 If secondsplit(0) = "ConsToTag" Then
-                    counter5 = 1
+                    firstParam = 1
                 Else
-                    counter5 = 0
+                    firstParam = 0
                 End If
                 If secondsplit(0) = "E-mail" Or secondsplit(0) = "Sms" Then
-                    iletisimgenis = paranthesplit.Length - 2
+                    iletisimgenis = actionParams.Length - 2
                 Else
                     iletisimgenis = 1
                 End If
-                For counter3 = counter5 To iletisimgenis
+                For counter3 = firstParam To iletisimgenis
                     If counter3 < 3 And counter2 = 20 Then
                         Continue For
                     End If
-                    SearchTags(SearchTagCounter) = paranthesplit(counter3)
+                    SearchTags(SearchTagCounter) = actionParams(counter3)
                     SearchTagCounter += 1
                 Next
             Next
@@ -352,23 +352,23 @@ Partial Public Class Tag_Creator
                 ElseIf secondsplit(0) = "ActiveX Method" Then
                     Continue For
                 End If
-                paranthesplit = Split(secondsplit(1), "\")
+                actionParams = Split(secondsplit(1), "\")
 
                 If secondsplit(0) = "ConsToTag" Then
-                    counter5 = 1
+                    firstParam = 1
                 Else
-                    counter5 = 0
+                    firstParam = 0
                 End If
                 If secondsplit(0) = "E-mail" Or secondsplit(0) = "Sms" Then
-                    iletisimgenis = paranthesplit.Length - 2
+                    iletisimgenis = actionParams.Length - 2
                 Else
                     iletisimgenis = 1
                 End If
-                For counter3 = counter5 To iletisimgenis
+                For counter3 = firstParam To iletisimgenis
                     If counter3 < 3 And counter2 = 20 Then
                         Continue For
                     End If
-                    SearchTags(SearchTagCounter) = paranthesplit(counter3)
+                    SearchTags(SearchTagCounter) = actionParams(counter3)
                     SearchTagCounter += 1
                 Next
             Next
@@ -393,23 +393,23 @@ Partial Public Class Tag_Creator
                 ElseIf secondsplit(0) = "ActiveX Method" Then
                     Continue For
                 End If
-                paranthesplit = Split(secondsplit(1), "\")
+                actionParams = Split(secondsplit(1), "\")
 
                 If secondsplit(0) = "ConsToTag" Then
-                    counter5 = 1
+                    firstParam = 1
                 Else
-                    counter5 = 0
+                    firstParam = 0
                 End If
                 If secondsplit(0) = "E-mail" Or secondsplit(0) = "Sms" Then
-                    iletisimgenis = paranthesplit.Length - 2
+                    iletisimgenis = actionParams.Length - 2
                 Else
                     iletisimgenis = 1
                 End If
-                For counter3 = counter5 To iletisimgenis
+                For counter3 = firstParam To iletisimgenis
                     If counter3 < 3 And counter2 = 20 Then
                         Continue For
                     End If
-                    SearchTags(SearchTagCounter) = paranthesplit(counter3)
+                    SearchTags(SearchTagCounter) = actionParams(counter3)
                     SearchTagCounter += 1
                 Next
             Next
@@ -452,21 +452,21 @@ Partial Public Class Tag_Creator
         ' shows its message, resets the cursor and goes on to the report rows. Names already
         ' collected are kept.
         On Error GoTo Err
-        FileN = AnaSayfa.OpenFileDialog1.FileName
+        folderPath = AnaSayfa.OpenFileDialog1.FileName
         ' Drops the last four characters of the opened project file name and adds a backslash, so
         ' "Line1.prj" becomes the folder "Line1\" beside it.
-        FileN = Mid(FileN, 1, FileN.Length - 4) & "\"
+        folderPath = Mid(folderPath, 1, folderPath.Length - 4) & "\"
 
-        For Each degiskenadi In System.IO.Directory.GetFiles(FileN)
+        For Each degiskenadi In System.IO.Directory.GetFiles(folderPath)
             ' Only files whose name ends in lowercase "ctg" are read, because the comparison is
             ' case-sensitive.
             If Mid(degiskenadi, degiskenadi.Length - 2, 3) = "ctg" Then
                 fs = DirectCast(AnaSayfa.GetStreamReader(degiskenadi), IO.StreamReader)
                 Do While fs.Peek >= 0
-                    txt_file = fs.ReadLine
+                    categoryLine = fs.ReadLine
                     ' Each category line holds at least three fields separated by ChrW(182), and
                     ' the first field is the tag name.
-                    firstsplit = Split(txt_file, ChrW(182))
+                    firstsplit = Split(categoryLine, ChrW(182))
                     ' A line with fewer than three fields ends reading that file after the
                     ' message. Its earlier lines stay collected, and the other files are still
                     ' read.
