@@ -90,8 +90,6 @@ Partial Public Class Tag_Creator
     Private Sub Mewtocol1_Connected_(ByVal sender As Object, ByVal status As Boolean)
         On Error GoTo err1
         If AnaSayfa.RuntimeAcik = True Then Exit Sub
-        Dim cont As Control
-        Dim xcont As Object
 
         ' Nodes are matched by text against the sender's name. Connected clears the mark to White,
         ' while TimeOut and GenericErr set it to Salmon.
@@ -107,8 +105,6 @@ err1:
     Private Sub Mewtocol1_TimeOut_(ByVal sender As Object, ByVal StationName As String)
         On Error GoTo err1
         If AnaSayfa.RuntimeAcik = True Then Exit Sub
-        Dim cont As Control
-        Dim xcont As Object
 
         For i As Integer = 0 To TreeView8.Nodes.Count - 1
             If TreeView8.Nodes(i).Text = sender.name Then
@@ -122,8 +118,6 @@ err1:
     Private Sub Mewtocol1_GenericErr_(ByVal sender As Object, ByVal Message As String)
         On Error GoTo err1
         If AnaSayfa.RuntimeAcik = True Then Exit Sub
-        Dim cont As Control
-        Dim xcont As Object
 
         For i As Integer = 0 To TreeView8.Nodes.Count - 1
             If TreeView8.Nodes(i).Text = sender.name Then
@@ -229,10 +223,7 @@ err1:
     ''' </summary>
     Friend Sub ValueWriteToPlc(ByVal index As Integer)
         'Occurs when tcp-server connects as 'write' after tcp-client requested a 'write'
-        Dim myArray() As Char
-        Dim Station() As Char
         Dim tagname As String
-        Dim xcont As Object
         Dim indx As Integer
         If DataGridView1.Rows(index).Cells(0).Tag Is Nothing Then
             ' Dispatch uses only the first five characters of column 0, so case labels such as
@@ -275,7 +266,7 @@ err1:
     ''' </summary>
     Friend Sub ppi_value_yaz(ByVal index As Integer)
         On Error Resume Next
-        Dim x, araindex As Integer
+        Dim araindex As Integer
         Dim gcont As Object
         Dim gname As String = DataGridView1.Rows(index).Cells(0).Value.ToString
         gcont = SplitContainer1.Panel2.Controls(gname)
@@ -290,7 +281,7 @@ err1:
 
     Friend Sub rtu_value_yaz(ByVal index As Integer)
         On Error Resume Next
-        Dim x, araindex As Integer
+        Dim araindex As Integer
         Dim gcont As Object
         Dim gname As String = DataGridView1.Rows(index).Cells(0).Value.ToString
         gcont = SplitContainer6.Panel2.Controls(gname)
@@ -303,7 +294,7 @@ err1:
 
     Friend Sub mpi_value_yaz(ByVal index As Integer)
         On Error Resume Next
-        Dim x, araindex As Integer
+        Dim araindex As Integer
         Dim gcont As Object
         Dim gname As String = DataGridView1.Rows(index).Cells(0).Value.ToString
         gcont = SplitContainer5.Panel2.Controls(gname)
@@ -316,7 +307,7 @@ err1:
 
     Friend Sub profinet_value_yaz(ByVal index As Integer)
         On Error Resume Next
-        Dim x, araindex As Integer
+        Dim araindex As Integer
         Dim gcont As Object
         Dim gname As String = DataGridView1.Rows(index).Cells(0).Value.ToString
         gcont = SplitContainer8.Panel2.Controls(gname)
@@ -329,7 +320,7 @@ err1:
 
     Friend Sub hostlink_value_yaz(ByVal index As Integer)
         On Error Resume Next
-        Dim x, araindex As Integer
+        Dim araindex As Integer
         Dim gcont As Object
         Dim gname As String = DataGridView1.Rows(index).Cells(0).Value.ToString
         gcont = SplitContainer9.Panel2.Controls(gname)
@@ -342,7 +333,7 @@ err1:
 
     Friend Sub mewtocol_value_yaz(ByVal index As Integer)
         On Error Resume Next
-        Dim x, araindex As Integer
+        Dim araindex As Integer
         Dim gcont As Object
         Dim gname As String = DataGridView1.Rows(index).Cells(0).Value.ToString
         gcont = SplitContainer10.Panel2.Controls(gname)
@@ -355,7 +346,7 @@ err1:
 
     Friend Sub rtu_slv_value_yaz(ByVal index As Integer)
         On Error Resume Next
-        Dim x, araindex As Integer
+        Dim araindex As Integer
         Dim gcont As Object
         Dim gname As String = DataGridView1.Rows(index).Cells(0).Value.ToString
         gcont = SplitContainer7.Panel2.Controls(gname)
@@ -370,7 +361,6 @@ err1:
     Friend Sub opc_value_yaz(ByVal index As Integer)
         On Error GoTo err1
         Dim indx As Integer
-        Dim sserv As Object
         ' OpcTagNameList, OpcWriteItem and OpcWriteServer are parallel arrays indexed by the
         ' column-1 name. Rows without a write item are skipped, and the WriteItem result is not
         ' acted on.
@@ -399,7 +389,7 @@ err1:
         TcpIp_Query.TrimToSize()
         TcpIpTagIndex.Clear()
         TcpIpTagIndex.TrimToSize()
-        Dim id, j, c, ss As Integer
+        Dim id, j As Integer
         Dim ssc As ArrayList = New ArrayList
         For id = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(id).Cells(6).Value <> "" Then  'placek yaz( template index olarak yaz(gercek index))
