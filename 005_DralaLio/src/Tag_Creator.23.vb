@@ -112,9 +112,8 @@ Partial Public Class Tag_Creator
     End Function
     Private Sub TcpBackWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs)
         On Error Resume Next
-        Dim CountTag As Integer, DeviceId As ArrayList, DeviceIndex As Integer, ReadValueId As Integer
-        Dim ReadValueIndex As Integer, SendTask As ArrayList, Tagblock As Integer, WriteId As Integer, WriteIdIndex As Integer
-        Dim ReadValue As String, ReadBuffer As Integer
+        Dim CountTag As Integer
+        Dim SendTask As ArrayList, WriteId As Integer, WriteIdIndex As Integer
 
         ' The completion handler reads the task back as index, answer, kind, request, write ids
         ' and silent flag.
