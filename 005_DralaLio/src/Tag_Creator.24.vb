@@ -74,7 +74,6 @@ Partial Public Class Tag_Creator
 
             Next
 
-            Dim Read_Query As String = ""
             Dim TagIndex As New ArrayList
             Dim TagIndexRead As String = ""
             For t = 0 To tempTagIndex.Count - 1
