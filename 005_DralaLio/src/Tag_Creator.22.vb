@@ -390,17 +390,17 @@ err1:
         TcpIpTagIndex.Clear()
         TcpIpTagIndex.TrimToSize()
         Dim id, j As Integer
-        Dim ssc As ArrayList = New ArrayList
+        Dim serverNames As ArrayList = New ArrayList
         For id = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(id).Cells(6).Value <> "" Then  'placek yaz( template index olarak yaz(gercek index))
-                Dim a() As String = Split(DataGridView1.Rows(id).Cells(6).Value, "\")
-                For j = 0 To a.Length - 2
-                    Dim b() As String = Split(a(j), "/")
+                Dim serverEntries() As String = Split(DataGridView1.Rows(id).Cells(6).Value, "\")
+                For j = 0 To serverEntries.Length - 2
+                    Dim entryParts() As String = Split(serverEntries(j), "/")
                     ' Server names are kept distinct in first-seen order. A name's position here
                     ' is the server id used by TcpComError, TcpRestartServer, TcpReadBlock,
                     ' TcpIpTagIndex and TcpIp_Query.
-                    If ssc.IndexOf(b(0)) = -1 Then
-                        ssc.Add(b(0))
+                    If serverNames.IndexOf(entryParts(0)) = -1 Then
+                        serverNames.Add(entryParts(0))
                     End If
                 Next
             End If
@@ -411,11 +411,11 @@ err1:
         TcpIp_Query.Add(New ArrayList)
         ' With no servers, ReDim to -1 gives empty arrays, so the Length check below exits before
         ' any worker or dialog starts.
-        ReDim TcpComError(ssc.Count - 1)
-        ReDim TcpRestartServer(ssc.Count - 1)
-        ReDim TcpReadBlock(ssc.Count - 1)
-        For id = 0 To ssc.Count - 1
-            TcpIp_Query(0).Add(ssc(id))
+        ReDim TcpComError(serverNames.Count - 1)
+        ReDim TcpRestartServer(serverNames.Count - 1)
+        ReDim TcpReadBlock(serverNames.Count - 1)
+        For id = 0 To serverNames.Count - 1
+            TcpIp_Query(0).Add(serverNames(id))
             TcpIp_Query(1).Add("")
             TcpIpTagIndex.Add(New ArrayList)
             TcpReadBlock(id) = False
