@@ -11,18 +11,18 @@ Partial Public Class RuntimeScreen_Client
             Dim MlkSirano As Integer = TS_obje_satır_bul(obje.Items(k).Name)
             ' The first six characters of the name select the item kind, and a shorter name
             ' matches no kind.
-            Dim Silinecek_Abone_Kelime As String = Mid(obje.Items(k).name, 1, 6)
+            Dim item_kind As String = Mid(obje.Items(k).name, 1, 6)
 
-            If (Silinecek_Abone_Kelime = "TS_Tex" Or Silinecek_Abone_Kelime = "TS_Pro" Or
-                                Silinecek_Abone_Kelime = "TS_Com") Then
+            If (item_kind = "TS_Tex" Or item_kind = "TS_Pro" Or
+                                item_kind = "TS_Com") Then
 
                 If TSDatagrid.Rows(MlkSirano).Cells(20).Value <> -1 Then
                     Dim Sonsatır As Integer = TSDatagrid.Rows(MlkSirano).Cells(20).Value 'tüm comboların text'ını değiştirmek için
                     ' The text box named by aktif_obje is skipped so its text is not overwritten.
-                    If Silinecek_Abone_Kelime = "TS_Tex" And obje.Items(k).name <> aktif_obje Then
+                    If item_kind = "TS_Tex" And obje.Items(k).name <> aktif_obje Then
                         obje.Items(k).Text = Tag_Creator.DataGridView1.Rows(Sonsatır).Cells(3).Value
                     End If
-                    If Silinecek_Abone_Kelime = "TS_Pro" Then
+                    If item_kind = "TS_Pro" Then
                         ' Setting Value outside Minimum..Maximum throws, so the tag value is
                         ' clamped first. With 0..100, a tag of 150 shows 100 and -5 shows 0.
                         If obje.Items(k).Maximum < Val(Tag_Creator.DataGridView1.Rows(Sonsatır).Cells(3).Value) Then
@@ -37,7 +37,7 @@ Partial Public Class RuntimeScreen_Client
                         End If
 
                     End If
-                    If Silinecek_Abone_Kelime = "TS_Com" Then
+                    If item_kind = "TS_Com" Then
                         ' A non-string tag is treated as an index clamped to the item list. With 3
                         ' items, 7 selects index 2 and -1 selects index 0. A string tag selects
                         ' the item with that text.
@@ -119,8 +119,8 @@ Partial Public Class RuntimeScreen_Client
 
             End If
 
-            If (Silinecek_Abone_Kelime = "TS_Tex" Or Silinecek_Abone_Kelime = "TS_But" Or
-                            Silinecek_Abone_Kelime = "TS_Lab") Then
+            If (item_kind = "TS_Tex" Or item_kind = "TS_But" Or
+                            item_kind = "TS_Lab") Then
 
                 If TSDatagrid.Rows(MlkSirano).Cells(25).Value <> -1 Then
                     Dim Sonsatır As Integer = TSDatagrid.Rows(MlkSirano).Cells(25).Value
@@ -135,8 +135,8 @@ Partial Public Class RuntimeScreen_Client
                 End If
             End If
 
-            If (Silinecek_Abone_Kelime = "TS_But" Or
-                           Silinecek_Abone_Kelime = "TS_Lab") Then
+            If (item_kind = "TS_But" Or
+                           item_kind = "TS_Lab") Then
 
                 If TSDatagrid.Rows(MlkSirano).Cells(26).Value <> -1 Then
                     Dim Sonsatır As Integer = TSDatagrid.Rows(MlkSirano).Cells(26).Value
