@@ -8,7 +8,7 @@ Partial Public Class RuntimeScreen_Client
 
     Private Sub gauge_value(obje_row As Integer)
 
-        Dim obje_objeee() As String = Split(DataGridView1.Rows(obje_row).Cells(2).Value, Chr(2))
+        Dim gauge_kinds() As String = Split(DataGridView1.Rows(obje_row).Cells(2).Value, Chr(2))
         Dim obje_name() As String = Split(DataGridView1.Rows(obje_row).Cells(9).Value, Chr(2))
         Dim Obje_tip() As String = Split(DataGridView1.Rows(obje_row).Cells(10).Value, Chr(2))
         Dim obje_values() As String = Split(DataGridView1.Rows(obje_row).Cells(20).Value, Chr(2))
@@ -16,26 +16,26 @@ Partial Public Class RuntimeScreen_Client
         Dim value As Double
         Dim value_no As Integer
 
-        For objects_count = 0 To obje_objeee.Length - 2
+        For objects_count = 0 To gauge_kinds.Length - 2
             If obje_values(objects_count) <> -1 Then
                 value_no = obje_values(objects_count)
                 On Error GoTo hata
                 value = Tag_Creator.DataGridView1.Rows(value_no).Cells(3).Value
-                If obje_objeee(objects_count) = "Circular" Then
+                If gauge_kinds(objects_count) = "Circular" Then
                     obje.CircularGauges(obje_name(objects_count)).Pointers(Obje_tip(objects_count)).Value = value
                 End If
-                If obje_objeee(objects_count) = "Linear" Then
+                If gauge_kinds(objects_count) = "Linear" Then
                     obje.linearGauges(obje_name(objects_count)).Pointers(Obje_tip(objects_count)).Value = value
                 End If
-                If obje_objeee(objects_count) = "Numeric" Then
+                If gauge_kinds(objects_count) = "Numeric" Then
                     obje.NumericIndicators(Obje_tip(objects_count)).Value = value
                 End If
-                If obje_objeee(objects_count) = "Knobs" Then
+                If gauge_kinds(objects_count) = "Knobs" Then
                     If obje.name <> aktif_obje Then
                         obje.CircularGauges(obje_name(objects_count)).Knobs(Obje_tip(objects_count)).Value = value
                     End If
                 End If
-                If obje_objeee(objects_count) = "Stateindicators" Then
+                If gauge_kinds(objects_count) = "Stateindicators" Then
                     obje.StateIndicators(Obje_tip(objects_count)).Value = value
                 End If
 hata:
