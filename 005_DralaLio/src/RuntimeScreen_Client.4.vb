@@ -13,18 +13,18 @@ Partial Public Class RuntimeScreen_Client
     ''' Chr(2)-separated lists, so position i in each refers to the same element.
     ''' </summary>
     Private Sub gauge_value_yaz(ByVal obje_row As Integer)
-        Dim deger() As String
-        Dim derecetag() As String
+        Dim gauge_names() As String
+        Dim element_names() As String
         Dim i As Integer
         Dim gadres As Integer
-        Dim mymsg1() As String = Split(DataGridView1.Rows.Item(obje_row).Cells(2).Value, Chr(2))
-        deger = Split(DataGridView1.Rows.Item(obje_row).Cells(9).Value, Chr(2))
-        derecetag = Split(DataGridView1.Rows.Item(obje_row).Cells(10).Value, Chr(2))
+        Dim gauge_kinds() As String = Split(DataGridView1.Rows.Item(obje_row).Cells(2).Value, Chr(2))
+        gauge_names = Split(DataGridView1.Rows.Item(obje_row).Cells(9).Value, Chr(2))
+        element_names = Split(DataGridView1.Rows.Item(obje_row).Cells(10).Value, Chr(2))
         Dim tagadres() As String = Split(DataGridView1.Rows.Item(obje_row).Cells(20).Value, Chr(2))
 
         ' Stops at Length - 2, so the piece after the last Chr(2) is never processed.
-        For i = 0 To mymsg1.Length - 2 Step 1
-            If mymsg1(i) = "Circular" Then
+        For i = 0 To gauge_kinds.Length - 2 Step 1
+            If gauge_kinds(i) = "Circular" Then
                 ' A tag address of -1 means the element has no tag bound. With Option Strict Off
                 ' the text is compared as a number.
                 If tagadres(i) <> -1 Then
@@ -39,7 +39,7 @@ Partial Public Class RuntimeScreen_Client
 
                             ' Assigning the Double to a Long rounds half to even: 12.5 becomes 12,
                             ' 13.5 becomes 14 and 12.6 becomes 13.
-                            Dim pointer_deger As Long = obje.CircularGauges(deger(i)).Pointers(derecetag(i)).Value
+                            Dim pointer_deger As Long = obje.CircularGauges(gauge_names(i)).Pointers(element_names(i)).Value
 
                             ' The rounded value is compared, so moves that round to the stored
                             ' value write nothing.
@@ -51,10 +51,10 @@ Partial Public Class RuntimeScreen_Client
                             End If
                         Else
                             ' Non-integer tags get the raw pointer value, unrounded.
-                            If obje.CircularGauges(deger(i)).Pointers(derecetag(i)).Value <> Tag_Creator.DataGridView1.Rows.Item(gadres).Cells(3).Value Then
-                                RuntimeScreen.UserEvent(Me.Text, obje.Name, Me.ToolTip1.GetToolTip(obje), obje.CircularGauges(deger(i)).Pointers(derecetag(i)).Value)
+                            If obje.CircularGauges(gauge_names(i)).Pointers(element_names(i)).Value <> Tag_Creator.DataGridView1.Rows.Item(gadres).Cells(3).Value Then
+                                RuntimeScreen.UserEvent(Me.Text, obje.Name, Me.ToolTip1.GetToolTip(obje), obje.CircularGauges(gauge_names(i)).Pointers(element_names(i)).Value)
 
-                                val_gir(gadres, obje.CircularGauges(deger(i)).Pointers(derecetag(i)).Value, "") ' bunu diger messageta yapmıyorum cunku bunları onluk sisteme cevirmek zorundayım 
+                                val_gir(gadres, obje.CircularGauges(gauge_names(i)).Pointers(element_names(i)).Value, "") ' bunu diger messageta yapmıyorum cunku bunları onluk sisteme cevirmek zorundayım 
 
                             End If
 
@@ -64,15 +64,15 @@ Partial Public Class RuntimeScreen_Client
                     End Try
                 End If
             End If
-            ' Knobs are looked up on the circular gauge named by deger(i).
-            If mymsg1(i) = "Knobs" Then
+            ' Knobs are looked up on the circular gauge named by gauge_names(i).
+            If gauge_kinds(i) = "Knobs" Then
                 If tagadres(i) <> -1 Then
                     gadres = tagadres(i)
                     Try
 
                         If Tag_Creator.DataGridView1.Rows.Item(gadres).Cells(2).Value = "Usigned int16" Or Tag_Creator.DataGridView1.Rows.Item(gadres).Cells(2).Value = "Signed int16" Or Tag_Creator.DataGridView1.Rows.Item(gadres).Cells(2).Value = "Usigned int32" Or Tag_Creator.DataGridView1.Rows.Item(gadres).Cells(2).Value = "Signed int32" Then
 
-                            Dim knob_deger As Long = obje.CircularGauges(deger(i)).Knobs(derecetag(i)).Value
+                            Dim knob_deger As Long = obje.CircularGauges(gauge_names(i)).Knobs(element_names(i)).Value
 
                             If knob_deger <> Tag_Creator.DataGridView1.Rows.Item(gadres).Cells(3).Value Then
                                 RuntimeScreen.UserEvent(Me.Text, obje.Name, Me.ToolTip1.GetToolTip(obje), knob_deger)
@@ -81,10 +81,10 @@ Partial Public Class RuntimeScreen_Client
 
                             End If
                         Else
-                            If obje.CircularGauges(deger(i)).Knobs(derecetag(i)).Value <> Tag_Creator.DataGridView1.Rows.Item(gadres).Cells(3).Value Then
-                                RuntimeScreen.UserEvent(Me.Text, obje.Name, Me.ToolTip1.GetToolTip(obje), obje.CircularGauges(deger(i)).Knobs(derecetag(i)).Value)
+                            If obje.CircularGauges(gauge_names(i)).Knobs(element_names(i)).Value <> Tag_Creator.DataGridView1.Rows.Item(gadres).Cells(3).Value Then
+                                RuntimeScreen.UserEvent(Me.Text, obje.Name, Me.ToolTip1.GetToolTip(obje), obje.CircularGauges(gauge_names(i)).Knobs(element_names(i)).Value)
 
-                                val_gir(gadres, obje.CircularGauges(deger(i)).Knobs(derecetag(i)).Value, "") ' bunu diger messageta yapmıyorum cunku bunları onluk sisteme cevirmek zorundayım 
+                                val_gir(gadres, obje.CircularGauges(gauge_names(i)).Knobs(element_names(i)).Value, "") ' bunu diger messageta yapmıyorum cunku bunları onluk sisteme cevirmek zorundayım 
 
                             End If
 
@@ -94,14 +94,14 @@ Partial Public Class RuntimeScreen_Client
                     End Try
                 End If
             End If
-            If mymsg1(i) = "Linear" Then
+            If gauge_kinds(i) = "Linear" Then
                 If tagadres(i) <> -1 Then
                     gadres = tagadres(i)
                     Try
 
                         If Tag_Creator.DataGridView1.Rows.Item(gadres).Cells(2).Value = "Usigned int16" Or Tag_Creator.DataGridView1.Rows.Item(gadres).Cells(2).Value = "Signed int16" Or Tag_Creator.DataGridView1.Rows.Item(gadres).Cells(2).Value = "Usigned int32" Or Tag_Creator.DataGridView1.Rows.Item(gadres).Cells(2).Value = "Signed int32" Then
 
-                            Dim Pointers_deger As Long = obje.LinearGauges(deger(i)).Pointers(derecetag(i)).Value
+                            Dim Pointers_deger As Long = obje.LinearGauges(gauge_names(i)).Pointers(element_names(i)).Value
 
                             If Pointers_deger <> Tag_Creator.DataGridView1.Rows.Item(gadres).Cells(3).Value Then
                                 RuntimeScreen.UserEvent(Me.Text, obje.Name, Me.ToolTip1.GetToolTip(obje), Pointers_deger)
@@ -110,10 +110,10 @@ Partial Public Class RuntimeScreen_Client
 
                             End If
                         Else
-                            If obje.LinearGauges(deger(i)).Pointers(derecetag(i)).Value <> Tag_Creator.DataGridView1.Rows.Item(gadres).Cells(3).Value Then
-                                RuntimeScreen.UserEvent(Me.Text, obje.Name, Me.ToolTip1.GetToolTip(obje), obje.LinearGauges(deger(i)).Pointers(derecetag(i)).Value)
+                            If obje.LinearGauges(gauge_names(i)).Pointers(element_names(i)).Value <> Tag_Creator.DataGridView1.Rows.Item(gadres).Cells(3).Value Then
+                                RuntimeScreen.UserEvent(Me.Text, obje.Name, Me.ToolTip1.GetToolTip(obje), obje.LinearGauges(gauge_names(i)).Pointers(element_names(i)).Value)
 
-                                val_gir(gadres, obje.LinearGauges(deger(i)).Pointers(derecetag(i)).Value, "") ' bunu diger messageta yapmıyorum cunku bunları onluk sisteme cevirmek zorundayım 
+                                val_gir(gadres, obje.LinearGauges(gauge_names(i)).Pointers(element_names(i)).Value, "") ' bunu diger messageta yapmıyorum cunku bunları onluk sisteme cevirmek zorundayım 
 
                             End If
 
