@@ -142,7 +142,7 @@ Partial Public Class RuntimeScreen_Client
         obje.ChartAreas(0).AxisX.Maximum = obje.tag
         ' Example: a largest X of 120 with a width of 60 shows X from 60 to 120, so the window
         ' follows the newest point.
-        obje.ChartAreas(0).AxisX.Minimum = obje.ChartAreas(0).AxisX.Maximum - CDbl(grafik_range_left)
+        obje.ChartAreas(0).AxisX.Minimum = obje.ChartAreas(0).AxisX.Maximum - grafik_range_left
         Exit Sub
 Err:    MsgBox(Err.Description)
         ' Resume Next keeps a failure in the next line from re-entering the handler.
