@@ -4,32 +4,32 @@ Partial Public Class RuntimeScreen_Client
 #Region "Compare"
     Function CompareResultFromTarget(ByVal ObjeIndex As String, ByVal TagIndex As Integer, ByVal CellIndex As Integer) As Object
         On Error Resume Next
-        Dim SplitObjesinde As Integer
+        Dim linked_tag_row As Integer
         Dim SplitTemp() As String
         ' The cell Tag holds fields separated by Chr(2); the third field is the compare type, so
         ' fewer than three fields returns False.
         SplitTemp = Split(DataGridView1.Rows(ObjeIndex).Cells(CellIndex).Tag, Chr(2))
         If SplitTemp.Length < 3 Then Return False
         ' The cell Value is the row index of the linked tag; -1 means no tag is linked.
-        SplitObjesinde = DataGridView1.Rows(ObjeIndex).Cells(CellIndex).Value
-        If SplitObjesinde = -1 Then Return False
+        linked_tag_row = DataGridView1.Rows(ObjeIndex).Cells(CellIndex).Value
+        If linked_tag_row = -1 Then Return False
 
         ' Only types 0 to 5 are handled; any other value returns False.
         Select Case SplitTemp(2) 'Compare type
             Case 0
                 ' Each case returns False when the relation holds and True when it does not, e.g.
                 ' case 1 with 5 and 3 returns False.
-                If ValueObject(SplitObjesinde) = ValueObject(TagIndex) Then Return False Else Return True
+                If ValueObject(linked_tag_row) = ValueObject(TagIndex) Then Return False Else Return True
             Case 1
-                If ValueObject(SplitObjesinde) > ValueObject(TagIndex) Then Return False Else Return True
+                If ValueObject(linked_tag_row) > ValueObject(TagIndex) Then Return False Else Return True
             Case 2
-                If ValueObject(SplitObjesinde) >= ValueObject(TagIndex) Then Return False Else Return True
+                If ValueObject(linked_tag_row) >= ValueObject(TagIndex) Then Return False Else Return True
             Case 3
-                If ValueObject(SplitObjesinde) < ValueObject(TagIndex) Then Return False Else Return True
+                If ValueObject(linked_tag_row) < ValueObject(TagIndex) Then Return False Else Return True
             Case 4
-                If ValueObject(SplitObjesinde) <= ValueObject(TagIndex) Then Return False Else Return True
+                If ValueObject(linked_tag_row) <= ValueObject(TagIndex) Then Return False Else Return True
             Case 5
-                If ValueObject(SplitObjesinde) <> ValueObject(TagIndex) Then Return False Else Return True
+                If ValueObject(linked_tag_row) <> ValueObject(TagIndex) Then Return False Else Return True
         End Select
         Return False
     End Function
