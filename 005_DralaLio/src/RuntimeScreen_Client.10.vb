@@ -5,7 +5,6 @@ Partial Public Class RuntimeScreen_Client
     Private Sub refresh_sub_ilk()
         Dim obje_name As String
         Dim sec_int As Integer
-        Dim saat_sec As DateTime
         Dim sec_int_ef_on As Integer
         Dim sayac_1 As Integer
 
@@ -141,7 +140,6 @@ Partial Public Class RuntimeScreen_Client
                     ' An unreadable date leaves the picker unchanged instead of raising an error
                     ' for the row. The per-row handler is restored right after.
                     On Error Resume Next
-                    saat_sec = Tag_Creator.DataGridView1.Rows(sec_int).Cells(3).Value
 
                     obje.Value = Tag_Creator.DataGridView1.Rows(sec_int).Cells(3).Value
                     On Error GoTo obje_hata
