@@ -9,7 +9,7 @@ Partial Public Class RuntimeScreen_Client
     Private Sub obje_Text_MouseDown(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         Dim clik_sec As Boolean
-        Dim obje_row, item_value As Integer
+        Dim obje_row, tag_row As Integer
         Dim seld() As String
         If obje_yap_blok = True Then Exit Sub
         ' On a repeat click of the same box, SelectAll is skipped so the click can place the
@@ -28,15 +28,15 @@ Partial Public Class RuntimeScreen_Client
                 obje_row = obje_satır_bul(sender.name)
                 ' -1 in Cells(20) means no tag is linked to this box.
                 If DataGridView1.Rows(obje_row).Cells(20).Value <> -1 Then ' Yani tagcreatorde atanmış bir obje ismi varsa 
-                    item_value = DataGridView1.Rows(obje_row).Cells(20).Value
+                    tag_row = DataGridView1.Rows(obje_row).Cells(20).Value
                     ' An index past the Tag_Creator rows writes nothing, but colours are still
                     ' restored below.
-                    If item_value >= Tag_Creator.DataGridView1.RowCount Then 'Bazenbilgisayar Texbox idlerini kaydedemiyor.
+                    If tag_row >= Tag_Creator.DataGridView1.RowCount Then 'Bazenbilgisayar Texbox idlerini kaydedemiyor.
                         ' Bu ıcın kodlardan sonra kapatıldı recipe kapat aç sonra duzeldi.
                     Else
                         ' These types use the system keyboard and return before ColorReturn,
                         ' leaving the highlight colours on.
-                        If Tag_Creator.DataGridView1.Rows(item_value).Cells(2).Value = "Date Time" Or Tag_Creator.DataGridView1.Rows(item_value).Cells(2).Value = "String" Then
+                        If Tag_Creator.DataGridView1.Rows(tag_row).Cells(2).Value = "Date Time" Or Tag_Creator.DataGridView1.Rows(tag_row).Cells(2).Value = "String" Then
                             AnaSayfa.OskStart()
                             Exit Sub
                         End If
@@ -46,9 +46,9 @@ Partial Public Class RuntimeScreen_Client
                         If OnScreenKey.ShowDialog() = Windows.Forms.DialogResult.OK Then
                             If IsNumeric(OnScreenKey.TextBox1.Text) Then
 
-                                val_gir(item_value, OnScreenKey.TextBox1.Text, "")
+                                val_gir(tag_row, OnScreenKey.TextBox1.Text, "")
                                 RuntimeScreen.UserEvent(Me.Text, sender.Name, ToolTip1.GetToolTip(sender), OnScreenKey.TextBox1.Text)
-                                sender.Text = TextGetir(obje_row, item_value)
+                                sender.Text = TextGetir(obje_row, tag_row)
                             End If
 
                         End If
@@ -60,14 +60,14 @@ Partial Public Class RuntimeScreen_Client
 
             If sender.name.ToString.StartsWith("Numeri") = True Then
                 obje_row = obje_satır_bul(sender.name)
-                item_value = DataGridView1.Rows(obje_row).Cells(20).Value
+                tag_row = DataGridView1.Rows(obje_row).Cells(20).Value
                 OnScreenKey.TextBox1.Text = sender.Value
                 If OnScreenKey.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     If IsNumeric(OnScreenKey.TextBox1.Text) Then
                         ' An entry outside the control's range is dropped without a message.
                         If OnScreenKey.TextBox1.Text <= sender.Maximum And OnScreenKey.TextBox1.Text >= sender.Minimum Then
                             sender.Value = OnScreenKey.TextBox1.Text
-                            val_gir(item_value, sender.Value, "")
+                            val_gir(tag_row, sender.Value, "")
                         End If
 
                     End If
@@ -127,7 +127,7 @@ hata:
 
 #Region "KeyDown Procedure"
     Private Sub obje_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
-        Dim obje_row, item_value As Integer
+        Dim obje_row, tag_row As Integer
         If obje_yap_blok = True Then Exit Sub
         If sender.ReadOnly = True Then Exit Sub
         ' Escape discards the typed text and reloads the text shown for the tag.
@@ -135,8 +135,8 @@ hata:
             obje_row = obje_satır_bul(sender.name)
             ColorReturn(sender, obje_row)
             If DataGridView1.Rows(obje_row).Cells(20).Value > -1 Then
-                item_value = DataGridView1.Rows(obje_row).Cells(20).Value
-                sender.Text = TextGetir(obje_row, item_value)
+                tag_row = DataGridView1.Rows(obje_row).Cells(20).Value
+                sender.Text = TextGetir(obje_row, tag_row)
             End If
         Else
             sender.Backcolor = Color.AliceBlue
@@ -153,7 +153,7 @@ hata:
 #End Region
 
     Private Sub obje_Validated(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim obje_row, item_value As Integer
+        Dim obje_row, tag_row As Integer
         Dim seld(), seld2() As String
         Dim degisti As Boolean
         ' ValueBlok is a one-shot flag: it swallows exactly one Validated event and clears itself,
@@ -166,11 +166,11 @@ hata:
 
 
         obje_row = obje_satır_bul(sender.name)
-        item_value = DataGridView1.Rows(obje_row).Cells(20).Value
+        tag_row = DataGridView1.Rows(obje_row).Cells(20).Value
 
-        If item_value <> -1 Then
+        If tag_row <> -1 Then
             ' Boolean, String and Date Time tags skip the limit check and are written as typed.
-            If Tag_Creator.DataGridView1.Rows(item_value).Cells(2).Value.ToString = "Boolean" Or Tag_Creator.DataGridView1.Rows(item_value).Cells(2).Value.ToString = "String" Or Tag_Creator.DataGridView1.Rows(item_value).Cells(2).Value.ToString = "Date Time" Then
+            If Tag_Creator.DataGridView1.Rows(tag_row).Cells(2).Value.ToString = "Boolean" Or Tag_Creator.DataGridView1.Rows(tag_row).Cells(2).Value.ToString = "String" Or Tag_Creator.DataGridView1.Rows(tag_row).Cells(2).Value.ToString = "Date Time" Then
                 text_num_value(sender) 'ok
                 RuntimeScreen.UserEvent(Me.Text, sender.Name, ToolTip1.GetToolTip(sender), sender.Text)
                 Exit Sub
@@ -220,38 +220,38 @@ hata:
     End Sub
 
     Private Sub text_num_value(ByVal sender As Object)
-        Dim obje_row, item_value As Integer
+        Dim obje_row, tag_row As Integer
         ' On error the routine ends silently: nothing is written and colours stay highlighted.
         On Error GoTo hata
         If sender.ReadOnly = True Then Exit Sub
         obje_row = obje_satır_bul(sender.name)
 
         If DataGridView1.Rows(obje_row).Cells(20).Value = -1 Then Exit Sub
-        item_value = DataGridView1.Rows(obje_row).Cells(20).Value
+        tag_row = DataGridView1.Rows(obje_row).Cells(20).Value
 
         If sender.name.ToString.StartsWith("TextBo") Then
-            If Tag_Creator.DataGridView1.Rows(item_value).Cells(2).Value.ToString = "Boolean" Or Tag_Creator.DataGridView1.Rows(item_value).Cells(2).Value.ToString = "String" Or Tag_Creator.DataGridView1.Rows(item_value).Cells(2).Value.ToString = "Date Time" Then
+            If Tag_Creator.DataGridView1.Rows(tag_row).Cells(2).Value.ToString = "Boolean" Or Tag_Creator.DataGridView1.Rows(tag_row).Cells(2).Value.ToString = "String" Or Tag_Creator.DataGridView1.Rows(tag_row).Cells(2).Value.ToString = "Date Time" Then
                 ' If the check fails, the box falls back to the tag's stored value in Cells(3).
-                If Tag_Creator.integer_kontrol(Tag_Creator.DataGridView1.Rows(item_value).Cells(2).Value, sender.Text) = True Then
-                    val_gir(item_value, sender.Text, "")
-                    sender.Text = Tag_Creator.DataGridView1.Rows(item_value).Cells(3).Value
+                If Tag_Creator.integer_kontrol(Tag_Creator.DataGridView1.Rows(tag_row).Cells(2).Value, sender.Text) = True Then
+                    val_gir(tag_row, sender.Text, "")
+                    sender.Text = Tag_Creator.DataGridView1.Rows(tag_row).Cells(3).Value
                 Else
-                    sender.Text = Tag_Creator.DataGridView1.Rows(item_value).Cells(3).Value
+                    sender.Text = Tag_Creator.DataGridView1.Rows(tag_row).Cells(3).Value
                 End If
             Else
                 Dim metin() As String
                 metin = Split(sender.Text, " ")
-                If Tag_Creator.integer_kontrol(Tag_Creator.DataGridView1.Rows(item_value).Cells(2).Value, metin(0)) = True Then
-                    val_gir(item_value, metin(0), "")
-                    sender.Text = TextGetir(obje_row, item_value)
+                If Tag_Creator.integer_kontrol(Tag_Creator.DataGridView1.Rows(tag_row).Cells(2).Value, metin(0)) = True Then
+                    val_gir(tag_row, metin(0), "")
+                    sender.Text = TextGetir(obje_row, tag_row)
                 Else
-                    sender.Text = TextGetir(obje_row, item_value)
+                    sender.Text = TextGetir(obje_row, tag_row)
                 End If
             End If
 
         Else
             ' Controls not named "TextBo" write their Value as is, without the Cells(16) limits.
-            val_gir(item_value, sender.Value, "")
+            val_gir(tag_row, sender.Value, "")
 
         End If
         ColorReturn(sender, obje_row)
@@ -264,26 +264,26 @@ hata:
         If refresh_blok = True Then Exit Sub
         If obje_yap_blok = True Then Exit Sub
         On Error GoTo hata
-        Dim obje_row, item_value As Integer
+        Dim obje_row, tag_row As Integer
 
         obje_row = TS_obje_satır_bul(sender.name)
         If TSDatagrid.Rows(obje_row).Cells(20).Value <> -1 Then
-            item_value = TSDatagrid.Rows(obje_row).Cells(20).Value
+            tag_row = TSDatagrid.Rows(obje_row).Cells(20).Value
 
             ' String tags receive the item text; every other type receives the item index.
-            If Tag_Creator.DataGridView1.Rows(item_value).Cells(2).Value = "String" Then
+            If Tag_Creator.DataGridView1.Rows(tag_row).Cells(2).Value = "String" Then
                 RuntimeScreen.UserEvent(Me.Text, sender.Name, sender.ToolTipText, sender.SelectedItem.ToString)
                 ' The last row is written like any other String tag, but the early exit skips
                 ' UpDownSelect.
-                If (item_value = (Me.Tag_Creator.DataGridView1.RowCount - 1)) Then 'passszword kaydetme
-                    val_gir(item_value, sender.SelectedItem.ToString, "")
+                If (tag_row = (Me.Tag_Creator.DataGridView1.RowCount - 1)) Then 'passszword kaydetme
+                    val_gir(tag_row, sender.SelectedItem.ToString, "")
 
                     Exit Sub
                 End If
-                val_gir(item_value, sender.SelectedItem.ToString, "")
+                val_gir(tag_row, sender.SelectedItem.ToString, "")
             Else
                 RuntimeScreen.UserEvent(Me.Text, sender.Name, sender.ToolTipText, sender.SelectedIndex)
-                val_gir(item_value, sender.SelectedIndex, "")
+                val_gir(tag_row, sender.SelectedIndex, "")
 
             End If
 
