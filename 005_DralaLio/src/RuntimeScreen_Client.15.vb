@@ -150,20 +150,20 @@ Partial Public Class RuntimeScreen_Client
     Public Function ActiveXMethodRun(ByVal source As String)
         On Error GoTo err_
 
-        Dim prms_i, obje_s_faz As Integer
-        Dim sort_pb_obje As Object
+        Dim prms_i, converted_args As Integer
+        Dim arg_value As Object
 
 
         Dim ActXStr As String()
-        Dim sort_pb() As String
+        Dim parts() As String
         Dim Reftab As Integer
-        sort_pb = Split(source, "\")
+        parts = Split(source, "\")
 
 
-        If obje_sec(sort_pb(0)) = True Then
+        If obje_sec(parts(0)) = True Then
             ' The source must be "object\Method(args)" or "object\Tag=Method(args)". A source
             ' without "\" has no second part, and the resulting error is handled at err_.
-            ActXStr = Split(sort_pb(1), "=")
+            ActXStr = Split(parts(1), "=")
 
             If ActXStr.Length = 1 Then
                 If ActXStr(0) <> "" Then
@@ -171,41 +171,41 @@ Partial Public Class RuntimeScreen_Client
                     ' "Zoom(A,B)" becomes "Zoom(A,B", which splits into "Zoom" and "A,B". An empty
                     ' second part means no arguments.
                     ActXStr(0) = Mid(ActXStr(0), 1, ActXStr(0).Length - 1)
-                    sort_pb = Split(ActXStr(0), "(")
-                    If sort_pb(1) = "" Then
-                        Dim Rid2 As System.Reflection.MethodInfo
-                        Rid2 = obje.GetType.GetMethod(sort_pb(0))
-                        If Rid2 IsNot Nothing Then
-                            Rid2.Invoke(obje, Nothing)
+                    parts = Split(ActXStr(0), "(")
+                    If parts(1) = "" Then
+                        Dim method_info As System.Reflection.MethodInfo
+                        method_info = obje.GetType.GetMethod(parts(0))
+                        If method_info IsNot Nothing Then
+                            method_info.Invoke(obje, Nothing)
                             Return Nothing
                         End If
                     Else
 
                         Dim args_ As Object() = Nothing
-                        ActXStr = Split(sort_pb(1), ",")
-                        Dim prms As System.Reflection.MethodInfo = obje.GetType.GetMethod(sort_pb(0))
+                        ActXStr = Split(parts(1), ",")
+                        Dim method_info As System.Reflection.MethodInfo = obje.GetType.GetMethod(parts(0))
 
-                        If Not prms Is Nothing Then
-                            Dim prmsInfo As System.Reflection.ParameterInfo() = prms.GetParameters()
+                        If Not method_info Is Nothing Then
+                            Dim param_infos As System.Reflection.ParameterInfo() = method_info.GetParameters()
                             ' The method is looked up by name only, so each listed argument must
                             ' line up with one declared parameter. If the type has overloads,
                             ' GetMethod raises an ambiguous-match error, which goes to err_.
-                            If prmsInfo.Length = ActXStr.Length Then
+                            If param_infos.Length = ActXStr.Length Then
                                 ReDim args_(ActXStr.Length - 1)
                                 For prms_i = 0 To ActXStr.Length - 1
                                     ' Each argument is a tag name resolved in TagTableTagName. An
                                     ' unknown name passes -1, and the parameter's type name
                                     ' selects the conversion.
-                                    sort_pb_obje = RuntimeScreen.ArgObjeYap(Array.IndexOf(Tag_Creator.TagTableTagName, ActXStr(prms_i)), prmsInfo(prms_i).ParameterType.Name)
-                                    If Not sort_pb_obje Is Nothing Then
-                                        args_(prms_i) = sort_pb_obje
-                                        obje_s_faz = obje_s_faz + 1
+                                    arg_value = RuntimeScreen.ArgObjeYap(Array.IndexOf(Tag_Creator.TagTableTagName, ActXStr(prms_i)), param_infos(prms_i).ParameterType.Name)
+                                    If Not arg_value Is Nothing Then
+                                        args_(prms_i) = arg_value
+                                        converted_args = converted_args + 1
                                     End If
                                 Next
                                 ' The method runs only when every argument converted to a
                                 ' non-Nothing value. Otherwise the call is skipped without notice.
-                                If obje_s_faz = ActXStr.Length Then
-                                    prms.Invoke(obje, args_)
+                                If converted_args = ActXStr.Length Then
+                                    method_info.Invoke(obje, args_)
                                 End If
                                 ' This form returns Nothing whether or not the method ran, so its
                                 ' result is never passed back.
@@ -224,28 +224,28 @@ Partial Public Class RuntimeScreen_Client
                 Reftab = Array.IndexOf(Tag_Creator.TagTableTagName, ActXStr(0))
                 If Reftab > -1 Then
                     ActXStr(1) = Mid(ActXStr(1), 1, ActXStr(1).Length - 1)
-                    sort_pb = Split(ActXStr(1), "(")
-                    If Not (sort_pb(1) = "") Then
+                    parts = Split(ActXStr(1), "(")
+                    If Not (parts(1) = "") Then
 
                         Dim args_ As Object() = Nothing
-                        ActXStr = Split(sort_pb(1), ",")
-                        Dim prms As System.Reflection.MethodInfo = obje.GetType.GetMethod(sort_pb(0))
+                        ActXStr = Split(parts(1), ",")
+                        Dim method_info As System.Reflection.MethodInfo = obje.GetType.GetMethod(parts(0))
 
-                        If Not prms Is Nothing Then
-                            Dim prmsInfo As System.Reflection.ParameterInfo() = prms.GetParameters()
-                            If prmsInfo.Length = ActXStr.Length Then
+                        If Not method_info Is Nothing Then
+                            Dim param_infos As System.Reflection.ParameterInfo() = method_info.GetParameters()
+                            If param_infos.Length = ActXStr.Length Then
                                 ReDim args_(ActXStr.Length - 1)
                                 For prms_i = 0 To ActXStr.Length - 1
 
-                                    sort_pb_obje = RuntimeScreen.ArgObjeYap(Array.IndexOf(Tag_Creator.TagTableTagName, ActXStr(prms_i)), prmsInfo(prms_i).ParameterType.Name)
+                                    arg_value = RuntimeScreen.ArgObjeYap(Array.IndexOf(Tag_Creator.TagTableTagName, ActXStr(prms_i)), param_infos(prms_i).ParameterType.Name)
 
-                                    If Not sort_pb_obje Is Nothing Then
-                                        args_(prms_i) = sort_pb_obje
-                                        obje_s_faz = obje_s_faz + 1
+                                    If Not arg_value Is Nothing Then
+                                        args_(prms_i) = arg_value
+                                        converted_args = converted_args + 1
                                     End If
                                 Next
-                                If obje_s_faz = ActXStr.Length Then
-                                    Dim rvl As Object = prms.Invoke(obje, args_)
+                                If converted_args = ActXStr.Length Then
+                                    Dim rvl As Object = method_info.Invoke(obje, args_)
                                     LastIndex = Reftab
                                     Return rvl
                                 End If
@@ -253,13 +253,13 @@ Partial Public Class RuntimeScreen_Client
                         End If
 
                     Else
-                        Dim prms As System.Reflection.MethodInfo = obje.GetType.GetMethod(sort_pb(0))
-                        If Not prms Is Nothing Then
+                        Dim method_info As System.Reflection.MethodInfo = obje.GetType.GetMethod(parts(0))
+                        If Not method_info Is Nothing Then
                             ' The no-argument form runs only on a method that declares zero
                             ' parameters.
-                            If prms.GetParameters.Length = 0 Then
+                            If method_info.GetParameters.Length = 0 Then
 
-                                Dim rvl As Object = prms.Invoke(obje, Nothing)
+                                Dim rvl As Object = method_info.Invoke(obje, Nothing)
                                 LastIndex = Reftab
                                 Return rvl
                             End If
