@@ -142,11 +142,9 @@ Partial Public Class RuntimeScreen_Client
                     Dim ozsistem As Date = Now
                     Dim body As String = ozsistem.ToString & vbNewLine & "</div>"
                     Dim carray() As String = Split(parca(1), "\")
-                    Dim adres As String = ""
                     For k As Integer = 0 To carray.Length - 2
                         If carray(k) <> -1 Then
                             body &= Tag_Creator.DataGridView1.Rows(carray(k)).Cells(1).Value & ": " & Tag_Creator.DataGridView1.Rows(carray(k)).Cells(3).Value & vbNewLine & "</div>"
-                            adres &= carray(k) & ":"
                         End If
                     Next
                     ' Only the part before the first ":" is used as the To address.
