@@ -98,8 +98,7 @@ Partial Public Class RuntimeScreen_Client
                                 Continue For
                             End If
                         End If
-                        Dim ozsistem As Date = Now
-                        Dim body As String = ozsistem.ToString & " "
+                        Dim body As String = Now.ToString & " "
                         Dim carray() As String = Split(parca(1), "\")
                         ' The last field is the recipient and the fields before it are tag row
                         ' indices. An index of -1 means no tag is set. Example body: "<time>
@@ -139,8 +138,7 @@ Partial Public Class RuntimeScreen_Client
                         On Error GoTo hata
                         Continue For
                     End If
-                    Dim ozsistem As Date = Now
-                    Dim body As String = ozsistem.ToString & vbNewLine & "</div>"
+                    Dim body As String = Now.ToString & vbNewLine & "</div>"
                     Dim carray() As String = Split(parca(1), "\")
                     For k As Integer = 0 To carray.Length - 2
                         If carray(k) <> -1 Then
