@@ -156,7 +156,7 @@ yeni_screen:  ' If Screen is new
 
 
     Sub SmtpClient_OnCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
-        If CBool(e.Cancelled) = True Then
+        If e.Cancelled = True Then
             AnaSayfa.SmsOrEmailFault = True
         ElseIf e.Error IsNot Nothing Then
             AnaSayfa.SmsOrEmailFault = True
