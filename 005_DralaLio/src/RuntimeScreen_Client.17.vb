@@ -32,19 +32,19 @@ Partial Public Class RuntimeScreen_Client
     Sub ScreenBulAc(ByVal str_sp2 As String())
 
         Dim str_sp() As String = Split(str_sp2(1), "\")
-        Dim screen_namee As String = str_sp(0)
+        Dim screen_name As String = str_sp(0)
         Dim indexxx_1 As Integer
         Dim indexxx_2 As Integer
         Dim indexxx_3 As Integer
-        If screen_namee = "ShutDown" Then
+        If screen_name = "ShutDown" Then
             RuntimeScreen.SHDown() ' Bilgisayarı kapatma
             Exit Sub
-        ElseIf screen_namee = "Previous Screen" Then
+        ElseIf screen_name = "Previous Screen" Then
             ' "Previous Screen" does nothing when there is no stored return screen, or when it
             ' names this form's own type.
             If Return_Screen_Name <> "" Then
                 If Return_Screen_Name <> "RuntimeScreen_Client" Then
-                    screen_namee = Return_Screen_Name
+                    screen_name = Return_Screen_Name
                 Else
                     Exit Sub
                 End If
@@ -52,10 +52,10 @@ Partial Public Class RuntimeScreen_Client
                 Exit Sub
             End If
         End If
-        If screen_namee = "Exit Screen" Then
+        If screen_name = "Exit Screen" Then
             Me.Close()
             Exit Sub
-        ElseIf screen_namee = "Login" Then
+        ElseIf screen_name = "Login" Then
             If Login.ShowDialog = DialogResult.OK Then
                 RuntimeScreen.StandartTagValYaz()
             End If
@@ -67,7 +67,7 @@ Partial Public Class RuntimeScreen_Client
         ' Column 1 of the screen table holds the screen name, and columns 3 and 4 hold height and
         ' width. The message after the loop shows only when no row matches.
         For st As Integer = 0 To AnaSayfa.DataGridView1.RowCount - 1
-            If screen_namee = AnaSayfa.DataGridView1.Rows(st).Cells(1).Value Then
+            If screen_name = AnaSayfa.DataGridView1.Rows(st).Cells(1).Value Then
                 RuntimeScreen.remote_screen_satır_no = st
                 If str_sp.Length < 2 Then
 
