@@ -289,8 +289,7 @@ yeni_screen:  ' If Screen is new
         Dim sqlconnstr As String = "Server=" & ControlPanel.ReportDatagrid.Rows(raporsatırno).Cells(1).Value & ";uid=" & ControlPanel.ReportDatagrid.Rows(raporsatırno).Cells(2).Value & ";pwd=" & ControlPanel.ReportDatagrid.Rows(raporsatırno).Cells(3).Value & ";database=" & ControlPanel.ReportDatagrid.Rows(raporsatırno).Cells(4).Value & ";Connection Timeout=" & ControlPanel.SQLTimout.Value
         wtinfoArray.Add(sqlconnstr)
 
-        Dim reporttitle As String = ConvertString(raporsatırno)
-        wtinfoArray.Add(reporttitle)
+        wtinfoArray.Add(ConvertString(raporsatırno))
 
         wtinfoArray.Add(ControlPanel.TextBox4.Text)
         If gridFound = True Then
