@@ -272,7 +272,7 @@ yeni_screen:  ' If Screen is new
 
         ' The worker gets this list as its only argument, so items are read by position. The order
         ' is: chart flag, grid flag, row, report table, account, grids, tag table name, connection
-        ' string, title, text, grid name, chart name, both list indexes, screen text. Keep the
+        ' string, query, text, grid name, chart name, both list indexes, screen text. Keep the
         ' order fixed.
         Dim wtinfoArray As New ArrayList
 
