@@ -43,12 +43,12 @@ Partial Public Class RuntimeScreen_Client
         recete_grid = e.Argument(6)
 
         olusturulacak_kayitlar = e.Argument(7)
-        Dim db_server_name2 As String
-        db_server_name2 = e.Argument(8)
+        Dim connection_string As String
+        connection_string = e.Argument(8)
 
-        Dim db_connection_string2 As String
+        Dim query_text As String
 
-        db_connection_string2 = e.Argument(9)
+        query_text = e.Argument(9)
 
         Dim x3 As Object
 
@@ -73,12 +73,10 @@ Partial Public Class RuntimeScreen_Client
         Dim newrow As ArrayList = New ArrayList
 
         On Error GoTo Hata1
-        ' Argument 8 is the connection string and argument 9 is the query text, despite their
-        ' variable names.
-        MySQLConn.ConnectionString = db_server_name2
+        MySQLConn.ConnectionString = connection_string
 
         ' With no query the sub returns before opening the connection and leaves e.Result unset.
-        If db_connection_string2 = "" Then
+        If query_text = "" Then
             Exit Sub
         End If
 
@@ -87,7 +85,7 @@ Partial Public Class RuntimeScreen_Client
         If cm = True Then
 
 
-            Dim nwCmd2 As New SqlClient.SqlCommand(db_connection_string2, MySQLConn)
+            Dim nwCmd2 As New SqlClient.SqlCommand(query_text, MySQLConn)
 
             Dim myReader2 As SqlClient.SqlDataReader = nwCmd2.ExecuteReader
 
@@ -190,7 +188,7 @@ dsf:
 
         If ch = True Then
             chart.DataSource = Nothing
-            Dim nwcmd3 As New SqlClient.SqlCommand(db_connection_string2, MySQLConn)
+            Dim nwcmd3 As New SqlClient.SqlCommand(query_text, MySQLConn)
             Dim myReader3 As SqlClient.SqlDataReader = nwcmd3.ExecuteReader
 
             If myReader3.HasRows = False Then
