@@ -24,9 +24,7 @@ Partial Public Class RuntimeScreen_Client
         Dim row_count As Integer
         Dim countx As Integer
         Dim satir_dizeleri As String()
-        Dim olusturulacak_kayitlar As String()
         Dim row_count2 As Integer
-        Dim object_adi As String
 
         Dim grid As New DataGridView
         Dim chart As New Dundas.Charting.WinControl.Chart
@@ -36,13 +34,9 @@ Partial Public Class RuntimeScreen_Client
 
         object_loop_sayisi = e.Argument(2)
         obje_grid = e.Argument(3)
-        object_adi = e.Argument(4)
 
         grid2 = e.Argument(5)
-        Dim recete_grid As DataGridView
-        recete_grid = e.Argument(6)
 
-        olusturulacak_kayitlar = e.Argument(7)
         Dim connection_string As String
         connection_string = e.Argument(8)
 
