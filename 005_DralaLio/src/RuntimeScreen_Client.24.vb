@@ -20,8 +20,6 @@ Partial Class RuntimeScreen_Client
                     ' For EventHandler the types are {form, Object, EventArgs}.
                     Dim mbb As Reflection.Emit.DynamicMethod = New Reflection.Emit.DynamicMethod _
                         (String.Empty, GetType(Void), HandlerParams, GetType(Screen))
-                    Dim HName As String
-                    HName = Events(e).Name
 
                     Dim il As Reflection.Emit.ILGenerator
                     il = mbb.GetILGenerator()
@@ -42,7 +40,6 @@ Partial Class RuntimeScreen_Client
 
                     ' Copies event argument m+1 into slot m, so args(0) is the sender.
                     For m = 0 To HandlerParams.Length - 2
-                        Dim asd As Type = HandlerParams(m)
                         il.Emit(Reflection.Emit.OpCodes.Ldloc_0)
                         il.Emit(Reflection.Emit.OpCodes.Ldc_I4, m)
                         il.Emit(Reflection.Emit.OpCodes.Ldarg, m + 1)
