@@ -32,7 +32,7 @@ Partial Public Class RuntimeScreen_Client
         ' its type, axes and chart area. With no series this line fails and the error is shown.
         Dim serL As Series : serL = Last_obje.Series(0)
 
-        If CBool(ChartSeries.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+        If ChartSeries.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
             ' If no row is checked, exit and leave the chart as it is.
             For j = 0 To ChartSeries.DataGridView1.RowCount - 1
