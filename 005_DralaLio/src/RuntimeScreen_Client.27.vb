@@ -18,7 +18,6 @@ Partial Public Class RuntimeScreen_Client
         Dim TS_obje_ismi As String = TSDatagrid.Rows(TS_obje_satır).Cells(0).Value
         If TS_obje_ismi.StartsWith("TS_But") Then
             Dim Objemiz_adı As String = TSDatagrid.Rows(TS_obje_satır).Cells(0).Value
-            Dim Objemiz_Text As String = TSDatagrid.Rows(TS_obje_satır).Cells(1).Value
             Dim TS_Buton As New ToolStripButton(Objemiz_adı, Nothing, Nothing, Objemiz_adı)
             AddHandler TS_Buton.MouseUp, AddressOf TS_obje_MouseUp
             AddHandler TS_Buton.MouseDown, AddressOf TS_obje_MouseDown
@@ -62,7 +61,6 @@ Partial Public Class RuntimeScreen_Client
         End If
         If TS_obje_ismi.StartsWith("TS_Lab") Then
             Dim Objemiz_adı As String = TSDatagrid.Rows(TS_obje_satır).Cells(0).Value
-            Dim Objemiz_Text As String = TSDatagrid.Rows(TS_obje_satır).Cells(1).Value
             Dim TS_Label As New ToolStripLabel(Objemiz_adı)
             TS_Label.Name = Objemiz_adı
             AddHandler TS_Label.MouseUp, AddressOf TS_obje_MouseUp
@@ -98,7 +96,6 @@ Partial Public Class RuntimeScreen_Client
         End If
         If TS_obje_ismi.StartsWith("TS_Sep") Then
             Dim Objemiz_adı As String = TSDatagrid.Rows(TS_obje_satır).Cells(0).Value
-            Dim Objemiz_Text As String = TSDatagrid.Rows(TS_obje_satır).Cells(1).Value
             Dim TS_Sep As New ToolStripSeparator
             TS_Sep.Name = Objemiz_adı
             TS_Sep.Alignment = TSDatagrid.Rows(TS_obje_satır).Cells(4).Value
@@ -109,7 +106,6 @@ Partial Public Class RuntimeScreen_Client
         End If
         If TS_obje_ismi.StartsWith("TS_Com") Then
             Dim Objemiz_adı As String = TSDatagrid.Rows(TS_obje_satır).Cells(0).Value
-            Dim Objemiz_Text As String = TSDatagrid.Rows(TS_obje_satır).Cells(1).Value
             Dim TS_Com As New ToolStripComboBox(Objemiz_adı)
             AddHandler TS_Com.SelectedIndexChanged, AddressOf TS_obje_SelectedIndexChanged
             TS_Com.Font = TSDatagrid.Item(0, TS_obje_satır).Style.Font()
@@ -188,7 +184,6 @@ Partial Public Class RuntimeScreen_Client
         End If
         If TS_obje_ismi.ToString.StartsWith("TS_Pro") Then
             Dim Objemiz_adı As String = TSDatagrid.Rows(TS_obje_satır).Cells(0).Value
-            Dim Objemiz_Text As String = TSDatagrid.Rows(TS_obje_satır).Cells(1).Value
             Dim TS_Pro As New ToolStripProgressBar(Objemiz_adı)
             AddHandler TS_Pro.MouseDown, AddressOf TS_obje_MouseDown
             TS_Pro.Style = TSDatagrid.Rows(TS_obje_satır).Cells(3).Value
