@@ -176,11 +176,11 @@ Bitis:
             If IsNumeric(str_sp(printcount)) Then
                 If str_sp(printcount) < Tag_Creator.DataGridView1.RowCount Then
                     If str_sp(printcount) > -1 Then
-                        Dim AlarmEventTag = Tag_Creator.DataGridView1.Rows(str_sp(printcount)).Cells(1).Value.ToString
+                        Dim tag_name = Tag_Creator.DataGridView1.Rows(str_sp(printcount)).Cells(1).Value.ToString
                         If str_sp.Length = 1 Then
-                            GetTimeStamp = GetTimeStamp & vbCrLf & "Read:" & Tag_Creator.RWTagValue.TimeStampFromIndex(str_sp(printcount), AlarmEventTag) & " Change:" & Tag_Creator.TagTableTimeStamp(str_sp(printcount))
+                            GetTimeStamp = GetTimeStamp & vbCrLf & "Read:" & Tag_Creator.RWTagValue.TimeStampFromIndex(str_sp(printcount), tag_name) & " Change:" & Tag_Creator.TagTableTimeStamp(str_sp(printcount))
                         Else
-                            GetTimeStamp = GetTimeStamp & vbCrLf & AlarmEventTag & " Read:" & Tag_Creator.RWTagValue.TimeStampFromIndex(str_sp(printcount), AlarmEventTag) & " Change:" & Tag_Creator.TagTableTimeStamp(str_sp(printcount))
+                            GetTimeStamp = GetTimeStamp & vbCrLf & tag_name & " Read:" & Tag_Creator.RWTagValue.TimeStampFromIndex(str_sp(printcount), tag_name) & " Change:" & Tag_Creator.TagTableTimeStamp(str_sp(printcount))
                         End If
                     End If
                 End If
