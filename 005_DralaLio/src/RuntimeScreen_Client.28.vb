@@ -145,9 +145,7 @@ Bitis:
                         ToolTip1.SetToolTip(e.AssociatedControl, DataGridView1.Rows(index).Cells(18).Value.ToString & GetTimeStamp(new_string_array) & GetClickTime(st))
                     Else
                         If st.StartsWith("Button_") Or st.StartsWith("Pictur") Or st.StartsWith("Drawin") Then
-                            Dim ClickInfo As String
-                            ClickInfo = GetClickTime(st)
-                            ToolTip1.SetToolTip(e.AssociatedControl, DataGridView1.Rows(index).Cells(18).Value.ToString & ClickInfo)
+                            ToolTip1.SetToolTip(e.AssociatedControl, DataGridView1.Rows(index).Cells(18).Value.ToString & GetClickTime(st))
                         Else
                             ' Here column 20 already holds tag indices, so the split parts are
                             ' passed straight to GetTimeStamp.
