@@ -29,7 +29,7 @@ Partial Public Class RuntimeScreen_Client
         Dim ExcelRaporTriggerCounter As Integer = e.Argument(2)
         Dim ExcelRaporExcelTagDGW As DataGridView = e.Argument(3)
         Dim BrowseExcelPath As String = e.Argument(4)
-        Dim Seriport_test_val As String() = e.Argument(5)
+        Dim tag_names As String() = e.Argument(5)
         Dim ExcelRaporParamDGW As DataGridView = e.Argument(6)
 
         ' Saved here and put back at the end of the method. The catch takes every Exception, so
@@ -38,7 +38,7 @@ Partial Public Class RuntimeScreen_Client
         Dim ExcelFileExtension As String
 
         Dim BrowseExcelPath_With_TagsName As String
-        Dim gelenVeriTopla_Array_Values As Object = Nothing
+        Dim excel_app As Object = Nothing
         ' Captured before the thread culture is switched. Title and date parsing therefore use the
         ' program's culture, not Excel's.
         Dim CurrentCultureInfoValueString As String = System.Globalization.CultureInfo.CurrentCulture.IetfLanguageTag
@@ -62,7 +62,7 @@ Partial Public Class RuntimeScreen_Client
             ' is kept.
             If ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(23).Value = True Then
                 ObjApp = New Microsoft.Office.Interop.Excel.Application
-                gelenVeriTopla_Array_Values = ObjApp
+                excel_app = ObjApp
                 ObjApp.Workbooks.Add()
 
                 ' Version is a string compared as a number: "11.0" gives .xls and "12.0" gives
@@ -76,7 +76,7 @@ Partial Public Class RuntimeScreen_Client
             Else
                 Dim ObjApp_ExcelOpen As Microsoft.Office.Interop.Excel.Application
                 ObjApp_ExcelOpen = New Microsoft.Office.Interop.Excel.Application
-                gelenVeriTopla_Array_Values = ObjApp_ExcelOpen
+                excel_app = ObjApp_ExcelOpen
                 ObjApp_ExcelOpen.Workbooks.Open(ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(24).Value)
 
                 ExcelFileExtension = System.IO.Path.GetExtension(ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(24).Value.ToString)
@@ -86,7 +86,7 @@ Partial Public Class RuntimeScreen_Client
             ' format.
             gelenVeriTopla = {ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(0).Value, BrowseExcelPath, Now.ToString("G", System.Globalization.CultureInfo.CreateSpecificCulture(CurrentCultureInfoValueString))}
 
-            gelenVeriTopla_Array_Values.Worksheets(1).cells(1, 1).Resize(1, 3).Value = gelenVeriTopla
+            excel_app.Worksheets(1).cells(1, 1).Resize(1, 3).Value = gelenVeriTopla
 
             dblsumTopla = New Double(ExcelDetailDGW.ColumnCount - 1) {}
             Dim baslangic_satiri As Integer
@@ -109,7 +109,7 @@ Partial Public Class RuntimeScreen_Client
                 Next
 
 
-                gelenVeriTopla_Array_Values.Worksheets(1).cells(2, 1).Resize(1, Arrcolumn_Count).Value = gelenVeriTopla
+                excel_app.Worksheets(1).cells(2, 1).Resize(1, Arrcolumn_Count).Value = gelenVeriTopla
 
                 Dim currentRow_RecData As Integer
                 ' Grid row i goes to sheet row i + 3, below the title in row 1 and the headers in
@@ -124,8 +124,8 @@ Partial Public Class RuntimeScreen_Client
                         If IsNumeric(ExcelDetailDGW.Rows(currentRow_RecData).Cells(currentColumn_RecData).Value) Then
                             gelenVeriTopla(currentColumn_RecData) = ExcelDetailDGW.Rows(currentRow_RecData).Cells(currentColumn_RecData).Value
                         ElseIf IsDate(ExcelDetailDGW.Rows(currentRow_RecData).Cells(currentColumn_RecData).Value) Then
-                            Dim DateValueString As Date = Date.Parse(ExcelDetailDGW.Rows(currentRow_RecData).Cells(currentColumn_RecData).Value, New System.Globalization.CultureInfo(CurrentCultureInfoValueString, False))
-                            gelenVeriTopla(currentColumn_RecData) = DateValueString
+                            Dim parsed_date As Date = Date.Parse(ExcelDetailDGW.Rows(currentRow_RecData).Cells(currentColumn_RecData).Value, New System.Globalization.CultureInfo(CurrentCultureInfoValueString, False))
+                            gelenVeriTopla(currentColumn_RecData) = parsed_date
                         Else
                             gelenVeriTopla(currentColumn_RecData) = ExcelDetailDGW.Rows(currentRow_RecData).Cells(currentColumn_RecData).Value
                         End If
@@ -140,7 +140,7 @@ Partial Public Class RuntimeScreen_Client
                         End If
 
                     Next
-                    gelenVeriTopla_Array_Values.Worksheets(1).cells(currentRow_RecData + 3, 1).Resize(1, Arrcolumn_Count).Value = gelenVeriTopla
+                    excel_app.Worksheets(1).cells(currentRow_RecData + 3, 1).Resize(1, Arrcolumn_Count).Value = gelenVeriTopla
 
                 Next
 
@@ -168,8 +168,8 @@ Partial Public Class RuntimeScreen_Client
                             ' in ms. Example: 2.5 days gives "Diff=2 day " plus the text for
                             ' 43200000 ms. A negative span leaves the cell blank.
                             If Diff_Date.TotalDays >= 1 Then
-                                Dim Returnstring_Total_Diff_Day_Totalstring As Integer = Math.Floor(Diff_Date.TotalDays)
-                                gelenVeriTopla(currentvalue_dblsum) = "Diff=" & Returnstring_Total_Diff_Day_Totalstring & " day " & GetTime_from_ms(Diff_Date.TotalMilliseconds - (Returnstring_Total_Diff_Day_Totalstring * 86400000.0))
+                                Dim whole_days As Integer = Math.Floor(Diff_Date.TotalDays)
+                                gelenVeriTopla(currentvalue_dblsum) = "Diff=" & whole_days & " day " & GetTime_from_ms(Diff_Date.TotalMilliseconds - (whole_days * 86400000.0))
 
                             Else
                                 If Diff_Date.TotalMilliseconds >= 0 Then
@@ -180,7 +180,7 @@ Partial Public Class RuntimeScreen_Client
 
                     Next
 
-                    gelenVeriTopla_Array_Values.Worksheets(1).cells(currentRow_RecData + 3, 1).Resize(1, Arrcolumn_Count).Value = gelenVeriTopla
+                    excel_app.Worksheets(1).cells(currentRow_RecData + 3, 1).Resize(1, Arrcolumn_Count).Value = gelenVeriTopla
                 End If
 
                 ' The buffer is cleared before each footer row so that earlier values do not carry
@@ -193,9 +193,9 @@ Partial Public Class RuntimeScreen_Client
 
                 ' Five footer rows, at offsets +4 to +8, each take column A from cells 30 to 34
                 ' and column B from cells 35 to 39. Each value is a tag name looked up in
-                ' Seriport_test_val. Blank, "NotSet" or an unknown name leaves the cell empty.
+                ' tag_names. Blank, "NotSet" or an unknown name leaves the cell empty.
                 If ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(30).Value <> "" And ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(30).Value <> "NotSet" Then
-                    currentColunm_index = Array.IndexOf(Seriport_test_val, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(30).Value)
+                    currentColunm_index = Array.IndexOf(tag_names, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(30).Value)
 
                     If currentColunm_index > -1 Then
                         gelenVeriTopla(0) = Excel_Val_Getir(currentColunm_index, CurrentCultureInfoValueString, ExcelRaporParamDGW)
@@ -203,20 +203,20 @@ Partial Public Class RuntimeScreen_Client
                 End If
 
                 If ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(35).Value <> "" And ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(35).Value <> "NotSet" Then
-                    currentColunm_index = Array.IndexOf(Seriport_test_val, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(35).Value)
+                    currentColunm_index = Array.IndexOf(tag_names, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(35).Value)
 
                     If currentColunm_index > -1 And gelenVeriTopla.Length > 1 Then
                         gelenVeriTopla(1) = Excel_Val_Getir(currentColunm_index, CurrentCultureInfoValueString, ExcelRaporParamDGW)
                     End If
                 End If
 
-                gelenVeriTopla_Array_Values.Worksheets(1).cells(currentRow_RecData + 4, 1).Resize(1, Arrcolumn_Count).Value = gelenVeriTopla
+                excel_app.Worksheets(1).cells(currentRow_RecData + 4, 1).Resize(1, Arrcolumn_Count).Value = gelenVeriTopla
                 For currentColumn_Fill = 0 To gelenVeriTopla.Length - 1 Step 1
                     gelenVeriTopla(currentColumn_Fill) = ""
                 Next
 
                 If ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(31).Value <> "" And ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(31).Value <> "NotSet" Then
-                    currentColunm_index = Array.IndexOf(Seriport_test_val, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(31).Value)
+                    currentColunm_index = Array.IndexOf(tag_names, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(31).Value)
 
                     If currentColunm_index > -1 Then
                         gelenVeriTopla(0) = Excel_Val_Getir(currentColunm_index, CurrentCultureInfoValueString, ExcelRaporParamDGW)
@@ -225,20 +225,20 @@ Partial Public Class RuntimeScreen_Client
 
 
                 If ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(36).Value <> "" And ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(36).Value <> "NotSet" Then
-                    currentColunm_index = Array.IndexOf(Seriport_test_val, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(36).Value)
+                    currentColunm_index = Array.IndexOf(tag_names, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(36).Value)
 
                     If currentColunm_index > -1 And gelenVeriTopla.Length > 1 Then
                         gelenVeriTopla(1) = Excel_Val_Getir(currentColunm_index, CurrentCultureInfoValueString, ExcelRaporParamDGW)
                     End If
                 End If
 
-                gelenVeriTopla_Array_Values.Worksheets(1).cells(currentRow_RecData + 5, 1).Resize(1, Arrcolumn_Count).Value = gelenVeriTopla
+                excel_app.Worksheets(1).cells(currentRow_RecData + 5, 1).Resize(1, Arrcolumn_Count).Value = gelenVeriTopla
                 For currentColumn_Fill = 0 To gelenVeriTopla.Length - 1 Step 1
                     gelenVeriTopla(currentColumn_Fill) = ""
                 Next
 
                 If ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(32).Value <> "" And ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(32).Value <> "NotSet" Then
-                    currentColunm_index = Array.IndexOf(Seriport_test_val, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(32).Value)
+                    currentColunm_index = Array.IndexOf(tag_names, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(32).Value)
 
                     If currentColunm_index > -1 Then
                         gelenVeriTopla(0) = Excel_Val_Getir(currentColunm_index, CurrentCultureInfoValueString, ExcelRaporParamDGW)
@@ -246,21 +246,21 @@ Partial Public Class RuntimeScreen_Client
                 End If
 
                 If ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(37).Value <> "" And ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(37).Value <> "NotSet" Then
-                    currentColunm_index = Array.IndexOf(Seriport_test_val, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(37).Value)
+                    currentColunm_index = Array.IndexOf(tag_names, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(37).Value)
 
                     If currentColunm_index > -1 And gelenVeriTopla.Length > 1 Then
                         gelenVeriTopla(1) = Excel_Val_Getir(currentColunm_index, CurrentCultureInfoValueString, ExcelRaporParamDGW)
                     End If
                 End If
 
-                gelenVeriTopla_Array_Values.Worksheets(1).cells(currentRow_RecData + 6, 1).Resize(1, Arrcolumn_Count).Value = gelenVeriTopla
+                excel_app.Worksheets(1).cells(currentRow_RecData + 6, 1).Resize(1, Arrcolumn_Count).Value = gelenVeriTopla
 
                 For currentColumn_Fill = 0 To gelenVeriTopla.Length - 1 Step 1
                     gelenVeriTopla(currentColumn_Fill) = ""
                 Next
 
                 If ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(33).Value <> "" And ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(33).Value <> "NotSet" Then
-                    currentColunm_index = Array.IndexOf(Seriport_test_val, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(33).Value)
+                    currentColunm_index = Array.IndexOf(tag_names, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(33).Value)
 
                     If currentColunm_index > -1 Then
                         gelenVeriTopla(0) = Excel_Val_Getir(currentColunm_index, CurrentCultureInfoValueString, ExcelRaporParamDGW)
@@ -268,21 +268,21 @@ Partial Public Class RuntimeScreen_Client
                 End If
 
                 If ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(38).Value <> "" And ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(38).Value <> "NotSet" Then
-                    currentColunm_index = Array.IndexOf(Seriport_test_val, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(38).Value)
+                    currentColunm_index = Array.IndexOf(tag_names, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(38).Value)
 
                     If currentColunm_index > -1 And gelenVeriTopla.Length > 1 Then
                         gelenVeriTopla(1) = Excel_Val_Getir(currentColunm_index, CurrentCultureInfoValueString, ExcelRaporParamDGW)
                     End If
                 End If
 
-                gelenVeriTopla_Array_Values.Worksheets(1).cells(currentRow_RecData + 7, 1).Resize(1, Arrcolumn_Count).Value = gelenVeriTopla
+                excel_app.Worksheets(1).cells(currentRow_RecData + 7, 1).Resize(1, Arrcolumn_Count).Value = gelenVeriTopla
 
                 For currentColumn_Fill = 0 To gelenVeriTopla.Length - 1 Step 1
                     gelenVeriTopla(currentColumn_Fill) = ""
                 Next
 
                 If ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(34).Value <> "" And ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(34).Value <> "NotSet" Then
-                    currentColunm_index = Array.IndexOf(Seriport_test_val, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(34).Value)
+                    currentColunm_index = Array.IndexOf(tag_names, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(34).Value)
 
                     If currentColunm_index > -1 Then
                         gelenVeriTopla(0) = Excel_Val_Getir(currentColunm_index, CurrentCultureInfoValueString, ExcelRaporParamDGW)
@@ -290,14 +290,14 @@ Partial Public Class RuntimeScreen_Client
                 End If
 
                 If ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(39).Value <> "" And ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(39).Value <> "NotSet" Then
-                    currentColunm_index = Array.IndexOf(Seriport_test_val, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(39).Value)
+                    currentColunm_index = Array.IndexOf(tag_names, ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(39).Value)
 
                     If currentColunm_index > -1 And gelenVeriTopla.Length > 1 Then
                         gelenVeriTopla(1) = Excel_Val_Getir(currentColunm_index, CurrentCultureInfoValueString, ExcelRaporParamDGW)
                     End If
                 End If
 
-                gelenVeriTopla_Array_Values.Worksheets(1).cells(currentRow_RecData + 8, 1).Resize(1, Arrcolumn_Count).Value = gelenVeriTopla
+                excel_app.Worksheets(1).cells(currentRow_RecData + 8, 1).Resize(1, Arrcolumn_Count).Value = gelenVeriTopla
             End If
 
             ' Time stamp without zero padding, using dots, since colons and slashes are not
@@ -310,10 +310,10 @@ Partial Public Class RuntimeScreen_Client
 
             BrowseExcelPath_With_TagsName += ExcelFileExtension
 
-            gelenVeriTopla_Array_Values.ActiveWorkbook.SaveAs(BrowseExcelPath_With_TagsName)
-            gelenVeriTopla_Array_Values.Quit()
-            AnaSayfa.KillExcell(gelenVeriTopla_Array_Values)
-            gelenVeriTopla_Array_Values = Nothing
+            excel_app.ActiveWorkbook.SaveAs(BrowseExcelPath_With_TagsName)
+            excel_app.Quit()
+            AnaSayfa.KillExcell(excel_app)
+            excel_app = Nothing
             ' Cell 26 opens the saved file through its shell association.
             If ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(26).Value = True Then
                 If My.Computer.FileSystem.FileExists(BrowseExcelPath_With_TagsName) Then
@@ -330,8 +330,8 @@ Partial Public Class RuntimeScreen_Client
         Catch ex As Exception
             ' Errors are shown to the user and the report's Excel instance is closed. e.Result
             ' stays unset, so no mail follows a failed report.
-            If gelenVeriTopla_Array_Values IsNot Nothing Then
-                AnaSayfa.KillExcell(gelenVeriTopla_Array_Values)
+            If excel_app IsNot Nothing Then
+                AnaSayfa.KillExcell(excel_app)
             End If
             MsgBox(ex.Message)
 
