@@ -18,8 +18,8 @@ Partial Public Class RuntimeScreen_Client
 
     ''' <summary>
     ''' Builds an Excel report for one trigger row on a background worker. e.Argument holds, in
-    ''' order: the header-mode flag, the data grid, the trigger row index, the tag grid, the browse
-    ''' path, the tag-name list and the parameter grid. e.Result is set only when mailing is
+    ''' order: the header-mode flag, the data grid, the trigger row index, the tag grid, the user
+    ''' name, the tag-name list and the parameter grid. e.Result is set only when mailing is
     ''' enabled.
     ''' </summary>
     Private Sub ExcelRaporBackWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
@@ -28,7 +28,7 @@ Partial Public Class RuntimeScreen_Client
         Dim ExcelDetailDGW As DataGridView = e.Argument(1)
         Dim ExcelRaporTriggerCounter As Integer = e.Argument(2)
         Dim ExcelRaporExcelTagDGW As DataGridView = e.Argument(3)
-        Dim BrowseExcelPath As String = e.Argument(4)
+        Dim user_name As String = e.Argument(4)
         Dim tag_names As String() = e.Argument(5)
         Dim ExcelRaporParamDGW As DataGridView = e.Argument(6)
 
@@ -82,9 +82,9 @@ Partial Public Class RuntimeScreen_Client
                 ExcelFileExtension = System.IO.Path.GetExtension(ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(24).Value.ToString)
 
             End If
-            ' Title row: report name from cell 0, the browse path and the current time in "G"
+            ' Title row: report name from cell 0, the user name and the current time in "G"
             ' format.
-            gelenVeriTopla = {ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(0).Value, BrowseExcelPath, Now.ToString("G", System.Globalization.CultureInfo.CreateSpecificCulture(CurrentCultureInfoValueString))}
+            gelenVeriTopla = {ExcelRaporExcelTagDGW.Rows(ExcelRaporTriggerCounter).Cells(0).Value, user_name, Now.ToString("G", System.Globalization.CultureInfo.CreateSpecificCulture(CurrentCultureInfoValueString))}
 
             excel_app.Worksheets(1).cells(1, 1).Resize(1, 3).Value = gelenVeriTopla
 
