@@ -43,8 +43,8 @@ hata:
         Dim DataGrid As DataGridView = e.Argument(1)
         Dim SatirNo As Integer = e.Argument(2)
         Dim SettingsDatagrid As DataGridView = e.Argument(3)
-        Dim Path As String = e.Argument(4)
-        Dim StringArray() As String = e.Argument(5)
+        Dim user_name As String = e.Argument(4)
+        Dim tag_names() As String = e.Argument(5)
         Dim ControlDGV As DataGridView = e.Argument(6)
 
         Dim YeniPath As String
@@ -64,7 +64,7 @@ hata:
 
             ' This is declared as Object so that, after the ReDim, it can hold numbers and
             ' DateTime values as well as text.
-            Dim strings() As Object = New Object() {SettingsDatagrid.Rows(SatirNo).Cells(0).Value, Path, (Now.ToString("G", System.Globalization.CultureInfo.CreateSpecificCulture(CultureIetfLanguageTag)))}
+            Dim strings() As Object = New Object() {SettingsDatagrid.Rows(SatirNo).Cells(0).Value, user_name, (Now.ToString("G", System.Globalization.CultureInfo.CreateSpecificCulture(CultureIetfLanguageTag)))}
             Dim i As Integer
 
             For i = 1 To strings.Length
@@ -189,9 +189,9 @@ hata:
 
                 If SettingsDatagrid.Rows(SatirNo).Cells(30).Value <> "" And SettingsDatagrid.Rows(SatirNo).Cells(30).Value <> "NotSet" Then
 
-                    ' The setting is looked up by its name in StringArray. If the name is not
+                    ' The setting is looked up by its name in tag_names. If the name is not
                     ' found, the cell stays empty.
-                    Dim index As Integer = Array.IndexOf(StringArray, SettingsDatagrid.Rows(SatirNo).Cells(30).Value)
+                    Dim index As Integer = Array.IndexOf(tag_names, SettingsDatagrid.Rows(SatirNo).Cells(30).Value)
 
                     If index > -1 Then
                         strings(0) = Excel_Val_Getir(index, CultureIetfLanguageTag, ControlDGV)
@@ -201,7 +201,7 @@ hata:
 
                 If SettingsDatagrid.Rows(SatirNo).Cells(35).Value <> "" And SettingsDatagrid.Rows(SatirNo).Cells(35).Value <> "NotSet" Then
 
-                    Dim index As Integer = Array.IndexOf(StringArray, SettingsDatagrid.Rows(SatirNo).Cells(35).Value)
+                    Dim index As Integer = Array.IndexOf(tag_names, SettingsDatagrid.Rows(SatirNo).Cells(35).Value)
 
                     If index > -1 And strings.Length > 1 Then
                         strings(1) = Excel_Val_Getir(index, CultureIetfLanguageTag, ControlDGV)
@@ -220,7 +220,7 @@ hata:
 
                 If SettingsDatagrid.Rows(SatirNo).Cells(31).Value <> "" And SettingsDatagrid.Rows(SatirNo).Cells(31).Value <> "NotSet" Then
 
-                    Dim index As Integer = Array.IndexOf(StringArray, SettingsDatagrid.Rows(SatirNo).Cells(31).Value)
+                    Dim index As Integer = Array.IndexOf(tag_names, SettingsDatagrid.Rows(SatirNo).Cells(31).Value)
 
                     If index > -1 Then
                         strings(0) = Excel_Val_Getir(index, CultureIetfLanguageTag, ControlDGV)
@@ -230,7 +230,7 @@ hata:
 
                 If SettingsDatagrid.Rows(SatirNo).Cells(36).Value <> "" And SettingsDatagrid.Rows(SatirNo).Cells(36).Value <> "NotSet" Then
 
-                    Dim index As Integer = Array.IndexOf(StringArray, SettingsDatagrid.Rows(SatirNo).Cells(36).Value)
+                    Dim index As Integer = Array.IndexOf(tag_names, SettingsDatagrid.Rows(SatirNo).Cells(36).Value)
 
                     If index > -1 And strings.Length > 1 Then
                         strings(1) = Excel_Val_Getir(index, CultureIetfLanguageTag, ControlDGV)
@@ -248,7 +248,7 @@ hata:
 
                 If SettingsDatagrid.Rows(SatirNo).Cells(32).Value <> "" And SettingsDatagrid.Rows(SatirNo).Cells(32).Value <> "NotSet" Then
 
-                    Dim index As Integer = Array.IndexOf(StringArray, SettingsDatagrid.Rows(SatirNo).Cells(32).Value)
+                    Dim index As Integer = Array.IndexOf(tag_names, SettingsDatagrid.Rows(SatirNo).Cells(32).Value)
 
                     If index > -1 Then
                         strings(0) = Excel_Val_Getir(index, CultureIetfLanguageTag, ControlDGV)
@@ -258,7 +258,7 @@ hata:
 
                 If SettingsDatagrid.Rows(SatirNo).Cells(37).Value <> "" And SettingsDatagrid.Rows(SatirNo).Cells(37).Value <> "NotSet" Then
 
-                    Dim index As Integer = Array.IndexOf(StringArray, SettingsDatagrid.Rows(SatirNo).Cells(37).Value)
+                    Dim index As Integer = Array.IndexOf(tag_names, SettingsDatagrid.Rows(SatirNo).Cells(37).Value)
 
                     If index > -1 And strings.Length > 1 Then
                         strings(1) = Excel_Val_Getir(index, CultureIetfLanguageTag, ControlDGV)
@@ -276,7 +276,7 @@ hata:
 
                 If SettingsDatagrid.Rows(SatirNo).Cells(33).Value <> "" And SettingsDatagrid.Rows(SatirNo).Cells(33).Value <> "NotSet" Then
 
-                    Dim index As Integer = Array.IndexOf(StringArray, SettingsDatagrid.Rows(SatirNo).Cells(33).Value)
+                    Dim index As Integer = Array.IndexOf(tag_names, SettingsDatagrid.Rows(SatirNo).Cells(33).Value)
 
                     If index > -1 Then
                         strings(0) = Excel_Val_Getir(index, CultureIetfLanguageTag, ControlDGV)
@@ -286,7 +286,7 @@ hata:
 
                 If SettingsDatagrid.Rows(SatirNo).Cells(38).Value <> "" And SettingsDatagrid.Rows(SatirNo).Cells(38).Value <> "NotSet" Then
 
-                    Dim index As Integer = Array.IndexOf(StringArray, SettingsDatagrid.Rows(SatirNo).Cells(38).Value)
+                    Dim index As Integer = Array.IndexOf(tag_names, SettingsDatagrid.Rows(SatirNo).Cells(38).Value)
 
                     If index > -1 And strings.Length > 1 Then
                         strings(1) = Excel_Val_Getir(index, CultureIetfLanguageTag, ControlDGV)
@@ -304,7 +304,7 @@ hata:
 
                 If SettingsDatagrid.Rows(SatirNo).Cells(34).Value <> "" And SettingsDatagrid.Rows(SatirNo).Cells(34).Value <> "NotSet" Then
 
-                    Dim index As Integer = Array.IndexOf(StringArray, SettingsDatagrid.Rows(SatirNo).Cells(34).Value)
+                    Dim index As Integer = Array.IndexOf(tag_names, SettingsDatagrid.Rows(SatirNo).Cells(34).Value)
 
                     If index > -1 Then
                         strings(0) = Excel_Val_Getir(index, CultureIetfLanguageTag, ControlDGV)
@@ -314,7 +314,7 @@ hata:
 
                 If SettingsDatagrid.Rows(SatirNo).Cells(39).Value <> "" And SettingsDatagrid.Rows(SatirNo).Cells(39).Value <> "NotSet" Then
 
-                    Dim index As Integer = Array.IndexOf(StringArray, SettingsDatagrid.Rows(SatirNo).Cells(39).Value)
+                    Dim index As Integer = Array.IndexOf(tag_names, SettingsDatagrid.Rows(SatirNo).Cells(39).Value)
 
                     If index > -1 And strings.Length > 1 Then
                         strings(1) = Excel_Val_Getir(index, CultureIetfLanguageTag, ControlDGV)
