@@ -60,7 +60,6 @@ hata:
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim textBrush As SolidBrush = New SolidBrush(Color.Blue)
         pageno = pageno + 1
-        Dim eskiRenk As Color
         Dim eskiRenk_ As Color
         Dim leftMargin, PageHeight, k As Integer
         Dim topMargin As Integer
