@@ -15,7 +15,6 @@ Partial Public Class RuntimeScreen_Client
         Dim _ScreenName As String
         Dim DralaLioScadaObjectLocal = e.Result(1)
         Dim ChangeScreen As Boolean
-        Dim Dongu As Integer
         Dim Dongu2 As Integer
         Dim ScriptTag(Tag_Creator.DataGridView1.RowCount - 1) As Integer
         ScriptTag = e.Result(2)
