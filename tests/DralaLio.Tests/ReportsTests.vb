@@ -130,34 +130,38 @@ Public Class ReportsTests
         Forms.AnaSayfa.kayıt_profil = False
     End Sub
 
-    ' A screen with a data grid and a button whose mouse-up runs the report Batches; the report
-    ' template (made with the control panel's report wizard) fills the grid from a query and writes
-    ' it to PDF and to Excel (without Excel: the EPPlus branch). Pressing the button in the runtime
-    ' writes both files, holding the rows the query returned.
-    <Fact>
-    Public Sub RuntimeReportButtonWritesPdfAndExcelWithTheQuerysRows()
+    ' A screen with a data grid and a button whose mouse-up runs the report of that name, after
+    ' the statements have made its table; returns the screen's row.
+    Private Shared Function ReportScreen(ByVal name As String, ByVal ParamArray statements() As String) As Integer
         Dim row As Integer = NewScreen(Sub(s)
                                            s.AddObject("Data Grid View", 10, 10)
                                            s.AddObject("Button", 10, 250)
-                                           s.DataGridView1.Rows(s.obje_satır).Cells(19).Value = "MouseUp" & Chr(2) & "CreateReport/Batches" & Chr(2)
+                                           s.DataGridView1.Rows(s.obje_satır).Cells(19).Value = "MouseUp" & Chr(2) & "CreateReport/" & name & Chr(2)
                                        End Sub)
         Dim cp As ControlPanel = Forms.ControlPanel
         Using cn As New SqlClient.SqlConnection("Server=" & cp.TextBox6.Text & ";uid=sa;pwd=" & cp.TextBox7.Text & ";database=" & cp.ComboBox10.Text)
             cn.Open()
-            Call New SqlClient.SqlCommand("CREATE TABLE [Batches]([Product] nvarchar(20), [Amount] int)", cn).ExecuteNonQuery()
-            Call New SqlClient.SqlCommand("INSERT INTO [Batches] VALUES ('Flour', 120), ('Sugar', 45), ('Salt', 7)", cn).ExecuteNonQuery()
+            For Each statement As String In statements
+                Call New SqlClient.SqlCommand(statement, cn).ExecuteNonQuery()
+            Next
         End Using
+        Return row
+    End Function
 
-        Dim pdfDir As String = TempDir("reportpdf_")
+    ' Saves the report template of that name (made with the control panel's report wizard): the
+    ' query fills the data grid of Screen_1 and is written to PDF in pdfDir and to Excel in excelDir,
+    ' with a totals row where totals is set.
+    Private Shared Sub SaveReport(ByVal name As String, ByVal query As String, ByVal pdfDir As String, ByVal excelDir As String, ByVal totals As Boolean)
+        Dim cp As ControlPanel = Forms.ControlPanel
         cp.ReportDatagrid.Rows.Clear()
         cp.ReportTemplate.Items.Clear()
-        cp.ReportTemplate.Items.Add("Batches")
-        cp.ReportTemplate.SelectedItem = "Batches"
+        cp.ReportTemplate.Items.Add(name)
+        cp.ReportTemplate.SelectedItem = name
         cp.Report_ServerName.Text = cp.TextBox6.Text
         cp.Report_Accunt.Text = "sa"
         cp.Report_Password.Text = cp.TextBox7.Text
         cp.Report_Databaselistesi.Text = cp.ComboBox10.Text
-        cp.Report_Query.Text = "SELECT [Product], [Amount] FROM [Batches] WHERE [Amount] > 10"
+        cp.Report_Query.Text = query
         cp.ReportSelectScreen.Items.Clear()
         cp.ReportSelectScreen.Items.Add("Screen_1")
         cp.ReportSelectScreen.SelectedItem = "Screen_1"
@@ -165,12 +169,16 @@ Public Class ReportsTests
         cp.ReportSelectDatagrid.SelectedItem = "DataGridView_1"
         cp.UsePdf.Checked = True
         cp.TextBox20.Text = pdfDir
-        Dim excelDir As String = TempDir("reportxlsx_")
         cp.CheckBox8.Checked = True
         cp.TextBox21.Text = excelDir
+        cp.ReportCheckBox_topla.Checked = totals
         cp.ButtonSave.PerformClick()
         Assert.Equal(1, cp.ReportDatagrid.RowCount)
+    End Sub
 
+    ' Presses the report button of the screen at row in the runtime, waits for the PDF and the
+    ' workbook and, with no message box shown, runs check on them.
+    Private Shared Sub PressReportButton(ByVal row As Integer, ByVal pdfDir As String, ByVal excelDir As String, ByVal check As Action)
         Dim old = Threading.SynchronizationContext.Current
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         Dim rs As RuntimeScreen = Forms.RuntimeScreen
@@ -182,93 +190,70 @@ Public Class ReportsTests
             GetType(RuntimeScreen_Client).GetMethod("obje_MouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(rs, New Object() {bt, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
             PtyLine.WaitFor(Function() rs.RaporCnt = 0 AndAlso IO.Directory.GetFiles(pdfDir, "*.pdf").Length > 0 AndAlso IO.Directory.GetFiles(excelDir, "*.xlsx").Length > 0, 20000)
             Assert.True(boxes.Count = 0, String.Join("|", boxes))
-            Dim pdfs() As String = IO.Directory.GetFiles(pdfDir, "*.pdf")
-            Assert.Single(pdfs)
-            Assert.StartsWith("Batches ", IO.Path.GetFileName(pdfs(0)))
-            Dim texts As List(Of String) = PdfTexts(pdfs(0))
-            Assert.Contains("Batches", texts)
-            Assert.Contains("Product", texts)
-            Assert.Contains("Amount", texts)
-            Assert.Contains("Flour", texts)
-            Assert.Contains("120", texts)
-            Assert.Contains("Sugar", texts)
-            Assert.Contains("45", texts)
-            Assert.DoesNotContain("Salt", texts)
-            Dim xlsx() As String = IO.Directory.GetFiles(excelDir, "*.xlsx")
-            Assert.Single(xlsx)
-            Using book As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(xlsx(0)))
-                Dim cells = book.Workbook.Worksheets(1).Cells
-                Assert.Equal({"Batches", "Product", "Amount", "Flour", "120", "Sugar", "45", Nothing}, {cells(1, 1).Value, cells(2, 1).Value, cells(2, 2).Value, cells(3, 1).Value, cells(3, 2).Value, cells(4, 1).Value, cells(4, 2).Value, cells(5, 1).Value})
-            End Using
+            check()
         Finally
             Finish(rs, closer)
-            cp.ReportDatagrid.Rows.Clear()
+            Forms.ControlPanel.ReportDatagrid.Rows.Clear()
             Threading.SynchronizationContext.SetSynchronizationContext(old)
         End Try
+    End Sub
+
+    ' A screen with a data grid and a button whose mouse-up runs the report Batches; the report
+    ' template fills the grid from a query and writes it to PDF and to Excel (without Excel: the
+    ' EPPlus branch). Pressing the button in the runtime writes both files, holding the rows the
+    ' query returned.
+    <Fact>
+    Public Sub RuntimeReportButtonWritesPdfAndExcelWithTheQuerysRows()
+        Dim row As Integer = ReportScreen("Batches", "CREATE TABLE [Batches]([Product] nvarchar(20), [Amount] int)",
+                                          "INSERT INTO [Batches] VALUES ('Flour', 120), ('Sugar', 45), ('Salt', 7)")
+        Dim pdfDir As String = TempDir("reportpdf_")
+        Dim excelDir As String = TempDir("reportxlsx_")
+        SaveReport("Batches", "SELECT [Product], [Amount] FROM [Batches] WHERE [Amount] > 10", pdfDir, excelDir, False)
+        PressReportButton(row, pdfDir, excelDir,
+            Sub()
+                Dim pdfs() As String = IO.Directory.GetFiles(pdfDir, "*.pdf")
+                Assert.Single(pdfs)
+                Assert.StartsWith("Batches ", IO.Path.GetFileName(pdfs(0)))
+                Dim texts As List(Of String) = PdfTexts(pdfs(0))
+                Assert.Contains("Batches", texts)
+                Assert.Contains("Product", texts)
+                Assert.Contains("Amount", texts)
+                Assert.Contains("Flour", texts)
+                Assert.Contains("120", texts)
+                Assert.Contains("Sugar", texts)
+                Assert.Contains("45", texts)
+                Assert.DoesNotContain("Salt", texts)
+                Dim xlsx() As String = IO.Directory.GetFiles(excelDir, "*.xlsx")
+                Assert.Single(xlsx)
+                Using book As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(xlsx(0)))
+                    Dim cells = book.Workbook.Worksheets(1).Cells
+                    Assert.Equal({"Batches", "Product", "Amount", "Flour", "120", "Sugar", "45", Nothing}, {cells(1, 1).Value, cells(2, 1).Value, cells(2, 2).Value, cells(3, 1).Value, cells(3, 2).Value, cells(4, 1).Value, cells(4, 2).Value, cells(5, 1).Value})
+                End Using
+            End Sub)
     End Sub
 
     ' The same report with totals on, over a time column whose first and last rows are exactly
     ' one day apart: the totals row of the PDF and of the workbook gives the span as one day.
     <Fact>
     Public Sub RuntimeReportTotalsGiveASpanOfExactlyOneDayAsOneDay()
-        Dim row As Integer = NewScreen(Sub(s)
-                                           s.AddObject("Data Grid View", 10, 10)
-                                           s.AddObject("Button", 10, 250)
-                                           s.DataGridView1.Rows(s.obje_satır).Cells(19).Value = "MouseUp" & Chr(2) & "CreateReport/Shifts" & Chr(2)
-                                       End Sub)
-        Dim cp As ControlPanel = Forms.ControlPanel
-        Using cn As New SqlClient.SqlConnection("Server=" & cp.TextBox6.Text & ";uid=sa;pwd=" & cp.TextBox7.Text & ";database=" & cp.ComboBox10.Text)
-            cn.Open()
-            Call New SqlClient.SqlCommand("CREATE TABLE [Shifts]([Started] datetime, [Amount] int)", cn).ExecuteNonQuery()
-            Call New SqlClient.SqlCommand("INSERT INTO [Shifts] VALUES ('2024-03-01 06:00:00', 120), ('2024-03-02 06:00:00', 45)", cn).ExecuteNonQuery()
-        End Using
-
+        Dim row As Integer = ReportScreen("Shifts", "CREATE TABLE [Shifts]([Started] datetime, [Amount] int)",
+                                          "INSERT INTO [Shifts] VALUES ('2024-03-01 06:00:00', 120), ('2024-03-02 06:00:00', 45)")
         Dim pdfDir As String = TempDir("reportpdf_")
         Dim excelDir As String = TempDir("reportxlsx_")
-        cp.ReportDatagrid.Rows.Clear()
-        cp.ReportTemplate.Items.Clear()
-        cp.ReportTemplate.Items.Add("Shifts")
-        cp.ReportTemplate.SelectedItem = "Shifts"
-        cp.Report_ServerName.Text = cp.TextBox6.Text
-        cp.Report_Accunt.Text = "sa"
-        cp.Report_Password.Text = cp.TextBox7.Text
-        cp.Report_Databaselistesi.Text = cp.ComboBox10.Text
-        cp.Report_Query.Text = "SELECT [Started], [Amount] FROM [Shifts]"
-        cp.ReportSelectScreen.Items.Clear()
-        cp.ReportSelectScreen.Items.Add("Screen_1")
-        cp.ReportSelectScreen.SelectedItem = "Screen_1"
-        cp.ReportUseDatagrid.Checked = True
-        cp.ReportSelectDatagrid.SelectedItem = "DataGridView_1"
-        cp.UsePdf.Checked = True
-        cp.TextBox20.Text = pdfDir
-        cp.CheckBox8.Checked = True
-        cp.TextBox21.Text = excelDir
-        cp.ReportCheckBox_topla.Checked = True
-        cp.ButtonSave.PerformClick()
-
-        Dim old = Threading.SynchronizationContext.Current
-        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
-        Dim rs As RuntimeScreen = Forms.RuntimeScreen
-        Dim closer As Windows.Forms.Timer = Answerer("")
         Try
-            rs.screen_satır_no = row
-            rs.Show()
-            Dim bt As Button = rs.Controls.Find("Button_1", True)(0)
-            GetType(RuntimeScreen_Client).GetMethod("obje_MouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(rs, New Object() {bt, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
-            PtyLine.WaitFor(Function() rs.RaporCnt = 0 AndAlso IO.Directory.GetFiles(pdfDir, "*.pdf").Length > 0 AndAlso IO.Directory.GetFiles(excelDir, "*.xlsx").Length > 0, 20000)
-            Assert.True(boxes.Count = 0, String.Join("|", boxes))
-            Dim sep As String = Globalization.CultureInfo.CurrentCulture.DateTimeFormat.TimeSeparator
-            Dim span As String = "Diff=1 day 0" & sep & "0" & sep & "0.0"
-            Assert.Contains(span, PdfTexts(IO.Directory.GetFiles(pdfDir, "*.pdf")(0)))
-            Using book As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(IO.Directory.GetFiles(excelDir, "*.xlsx")(0)))
-                Dim cells = book.Workbook.Worksheets(1).Cells
-                Assert.Equal({span, "165"}, {cells(5, 1).Value, cells(5, 2).Value})
-            End Using
+            SaveReport("Shifts", "SELECT [Started], [Amount] FROM [Shifts]", pdfDir, excelDir, True)
+            PressReportButton(row, pdfDir, excelDir,
+                Sub()
+                    Dim sep As String = Globalization.CultureInfo.CurrentCulture.DateTimeFormat.TimeSeparator
+                    Dim span As String = "Diff=1 day 0" & sep & "0" & sep & "0.0"
+                    Assert.Contains(span, PdfTexts(IO.Directory.GetFiles(pdfDir, "*.pdf")(0)))
+                    Using book As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(IO.Directory.GetFiles(excelDir, "*.xlsx")(0)))
+                        Dim cells = book.Workbook.Worksheets(1).Cells
+                        Assert.Equal({span, "165"}, {cells(5, 1).Value, cells(5, 2).Value})
+                    End Using
+                End Sub)
         Finally
-            Finish(rs, closer)
-            cp.ReportCheckBox_topla.Checked = False
-            cp.ReportDatagrid.Rows.Clear()
-            Threading.SynchronizationContext.SetSynchronizationContext(old)
+            Forms.ControlPanel.ReportCheckBox_topla.Checked = False
         End Try
     End Sub
 
