@@ -523,8 +523,7 @@ Byz_Source_2:
 
 send_response:
         If filebytes Is Nothing Then
-            writeBuffer = Encoding.ASCII.GetBytes("HTTP/1.0 404 Not Found" & vbCrLf & "Server: WebServer 1.0" & vbCrLf & "Content-Length: 0" & vbCrLf & vbCrLf)
-            networkStream.Write(writeBuffer, 0, writeBuffer.Length)
+            sendNotFound(networkStream)
             Exit Sub
         End If
         headerString = "HTTP/1.0 200 OK" & vbCrLf & _
@@ -650,8 +649,7 @@ Byz_Source:
 
 send_response:
         If filebytes Is Nothing Then
-            writeBuffer = Encoding.ASCII.GetBytes("HTTP/1.0 404 Not Found" & vbCrLf & "Server: WebServer 1.0" & vbCrLf & "Content-Length: 0" & vbCrLf & vbCrLf)
-            networkStream.Write(writeBuffer, 0, writeBuffer.Length)
+            sendNotFound(networkStream)
             Exit Sub
         End If
         headerString = "HTTP/1.0 200 OK" & vbCrLf & _
@@ -665,6 +663,12 @@ send_response:
         networkStream.Write(filebytes, 0, filebytes.Length)
         Exit Sub
 HTMLError:
+    End Sub
+
+    ' The reply, without a body, for a file that could not be read.
+    Private Sub sendNotFound(ByVal networkStream As NetworkStream)
+        Dim writeBuffer() As Byte = Encoding.ASCII.GetBytes("HTTP/1.0 404 Not Found" & vbCrLf & "Server: WebServer 1.0" & vbCrLf & "Content-Length: 0" & vbCrLf & vbCrLf)
+        networkStream.Write(writeBuffer, 0, writeBuffer.Length)
     End Sub
 
     Public Function ConvertImageFiletoBytes(ByVal ImageFilePath As String) As Byte()
