@@ -123,7 +123,7 @@ Partial Public Class ControlPanel
                     Dim mystr() As String = Split(ctrl.Tag, Chr(2))
                     Dim AlinacakDosyaYolu As String = ImageDIR & "\" & mystr(0)
                     Using AkisNesnesi As New FileStream(AlinacakDosyaYolu, FileMode.Open)
-                    Dim Formatlayici As New BinaryFormatter()
+                    Dim Formatlayici As New BinaryFormatter() With {.Binder = New KnownTypeBinder(GetType(Neodynamic.SDK.BarcodeProfessional))}
                     BarcodeWizard.BarcodeBuilderUI1.Barcode = Formatlayici.Deserialize(AkisNesnesi)
                     AkisNesnesi.Close()
                     End Using

@@ -308,7 +308,7 @@ Partial Public Class ControlPanel
                 Try
                     Dim yol As String = Mid(AnaSayfa.OpenFileDialog1.FileName, 1, AnaSayfa.OpenFileDialog1.FileName.Length - 4)
                     Using fs As New IO.FileStream(yol & "\" & DataGridView5.Rows(i).Cells(2).Value, IO.FileMode.Open)
-                        BarcodeWizard.BarcodeBuilderUI1.Barcode = New Runtime.Serialization.Formatters.Binary.BinaryFormatter().Deserialize(fs)
+                        BarcodeWizard.BarcodeBuilderUI1.Barcode = (New Runtime.Serialization.Formatters.Binary.BinaryFormatter() With {.Binder = New KnownTypeBinder(GetType(Neodynamic.SDK.BarcodeProfessional))}).Deserialize(fs)
                     End Using
                     CType(ctrl, PictureBox).Image = BarcodeWizard.BarcodeBuilderUI1.Barcode.Image
                     CType(ctrl, PictureBox).SizeMode = PictureBoxSizeMode.AutoSize
@@ -454,7 +454,7 @@ Partial Public Class ControlPanel
         Try
             Dim yol As String = Mid(AnaSayfa.OpenFileDialog1.FileName, 1, AnaSayfa.OpenFileDialog1.FileName.Length - 4)
             Using fs As New IO.FileStream(yol & "\" & bilgi(0), IO.FileMode.Open)
-                BarcodeWizard.BarcodeBuilderUI1.Barcode = New Runtime.Serialization.Formatters.Binary.BinaryFormatter().Deserialize(fs)
+                BarcodeWizard.BarcodeBuilderUI1.Barcode = (New Runtime.Serialization.Formatters.Binary.BinaryFormatter() With {.Binder = New KnownTypeBinder(GetType(Neodynamic.SDK.BarcodeProfessional))}).Deserialize(fs)
             End Using
             If bilgi(1) <> "NotSet" Then BarcodeWizard.BarcodeBuilderUI1.Barcode.Code = PrintPanel.ValueGetir(bilgi(1))
             If bilgi(2) <> "NotSet" Then BarcodeWizard.BarcodeBuilderUI1.Barcode.Text = PrintPanel.ValueGetir(bilgi(2))

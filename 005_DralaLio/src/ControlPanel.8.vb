@@ -89,7 +89,7 @@ Partial Public Class ControlPanel
             End If
 
             Using file As New System.IO.FileStream(path, IO.FileMode.Open)
-            Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+            Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter With {.Binder = New KnownTypeBinder(GetType(Neodynamic.SDK.BarcodeProfessional))}
             BarcodeWizard.BarcodeBuilderUI1.Barcode = bf.Deserialize(file)
             photo.Tag = "Default.Dat" & Chr(2) & "NotSet" & Chr(2) & "NotSet"
 

@@ -11,7 +11,7 @@ Partial Public Class ControlPanel
             Dim dosya As String = dizinString & "\" & bilgi(0)
 
             Using fs As New FileStream(dosya, FileMode.Open)
-                Dim bFormatter As BinaryFormatter = New BinaryFormatter()
+                Dim bFormatter As BinaryFormatter = New BinaryFormatter() With {.Binder = New KnownTypeBinder(GetType(Neodynamic.SDK.BarcodeProfessional))}
                 BarcodeWizard.BarcodeBuilderUI1.Barcode = CType(bFormatter.Deserialize(fs), Neodynamic.SDK.BarcodeProfessional)
                 fs.Close()
             End Using

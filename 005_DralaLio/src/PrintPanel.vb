@@ -69,7 +69,7 @@ Public Class PrintPanel
                     Dim v() As String = Split(obj.Tag, Strings.Chr(2))
                     Dim str As String = path & "\" & v(0)
                     Using file As New System.IO.FileStream(str, IO.FileMode.Open)
-                    Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+                    Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter() With {.Binder = New KnownTypeBinder(GetType(Neodynamic.SDK.BarcodeProfessional))}
                     BarcodeWizard.BarcodeBuilderUI1.Barcode = CType(formatter.Deserialize(file), Neodynamic.SDK.BarcodeProfessional)
                     End Using
                     If v(1) <> "NotSet" Then
@@ -197,7 +197,7 @@ Public Class PrintPanel
                     pub.Location = loc
                     Dim str As String = path + "\" & ControlPanel.DataGridView5.Rows(i).Cells(2).Value
                     Using file As New System.IO.FileStream(str, IO.FileMode.Open)
-                    Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+                    Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter() With {.Binder = New KnownTypeBinder(GetType(Neodynamic.SDK.BarcodeProfessional))}
                     BarcodeWizard.BarcodeBuilderUI1.Barcode = CType(formatter.Deserialize(file), Neodynamic.SDK.BarcodeProfessional)
                     pub.Tag = ControlPanel.DataGridView5.Rows(i).Cells(2).Value & Strings.Chr(2) & _
                               ControlPanel.DataGridView5.Rows(i).Cells(3).Value & Strings.Chr(2) & _

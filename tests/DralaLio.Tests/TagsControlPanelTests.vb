@@ -875,4 +875,67 @@ Public Class TagsControlPanelTests
         Assert.Equal(IO.Path.GetFileNameWithoutExtension(proje), Forms.ControlPanel.ComboBox10.Text)
         Assert.Contains("AlarmTable", Forms.ControlPanel.SqlTableDataGrid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
     End Sub
+    ' A type that a barcode or property file is not meant to hold; Made counts the objects of it
+    ' that a read has made.
+    <Serializable>
+    Private Class OtherType
+        Friend Shared Made As Integer
+        <Runtime.Serialization.OnDeserialized>
+        Private Sub Yapildi(ByVal c As Runtime.Serialization.StreamingContext)
+            Made += 1
+        End Sub
+    End Class
+
+    ' A barcode file of the project that holds another type than a barcode is refused before an
+    ' object of it is made, by every reader of the file: the runtime's print (panel made and
+    ' again), the template's panel, the designer's print, Add Barcode, Properties and the
+    ' template choice of a barcode.
+    <Fact>
+    Public Sub BarcodeFileHoldingAnotherTypeIsRefusedByEveryReader()
+        Dim d As String = TempDir("bcx"), folder As String = TempDir("bcxprinted")
+        Dim ana As AnaSayfa = Forms.AnaSayfa
+        ana.OpenFileDialog1.FileName = d & ".spr"
+        Dim dat As String = IO.Path.Combine(d, "Default.Dat")
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Default.Dat"), dat)
+        Dim cp As ControlPanel = Forms.ControlPanel
+        Dim pp As PrintPanel = Forms.PrintPanel
+        cp.DataGridView4.Rows.Clear()
+        cp.DataGridView5.Rows.Clear()
+        cp.DataGridView4.Rows.Add("Bcx", "Print Image File", "", "200", "400", folder, "96", "Portrait")
+        cp.DataGridView5.Rows.Add("Bcx", "Barcode_0", "Default.Dat", "NotSet", "NotSet", "10;10")
+        Dim texts As New List(Of String)
+        Using t As Timer = CloseBoxes(texts)
+            ' The runtime's print panel made while the file held the barcode.
+            pp.PanelYazdır("Bcx")
+            Assert.Empty(texts)
+            Using f As New IO.FileStream(dat, IO.FileMode.Create)
+                Call New Runtime.Serialization.Formatters.Binary.BinaryFormatter().Serialize(f, New OtherType)
+            End Using
+            OtherType.Made = 0
+            pp.PanelYazdır("Bcx")
+            pp.Controls("Bcx").Dispose()
+            pp.PanelYazdır("Bcx")
+            cp.TemplateCombo.Items.Clear()
+            cp.TemplateCombo.Items.Add("Bcx")
+            cp.TemplateCombo.SelectedItem = "Bcx"
+            cp.panel2refresh()
+            cp.PrinterCombo.Items.Add("Print Image File")
+            cp.PrinterCombo.SelectedItem = "Print Image File"
+            cp.Print.PerformClick()
+            cp.BarcodeAdd.PerformClick()
+            cp.SelectTemplate.SelectedIndex = -1
+            GetType(ControlPanel).GetField("obje", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(cp, cp.Panel2.Controls("Barcode_0"))
+            Press(cp, "PropertiesToolStripMenuItem_Click")
+            Press(cp, "BarkodAyari")
+        End Using
+        For Each c As Control In pp.Controls.Find("Bcx", False)
+            c.Dispose()
+        Next
+        cp.PrinterCombo.Items.Remove("Print Image File")
+        cp.DataGridView4.Rows.Clear()
+        cp.DataGridView5.Rows.Clear()
+        cp.TemplateCombo.Items.Clear()
+        cp.panel2refresh()
+        Assert.Equal(0, OtherType.Made)
+    End Sub
 End Class
