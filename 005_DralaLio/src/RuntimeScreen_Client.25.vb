@@ -73,10 +73,13 @@ Partial Public Class RuntimeScreen_Client
                         For Each a In dosyalar
                             If ActiveX_obje.GetType.GetProperty(Path.GetFileNameWithoutExtension(a)).CanWrite = True Then
                                 stream = New FileStream(a, FileMode.Open)
-                                objectFormat = New SoapFormatter
+                                ' A file holds a value of the property it is named after: other types are refused,
+                                ' and one that is not read leaves its property as it was.
+                                objectFormat = New SoapFormatter With {.Binder = New KnownTypeBinder(ActiveX_obje.GetType.GetProperty(Path.GetFileNameWithoutExtension(a))?.PropertyType)}
+                                objectReference = Nothing
                                 objectReference = objectFormat.Deserialize(stream)
                                 stream.Close()
-                                ActiveX_obje.GetType.GetProperty(Path.GetFileNameWithoutExtension(a)).SetValue(ActiveX_obje, objectReference, Nothing)
+                                If objectReference IsNot Nothing Then ActiveX_obje.GetType.GetProperty(Path.GetFileNameWithoutExtension(a)).SetValue(ActiveX_obje, objectReference, Nothing)
                             End If
                         Next a
                         On Error GoTo errHandler

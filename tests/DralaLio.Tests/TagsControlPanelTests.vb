@@ -938,4 +938,56 @@ Public Class TagsControlPanelTests
         cp.panel2refresh()
         Assert.Equal(0, OtherType.Made)
     End Sub
+
+    ' The property files of a runtime ActiveX (.Net) object, each named as the property it sets,
+    ' give it their values: a Color, a Font and an Image (a Bitmap). A file that holds another type
+    ' than its property's is refused before an object of it is made and leaves its property as it
+    ' was, whichever file was read before it.
+    <Fact>
+    Public Sub ActiveXPropertyFilesSetTheirPropertiesAndRefuseAnotherType()
+        Dim ana As AnaSayfa = Forms.AnaSayfa
+        Dim ultimate As Boolean = ana.Ultimate
+        InternalTags(1)
+        Dim row As Integer = NewScreenInNewProject("axtest_")
+        Dim folder As String = TempDir("axprops")
+        Dim values As New Dictionary(Of String, Object) From {
+            {"BackColor", Drawing.Color.Red}, {"Font", New Drawing.Font(Drawing.FontFamily.GenericSansSerif, 14)},
+            {"BackgroundImage", New Drawing.Bitmap(7, 5)}, {"ForeColor", New OtherType}, {"Tag", New OtherType}}
+        ' The SOAP formatter, as the program references it.
+        Dim soap As Runtime.Serialization.IFormatter = Activator.CreateInstance(Type.GetType("System.Runtime.Serialization.Formatters.Soap.SoapFormatter, System.Runtime.Serialization.Formatters.Soap, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a", True))
+        For Each v As KeyValuePair(Of String, Object) In values
+            Using f As New IO.FileStream(IO.Path.Combine(folder, v.Key), IO.FileMode.Create)
+                soap.Serialize(f, v.Value)
+            End Using
+        Next
+        Dim s As New DralaLio.Screen
+        s.screen_satır_no = row
+        s.Show()
+        ' The row the designer's Add gives an ActiveX object, on a .Net control picked from its file.
+        s.AddObject("Label", 10, 10)
+        With s.DataGridView1.Rows(s.obje_satır)
+            .Cells(0).Value = "ActiveX_1"
+            .Cells(1).Value = folder
+            .Cells(2).Value = "System.Windows.Forms.Button&" & GetType(Button).Assembly.Location & "&System.Windows.Forms"
+            .Cells(4).Value = 100
+        End With
+        s.Close()
+        NewDatabase()
+        OtherType.Made = 0
+        ana.Ultimate = True
+        Dim rs As RuntimeScreen = Nothing
+        Try
+            rs = ShowInRuntime(row)
+            Dim ax As Button = rs.Controls.Find("ActiveX_1", True)(0)
+            Assert.Equal(Drawing.Color.Red.ToArgb(), ax.BackColor.ToArgb())
+            Assert.Equal(14.0F, ax.Font.Size)
+            Assert.Equal(New Drawing.Size(7, 5), ax.BackgroundImage.Size)
+            Assert.Equal(ax.Parent.ForeColor, ax.ForeColor)
+            Assert.Null(ax.Tag)
+            Assert.Equal(0, OtherType.Made)
+        Finally
+            If rs IsNot Nothing Then CloseRuntime(rs)
+            ana.Ultimate = ultimate
+        End Try
+    End Sub
 End Class
