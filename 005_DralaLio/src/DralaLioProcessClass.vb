@@ -49,14 +49,15 @@ Public Class DralaLioProcessClass
         ' 10 seconds
         streamClient.ReadTimeout = 10000
         streamClient.WriteTimeout = 10000
-        ' On lit jusqu'à avoir fini...
+        ' On lit jusqu'à avoir fini: a request ends with Chr(2), as each of its fields does, so a
+        ' read that stops short of it waits for the rest, unless the client has closed.
         Do
             ' On lit le flux réseau
             oByteRecu = streamClient.Read(Bytes, 0, Bytes.Length)
             ' On remplit le buffer de sortie
             bufferSortie.AppendFormat("{0}", Encoding.Default.GetString(Bytes, 0, oByteRecu))
             Thread.Sleep(1)
-        Loop While streamClient.DataAvailable
+        Loop While streamClient.DataAvailable Or (oByteRecu > 0 And Not bufferSortie.ToString.EndsWith(Chr(2)))
         Dim Request_Array() As String = Split(bufferSortie.ToString, Chr(2))
         Dim Param_Array() As String
         Dim I, DoesExist As Integer

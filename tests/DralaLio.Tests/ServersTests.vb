@@ -448,4 +448,53 @@ Public Class ServersTests
         End Try
     End Sub
 
+    ' The DralaLio tag server started as EnableClient starts it, on a free port and for any client;
+    ' its writes reach the tags once they are connected. Returns the port.
+    Private Shared Function StartTagServer() As Integer
+        InternalTags(3)
+        Dim cp As ControlPanel = Forms.ControlPanel
+        cp.NumericUpDown1.Value = FreePort()
+        cp.CheckBox3.Checked = True
+        For Each l As ArrayList In {ControlPanel.WriteReceived_TNM, ControlPanel.WriteReceived_Index, ControlPanel.WriteReceived_Value, ControlPanel.WriteReceived_IP}
+            l.Clear()
+        Next
+        cp.EnableClient()
+        Forms.Tag_Creator.Connected = True
+        Return CInt(cp.NumericUpDown1.Value)
+    End Function
+
+    Private Shared Sub StopTagServer()
+        Forms.ControlPanel.Al_Timer.Enabled = False
+        ControlPanel.Disableden = True
+        DralaLioSession.tcpListener.Stop()
+        Forms.Tag_Creator.Connected = False
+    End Sub
+
+    ' The first part of q, then after a pause the rest, on one connection; the answer of n bytes.
+    Private Shared Function ExchangeInTwoParts(ByVal s As NetworkStream, ByVal q As String, ByVal cut As Integer, ByVal n As Integer) As String
+        Dim first() As Byte = Text.Encoding.Default.GetBytes(q.Substring(0, cut))
+        s.Write(first, 0, first.Length)
+        Threading.Thread.Sleep(500)
+        Return Text.Encoding.Default.GetString(Exchange(s, Text.Encoding.Default.GetBytes(q.Substring(cut)), n))
+    End Function
+
+    ' A write of Tag_2 = 42 that reaches the tag server in two parts, a pause after "4", is taken
+    ' whole.
+    <Fact>
+    Public Sub TagServerTakesAWriteThatArrivesInTwoParts()
+        Try
+            Dim port As Integer = StartTagServer()
+            Using c As New TcpClient("127.0.0.1", port)
+                Dim s As NetworkStream = c.GetStream()
+                s.ReadTimeout = 5000
+                Dim q As String = "Write" & Chr(2) & "Tag_2¶1¶42" & Chr(2)
+                Assert.Equal("Write Answer", ExchangeInTwoParts(s, q, q.IndexOf("42") + 1, 12))
+            End Using
+            PtyLine.WaitFor(Function() CStr(Forms.Tag_Creator.DataGridView1.Rows(1).Cells(3).Value) = "42", 5000)
+            Assert.Equal("42", CStr(Forms.Tag_Creator.DataGridView1.Rows(1).Cells(3).Value))
+        Finally
+            StopTagServer()
+        End Try
+    End Sub
+
 End Class
