@@ -81,6 +81,9 @@ Public Class DralaLioProcessClass
             For I = 1 To Request_Array.Length - 2
                 If ControlPanel.WriteReceived_TNM.Count < 500000 Then
                     Param_Array = Split(Request_Array(I), "¶")
+                    ' An item without its name, index and value ends the request as an error does,
+                    ' before the name alone gets into the write lists.
+                    If Param_Array.Length < 3 Then GoTo L1
                     'Controle si la demande d'écriture du Tag existe déjà.
                     DoesExist = ControlPanel.WriteReceived_TNM.IndexOf(Param_Array(0))
                     If DoesExist = -1 Then

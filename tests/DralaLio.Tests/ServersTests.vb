@@ -497,4 +497,27 @@ Public Class ServersTests
         End Try
     End Sub
 
+    ' A write item without its three fields gets no answer, as an error does, and leaves the tag
+    ' server's write lists in step: the next write, of Tag_2, still reaches its tag.
+    <Fact>
+    Public Sub TagServerRefusesAShortWriteItemAndTakesTheNextWrite()
+        Try
+            Dim port As Integer = StartTagServer()
+            Using c As New TcpClient("127.0.0.1", port)
+                Dim s As NetworkStream = c.GetStream()
+                s.ReadTimeout = 5000
+                Assert.Equal(New Byte(11) {}, Exchange(s, Text.Encoding.Default.GetBytes("Write" & Chr(2) & "Tag_1¶0" & Chr(2)), 12))
+            End Using
+            Using c As New TcpClient("127.0.0.1", port)
+                Dim s As NetworkStream = c.GetStream()
+                s.ReadTimeout = 5000
+                Assert.Equal("Write Answer", Text.Encoding.Default.GetString(Exchange(s, Text.Encoding.Default.GetBytes("Write" & Chr(2) & "Tag_2¶1¶42" & Chr(2)), 12)))
+            End Using
+            PtyLine.WaitFor(Function() CStr(Forms.Tag_Creator.DataGridView1.Rows(1).Cells(3).Value) = "42", 5000)
+            Assert.Equal("42", CStr(Forms.Tag_Creator.DataGridView1.Rows(1).Cells(3).Value))
+        Finally
+            StopTagServer()
+        End Try
+    End Sub
+
 End Class
