@@ -43,11 +43,13 @@ Public Class RedProcessClass
             clientStream.ReadTimeout = 10000
             clientStream.WriteTimeout = 10000
 
+            ' A message ends with Chr(2), as each of its fields does, so a read that stops short of
+            ' it waits for the rest, unless the partner has closed.
             Do
                 bytesRead = clientStream.Read(buffer, 0, buffer.Length)
                 contentBuilder.AppendFormat("{0}", System.Text.Encoding.Default.GetString(buffer, 0, bytesRead))
                 System.Threading.Thread.Sleep(1)
-            Loop While clientStream.DataAvailable
+            Loop While clientStream.DataAvailable Or (bytesRead > 0 And Not contentBuilder.ToString.EndsWith(Chr(2)))
 
             Dim bCevap As Byte()
             Dim icerik() As String = Split(contentBuilder.ToString, Chr(2))

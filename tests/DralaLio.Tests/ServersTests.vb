@@ -520,4 +520,31 @@ Public Class ServersTests
         End Try
     End Sub
 
+    ' A Redundant message of two tags that reaches the redundancy server in two parts, a pause
+    ' inside the second tag's value, is taken whole before OK is answered.
+    <Fact>
+    Public Sub RedundantMessageThatArrivesInTwoPartsIsTakenWhole()
+        InternalTags(3)
+        Dim cp As ControlPanel = Forms.ControlPanel
+        cp.RedLocPortNm.Value = FreePort()
+        cp.RedPartIpTxtB.Text = "127.0.0.1"
+        ControlPanel.RedundantWrite.Clear()
+        Try
+            cp.EnableRedundant()
+            Forms.Tag_Creator.Connected = True
+            Using c As New TcpClient("127.0.0.1", CInt(cp.RedLocPortNm.Value))
+                Dim s As NetworkStream = c.GetStream()
+                s.ReadTimeout = 5000
+                Dim q As String = "Redundant" & Chr(2) & "Tag" & Chr(2) & "0" & Chr(2) & "Tag_1" & Chr(2) & "50" & Chr(2) & "Tag" & Chr(2) & "1" & Chr(2) & "Tag_2" & Chr(2) & "61" & Chr(2)
+                Assert.Equal("OK", ExchangeInTwoParts(s, q, q.LastIndexOf("61") + 1, 2))
+            End Using
+            Dim g As DataGridView = Forms.Tag_Creator.DataGridView1
+            PtyLine.WaitFor(Function() CStr(g.Rows(1).Cells(3).Value) = "61", 5000)
+            Assert.Equal({"50", "61"}, {CStr(g.Rows(0).Cells(3).Value), CStr(g.Rows(1).Cells(3).Value)})
+        Finally
+            cp.DisableRedundant()
+            Forms.Tag_Creator.Connected = False
+        End Try
+    End Sub
+
 End Class
