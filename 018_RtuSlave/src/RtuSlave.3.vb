@@ -118,7 +118,7 @@ Partial Public Class RtuSlave
                             Bayt(3) = Byt_(1)
                         End If
 
-                        BCD1 = BitConverter.ToUInt32(Bayt, 0)
+                        BCD1 = BitConverter.ToInt32(Bayt, 0)
                         Value = Hex(BCD1)
 
                     Case Else
@@ -203,7 +203,7 @@ Partial Public Class RtuSlave
                             Bayt(1) = Byt_(1)
                         End If
 
-                        BCD1 = BitConverter.ToUInt32(Bayt, 0)
+                        BCD1 = BitConverter.ToInt32(Bayt, 0)
                         Value = Hex(BCD1)
 
                     Case "Date"

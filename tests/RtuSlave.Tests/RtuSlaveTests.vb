@@ -95,4 +95,29 @@ Public Class RtuSlaveTests
         Dim tags = CType(second.TagList_(), String(,))
         Assert.Equal({"40002", "Tag_2", "Signed int16", "-2"}, {tags(1, 1), tags(2, 1), tags(3, 1), tags(4, 1)})
     End Sub
+    <Fact>
+    Public Sub LongBcdTagTakesAndAnswersATopDigitOf8()
+        Using line As New PtyLine
+            Dim f As String = Path.GetTempFileName()
+            Dim table As String = "Analog Holding Registers (40001-49999)"
+            File.WriteAllLines(f, {"D¶1¶1¶1¶1¶1¶1¶", "A¶Station 1'" & line.A & ",9600,None,1,None,1,FH", "B¶" & table,
+                "Tag¶" & table & "¶40001¶Tag_1¶Long Bcd¶1234¶¶¶"})
+            Dim slave = Loaded(f)
+            Dim values As New Dictionary(Of UInteger, String)
+            AddHandler slave.ReadValue_, Sub(s, id, v) values(id) = v
+            slave.MainTagIndex = {0}
+            slave.Connect_ = True
+            Using master As New SerialPort(line.B, 9600)
+                master.Open()
+                ' FC6 on the high word (FH), then on the low word: the digits become 80001234, then 80005678.
+                Assert.Equal(WithCrc(1, 6, 0, 0, &H80, 0), Ask(master, 8, 1, 6, 0, 0, &H80, 0))
+                Assert.Equal("80001234", values(0))
+                Assert.Equal(WithCrc(1, 6, 0, 1, &H56, &H78), Ask(master, 8, 1, 6, 0, 1, &H56, &H78))
+                Assert.Equal("80005678", values(0))
+                ' FC3 reads the same BCD digits back.
+                Assert.Equal(WithCrc(1, 3, 4, &H80, 0, &H56, &H78), Ask(master, 9, 1, 3, 0, 0, 0, 2))
+            End Using
+            slave.Connect_ = False
+        End Using
+    End Sub
 End Class
