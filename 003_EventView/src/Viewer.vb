@@ -704,6 +704,7 @@ l0:
 l0:
         If dataReader IsNot Nothing Then dataReader.Close()
         SQLCon.Close()
+        If Err.Number <> 0 Then Throw Err.GetException()
         ReturnList.Add(InList)
         e.Result = ReturnList
     End Sub

@@ -157,4 +157,39 @@ Public Class EventViewTests
             Assert.Equal("checked", New SqlCommand("SELECT [OperatorMessage] FROM EventTable WHERE [User] = 'op2'", cn).ExecuteScalar())
         End Using
     End Sub
+    ' A remote refresh whose query fails while the server is unreachable keeps the listed events.
+    <Fact>
+    Public Sub FailedRemoteRefreshKeepsTheList()
+        Dim db As String = NewDatabase()
+        UserEvent(db, "op1", "10")
+        Dim view As New Global.EventView.Viewer()
+        view.RemoteRefresh = 1000
+        view.SQLConnectionScript = Server & ";database=" & db
+        view.property_mode = False
+        view.AyarGetir("")
+        Dim grid As DataGridView = view.Controls.Find("DataGridView1", True)(0)
+        Dim until As Date = Now.AddSeconds(10)
+        While grid.RowCount < 1 And Now < until
+            Application.DoEvents()
+        End While
+        Assert.Equal(1, grid.RowCount)
+
+        ' Nothing listens on port 1: every refresh in these seconds fails to connect.
+        view.SQLConnectionScript = "Server=127.0.0.1,1;uid=sa;pwd=<sa-password>;Connection Timeout=1;database=" & db
+        until = Now.AddSeconds(5)
+        While Now < until
+            Application.DoEvents()
+        End While
+        Assert.Equal(1, grid.RowCount)
+        Assert.Equal("op1", grid.Rows(0).Cells(2).Value)
+
+        ' Once the server answers again, the refresh goes on and adds only the new event.
+        view.SQLConnectionScript = Server & ";database=" & db
+        UserEvent(db, "op2", "20")
+        until = Now.AddSeconds(10)
+        While grid.RowCount < 2 And Now < until
+            Application.DoEvents()
+        End While
+        Assert.Equal({"op2", "op1"}, {grid.Rows(0).Cells(2).Value, grid.Rows(1).Cells(2).Value})
+    End Sub
 End Class
