@@ -510,6 +510,11 @@ namespace Fenvovo.ClientAce.DraleLin
 		private ArrayList									m_AsyncCallbacks		= new ArrayList(5);
 
 		/***************************************************************************************//***
+		Last network adapter the server sent, selected again once the adapter list holds it.
+		*******************************************************************************************/
+		private object										m_NetworkAdapter		= null;
+
+		/***************************************************************************************//***
 		Required designer variable.
 		*******************************************************************************************/
 		private System.ComponentModel.Container components = null;
@@ -1826,7 +1831,8 @@ namespace Fenvovo.ClientAce.DraleLin
 							{
 								// Setting SelectedItem raises SelectedIndexChanged, which writes
 								// the adapter straight back to the server. If the value is not in
-								// the list yet, the selection does not change.
+								// the list yet, the selection does not change until the list comes.
+								m_NetworkAdapter = item.Value;
 								comboBox.SelectedItem = item.Value;
 							}
 							else
@@ -1840,8 +1846,9 @@ namespace Fenvovo.ClientAce.DraleLin
 									// update of the available adapters adds the entries again as
 									// duplicates. Because the combo box is DropDownList, the
 									// NetworkAdapter value only shows once its name is in this
-									// list.
+									// list, so the adapter last sent is selected again here.
 									comboBoxNetworkAdapter.Items.AddRange((object[])avAdapters.ToArray(typeof(string)));
+									comboBoxNetworkAdapter.SelectedItem = m_NetworkAdapter;
 								}
 								else
 								{

@@ -1,6 +1,8 @@
 using System.Collections.Generic;
 using System.Linq;
+using System.Reflection;
 using System.Windows.Forms;
+using Fenvovo.ClientAce.DraleLin;
 using Fenvovo.ClientAce.OpcDaClient;
 using Xunit;
 
@@ -78,6 +80,30 @@ namespace Fenvovo.ClientAce.Tests
                     pages.Insert(1, "Diagnostics");
                     Assert.Equal(pages, tabs.TabPages.Cast<TabPage>().Select(p => p.Text));
                     form.Close();
+                }
+            });
+        }
+
+        // A server may send the channel's adapter ahead of the adapter list in an update: the box
+        // selects the adapter once the list holds it.
+        [Fact]
+        public void NetworkAdapterSentBeforeTheListIsSelectedOnceTheListArrives()
+        {
+            DaServerMgtTests.OnUiThread(() =>
+            {
+                using (DraleLinExample.ExampleForm form = new DraleLinExample.ExampleForm())
+                {
+                    // Not shown yet, so the subscription sends nothing of its own.
+                    ComboBox box = (ComboBox)form.Controls.Find("comboBoxNetworkAdapter", true)[0];
+                    OpcDaClientInternal.ItemValueCallback adapter = new OpcDaClientInternal.ItemValueCallback();
+                    adapter.ClientHandle = box;
+                    adapter.Value = "Default";
+                    OpcDaClientInternal.ItemValueCallback list = new OpcDaClientInternal.ItemValueCallback();
+                    list.ClientHandle = "._System._AvailableNetworkAdapters";
+                    list.Value = "Default;eth0;lo";
+                    typeof(ClientAceRalneFenChannelSettings).GetMethod("CallbackMethod", BindingFlags.NonPublic | BindingFlags.Instance)
+                        .Invoke(form.channelSettings, new object[] { 0, true, true, new[] { adapter, list } });
+                    Assert.Equal("Default", box.SelectedItem);
                 }
             });
         }
