@@ -456,8 +456,8 @@ Partial Public Class RtuSlave
 
                             Bcd = Val("&H" & DataGridView2.Rows(indis).Cells(4).Value)
                             WordByt = BitConverter.GetBytes(Bcd)
-                        ' Every other type, including both 16-bit integer types, is sent as the
-                        ' cell value converted to UInt16.
+                        ' Every other type, including the unsigned 16-bit integer type, is sent as
+                        ' the cell value converted to UInt16.
                         Case "Signed int16"
                             ' A negative value does not fit the UInt16 below.
                             WordByt = BitConverter.GetBytes(CShort(DataGridView2.Rows(indis).Cells(4).Value))
