@@ -199,10 +199,11 @@ Partial Public Class ControlPanel
         'Avg
         Dim query As String = StandartQuery()
         Dim q As String
-        ' Taking dateadd of a datediff from day 0 truncates DateTime to the start of its period;
-        ' with hh, 14:37:52 becomes 14:00:00. Day 0 is a Monday, so wk periods start on Mondays
-        ' whatever DATEFIRST is.
-        q = "SELECT dateadd(" & time_type & ", datediff(" & time_type & ", 0,[DateTime]),0) DateTime,"
+        ' Taking dateadd of a datediff from a base day truncates DateTime to the start of its
+        ' period; with hh, 14:37:52 becomes 14:00:00. The base, 2001-01-01, opens a year and is a
+        ' Monday, so wk periods start on Mondays whatever DATEFIRST is; unlike day 0 (1900), it
+        ' keeps the count of seconds within an int for data logged up to 2068.
+        q = "SELECT dateadd(" & time_type & ", datediff(" & time_type & ", '2001-01-01',[DateTime]),'2001-01-01') DateTime,"
         query = q
         Dim temp As String = ""
         For i = 0 To Me.Report_Taglist.RowCount - 1
@@ -219,7 +220,7 @@ Partial Public Class ControlPanel
         If WhereSorgusu <> "" Then query = query & WhereSorgusu & vbNewLine
         ' Grouping on the same datediff expression lets the SELECT show the truncated time. ORDER
         ' BY then sorts by its DateTime alias.
-        query = query & "group by datediff(" & time_type & ", 0,[DateTime])"
+        query = query & "group by datediff(" & time_type & ", '2001-01-01',[DateTime])"
         query = query & vbNewLine + "ORDER BY DateTime ASC"
         Return query
 
@@ -248,7 +249,7 @@ Partial Public Class ControlPanel
         'Sum
         Dim query As String = StandartQuery()
         Dim q As String
-        q = "SELECT dateadd(" & time_type & ", datediff(" & time_type & ", 0,[DateTime]),0) DateTime,"
+        q = "SELECT dateadd(" & time_type & ", datediff(" & time_type & ", '2001-01-01',[DateTime]),'2001-01-01') DateTime,"
         query = q
         Dim temp As String = ""
         For i = 0 To Me.Report_Taglist.RowCount - 1
@@ -261,7 +262,7 @@ Partial Public Class ControlPanel
         If temp <> "" Then temp = Mid(temp, 1, temp.Length - 1)
         query = query & temp & " FROM " & Me.SelectTableCombo.Text & vbNewLine
         If WhereSorgusu <> "" Then query = query & WhereSorgusu & vbNewLine
-        query = query & "group by datediff(" & time_type & ", 0,[DateTime])"
+        query = query & "group by datediff(" & time_type & ", '2001-01-01',[DateTime])"
         query = query & vbNewLine + "ORDER BY DateTime ASC"
         Return query
 
@@ -291,7 +292,7 @@ Partial Public Class ControlPanel
         'Max
         Dim query As String = StandartQuery()
         Dim q As String
-        q = "SELECT dateadd(" & time_type & ", datediff(" & time_type & ", 0,[DateTime]),0) DateTime,"
+        q = "SELECT dateadd(" & time_type & ", datediff(" & time_type & ", '2001-01-01',[DateTime]),'2001-01-01') DateTime,"
         query = q
         Dim temp As String = ""
         For i = 0 To Me.Report_Taglist.RowCount - 1
@@ -304,7 +305,7 @@ Partial Public Class ControlPanel
         If temp <> "" Then temp = Mid(temp, 1, temp.Length - 1)
         query = query & temp & " FROM " & Me.SelectTableCombo.Text & vbNewLine
         If WhereSorgusu <> "" Then query = query & WhereSorgusu & vbNewLine
-        query = query & "group by datediff(" & time_type & ", 0,[DateTime])"
+        query = query & "group by datediff(" & time_type & ", '2001-01-01',[DateTime])"
         query = query & vbNewLine + "ORDER BY DateTime ASC"
         Return query
     End Function
@@ -332,7 +333,7 @@ Partial Public Class ControlPanel
         'Min
         Dim query As String = StandartQuery()
         Dim q As String
-        q = "SELECT dateadd(" & time_type & ", datediff(" & time_type & ", 0,[DateTime]),0) DateTime,"
+        q = "SELECT dateadd(" & time_type & ", datediff(" & time_type & ", '2001-01-01',[DateTime]),'2001-01-01') DateTime,"
         query = q
         Dim temp As String = ""
         For i = 0 To Me.Report_Taglist.RowCount - 1
@@ -345,7 +346,7 @@ Partial Public Class ControlPanel
         If temp <> "" Then temp = Mid(temp, 1, temp.Length - 1)
         query = query & temp & " FROM " & Me.SelectTableCombo.Text & vbNewLine
         If WhereSorgusu <> "" Then query = query & WhereSorgusu & vbNewLine
-        query = query & "group by datediff(" & time_type & ", 0,[DateTime])"
+        query = query & "group by datediff(" & time_type & ", '2001-01-01',[DateTime])"
         query = query & vbNewLine + "ORDER BY DateTime ASC"
         Return query
     End Function
@@ -379,11 +380,11 @@ Partial Public Class ControlPanel
         query = Mid(query, 1, query.Length - WhereSorgusu.Length) & vbNewLine
         ' The subquery finds each period's earliest DateTime and joins it back. Each period
         ' returns one row, or several when rows share that timestamp.
-        query = query & "INNER JOIN (SELECT DateAdd(" & time_type & ", DateDiff(" & time_type & ", 0, [DateTime]), 0) As the_time,Min([DateTime]) As latest_record" & vbNewLine
+        query = query & "INNER JOIN (SELECT DateAdd(" & time_type & ", DateDiff(" & time_type & ", '2001-01-01', [DateTime]), '2001-01-01') As the_time,Min([DateTime]) As latest_record" & vbNewLine
         ' No separator is added before WhereSorgusu, so it must begin with a space, as the text
         ' built in PreviousRowDifference does.
         query = query & "From " & Me.SelectTableCombo.Text & WhereSorgusu & vbNewLine
-        query = query & "GROUP BY DateAdd(" & time_type & ", DateDiff(" & time_type & ", 0, [DateTime]), 0)) As b ON [DateTime] = b.latest_record"
+        query = query & "GROUP BY DateAdd(" & time_type & ", DateDiff(" & time_type & ", '2001-01-01', [DateTime]), '2001-01-01')) As b ON [DateTime] = b.latest_record"
         Return query
     End Function
     Function EndOfTime()
@@ -409,9 +410,9 @@ Partial Public Class ControlPanel
 
         query = Mid(query, 1, query.Length - WhereSorgusu.Length) & vbNewLine
         ' Same join as StartOfTime but with Max, so each period yields its last logged row.
-        query = query & "INNER JOIN (SELECT DateAdd(" & time_type2 & ", DateDiff(" & time_type2 & ", 0, [DateTime]), 0) As the_time,Max([DateTime]) As latest_record" & vbNewLine
+        query = query & "INNER JOIN (SELECT DateAdd(" & time_type2 & ", DateDiff(" & time_type2 & ", '2001-01-01', [DateTime]), '2001-01-01') As the_time,Max([DateTime]) As latest_record" & vbNewLine
         query = query & "From " & Me.SelectTableCombo.Text & WhereSorgusu & vbNewLine
-        query = query & "GROUP BY DateAdd(" & time_type2 & ", DateDiff(" & time_type2 & ", 0, [DateTime]), 0)) As b ON [DateTime] = b.latest_record"
+        query = query & "GROUP BY DateAdd(" & time_type2 & ", DateDiff(" & time_type2 & ", '2001-01-01', [DateTime]), '2001-01-01')) As b ON [DateTime] = b.latest_record"
         Return query
     End Function
     Function PreviousRowDifference()
