@@ -221,7 +221,7 @@ cık:
             If obje.Name.StartsWith("HScroll") Or obje.Name.StartsWith("VSroll") Then
                 obje.Value = val
             ElseIf obje.Name.StartsWith("Numeri") Then
-                Dim objee As New NumericUpDown
+                Dim objee As NumericUpDown = obje
                 If val <= Convert.ToDouble(objee.Maximum) And val >= Convert.ToDouble(objee.Minimum) Then
                     obje.Value = val
                 End If

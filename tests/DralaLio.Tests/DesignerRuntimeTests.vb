@@ -425,4 +425,27 @@ Public Class DesignerRuntimeTests
             AnaSayfa.project_folder = klasor
         End Try
     End Sub
+
+    ' A set from the web page (queued by the web server as its request handler does, run by the
+    ' runtime's web control timer) for the object of that name, from user op1.
+    Private Shared Sub SetFromWeb(ByVal rs As RuntimeScreen, ByVal name As String, ByVal val As String)
+        rs.WebControlCommand.Add("WebSet¶" & name & "¶127.0.0.1:50000¶op1¶" & val)
+        GetType(RuntimeScreen_Client).GetMethod("WebControlTimer_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(rs, New Object() {rs, EventArgs.Empty})
+    End Sub
+
+    ' A web set of a numeric up-down whose range is 0 to 500 takes a value above 100 and writes
+    ' its tag.
+    <Fact>
+    Public Sub WebSetOfANumericUpDownTakesAValueInItsOwnRange()
+        Dim rs As RuntimeScreen = OpenRuntimeWith("Numeric Up Down", 3)
+        Try
+            Dim nud As NumericUpDown = rs.Controls.Find("NumericUpDown_1", True)(0)
+            nud.Maximum = 500
+            SetFromWeb(rs, "NumericUpDown_1", "250")
+            Assert.Equal(250D, nud.Value)
+            Assert.Equal("250", CStr(Forms.Tag_Creator.DataGridView1.Rows(2).Cells(3).Value))
+        Finally
+            CloseRuntime(rs)
+        End Try
+    End Sub
 End Class
