@@ -218,7 +218,7 @@ cık:
                 RuntimeScreen.WebUserInfo = user
             End If
             If ObjeEnableCheckForWeb(obje, user) = False Then GoTo cık
-            If obje.Name.StartsWith("HScroll") Or obje.Name.StartsWith("VSroll") Then
+            If obje.Name.StartsWith("HScroll") Or obje.Name.StartsWith("VScroll") Then
                 obje.Value = val
             ElseIf obje.Name.StartsWith("Numeri") Then
                 Dim objee As NumericUpDown = obje

@@ -448,4 +448,20 @@ Public Class DesignerRuntimeTests
             CloseRuntime(rs)
         End Try
     End Sub
+
+    ' A web set of a vertical scroll bar (one that shows its tag as it is: cell 11 0) moves it,
+    ' as one of a horizontal scroll bar does, and its tag takes the value.
+    <Fact>
+    Public Sub WebSetOfAVerticalScrollBarMovesItAndWritesItsTag()
+        Dim rs As RuntimeScreen = OpenRuntimeWith("Ver.Scroll Bar", 2)
+        Try
+            rs.DataGridView1.Rows(rs.obje_satır_bul("VScrollBar_1")).Cells(11).Value = 0
+            Dim bar As VScrollBar = rs.Controls.Find("VScrollBar_1", True)(0)
+            SetFromWeb(rs, "VScrollBar_1", "30")
+            Assert.Equal(30, bar.Value)
+            Assert.Equal("30", CStr(Forms.Tag_Creator.DataGridView1.Rows(1).Cells(3).Value))
+        Finally
+            CloseRuntime(rs)
+        End Try
+    End Sub
 End Class
