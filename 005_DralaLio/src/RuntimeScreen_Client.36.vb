@@ -57,6 +57,12 @@ hata:
         Exit Sub
 hata:
     End Sub
+    ' Every print run, the preview's and a print from the preview alike, starts at the first row
+    ' and page 1.
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
+        PrintStep = 0
+        pageno = 0
+    End Sub
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim textBrush As SolidBrush = New SolidBrush(Color.Blue)
         pageno = pageno + 1

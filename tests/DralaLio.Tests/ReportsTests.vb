@@ -322,4 +322,53 @@ Public Class ReportsTests
         End Try
     End Sub
 
+    ' One print run of the runtime grid's table as PrintDocument makes it: BeginPrint, PrintPage
+    ' while it has more pages (on a page whose margins hold 900 points of height), EndPrint.
+    ' Returns the page number of each page printed.
+    Private Shared Function PrintRun(ByVal rs As RuntimeScreen) As List(Of Integer)
+        Dim f As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        Dim belge As Drawing.Printing.PrintDocument = rs.PrintDocument1
+        Dim pages As New List(Of Integer)
+        GetType(Drawing.Printing.PrintDocument).GetMethod("OnBeginPrint", f).Invoke(belge, New Object() {New Drawing.Printing.PrintEventArgs})
+        Using bmp As New Drawing.Bitmap(850, 1100), g As Drawing.Graphics = Drawing.Graphics.FromImage(bmp)
+            Dim e As Drawing.Printing.PrintPageEventArgs
+            Do
+                e = New Drawing.Printing.PrintPageEventArgs(g, New Drawing.Rectangle(100, 100, 650, 900), New Drawing.Rectangle(0, 0, 850, 1100), Nothing)
+                GetType(Drawing.Printing.PrintDocument).GetMethod("OnPrintPage", f).Invoke(belge, New Object() {e})
+                pages.Add(CInt(GetType(RuntimeScreen_Client).GetField("pageno", f).GetValue(rs)))
+            Loop While e.HasMorePages And pages.Count < 20
+        End Using
+        GetType(Drawing.Printing.PrintDocument).GetMethod("OnEndPrint", f).Invoke(belge, New Object() {New Drawing.Printing.PrintEventArgs})
+        Return pages
+    End Function
+
+    ' A runtime grid of 100 rows previewed and then printed from the preview (two print runs of
+    ' its document): the print holds every page again, numbered from 1 as in the preview.
+    <Fact>
+    Public Sub RuntimeGridPrintedFromItsPreviewPrintsEveryPageFromPageOne()
+        Dim row As Integer = NewScreen(Sub(s)
+                                           s.AddObject("Data Grid View", 10, 10)
+                                           With s.DataGridView1.Rows(s.obje_satır)
+                                               .Cells(1).Value = "Product" & Chr(2) & "Amount" & Chr(2)
+                                               .Cells(2).Value = .Cells(1).Value
+                                               .Cells(11).Value = "0" & Chr(2) & "0" & Chr(2)
+                                               IO.File.WriteAllLines(CStr(.Cells(12).Value), Enumerable.Range(1, 100).Select(Function(i) "Batch " & i & "¶" & i & "¶0¶"))
+                                           End With
+                                       End Sub)
+        Dim rs As RuntimeScreen = Forms.RuntimeScreen
+        Dim answer As Windows.Forms.Timer = Answerer("")
+        Try
+            rs.screen_satır_no = row
+            rs.Show()
+            Dim grid As DataGridView = rs.Controls.Find("DataGridView_1", True)(0)
+            rs.obje_CellMouseDown(grid, New DataGridViewCellMouseEventArgs(0, 0, 5, 5, New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)))
+            Dim preview As List(Of Integer) = PrintRun(rs)
+            Assert.True(preview.Count > 1)
+            Assert.Equal(Enumerable.Range(1, preview.Count), preview)
+            Assert.Equal(preview, PrintRun(rs))
+            Assert.True(boxes.Count = 0, String.Join("|", boxes))
+        Finally
+            Finish(rs, answer)
+        End Try
+    End Sub
 End Class
