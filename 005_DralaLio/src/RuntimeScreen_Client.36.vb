@@ -155,6 +155,7 @@ hata:
             PageSetupDialog1.PrinterSettings.PrinterName, _
             PageSetupDialog1.PrinterSettings.PrintRange}
             PrintDocument1.PrinterSettings = PageSetupDialog1.PrinterSettings
+            PrintDocument1.DefaultPageSettings = PageSetupDialog1.PageSettings
             PrintDialog1.PrinterSettings = PageSetupDialog1.PrinterSettings
 
         End If
