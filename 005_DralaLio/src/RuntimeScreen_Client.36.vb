@@ -217,6 +217,9 @@ cık:
         RuntimeScreen.WebUserInfo = ""
     End Sub
     Private Sub WebSet(ByVal Name As String, ByVal ip As String, ByVal user As String, ByVal val As String)
+        ' A value the object refuses still clears the web user at cık, so later local changes are
+        ' not logged under that user.
+        On Error GoTo cık
         If obje_sec(Name) Then
             Dim User_ip_port() As String = Split(ip, ":")
             If user = "" Then

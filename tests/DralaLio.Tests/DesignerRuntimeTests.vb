@@ -464,4 +464,20 @@ Public Class DesignerRuntimeTests
             CloseRuntime(rs)
         End Try
     End Sub
+
+    ' A web set of op1 that the scroll bar refuses (a value above its range) leaves no trace of
+    ' op1: the operator's next entry at the runtime is logged under the operator's own name.
+    <Fact>
+    Public Sub RefusedWebSetLeavesTheNextLocalEntryToTheOperator()
+        Dim rs As RuntimeScreen = OpenRuntimeWith("Hor.Scroll Bar", 2)
+        Try
+            SetFromWeb(rs, "HScrollBar_1", "500")
+            Dim tb As TextBox = rs.Controls.Find("TextBox_1", True)(0)
+            tb.Text = "42"
+            GetType(RuntimeScreen_Client).GetMethod("obje_Validated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(rs, New Object() {tb, EventArgs.Empty})
+            Assert.Equal(Forms.AnaSayfa.account_name, CStr(Scalar(rs, "SELECT [User] FROM EventTable WHERE [Child] = 'TextBox_1'")))
+        Finally
+            CloseRuntime(rs)
+        End Try
+    End Sub
 End Class
