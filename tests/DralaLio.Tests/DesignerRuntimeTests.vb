@@ -480,4 +480,23 @@ Public Class DesignerRuntimeTests
             CloseRuntime(rs)
         End Try
     End Sub
+
+    ' A reversed scroll bar (a new one: 0 at 100, 100 at 0) writes the tag that shows it where it
+    ' is: opening it on tag 0 leaves the tag 0, a web set to 30 writes 70, and a tag of 20 from
+    ' outside puts it at 80 and stays 20; the bar and the tag do not feed each other.
+    <Fact>
+    Public Sub ReversedScrollBarWritesTheTagThatShowsItWhereItIs()
+        Dim rs As RuntimeScreen = OpenRuntimeWith("Ver.Scroll Bar", 2)
+        Try
+            Dim bar As VScrollBar = rs.Controls.Find("VScrollBar_1", True)(0)
+            Dim tag As Func(Of String) = Function() CStr(Forms.Tag_Creator.DataGridView1.Rows(1).Cells(3).Value)
+            Assert.Equal({"100", "0"}, {CStr(bar.Value), tag()})
+            SetFromWeb(rs, "VScrollBar_1", "30")
+            Assert.Equal({"30", "70"}, {CStr(bar.Value), tag()})
+            rs.val_gir(1, "20", "")
+            Assert.Equal({"80", "20"}, {CStr(bar.Value), tag()})
+        Finally
+            CloseRuntime(rs)
+        End Try
+    End Sub
 End Class
