@@ -110,9 +110,9 @@ Partial Public Class RuntimeScreen_Client
                             obje.value = obje.maximum - obje.LargeChange + 1
                         Else
                             ' Inverted mapping, so a larger tag value gives a smaller bar value.
-                            ' With Maximum 100, LargeChange 10 and tag 20 the bar gets 100 - 20 -
-                            ' 10 + 1 = 71.
-                            obje.value = obje.maximum - Val(Tag_Creator.DataGridView1.Rows(sec_int).Cells(3).Value) - obje.LargeChange + 1
+                            ' With Minimum 0, Maximum 100, LargeChange 10 and tag 20 the bar gets
+                            ' 100 + 0 - 20 - 10 + 1 = 71.
+                            obje.value = obje.maximum + obje.minimum - Val(Tag_Creator.DataGridView1.Rows(sec_int).Cells(3).Value) - obje.LargeChange + 1
                         End If
                     End If
 

@@ -63,9 +63,9 @@ Partial Public Class RuntimeScreen_Client
                         ElseIf obje.Minimum > Val(Tag_Creator.DataGridView1.Rows(TagIndex).Cells(3).Value) Then
                             obje.Value = obje.Maximum - obje.LargeChange + 1
                         Else
-                            ' Reversed mapping, for example Maximum 100, LargeChange 10 and tag
-                            ' value 20 gives 100 - 20 - 10 + 1 = 71.
-                            obje.Value = obje.Maximum - Val(Tag_Creator.DataGridView1.Rows(TagIndex).Cells(3).Value) - obje.LargeChange + 1
+                            ' Reversed mapping, for example Minimum 0, Maximum 100, LargeChange 10
+                            ' and tag value 20 gives 100 + 0 - 20 - 10 + 1 = 71.
+                            obje.Value = obje.Maximum + obje.Minimum - Val(Tag_Creator.DataGridView1.Rows(TagIndex).Cells(3).Value) - obje.LargeChange + 1
                         End If
 
                     End If

@@ -84,15 +84,15 @@ Partial Public Class RuntimeScreen_Client
     End Function
 
     ' Operator changes of value objects go to the tag bound in cell 20 and to the event log. A
-    ' reversed scroll bar (cell 11 not 0) shows its tag as Maximum - tag - LargeChange + 1, so it
-    ' writes Maximum - Value - LargeChange + 1, the tag that shows it where it is.
+    ' reversed scroll bar (cell 11 not 0) shows its tag as Maximum + Minimum - tag - LargeChange +
+    ' 1, so it writes Maximum + Minimum - Value - LargeChange + 1, the tag that shows it where it is.
     Private Sub obje_ValueChanged(ByVal sender As Object, ByVal e As EventArgs)
         If ValueBlok Or obje_yap_blok Then Exit Sub
         Dim k As Integer = obje_satır_bul(sender.Name)
         If k >= DataGridView1.RowCount Then Exit Sub
         If DataGridView1.Rows(k).Cells(20).Value > -1 Then
             Dim deger As String = CStr(sender.Value)
-            If TypeOf sender Is ScrollBar AndAlso DataGridView1.Rows(k).Cells(11).Value <> 0 Then deger = CStr(sender.Maximum - sender.Value - sender.LargeChange + 1)
+            If TypeOf sender Is ScrollBar AndAlso DataGridView1.Rows(k).Cells(11).Value <> 0 Then deger = CStr(sender.Maximum + sender.Minimum - sender.Value - sender.LargeChange + 1)
             val_gir(DataGridView1.Rows(k).Cells(20).Value, deger, "")
             RuntimeScreen.UserEvent(Me.Text, sender.Name, ToolTip1.GetToolTip(sender), deger)
         End If

@@ -499,4 +499,34 @@ Public Class DesignerRuntimeTests
             CloseRuntime(rs)
         End Try
     End Sub
+
+    ' A reversed scroll bar drawn with the range 10 to 100 turns the whole range over (10 at 100,
+    ' 100 at 10): opened on tag 90 it is at 20 and the tag stays, a drag to 95 writes 15 and the
+    ' bar stays, and a tag of 50 from outside puts it at 60.
+    <Fact>
+    Public Sub ReversedScrollBarFrom10TurnsItsWholeRangeOver()
+        Dim row As Integer = NewProjectScreen()
+        Forms.Tag_Creator.DataGridView1.Rows(1).Cells(3).Value = "90"
+        Dim s As New DralaLio.Screen
+        s.screen_satır_no = row
+        s.Show()
+        s.AddObject("Ver.Scroll Bar", 300, 10)
+        s.DataGridView1.Rows(s.obje_satır).Cells(1).Value = 10
+        s.DataGridView1.Rows(s.obje_satır).Cells(20).Value = "Tag_2"
+        s.Close()
+        Forms.AnaSayfa.NewScreen("")
+        NewDatabase()
+        Dim rs As RuntimeScreen = ShowInRuntime(row)
+        Try
+            Dim bar As VScrollBar = rs.Controls.Find("VScrollBar_1", True)(0)
+            Dim tag As Func(Of String) = Function() CStr(Forms.Tag_Creator.DataGridView1.Rows(1).Cells(3).Value)
+            Assert.Equal({"20", "90"}, {CStr(bar.Value), tag()})
+            bar.Value = 95
+            Assert.Equal({"95", "15"}, {CStr(bar.Value), tag()})
+            rs.val_gir(1, "50", "")
+            Assert.Equal({"60", "50"}, {CStr(bar.Value), tag()})
+        Finally
+            CloseRuntime(rs)
+        End Try
+    End Sub
 End Class
