@@ -14,10 +14,12 @@ Partial Public Class AnaSayfa
 
                 ' MsgBox results: 6 is Yes (save through the Save button, then reset), 7 is No
                 ' (reset without saving). 2 and 3 are Cancel and Abort, which keep the project and
-                ' return False.
+                ' return False, as does a save that fails or is cancelled.
                 Case 6
 
                     ToolStripButton3.PerformClick()
+                    ' Only a save that went through clears kayıt_profil.
+                    If kayıt_profil = True Then Return False
 
                 Case 7
 
@@ -369,6 +371,8 @@ Partial Public Class AnaSayfa
                 Case 6
 
                     ToolStripButton3.PerformClick()
+                    ' A save that failed or was cancelled keeps the open project.
+                    If kayıt_profil = True Then Exit Sub
 
                 Case 7
 
