@@ -60,9 +60,9 @@ Subscriptions_control:
         Dim Winttr_Item_List As New ArrayList
         For Satir_no = 0 To OPC_TO_WIN_Grid.RowCount - 1
 
-            ' Item names are collected only for this server. Subscription keys are collected for
-            ' every row so their indices match grid rows.
-            If OPC_TO_WIN_Grid.Rows(Satir_no).Cells(0).Value = Server_adı Then item_sayilist.Add(OPC_TO_WIN_Grid.Rows(Satir_no).Cells(2).Value)
+            ' Both lists take an entry for every row so their indices match grid rows. Rows of other
+            ' servers get no item name, so an item is found only among this server's rows.
+            If OPC_TO_WIN_Grid.Rows(Satir_no).Cells(0).Value = Server_adı Then item_sayilist.Add(OPC_TO_WIN_Grid.Rows(Satir_no).Cells(2).Value) Else item_sayilist.Add(Nothing)
             Winttr_Item_List.Add(OPC_TO_WIN_Grid.Rows(Satir_no).Cells(1).Value)
 
         Next Satir_no
@@ -165,7 +165,7 @@ Listeye_yaz:
                     DralaLio_item_list_control.Add(OPC_TO_WIN_Grid.Rows.Item(Satir_no1).Cells(3).Value)
                     OPC_TO_WIN_Grid.Rows.Item(Satir_no1).Cells(4).Value = variable_type
 
-                    item_sayilist.Add(Secili_items(item).ItemIdentifier.ItemName)
+                    item_sayilist.Insert(Satir_no1, Secili_items(item).ItemIdentifier.ItemName)
                     If integer_kontrol(variable_type, Secili_items(item).Value.ToString) = False Then
                         If Secili_items(item).ItemIdentifier.DataType.ToString = "DateTime" Then
                             OPC_TO_WIN_Grid.Rows.Item(Satir_no1).Cells(5).Value = Now

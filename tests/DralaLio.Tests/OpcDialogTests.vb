@@ -372,4 +372,42 @@ Public Class OpcDialogTests
             tc.OPC_TO_WIN_Grid.Rows.Clear()
         End Try
     End Sub
+
+    ' "Add tag in DralaLio" on the given items of the stand-in's Group1/100/0, the OPC tab's grid
+    ' holding the given rows (server, subscription key, item) first; returns the grid's rows then
+    ' as server, key, item and type. The other servers' rows need no connection.
+    Private Function AddAsTags(ByVal itemIDs As String(), ByVal ParamArray rows()() As String) As String()()
+        Dim tc As Tag_Creator = Forms.Tag_Creator
+        AddServer()
+        AddSubscription("Group1", "100")
+        AddBrowsedItems("Simulation")
+        tc.OPC_TO_WIN_Grid.Rows.Clear()
+        For Each r As String() In rows
+            tc.OPC_TO_WIN_Grid.Rows.Add(r(0), r(1), r(2), "Tag_" & (tc.OPC_TO_WIN_Grid.RowCount + 1), "Boolean", "0")
+        Next
+        SelectOnly(itemIDs(0))
+        For Each li As ListViewItem In tc.ItemView.Items
+            If itemIDs.Contains(li.Text) Then li.Selected = True
+        Next
+        tc.AddTagInDralaLio.PerformClick()
+        Return tc.OPC_TO_WIN_Grid.Rows.Cast(Of DataGridViewRow).Select(Function(g) New String() {CStr(g.Cells(0).Value), CStr(g.Cells(1).Value), CStr(g.Cells(2).Value), CStr(g.Cells(4).Value)}).ToArray()
+    End Function
+
+    ' Int32 is listed already, below another server's row: its own row gets the item's type, and
+    ' the other server's row keeps its own; so too after Int16, added in the same pass, has gone in
+    ' before it.
+    <Fact>
+    Public Sub AddingAListedItemAgainRefreshesItsOwnRowOnly()
+        Try
+            Dim own As String = StandIn & "'" & Fenvovo.ClientAce.OpcDaClientInternal.StandInServer.Url
+            Dim rows = AddAsTags({"Simulation.Int16", "Simulation.Int32"}, {"Other.Server.1'opcda://other", "Group1/100/0", "Other.Item"}, {own, "Group1/100/0", "Simulation.Int32"})
+            Assert.Equal({"Other.Server.1'opcda://other", "Group1/100/0", "Other.Item", "Boolean"}, rows(0))
+            Assert.Equal({own, "Group1/100/0", "Simulation.Int16", "Signed int16"}, rows(1))
+            Assert.Equal({own, "Group1/100/0", "Simulation.Int32", "Signed int32"}, rows(2))
+            Assert.Equal(3, rows.Length)
+        Finally
+            Finish()
+            Forms.Tag_Creator.OPC_TO_WIN_Grid.Rows.Clear()
+        End Try
+    End Sub
 End Class
