@@ -146,7 +146,11 @@ collection_finished:
                             GoTo Listeye_ekle
                         End If
                     Loop
-                    ' Every match belonged to another server, so the new row goes to the top.
+                    ' Every match belonged to another server, so, as when no row has this key, the new
+                    ' row goes before the first row of this server, or at the top if it has none.
+                    For Satir_no1 = 0 To OPC_TO_WIN_Grid.RowCount - 1
+                        If OPC_TO_WIN_Grid.Rows.Item(Satir_no1).Cells(0).Value = Server_adı Then GoTo Listeye_ekle
+                    Next Satir_no1
                     Satir_no1 = 0
 Listeye_ekle:
                     ' Inserting at the matched row keeps rows of the same server and subscription

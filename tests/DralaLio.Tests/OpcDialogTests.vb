@@ -410,4 +410,19 @@ Public Class OpcDialogTests
             Forms.Tag_Creator.OPC_TO_WIN_Grid.Rows.Clear()
         End Try
     End Sub
+
+    ' Only another server, last in the grid, has a row with the item's subscription key: the new
+    ' row goes before this server's rows, not to the top, so they stay together for the reconnect.
+    <Fact>
+    Public Sub ANewTagRowJoinsItsServersRowsWhenOnlyTheLastServerHasItsKey()
+        Try
+            Dim own As String = StandIn & "'" & Fenvovo.ClientAce.OpcDaClientInternal.StandInServer.Url
+            Dim rows = AddAsTags({"Simulation.Int32"}, {"Other.A.1'opcda://a", "Fast/50/0", "A.Item"}, {own, "Group2/100/0", "Simulation.Int16"}, {"Other.B.1'opcda://b", "Group1/100/0", "B.Item"})
+            Assert.Equal({"Other.A.1'opcda://a", own, own, "Other.B.1'opcda://b"}, rows.Select(Function(r) r(0)).ToArray())
+            Assert.Equal({own, "Group1/100/0", "Simulation.Int32", "Signed int32"}, rows(1))
+        Finally
+            Finish()
+            Forms.Tag_Creator.OPC_TO_WIN_Grid.Rows.Clear()
+        End Try
+    End Sub
 End Class
