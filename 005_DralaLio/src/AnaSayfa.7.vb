@@ -264,6 +264,8 @@ Partial Public Class AnaSayfa
           Return 89
         ElseIf patch = "1" Then
           Return 90
+        Else
+          Return 90
         End If
       End If
     ElseIf major = "4" Then

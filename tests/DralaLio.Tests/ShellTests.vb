@@ -215,4 +215,11 @@ Public Class ShellTests
         Assert.Equal("Main", CStr(ana.DataGridView1.Rows(0).Cells(1).Value))
         ana.kayıt_profil = False
     End Sub
+
+    ' The version of a project file from a 3.x release whose minor (4) and patch (2) are not listed
+    ' ranks last in its block, as 3.4.1 does, and not as an unversioned file (0).
+    <Fact>
+    Public Sub AnUnlistedThreeMinorVersionRanksBeforeFour()
+        Assert.Equal(90, CInt(Forms.AnaSayfa.GetVer({"3", "4", "2"})))
+    End Sub
 End Class
