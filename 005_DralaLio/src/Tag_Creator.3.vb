@@ -58,9 +58,10 @@ Partial Public Class Tag_Creator
 nxt:
                     ' Bits 0 to 15 are allowed on a 16-bit parent and any bit on a 32-bit parent.
                     ' Type strings are compared literally, so "Usigned" must match the stored
-                    ' values exactly.
+                    ' values exactly. A bit number that is not a number fits no 16-bit parent. It is
+                    ' not converted, since a failed conversion would resume into the Then branch.
                     If (DataGridView1.Rows(parentRow).Cells(2).Value = "Usigned int16" Or DataGridView1.Rows(parentRow).Cells(2).Value = "Signed int16") _
-                    And (CDbl(addressParts(2)) < 16) Then
+                    And (IsNumeric(addressParts(2)) AndAlso CDbl(addressParts(2)) < 16) Then
                         GoTo en_001
                     ElseIf DataGridView1.Rows(parentRow).Cells(2).Value = "Usigned int32" Then
                         GoTo en_001

@@ -22,4 +22,22 @@ Public Class TagCreatorTests
             Forms.Tag_Creator.tag_say()
         End Try
     End Sub
+
+    ''' <summary>A bit tag whose bit number is not a number, on a 16-bit main tag: marked as a bit
+    ''' the main tag cannot hold, as bit 16 is, so the save stops at it.</summary>
+    <Fact>
+    Public Sub ABitTagWithANonNumericBitIsMarked()
+        Dim g As DataGridView = Forms.Tag_Creator.DataGridView1
+        Try
+            g.Rows.Clear()
+            g.Rows.Add("Internal", "Word", "Usigned int16", "0", "Not Historical", "", "", "")
+            g.Rows.Add("Bit\Word\x", "Flag", "Boolean", "0", "Not Historical", "", "", "")
+            Forms.Tag_Creator.tag_say()
+            Forms.Tag_Creator.Tag_table_test()
+            Assert.Equal("Main Tag, value type is wrong!", g.Rows(1).Cells(0).ErrorText)
+        Finally
+            g.Rows.Clear()
+            Forms.Tag_Creator.tag_say()
+        End Try
+    End Sub
 End Class
