@@ -474,6 +474,8 @@ ErrorHandler:
                                                  MessageBoxButtons.YesNo)
                 If answer = System.Windows.Forms.DialogResult.Yes Then
                     AnaSayfa.ToolStripButton3.PerformClick()
+                    ' A save that failed or was cancelled keeps this process and its unsaved project.
+                    If AnaSayfa.kayıt_profil = True Then Exit Sub
 
                     MeCloseFlag = True
 

@@ -425,4 +425,46 @@ Public Class OpcDialogTests
             Forms.Tag_Creator.OPC_TO_WIN_Grid.Rows.Clear()
         End Try
     End Sub
+
+    ' New Server by a user without administrator rights: Yes to a shortcut as administrator, Yes to
+    ' save the project, then its Save As cancelled. The project stays unsaved and open; no shortcut
+    ' is offered, whose making ends the process.
+    <Fact>
+    Public Sub NewServerWithoutAdministratorGoesNoFurtherWhenTheSaveIsCancelled()
+        Dim ana = Forms.AnaSayfa
+        Dim principal As Security.Principal.IPrincipal = Threading.Thread.CurrentPrincipal
+        Threading.Thread.CurrentPrincipal = New Security.Principal.GenericPrincipal(New Security.Principal.GenericIdentity("operator"), New String() {})
+        ana.kayıt_profil = False
+        ana.new_()
+        ana.kayıt_profil = True
+        Forms.CreateShortcutDialog.ShortCutPath = ""
+        Dim seen As New List(Of String)
+        Dim f As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        ' Yes to a question, Cancel to a dialog, OK to any other message.
+        Using t As New Windows.Forms.Timer With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   For Each box As Form In Application.OpenForms
+                                       If box.GetType().Name = "MessageBoxForm" Then
+                                           seen.Add(CStr(box.GetType().GetField("msgbox_text", f).GetValue(box)))
+                                           box.DialogResult = If(seen.Last.StartsWith("Do you want"), DialogResult.Yes, DialogResult.OK)
+                                       ElseIf box.GetType().Name = "DialogForm" Then
+                                           seen.Add("(file dialog)")
+                                           CType(GetType(FileDialog).GetField("cancelButton", f).GetValue(box.GetType().GetField("owner", f).GetValue(box)), Button).PerformClick()
+                                       ElseIf TypeOf box Is CreateShortcutDialog Then
+                                           seen.Add("(shortcut dialog)")
+                                           CType(box, CreateShortcutDialog).Cancel_Button.PerformClick()
+                                       Else
+                                           Continue For
+                                       End If
+                                       Exit For
+                                   Next
+                               End Sub
+            t.Start()
+            Forms.Tag_Creator.menuServerView_NewServer.PerformClick()
+        End Using
+        Threading.Thread.CurrentPrincipal = principal
+        Assert.Equal({"Do you want to create a shortcut as an Administrator?", "Do you want to save project?", "(file dialog)", "Project save failed!"}, seen.ToArray())
+        Assert.True(ana.kayıt_profil)
+        ana.kayıt_profil = False
+    End Sub
 End Class
