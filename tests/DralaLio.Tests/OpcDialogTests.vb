@@ -439,27 +439,7 @@ Public Class OpcDialogTests
         ana.kayıt_profil = True
         Forms.CreateShortcutDialog.ShortCutPath = ""
         Dim seen As New List(Of String)
-        Dim f As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        ' Yes to a question, Cancel to a dialog, OK to any other message.
-        Using t As New Windows.Forms.Timer With {.Interval = 100}
-            AddHandler t.Tick, Sub()
-                                   For Each box As Form In Application.OpenForms
-                                       If box.GetType().Name = "MessageBoxForm" Then
-                                           seen.Add(CStr(box.GetType().GetField("msgbox_text", f).GetValue(box)))
-                                           box.DialogResult = If(seen.Last.StartsWith("Do you want"), DialogResult.Yes, DialogResult.OK)
-                                       ElseIf box.GetType().Name = "DialogForm" Then
-                                           seen.Add("(file dialog)")
-                                           CType(GetType(FileDialog).GetField("cancelButton", f).GetValue(box.GetType().GetField("owner", f).GetValue(box)), Button).PerformClick()
-                                       ElseIf TypeOf box Is CreateShortcutDialog Then
-                                           seen.Add("(shortcut dialog)")
-                                           CType(box, CreateShortcutDialog).Cancel_Button.PerformClick()
-                                       Else
-                                           Continue For
-                                       End If
-                                       Exit For
-                                   Next
-                               End Sub
-            t.Start()
+        Using SaveCancellingAnswerer(seen, "Do you want")
             Forms.Tag_Creator.menuServerView_NewServer.PerformClick()
         End Using
         Threading.Thread.CurrentPrincipal = principal

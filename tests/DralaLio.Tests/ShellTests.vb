@@ -186,24 +186,7 @@ Public Class ShellTests
         ana.NewScreen("Main")
         Assert.True(ana.kayıt_profil)
         Dim seen As New List(Of String)
-        Dim f As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        ' Yes to the question, Cancel to a file dialog, OK to any other message.
-        Using t As New Timer With {.Interval = 100}
-            AddHandler t.Tick, Sub()
-                                   For Each box As Form In Application.OpenForms
-                                       If box.GetType().Name = "MessageBoxForm" Then
-                                           seen.Add(CStr(box.GetType().GetField("msgbox_text", f).GetValue(box)))
-                                           box.DialogResult = If(seen.Last.StartsWith("Project not saved!"), DialogResult.Yes, DialogResult.OK)
-                                       ElseIf box.GetType().Name = "DialogForm" Then
-                                           seen.Add("(file dialog)")
-                                           CType(GetType(FileDialog).GetField("cancelButton", f).GetValue(box.GetType().GetField("owner", f).GetValue(box)), Button).PerformClick()
-                                       Else
-                                           Continue For
-                                       End If
-                                       Exit For
-                                   Next
-                               End Sub
-            t.Start()
+        Using SaveCancellingAnswerer(seen, "Project not saved!")
             Dim saveCancelled As String() = {"Project not saved! If you want to save press yes", "(file dialog)", "Project save failed!"}
             Assert.False(ana.new_())
             Assert.Equal(saveCancelled, seen.ToArray())

@@ -110,4 +110,32 @@ Friend Module TestProgram
             Return New Data.SqlClient.SqlCommand(sql, cn).ExecuteScalar()
         End Using
     End Function
+
+    ' A timer that answers the program's boxes, one a tick, as a user who turns a save down: Yes to a
+    ' message that starts with yesTo, OK to any other message, Cancel to a file dialog and to the
+    ' shortcut dialog. What it answers goes into seen. Dispose it when done.
+    Friend Function SaveCancellingAnswerer(ByVal seen As List(Of String), ByVal yesTo As String) As Windows.Forms.Timer
+        Dim f As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim t As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each box As Form In Application.OpenForms
+                                   If box.GetType().Name = "MessageBoxForm" Then
+                                       seen.Add(CStr(box.GetType().GetField("msgbox_text", f).GetValue(box)))
+                                       box.DialogResult = If(seen.Last.StartsWith(yesTo), DialogResult.Yes, DialogResult.OK)
+                                   ElseIf box.GetType().Name = "DialogForm" Then
+                                       seen.Add("(file dialog)")
+                                       CType(GetType(FileDialog).GetField("cancelButton", f).GetValue(box.GetType().GetField("owner", f).GetValue(box)), Button).PerformClick()
+                                   ElseIf TypeOf box Is CreateShortcutDialog Then
+                                       seen.Add("(shortcut dialog)")
+                                       CType(box, CreateShortcutDialog).Cancel_Button.PerformClick()
+                                   Else
+                                       Continue For
+                                   End If
+                                   Exit For
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
 End Module
