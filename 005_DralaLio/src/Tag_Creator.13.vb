@@ -294,7 +294,8 @@ ErrorHandler:
         Dim Subscription As OPCSubscription
 
         ' A subscription name containing "/" shifts the fields. With fewer than three parts no
-        ' subscription is added, and selSubscription keeps its previous value.
+        ' subscription is added, and selSubscription stays empty, so CreateItem adds no items.
+        selSubscription = Nothing
         sub_val = Split(OPC_TO_WIN_Grid.Rows.Item(index).Cells(1).Value, "/")
         If sub_val.Length < 3 Then Exit Sub
         Addgroup = sub_val(0)
