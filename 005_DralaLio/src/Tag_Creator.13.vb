@@ -232,8 +232,8 @@ Listeye_yaz:
             If ServerNameList.IndexOf(OPC_TO_WIN_Grid.Rows.Item(i).Cells(0).Value) = -1 Then
                 ServerNameList.Add(OPC_TO_WIN_Grid.Rows.Item(i).Cells(0).Value)
                 ' ConnectServer runs only for a server's first row and sets selServer when it
-                ' connects. Subscriptions and items of the following rows attach to whatever
-                ' selServer holds, so a server's rows must stay grouped.
+                ' connects, or clears it when it doesn't. Subscriptions and items of the following
+                ' rows attach to whatever selServer holds, so a server's rows must stay grouped.
                 ConnectServer(i)
             End If
             If SubscriptionNameList.IndexOf(OPC_TO_WIN_Grid.Rows.Item(i).Cells(0).Value & OPC_TO_WIN_Grid.Rows.Item(i).Cells(1).Value) = -1 Then
@@ -312,6 +312,7 @@ ErrorHandler:
         Dim url As String = Nothing
         Dim str1() As String
 
+        selServer = Nothing
         Try
             ' Column 0 is the server node text. Without an apostrophe there is nothing to connect
             ' to.

@@ -373,6 +373,28 @@ Public Class OpcDialogTests
         End Try
     End Sub
 
+    ' The reconnect puts no item into another subscription or server: not the row with an empty
+    ' subscription key, nor the row of a server that fails to connect.
+    <Fact>
+    Public Sub ReconnectAddsRowsWithoutTheirOwnSubscriptionOrServerNowhere()
+        Dim tc As Tag_Creator = Forms.Tag_Creator
+        CloseMessageBoxes()
+        tc.OPC_TO_WIN_Grid.Rows.Clear()
+        Dim own As String = StandIn & "'" & Fenvovo.ClientAce.OpcDaClientInternal.StandInServer.Url
+        tc.OPC_TO_WIN_Grid.Rows.Add(own, "Group1/100/0", "Simulation.Int32", "Tag_1", "Signed int32", "0")
+        tc.OPC_TO_WIN_Grid.Rows.Add(own, "", "Simulation.Int16", "Tag_2", "Signed int16", "0")
+        tc.OPC_TO_WIN_Grid.Rows.Add("Fenvovo.Missing.1'opcda://localhost/Fenvovo.Missing.1/{00000000-0000-0000-0000-000000000001}", "Group2/100/0", "Simulation.Int16", "Tag_3", "Signed int16", "0")
+        Try
+            Connecting(Sub() tc.All_opc_connect())
+            Assert.Equal(1, tc.OpcWriteServer(0).GetItemCount())
+            Assert.Null(tc.OpcWriteServer(2))
+            Assert.Contains("Failed to connect to server:Fenvovo.Missing.1", boxes)
+        Finally
+            Finish()
+            tc.OPC_TO_WIN_Grid.Rows.Clear()
+        End Try
+    End Sub
+
     ' "Add tag in DralaLio" on the given items of the stand-in's Group1/100/0, the OPC tab's grid
     ' holding the given rows (server, subscription key, item) first; returns the grid's rows then
     ' as server, key, item and type. The other servers' rows need no connection.
